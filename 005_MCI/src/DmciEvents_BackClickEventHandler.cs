@@ -1,0 +1,12 @@
+using System.Runtime.InteropServices;
+using System.Runtime.CompilerServices;
+namespace MCI
+{
+	/// <summary>
+	/// Delegate for the BackClick event (DispId 1). Its signature must match the interface method
+	/// exactly.
+	/// </summary>
+	[ComVisible(false)]
+	[TypeLibType(16)]
+	public delegate void DmciEvents_BackClickEventHandler(ref short Cancel);
+}

@@ -1,0 +1,10 @@
+using System.Runtime.InteropServices;
+using System.Runtime.CompilerServices;
+namespace MCI
+{
+	/// <summary>
+	/// Delegate for Done. NotifyCode is passed by reference.
+	/// </summary>
+	[TypeLibType(16), ComVisible(false)]
+	public delegate void DmciEvents_DoneEventHandler(ref short NotifyCode);
+}

@@ -1,0 +1,11 @@
+using System.Runtime.InteropServices;
+using System.Runtime.CompilerServices;
+namespace MCI
+{
+	/// <summary>
+	/// Delegate for EjectLostFocus. It takes no arguments.
+	/// </summary>
+	[ComVisible(false)]
+	[TypeLibType(16)]
+	public delegate void DmciEvents_EjectLostFocusEventHandler();
+}

@@ -1,0 +1,10 @@
+using System.Runtime.InteropServices;
+using System.Runtime.CompilerServices;
+namespace MCI
+{
+	/// <summary>
+	/// Delegate for OLESetData. Data and DataFormat are in/out.
+	/// </summary>
+	[TypeLibType(16), ComVisible(false)]
+	public delegate void DmciEvents_OLESetDataEventHandler([In, Out, MarshalAs(UnmanagedType.Interface)] ref DataObject Data, [In, Out] ref short DataFormat);
+}

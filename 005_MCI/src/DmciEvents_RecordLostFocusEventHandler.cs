@@ -1,0 +1,10 @@
+using System.Runtime.InteropServices;
+using System.Runtime.CompilerServices;
+namespace MCI
+{
+	/// <summary>
+	/// Delegate for RecordLostFocus. It takes no arguments.
+	/// </summary>
+	[TypeLibType(16), ComVisible(false)]
+	public delegate void DmciEvents_RecordLostFocusEventHandler();
+}

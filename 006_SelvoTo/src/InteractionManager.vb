@@ -1,0 +1,787 @@
+Option Strict Off
+Option Explicit On
+
+Imports System.IO
+Imports System.Xml
+Imports InteractivityExplorer
+Imports InteractivityCustomization
+Imports IBLicensing
+
+''' <summary>
+''' Wraps the explorer, customization and licensing libraries. Each public member logs any exception
+''' through Utils.LogException and then returns the default of its type (Nothing, False or 0)
+''' instead of throwing. Callers therefore cannot tell a failure from a negative answer.
+''' </summary>
+Public Class InteractionManager
+    Private Const CLASSNAME As String = "InteractionManager"
+
+    Dim _interactionInfoInst As InteractionInfo
+    Public Property InteractionInfoInst() As InteractionInfo
+        Get
+            Return _interactionInfoInst
+        End Get
+        Set(ByVal Value As InteractionInfo)
+            _interactionInfoInst = Value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Reads and writes the shared Utils.mgstrPicturePath, so a value set on one instance is seen
+    ''' by every instance and by Customize.
+    ''' </summary>
+    Public Property PictureFilesPath() As String
+        Get
+            PictureFilesPath = Utils.mgstrPicturePath
+        End Get
+        Set(ByVal Value As String)
+            Utils.mgstrPicturePath = Value
+        End Set
+    End Property
+
+    Public Property SoundFilesPath() As String
+        Get
+            SoundFilesPath = Utils.mgstrSoundPath
+        End Get
+        Set(ByVal Value As String)
+            Utils.mgstrSoundPath = Value
+        End Set
+    End Property
+
+    Public Property VideoFilesPath() As String
+        Get
+            VideoFilesPath = Utils.mgstrVideoPath
+        End Get
+        Set(ByVal Value As String)
+            Utils.mgstrVideoPath = Value
+        End Set
+    End Property
+
+    Dim mbNFR As Boolean
+    ''' <summary>
+    ''' Only CheckIfTrialVersion assigns this from the licensing library; until that runs it stays
+    ''' False.
+    ''' </summary>
+    Public Property IsNFR() As Boolean
+        Get
+            IsNFR = mbNFR
+        End Get
+        Set(ByVal Value As Boolean)
+            mbNFR = Value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Used by GetXMLInfo when the activity XML has no width or height attribute.
+    ''' </summary>
+    Private Const INTERACTIVITY_WIDTH As Integer = 780
+    Private Const INTERACTIVITY_HEIGHT As Integer = 500
+
+    ''' <summary>
+    ''' The builder path is pushed into the three libraries only when Utils.SetPathVariables returns
+    ''' True; otherwise they keep whatever path they already had. The licensing SetPathVariables
+    ''' call comes last, after its builder path is assigned.
+    ''' </summary>
+    Public Sub New()
+        If (Utils.SetPathVariables()) Then
+            InteractivityExplorer.Utils.InteractivityBuilderPath = Utils.mgstrActivityBuilderPath
+            InteractivityCustomization.Utils.InteractivityBuilderPath = Utils.mgstrActivityBuilderPath
+            IBLicensing.Utils.InteractivityBuilderPath = Utils.mgstrActivityBuilderPath
+            ' To Set the OS User Path
+            IBLicensing.Utils.SetPathVariables()
+
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Performs the same path setup as the parameterless constructor.
+    ''' </summary>
+    Public Sub New(ByVal pblnDeepCopy As Boolean)
+        If (Utils.SetPathVariables()) Then
+            InteractivityExplorer.Utils.InteractivityBuilderPath = Utils.mgstrActivityBuilderPath
+            InteractivityCustomization.Utils.InteractivityBuilderPath = Utils.mgstrActivityBuilderPath
+            IBLicensing.Utils.InteractivityBuilderPath = Utils.mgstrActivityBuilderPath
+            IBLicensing.Utils.SetPathVariables()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Returns Nothing when the user picks nothing or an exception is caught. If GetXMLInfo fails,
+    ''' the object is still returned with only Name, XMLSource and PackPath filled. Clearing loInfo
+    ''' in Finally does not change a value already handed to Return.
+    ''' </summary>
+    Public Function ShowMediaExplorer() As InteractionInfo
+        Dim loInfo As InteractionInfo
+        Dim loThumbnail As InteractivityExplorer.InteractionThumbnail
+        Dim loExplorer As InteractivityExplorer.MediaExplorer
+        Try
+            loExplorer = New InteractivityExplorer.MediaExplorer()
+            If Not IsNothing(loExplorer) Then
+                loThumbnail = loExplorer.ShowMediaExplorer()
+                If Not IsNothing(loThumbnail) Then
+                    loInfo = New InteractionInfo()
+                    If Not IsNothing(loInfo) Then
+                        loInfo.Name = loThumbnail.Name
+
+                        'PVCS ARR crop: 101566
+                        'Source and destination XML are assigned according to the file's location.
+                        If (loThumbnail.IDXFilePath <> "") Then
+                            loInfo.XMLSource = loThumbnail.IDXFilePath & "\" & loThumbnail.XMLSource
+                            ' The pack root is the IDX folder minus its last segment, e.g.
+                            ' "C:\Packs\Quiz\IDX" gives "C:\Packs\Quiz". A path with no backslash
+                            ' makes Substring throw, and the method returns Nothing.
+                            loInfo.PackPath = loThumbnail.IDXFilePath.Substring(0, loThumbnail.IDXFilePath.LastIndexOf("\"))
+                        Else
+                            loInfo.XMLSource = Utils.mgstrXMLPath & "\" & loThumbnail.XMLSource
+                            ' An empty PackPath makes InsertInteractivity take the Flash file from
+                            ' Utils.mgstrFlashPath.
+                            loInfo.PackPath = ""
+                        End If
+
+                    End If
+
+                    If (GetXMLInfo(loInfo)) Then
+                        Return loInfo
+                    End If
+                End If
+            End If
+            Return loInfo
+        Catch objException As System.Exception
+            Utils.LogException(CLASSNAME & ".ShowMediaExplorer, " & objException.Source, objException.Message)
+        Finally
+            loInfo = Nothing
+            loThumbnail = Nothing
+            loExplorer = Nothing
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Returns Nothing in the same cases as ShowMediaExplorer.
+    ''' </summary>
+    Public Function SelectInteractivity() As InteractionInfo
+        Dim loInfo As InteractionInfo
+        Try
+            loInfo = ShowMediaExplorer()
+            If Not IsNothing(loInfo) Then
+                Return loInfo
+            End If
+        Catch objException As System.Exception
+            Utils.LogException(CLASSNAME & ".SelectInteractivity, " & objException.Source, objException.Message)
+        Finally
+            loInfo = Nothing
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Needs InteractionInfoInst set, with an XMLDestination that contains a backslash; otherwise
+    ''' the exception is logged and False returned. Returns True if either file was copied. The IDX
+    ''' is always overwritten, but an existing Flash file with the same Codebase name is kept.
+    ''' </summary>
+    Public Function InsertInteractivity() As Boolean
+        Dim blnResult As Boolean
+        Dim strInteractivityDestinationFileName As String
+        Dim doc As XmlDocument
+        Try
+            blnResult = False
+            ' The destination folder, e.g. "C:\Proj\xml\quiz.xml" gives "C:\Proj\xml".
+            Dim strPath As String = InteractionInfoInst.XMLDestination.Substring(0, InteractionInfoInst.XMLDestination.LastIndexOf("\"))
+            ' Copy the IDX
+            If (Not IsNothing(strPath) AndAlso Directory.Exists(strPath)) Then
+                File.Copy(InteractionInfoInst.XMLSource, InteractionInfoInst.XMLDestination, True)
+                blnResult = True
+            End If
+
+            'Copy the Flash file
+            If Directory.Exists(InteractionInfoInst.InteractivityDestinationPath) Then
+                strInteractivityDestinationFileName = InteractionInfoInst.InteractivityDestinationPath & "\" & InteractionInfoInst.Codebase
+
+                ' Copy the flash file. Only if the file is not already present.
+                If (Not File.Exists(strInteractivityDestinationFileName)) Then
+
+
+                    'PVCS ARR crop: 101566
+                    'The source .swf file is copied from the pack's Flash folder when a pack path is set.
+                    If (InteractionInfoInst.PackPath <> "") Then
+                        ' Pack layout expected: the .swf sits in a Flash folder directly under the
+                        ' pack root.
+                        File.Copy(InteractionInfoInst.PackPath & "\Flash\" & InteractionInfoInst.Codebase, strInteractivityDestinationFileName)
+                    Else
+                        File.Copy(Utils.mgstrFlashPath & "\" & InteractionInfoInst.Codebase, strInteractivityDestinationFileName)
+                    End If
+                    blnResult = True
+                End If
+            End If
+            Return blnResult
+        Catch objException As System.Exception
+            Utils.LogException(CLASSNAME & ".InsertInteractivity, " & objException.Source, objException.Message)
+        Finally
+            doc = Nothing
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Fills the passed object in place. Missing codebase, category, help or mandatory attributes
+    ''' leave the earlier value; pack, version, width, height and outputtype fall back to defaults.
+    ''' A missing file or a non-numeric width or height throws, and the result is False, with the
+    ''' fields read before the failure already written.
+    ''' </summary>
+    Private Function GetXMLInfo(ByRef pobjInteractionInfo As InteractionInfo) As Boolean
+        Dim blnResult As Boolean
+        Dim doc As XmlDocument
+        Try
+            blnResult = False
+            doc = New XmlDocument()
+
+            If Not IsNothing(doc) Then
+                doc.Load(pobjInteractionInfo.XMLSource)
+                If Not IsNothing(doc) Then
+
+                    ' Reading the basic info about the interactivity and storing within the internal structure within the object.
+                    If (Not IsNothing(doc.DocumentElement.Attributes("codebase"))) Then
+                        pobjInteractionInfo.Codebase = doc.DocumentElement.Attributes("codebase").Value
+                    End If
+
+                    If (Not IsNothing(doc.DocumentElement.Attributes("category"))) Then
+                        pobjInteractionInfo.CategoryName = doc.DocumentElement.Attributes("category").Value
+                    End If
+
+                    If (Not IsNothing(doc.DocumentElement.Attributes("help"))) Then
+                        pobjInteractionInfo.Help = doc.DocumentElement.Attributes("help").Value
+                    End If
+
+                    If (Not IsNothing(doc.DocumentElement.Attributes("pack"))) Then
+                        pobjInteractionInfo.Pack = doc.DocumentElement.Attributes("pack").Value
+                    Else
+                        pobjInteractionInfo.Pack = "IT Pack"
+                    End If
+
+                    If (Not IsNothing(doc.DocumentElement.Attributes("version"))) Then
+                        pobjInteractionInfo.Version = doc.DocumentElement.Attributes("version").Value
+                    Else
+                        pobjInteractionInfo.Version = "1.0"
+                    End If
+
+                    If (Not IsNothing(doc.DocumentElement.Attributes("mandatory"))) Then
+                        pobjInteractionInfo.ShowWizard = doc.DocumentElement.Attributes("mandatory").Value
+                    End If
+
+                    If (Not IsNothing(doc.DocumentElement.Attributes("width"))) Then
+                        ' A non-numeric value throws here, after codebase through mandatory have
+                        ' been stored.
+                        pobjInteractionInfo.Width = CType(doc.DocumentElement.Attributes("width").Value, Integer)
+                    Else
+                        pobjInteractionInfo.Width = INTERACTIVITY_WIDTH
+                    End If
+
+                    If (Not IsNothing(doc.DocumentElement.Attributes("height"))) Then
+                        pobjInteractionInfo.Height = CType(doc.DocumentElement.Attributes("height").Value, Integer)
+                    Else
+                        pobjInteractionInfo.Height = INTERACTIVITY_HEIGHT
+                    End If
+
+                    If (Not IsNothing(doc.DocumentElement.Attributes("outputtype"))) Then
+                        pobjInteractionInfo.OutputType = doc.DocumentElement.Attributes("outputtype").Value
+                    Else
+                        pobjInteractionInfo.OutputType = "xml"
+                    End If
+
+                    blnResult = True
+                End If
+            End If
+
+            Return blnResult
+
+        Catch objException As System.Exception
+            Utils.LogException(CLASSNAME & ".GetXMLInfo, " & objException.Source, objException.Message)
+        Finally
+            doc = Nothing
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Source and destination both point at the given file. Returns Nothing if the file cannot be
+    ''' loaded or GetXMLInfo fails. The first Load only makes an unreadable file fail here;
+    ''' GetXMLInfo loads the file again.
+    ''' </summary>
+    Public Function CreateInstanceByFile(ByVal destinationFileName As String) As InteractionInfo
+        Dim doc As XmlDocument
+        Dim objInteractionInfo As InteractionInfo
+        Try
+            doc = New XmlDocument()
+            If (Not IsNothing(doc)) Then
+                doc.Load(destinationFileName)
+
+                If (Not IsNothing(doc)) Then
+                    objInteractionInfo = New InteractionInfo()
+
+                    If (Not IsNothing(objInteractionInfo)) Then
+                        objInteractionInfo.XMLSource = destinationFileName
+                        objInteractionInfo.XMLDestination = destinationFileName
+                        If (Not GetXMLInfo(objInteractionInfo)) Then
+                            doc = Nothing
+                            objInteractionInfo = Nothing
+                            Exit Function
+                        End If
+                    End If
+                End If
+            End If
+
+            Return objInteractionInfo
+
+        Catch objException As System.Exception
+
+            Utils.LogException(CLASSNAME & ".CreateInstanceByFile, " & objException.Source, objException.Message)
+
+        Finally
+            doc = Nothing
+            objInteractionInfo = Nothing
+        End Try
+    End Function
+
+    Public Enum CustomizationOptions
+        enumWizardBasedCustomization
+        enumDetailedCustomization
+    End Enum
+
+    ''' <summary>
+    ''' Customization saves over the activity XML it reads, since source and save location are both
+    ''' XMLSource. A mode outside the two enum values returns False without opening any editor.
+    ''' </summary>
+    Public Function Customize(ByVal mode As CustomizationOptions) As Boolean
+        Dim lblnResult As Boolean
+        Dim loInteraction As InteractivityCustomization.Interaction
+        Dim lpdts As ParameterDataTypes
+
+
+        Try
+            lblnResult = False
+            loInteraction = New InteractivityCustomization.Interaction
+            If Not IsNothing(loInteraction) Then
+                Dim strIDXPath As String
+                ' mgstrActivityBuilderPath is joined with no separator, so it must end with a
+                ' backslash, unlike mgstrXMLPath, which is joined with "\".
+                strIDXPath = Utils.mgstrActivityBuilderPath & "IDX\ParameterDataTypes.dll"
+                lpdts = New ParameterDataTypes()
+                lpdts.PopulateFromXML(strIDXPath)
+                loInteraction.ParameterDataTypes = lpdts
+                loInteraction.InteractionXMLSource = InteractionInfoInst.XMLSource
+                loInteraction.InteractionXMLSaveLocation = InteractionInfoInst.XMLSource
+                ' These three come from the shared Utils paths, so they reflect the last value set
+                ' on any instance.
+                loInteraction.PictureFilesPath = PictureFilesPath
+                loInteraction.SoundFilesPath = SoundFilesPath
+                loInteraction.VideoFilesPath = VideoFilesPath
+                loInteraction.PopulateFromIDXML(True)
+                If mode = InteractionManager.CustomizationOptions.enumDetailedCustomization Then
+                    lblnResult = loInteraction.Customize
+                ElseIf mode = InteractionManager.CustomizationOptions.enumWizardBasedCustomization Then
+                    lblnResult = loInteraction.CustomizeWizard
+                End If
+            End If
+            Return lblnResult
+        Catch objException As System.Exception
+            Utils.LogException(CLASSNAME & ".Customize, " & objException.Source, objException.Message)
+        Finally
+            loInteraction = Nothing
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' The list order is Image, then Sound, then Video, and within each type Parameter nodes come
+    ''' before Attribute nodes. Duplicates are kept. Returns an empty list when nothing matches, and
+    ''' Nothing if the file fails to load.
+    ''' </summary>
+    Public Function GetResourcesForInteractivity(ByVal pstrXmlFileName As String) As ArrayList
+        Dim doc As XmlDocument
+        Dim objResourceList As ArrayList
+        Dim objResourceNodes As XmlNodeList
+        Try
+            doc = New XmlDocument()
+            If Not IsNothing(doc) Then
+                doc.Load(pstrXmlFileName)
+
+                objResourceNodes = doc.SelectNodes("//Parameter[@type='" & "Image" & "']")
+                If IsNothing(objResourceList) Then
+                    objResourceList = New ArrayList()
+                End If
+                GetResources("Image", objResourceNodes, objResourceList)
+                objResourceNodes = Nothing
+                objResourceNodes = doc.SelectNodes("//Attribute[@type='" & "Image" & "']")
+                If IsNothing(objResourceList) Then
+                    objResourceList = New ArrayList()
+                End If
+                GetResources("Image", objResourceNodes, objResourceList)
+                objResourceNodes = Nothing
+
+                objResourceNodes = doc.SelectNodes("//Parameter[@type='" & "Sound" & "']")
+                If IsNothing(objResourceList) Then
+                    objResourceList = New ArrayList()
+                End If
+                GetResources("Sound", objResourceNodes, objResourceList)
+                objResourceNodes = Nothing
+                objResourceNodes = doc.SelectNodes("//Attribute[@type='" & "Sound" & "']")
+                If IsNothing(objResourceList) Then
+                    objResourceList = New ArrayList()
+                End If
+                GetResources("Sound", objResourceNodes, objResourceList)
+                objResourceNodes = Nothing
+
+                objResourceNodes = doc.SelectNodes("//Parameter[@type='" & "Video" & "']")
+                If IsNothing(objResourceList) Then
+                    objResourceList = New ArrayList()
+                End If
+                GetResources("Video", objResourceNodes, objResourceList)
+                objResourceNodes = Nothing
+                objResourceNodes = doc.SelectNodes("//Attribute[@type='" & "Video" & "']")
+                If IsNothing(objResourceList) Then
+                    objResourceList = New ArrayList()
+                End If
+                GetResources("Video", objResourceNodes, objResourceList)
+                objResourceNodes = Nothing
+
+            End If
+            Return objResourceList
+        Catch objException As System.Exception
+            Utils.LogException(CLASSNAME & ".GetResourcesForInteractivity, " & objException.Source, objException.Message)
+        Finally
+            If Not IsNothing(objResourceNodes) Then
+                objResourceNodes = Nothing
+            End If
+            objResourceList = Nothing
+            doc = Nothing
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Appends to the caller's list rather than creating one. Nodes with no value attribute, or an
+    ''' empty value, are skipped. Returns True only if at least one entry was added. The type
+    ''' comparison ignores case.
+    ''' </summary>
+    Private Function GetResources(ByVal pstrResourceType As String, _
+                                  ByRef pxmlResourceList As XmlNodeList, _
+                                  ByRef pobjResourceList As ArrayList) As Boolean
+        Dim mycnode As XmlNode
+        Dim objResourceInfo As ResourceInfo
+        Try
+            Dim mblnResult As Boolean = False
+            For Each mycnode In pxmlResourceList
+                If (Not IsNothing(mycnode.Attributes.GetNamedItem("value"))) Then
+                    objResourceInfo = New ResourceInfo()
+
+                    If Not IsNothing(objResourceInfo) Then
+                        Dim allNames As String = mycnode.Attributes.GetNamedItem("value").Value
+                        If (StrComp(allNames, "", CompareMethod.Text) <> 0) Then
+                            If (StrComp(pstrResourceType, "Image", CompareMethod.Text) = 0) Then
+                                If (allNames.IndexOf("*") <> -1) Then
+                                    ' For images, everything from the first "*" is dropped, e.g.
+                                    ' "a.png*b" becomes "a.png".
+                                    allNames = allNames.Substring(0, allNames.IndexOf("*"))
+                                End If
+
+
+                            End If
+                            objResourceInfo.Type = pstrResourceType
+                            objResourceInfo.Value = allNames
+                            pobjResourceList.Add(objResourceInfo)
+                            mblnResult = True
+                        End If
+                        objResourceInfo = Nothing
+                    End If
+                End If
+            Next
+            Return mblnResult
+
+        Catch objException As System.Exception
+            Utils.LogException(CLASSNAME & ".GetResources, " & objException.Source, objException.Message)
+        Finally
+            If Not IsNothing(mycnode) Then
+                mycnode = Nothing
+            End If
+            If Not IsNothing(objResourceInfo) Then
+                objResourceInfo = Nothing
+            End If
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Returns the path string chosen in the explorer, or Nothing if an exception is caught.
+    ''' </summary>
+    Public Function ShowMediaExplorer(ByVal pintInteractivityCount As Integer) As String
+        Dim strIDXFilePath As String
+        Dim igCount As Integer
+        Dim loExplorer As InteractivityExplorer.MediaExplorer
+        Try
+            igCount = 0
+            strIDXFilePath = ""
+            loExplorer = New InteractivityExplorer.MediaExplorer()
+
+            If Not IsNothing(loExplorer) Then
+                strIDXFilePath = loExplorer.ShowMediaExplorer(igCount)
+            End If
+            Return strIDXFilePath
+        Catch objException As System.Exception
+            Utils.LogException(CLASSNAME & ".ShowMediaExplorer, " & objException.Source, objException.Message)
+        Finally
+            loExplorer = Nothing
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Looks in ActivitiesCatagories.dll first and falls back to MyExamples.dll. StrComp treats
+    ''' Nothing as an empty string, so a lookup that failed and returned Nothing also triggers the
+    ''' fallback.
+    ''' </summary>
+    Public Function GetInteractionFileName(ByVal pstrInteractionName As String) As String
+        Try
+            Dim strXMLFileName As String
+            Dim strReturnCBName As String
+
+
+            strXMLFileName = Utils.mgstrXMLPath & "\ActivitiesCatagories.dll"
+            strReturnCBName = GetInteractionCodebaseFileName(pstrInteractionName, strXMLFileName)
+            If StrComp(strReturnCBName, "", CompareMethod.Text) = 0 Then
+                strXMLFileName = Utils.mgstrXMLPath & "\MyExamples.dll"
+                strReturnCBName = GetInteractionCodebaseFileName(pstrInteractionName, strXMLFileName)
+            End If
+            Return strReturnCBName
+        Catch objException As System.Exception
+            Utils.LogException(CLASSNAME & ".GetInteractionFileName, " & objException.Source, objException.Message)
+        End Try
+    End Function
+
+    'PVCS Bug id 102796
+    'When an SWF file is edited and a new interactivity is created,
+    'these changes should be reflected in the SWF file too.
+    Private Function GetInteractionCodebaseFileName(ByVal pstrInteractionName As String, _
+                                                    ByVal pstrXmlFileName As String) As String
+        Dim doc As XmlDocument
+        Dim myNode As XmlNode
+        Dim strIDXFileName As String
+        Dim strXMLCodeBase As String
+        Try
+            doc = New XmlDocument()
+            If Not IsNothing(doc) Then
+                If StrComp(Utils.ParseFileName(pstrXmlFileName), "ActivitiesCatagories.dll", CompareMethod.Text) = 0 Then
+                    doc.Load(pstrXmlFileName)
+                Else
+                    doc.Load(pstrXmlFileName)
+                End If
+                ' ToXPathLiteral keeps names containing quotes from breaking the query.
+                myNode = doc.SelectSingleNode("//Interaction[@name=" & ToXPathLiteral(pstrInteractionName) & "]")
+                ' When no Interaction matches, myNode is Nothing and this throws; the error is
+                ' logged and Nothing is returned, which the caller treats as not found.
+                strIDXFileName = myNode.Attributes("xmlFile").Value
+                doc = Nothing
+
+                doc = New XmlDocument()
+                If Not IsNothing(doc) Then
+                    ' The xmlFile attribute is resolved relative to Utils.mgstrXMLPath.
+                    strIDXFileName = Utils.mgstrXMLPath & "\" & strIDXFileName
+                    doc.Load(strIDXFileName)
+                    If (Not IsNothing(doc.DocumentElement.Attributes("codebase"))) Then
+                        strXMLCodeBase = doc.DocumentElement.Attributes("codebase").Value
+                    End If
+                End If
+            End If
+
+
+            Return strXMLCodeBase
+
+        Catch objException As System.Exception
+            Utils.LogException(CLASSNAME & ".GetInteractionCodebaseFileName, " & objException.Source, objException.Message)
+        Finally
+            myNode = Nothing
+            doc = Nothing
+
+
+        End Try
+    End Function
+
+    Public Function GetInteractionIDXSource(ByVal pstrInteractionName As String) As String
+        Try
+            Dim strXMLFileName As String
+            Dim strReturnXMLFileName As String
+
+
+            strXMLFileName = Utils.mgstrXMLPath & "\ActivitiesCatagories.dll"
+            strReturnXMLFileName = GetInteractionXmlFileName(pstrInteractionName, strXMLFileName)
+            If StrComp(strReturnXMLFileName, "", CompareMethod.Text) = 0 Then
+                strXMLFileName = Utils.mgstrXMLPath & "\MyExamples.dll"
+                strReturnXMLFileName = GetInteractionXmlFileName(pstrInteractionName, strXMLFileName)
+            End If
+            Return strReturnXMLFileName
+        Catch objException As System.Exception
+            Utils.LogException(CLASSNAME & ".GetInteractionIDXSource, " & objException.Source, objException.Message)
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Unlike the codebase lookup, a missing Interaction node returns Nothing here without logging.
+    ''' </summary>
+    Private Function GetInteractionXmlFileName(ByVal pstrInteractionName As String, _
+                                               ByVal pstrXmlFileName As String) As String
+        Dim doc As XmlDocument
+        Dim myNode As XmlNode
+        Dim strIDXFileName As String
+        Try
+            doc = New XmlDocument()
+            If Not IsNothing(doc) Then
+                If StrComp(Utils.ParseFileName(pstrXmlFileName), "ActivitiesCatagories.dll", CompareMethod.Text) = 0 Then
+                    doc.Load(pstrXmlFileName)
+                Else
+                    doc.Load(pstrXmlFileName)
+                End If
+                myNode = doc.SelectSingleNode("//Interaction[@name=" & ToXPathLiteral(pstrInteractionName) & "]")
+                If Not IsNothing(myNode) Then
+                    strIDXFileName = myNode.Attributes("xmlFile").Value
+                End If
+            End If
+
+            Return strIDXFileName
+
+        Catch objException As System.Exception
+            Utils.LogException(CLASSNAME & ".GetInteractionXmlFileName, " & objException.Source, objException.Message)
+        Finally
+            myNode = Nothing
+            doc = Nothing
+        End Try
+    End Function
+
+    ' Builds an XPath string literal that is safe for values holding quotes.
+    Private Function ToXPathLiteral(ByVal pstrValue As String) As String
+        ' Nothing becomes '' and so matches only an empty name attribute.
+        If IsNothing(pstrValue) Then Return "''"
+        If pstrValue.IndexOf("'") = -1 Then Return "'" & pstrValue & "'"
+        If pstrValue.IndexOf("""") = -1 Then Return """" & pstrValue & """"
+        Return "concat('" & pstrValue.Replace("'", "',""'"",'") & "')"
+    End Function
+
+    Public Function CheckFormStatus() As Boolean
+        Try
+            ' False here can mean either a negative status or a caught exception.
+            CheckFormStatus = IBLicensing.Validate.CheckFormStatus()
+        Catch objException As System.Exception
+            Utils.LogException(CLASSNAME & ".CheckFormStatus, " & objException.Source, objException.Message)
+        End Try
+    End Function
+
+    Public Function CheckLicensePresent() As Boolean
+        Try
+            Dim blnLicenseExists As Boolean = False
+            blnLicenseExists = IBLicensing.Validate.CheckLicenseFileExists()
+            Return blnLicenseExists
+        Catch objException As System.Exception
+            Utils.LogException(CLASSNAME & ".CheckLicensePresent, " & objException.Source, objException.Message)
+        End Try
+    End Function
+
+
+    ''' <summary>
+    ''' Returns 0 when an exception is caught, the same value as a used-up count.
+    ''' </summary>
+    Public Function GetInteractionCountFromLicense() As Long
+        Try
+            GetInteractionCountFromLicense = IBLicensing.Validate.RemainingCountOfLicense
+        Catch objException As System.Exception
+            Utils.LogException(CLASSNAME & ".GetInteractionCountFromLicense, " & objException.Source, objException.Message)
+        End Try
+    End Function
+
+    Public Function GetInteractionDaysFromLicense() As Long
+        Try
+            GetInteractionDaysFromLicense = IBLicensing.Validate.GetRemainingDays
+        Catch objException As System.Exception
+            Utils.LogException(CLASSNAME & ".GetInteractionDaysFromLicense, " & objException.Source, objException.Message)
+        End Try
+    End Function
+
+    Public Function GetInteractionFromLicense() As Long
+        Try
+            GetInteractionFromLicense = IBLicensing.Validate.GetInteractionFromLicense
+        Catch objException As System.Exception
+            Utils.LogException(CLASSNAME & ".GetInteractionFromLicense, " & objException.Source, objException.Message)
+        End Try
+    End Function
+
+    Public Function GetTrialLicense() As Boolean
+        Try
+            GetTrialLicense = IBLicensing.Validate.GetTrialLicense
+        Catch objException As System.Exception
+            Utils.LogException(CLASSNAME & ".GetTrialLicense, " & objException.Source, objException.Message)
+        End Try
+    End Function
+
+    Public Sub MainInvoke()
+        Try
+            IBLicensing.Validate.MainInvoke()
+        Catch objException As System.Exception
+            Utils.LogException(CLASSNAME & ".MainInvoke, " & objException.Source, objException.Message)
+        End Try
+    End Sub
+
+    Public Sub MainInvoke(ByVal invokeType As IBLicensing.Utils.TrialOptions)
+        Try
+            IBLicensing.Validate.MainInvoke(invokeType)
+        Catch objException As System.Exception
+            Utils.LogException(CLASSNAME & ".MainInvoke, " & objException.Source, objException.Message)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Goes through CheckIfTrialVersion so IsNFR is refreshed as well.
+    ''' </summary>
+    Public Function Manager_CheckIfTrialVersion() As Boolean
+        Try
+            Manager_CheckIfTrialVersion = Me.CheckIfTrialVersion
+        Catch objException As System.Exception
+            Utils.LogException(CLASSNAME & ".Manager_CheckIfTrialVersion, " & objException.Source, objException.Message)
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' No value is assigned to the result, so this returns False whether or not the decrement
+    ''' succeeds.
+    ''' </summary>
+    Public Function Manager_UpdateCountLiscense() As Boolean
+        Try
+            IBLicensing.Validate.UpdateCountLicenseDecrement()
+        Catch objException As System.Exception
+            Utils.LogException(CLASSNAME & ".Manager_UpdateCountLiscense, " & objException.Source, objException.Message)
+        End Try
+    End Function
+
+    Public Function CheckIfTrialVersion() As Boolean
+        Try
+            ' If this throws, IsNFR keeps its previous value, because the NFR flag is read only
+            ' after the trial check returns.
+            CheckIfTrialVersion = IBLicensing.Validate.CheckIfTrialVersion
+            'PVCS Bug id 100796
+            'When an NFR key is copied from another system,
+            'the installation should open in NFR mode.
+            IsNFR = IBLicensing.Validate.mgbNFR
+        Catch objException As System.Exception
+            Utils.LogException(CLASSNAME & ".CheckIfTrialVersion, " & objException.Source, objException.Message)
+        End Try
+    End Function
+
+    Public Function IsValidateLicense() As Boolean
+        Try
+            IsValidateLicense = IBLicensing.Validate.IsValidateLicense
+        Catch objException As System.Exception
+            Utils.LogException(CLASSNAME & ".IsValidateLicense, " & objException.Source, objException.Message)
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Returns True only if showing the document did not throw.
+    ''' </summary>
+    Public Function ShowTPIDocument() As Boolean
+        Try
+            Call IBLicensing.Utils.ShowTPIDocument()
+            ShowTPIDocument = True
+
+        Catch objException As System.Exception
+            Utils.LogException(CLASSNAME & ".ShowTPIDocument, " & objException.Source, objException.Message)
+        End Try
+    End Function
+
+End Class

@@ -1,0 +1,5 @@
+Public Enum EncryptionPasswordsOptions
+    Categories
+    IDX
+    Licence
+End Enum
