@@ -253,6 +253,47 @@ Partial Public Class ApplicationController
         End Try
     End Function
 
+    'Purpose    : This function asks for the name of the interactivity to save. The
+    '           interactivity is saved in a folder of that name: D:\Work\Quiz2.int gives
+    '           the folder D:\Work\Quiz2
+    'Parameters : none
+    'Returns    : the folder path, or an empty string when the user cancels
+    Private Function GetNameForInteractivity() As String
+        Dim objSaveDialog As SaveFileDialog
+        Dim strFolderPath As String
+        Dim strName As String
+        Try
+            objSaveDialog = New SaveFileDialog()
+            objSaveDialog.Filter = "Interactivity File(*" & INIManager.FileExtension.ToLower & ")|*" & INIManager.FileExtension.ToLower
+            objSaveDialog.FileName = GlobalVars.InteractivityInst.InteractivityName
+            objSaveDialog.OverwritePrompt = False
+            Do
+                If objSaveDialog.ShowDialog() <> DialogResult.OK Then
+                    Return ""
+                End If
+                strFolderPath = Path.Combine(Path.GetDirectoryName(objSaveDialog.FileName), Path.GetFileNameWithoutExtension(objSaveDialog.FileName))
+                strName = Path.GetFileName(strFolderPath)
+                If strName.Trim() = "" Or Not ValidFileName(strName) Or Not CheckFolderName(strName) Then
+                    MsgBox(GetString("FileName_ErrorMessage"), MsgBoxStyle.Information, INIManager.ApplicationName)
+                ElseIf Directory.Exists(strFolderPath) Then
+                    ' An interactivity that is open is not replaced
+                    If Not GlobalVars.InteractivityManagerInst.OpenedInteractivitiesList Is Nothing AndAlso _
+                       GlobalVars.InteractivityInst.InteractivityFolderPath.Equals(strFolderPath.ToLower) Then
+                        MsgBox(GetString("AllreadyOpen_Message"), MsgBoxStyle.Information, INIManager.ApplicationName)
+                    ElseIf MsgBox(GetString("InteractivityReplace_Message"), MsgBoxStyle.Question + MsgBoxStyle.YesNo, INIManager.ApplicationName) = MsgBoxResult.Yes Then
+                        DeleteReadOnlyFiles(strFolderPath)
+                        Return strFolderPath
+                    End If
+                Else
+                    Return strFolderPath
+                End If
+            Loop
+        Catch exp As Exception
+            LogException(exp, "ApplicationController.GetNameForInteractivity")
+            Return ""
+        End Try
+    End Function
+
     Public Function CheckOpenedInteractivity() As Boolean
         Dim liCounter As Integer
         Try
@@ -414,6 +455,60 @@ Partial Public Class ApplicationController
 
     End Function
 
+    'Purpose:   This fucntion is to exit the application: an open interactivity with
+    '           unsaved changes is offered for saving, then the temporary files go.
+    '           Utils.cancelFlag is True when the user cancels
+    'Parameters:
+    'Returns:
+    Private Sub ProcessCommand_EXIT()
+        Dim res As Integer
+        Try
+            cancelFlag = False
+            If Not GlobalVars.InteractivityInst Is Nothing AndAlso Not GlobalVars.InteractivityEditorViewInst Is Nothing AndAlso _
+               Not GlobalVars.InteractivityEditorViewInst.SelectedInteractivityForm Is Nothing AndAlso _
+               GlobalVars.InteractivityEditorViewInst.SelectedInteractivityForm.IsSaved = False Then
+                If GlobalVars.InteractivityInst.InteractivityStatus = 0 Then
+                    res = MsgBox(GetString("SaveInteractivity_Message") & GlobalVars.InteractivityInst.InteractivityName & " " & GetString("SaveInteractivityIfNo"), MsgBoxStyle.Question + MsgBoxStyle.YesNoCancel, INIManager.ApplicationName)
+                Else
+                    res = MsgBox(GetString("SaveInteractivity_Message") & GlobalVars.InteractivityInst.InteractivityName & " " & GetString("SaveInteractivtyIfChanges"), MsgBoxStyle.Question + MsgBoxStyle.YesNoCancel, INIManager.ApplicationName)
+                End If
+                Select Case res
+                    Case CONST_YES
+                        If GlobalVars.InteractivityInst.InteractivityStatus = 0 Then
+                            If Not ExecuteCommand("SaveAsInteractivity") Then
+                                cancelFlag = True
+                                Exit Sub
+                            End If
+                        Else
+                            ExecuteCommand("SaveInteractivity")
+                        End If
+                    Case CONST_NO
+                        GlobalVars.InteractivityEditorViewInst.SelectedInteractivityForm.IsSaved = True
+                        If GlobalVars.InteractivityInst.InteractivityStatus = 0 Then
+                            ProcessCommand_DONOTSAVEUNTITELED()
+                        End If
+                    Case CONST_CANCEL
+                        cancelFlag = True
+                        Exit Sub
+                End Select
+            End If
+            ' The untitled working folder and the customization library's temporary folder
+            If IO.Directory.Exists(_EverestPathNew & "temp") Then
+                Try
+                    ProcessTree(_EverestPathNew & "temp")
+                    IO.Directory.Delete(_EverestPathNew & "temp", True)
+                Catch exp As Exception
+                    DeleteReadOnlyFiles(_EverestPathNew & "temp")
+                End Try
+            End If
+            If Not String.IsNullOrEmpty(REngineCustomization.Utils.mstrTempFolderPath) AndAlso IO.Directory.Exists(REngineCustomization.Utils.mstrTempFolderPath) Then
+                IO.Directory.Delete(REngineCustomization.Utils.mstrTempFolderPath, True)
+            End If
+        Catch exp As Exception
+            LogException(exp, "ApplicationController.ProcessCommand_EXIT")
+        End Try
+    End Sub
+
     'Purpose:   This fucntion is to show help file
     'Parameters:
     'Returns:
@@ -441,6 +536,46 @@ Partial Public Class ApplicationController
         End Try
     End Sub
 
+
+    'Purpose : This function starts the application. With a network licence the licence
+    '          server is reached first, in the background behind the connecting screen;
+    '          PostConnectionProcessing then checks the licence and opens the main window
+    'Parameters : none
+    'Returns : none
+    Private Sub ProcessCommand_STARTAPP()
+        Try
+            If lObjLicense.CheckLicenseMode(License.Licensetype.DesktopAnywhere) Then
+                worker = New System.ComponentModel.BackgroundWorker()
+                AddHandler worker.DoWork, AddressOf worker_DoWork
+                AddHandler worker.RunWorkerCompleted, AddressOf worker_RunWorkerCompleted
+                frm = New frmConnectingScreen()
+                worker.RunWorkerAsync()
+                ' The connecting screen stays until worker_RunWorkerCompleted closes it.
+                frm.ShowDialog()
+            Else
+                PostConnectionProcessing()
+            End If
+        Catch exp As Exception
+            LogException(exp, "ApplicationController.ProcessCommand_STARTAPP")
+        End Try
+    End Sub
+
+    'Purpose : This function is called when the network licence server stops answering. The
+    '          main window is covered for _waitTimeBeforeClosingRaptivity seconds and then
+    '          closed, which ends the application
+    Private Sub TimerExpired(ByVal sender As Object, ByVal e As EventArgs)
+        Try
+            frmScreenDisable.WaitTime = _waitTimeBeforeClosingRaptivity
+            ShowDisableForm()
+            GlobalVars.EverestMainInst.Invoke(New showformdelegate(AddressOf CloseMainWindow))
+        Catch exp As Exception
+            LogException(exp, "ApplicationController.TimerExpired")
+        End Try
+    End Sub
+
+    Private Sub CloseMainWindow()
+        GlobalVars.EverestMainInst.Close()
+    End Sub
 
     Private Sub worker_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
         Try

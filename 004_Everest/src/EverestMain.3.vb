@@ -8,16 +8,6 @@ Imports Microsoft.Win32
 Partial Public Class EverestMain
     Inherits System.Windows.Forms.Form
 
-#Region "Two-Way Interface Menu Items and Events"
-
-    ''' <summary>
-    ''' Windows message number for a left-button double-click on the non-client area. WndProc
-    ''' discards it.
-    ''' </summary>
-    Public Const WM_NCLBUTTONDBLCLK As Int32 = &HA3
-
-#End Region
-
 #Region "Load Each Menu And then Assign the Recent Files to Recent Item"
 
     ''' <summary>

@@ -154,16 +154,53 @@ Partial Public Class EverestMain
 
 #Region "Export Related Function Calls - Raptivity 5.0 Changes"
 
+    ''' <summary>
+    ''' Imports the values of an exported interactivity XML into the open interactivity: the
+    ''' customization form is closed, and detailed customization opens again on the chosen file's
+    ''' values (the interaction manager applies them) in its place.
+    ''' </summary>
+    Private Sub ImportInteractivtyFromSmallXML()
+        Dim objOpenFile As OpenFileDialog
+        Try
+            objOpenFile = New OpenFileDialog()
+            objOpenFile.Filter = "XML File(*.xml)|*.xml"
+            If objOpenFile.ShowDialog() <> DialogResult.OK Then
+                Exit Sub
+            End If
+            GlobalVars.InteractionManager.ImportXMLPath = objOpenFile.FileName
+            GlobalVars.ApplicationControllerInst.IsImport = True
+            If pnlDCContainer.Controls.Count = 1 AndAlso Not REngineCustomization.Utils.gfrmInteractivityEditor Is Nothing Then
+                REngineCustomization.Utils.gfrmInteractivityEditor.Close()
+                pnlDCContainer.Controls.Remove(REngineCustomization.Utils.gfrmInteractivityEditor)
+            End If
+            If GlobalVars.InteractivityEditorViewInst.DetailedCustomization() Then
+                pnlDCContainer.Visible = True
+                REngineCustomization.Utils.gfrmInteractivityEditor.TopLevel = False
+                REngineCustomization.Utils.gfrmInteractivityEditor.Left = 0
+                REngineCustomization.Utils.gfrmInteractivityEditor.Top = 0
+                pnlDCContainer.Controls.Add(REngineCustomization.Utils.gfrmInteractivityEditor)
+                REngineCustomization.Utils.gfrmInteractivityEditor.Show()
+                pnlUpdateScreen.Visible = False
+                pnlDCContainer.BringToFront()
+                AddHandler CType(REngineCustomization.Utils.gfrmInteractivityEditor.Controls.Item("picClose"), PictureBox).Click, AddressOf GlobalVars.ApplicationControllerInst.InteractionEditorClose
+            End If
+        Catch ex As Exception
+            Utils.LogException(ex, "EverestMain.ImportInteractivtyFromSmallXML")
+        Finally
+            GlobalVars.ApplicationControllerInst.IsImport = False
+        End Try
+    End Sub
+
     Private Sub ExportInteractivityToSmallXML()
         Try
-            GlobalVars.ApplicationControllerInst.ExportInteractivity(REngineCustomization.Utils.ExportFileType.ExportAsMiniXML)
+            GlobalVars.ApplicationControllerInst.ExportInteractivity(REngineCustomization.Utils.ExportFileType.XML)
         Catch ex As Exception
             Utils.LogException(ex, "ExportInteractivityToSmallXML")
         End Try
     End Sub
 
     Private Sub ExportInteractivityToXLS()
-        GlobalVars.ApplicationControllerInst.ExportInteractivity(REngineCustomization.Utils.ExportFileType.ExportAsExcelWorkBookXLS)
+        GlobalVars.ApplicationControllerInst.ExportInteractivity(REngineCustomization.Utils.ExportFileType.XLS)
     End Sub
 
     Private Sub ExportAsXMLToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExportAsXMLToolStripMenuItem.Click

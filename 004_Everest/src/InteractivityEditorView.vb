@@ -298,6 +298,26 @@ Public Class InteractivityEditorView
         End Try
     End Function
 
+    ''' <summary>
+    ''' Shows the current interactivity (GlobalVars.InteractivityInst) in the editor form made by
+    ''' Load, which becomes the selected form: its player loads the movie from the Activities
+    ''' folder and asks for the files through "getvar" (FsCommandforInteractivity). The
+    ''' interactivity starts out saved.
+    ''' </summary>
+    Public Sub ShowInteractivity()
+        Try
+            _SelectedForm = _InteractivityEditor
+            RemoveHandler _SelectedForm.axInteractivity.FSCommand, AddressOf _SelectedForm.FsCommandforInteractivity
+            AddHandler _SelectedForm.axInteractivity.FSCommand, AddressOf _SelectedForm.FsCommandforInteractivity
+            _SelectedForm.IsSaved = True
+            _SelectedForm.Text = InteractivityInst.InteractivityName
+            _SelectedForm.axInteractivity.Movie = InteractivityInst.InteractivityFolderPath & "\Activities\" & InteractivityInst.InteractivitySWF
+            Show()
+        Catch ex As Exception
+            LogException(ex, "InteractivityEditorView.ShowInteractivity")
+        End Try
+    End Sub
+
     Public Sub UnloadMovieForDelete()
         Try
             ' The movie is cleared both before and after Play, so the control ends with " " loaded

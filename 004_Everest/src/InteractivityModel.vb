@@ -535,6 +535,232 @@ Public Class InteractivityModel
 #End Region
 
 
+#Region " Directory Structure "
+    ''' <summary>
+    ''' Lays out an interactivity folder: Activities, Pics, Waves and Video under it, and the
+    ''' interactivity file &lt;folder&gt;\&lt;name&gt;&lt;extension&gt;. "New" makes the file for _FolderPath and
+    ''' _InteractivityName from the blank layout below. "SaveAs" makes folderPath, named after its
+    ''' last part, copies the Activities files there under the new name (Quiz1.dll becomes
+    ''' Quiz2.dll) and the interactivity file, and points this object at them; SaveAs then copies
+    ''' the media itself.
+    ''' </summary>
+    Private Function CreateDirectoryStructre(ByVal folderPath As String, ByVal mode As String) As Boolean
+        Dim strOldName As String
+        Dim strOldFolder As String
+        Dim strNewPath As String
+        Try
+            If mode = "SaveAs" Then
+                strOldName = _InteractivityName
+                strOldFolder = _FolderPath
+                _InteractivityName = ParseFileName(folderPath.TrimEnd("\"c))
+            Else
+                folderPath = _FolderPath
+            End If
+            Directory.CreateDirectory(folderPath & "\Activities")
+            Directory.CreateDirectory(folderPath & "\Pics")
+            Directory.CreateDirectory(folderPath & "\Waves")
+            Directory.CreateDirectory(folderPath & "\Video")
+            strNewPath = folderPath & "\" & _InteractivityName & INIManager.FileExtension
+
+            If mode = "SaveAs" Then
+                For Each strFile As String In Directory.GetFiles(strOldFolder & "\Activities")
+                    Dim strFileName As String = ParseFileName(strFile)
+                    If StrComp(Path.GetFileNameWithoutExtension(strFileName), strOldName, CompareMethod.Text) = 0 Then
+                        strFileName = _InteractivityName & Path.GetExtension(strFileName)
+                    End If
+                    File.Copy(strFile, folderPath & "\Activities\" & strFileName, True)
+                Next
+                If StrComp(Path.GetFileNameWithoutExtension(_DLLName), strOldName, CompareMethod.Text) = 0 Then
+                    _DLLName = _InteractivityName & Path.GetExtension(_DLLName)
+                End If
+                If Directory.Exists(strOldFolder & "\HTML5") And Not Directory.Exists(folderPath & "\HTML5") Then
+                    Microsoft.VisualBasic.FileIO.FileSystem.CopyDirectory(strOldFolder & "\HTML5", folderPath & "\HTML5")
+                End If
+                File.Copy(_Path, strNewPath, True)
+            Else
+                ' The blank interactivity file: WriteINTFile fills in every attribute.
+                File.WriteAllText(strNewPath, "<?xml version=""1.0"" encoding=""utf-8""?>" & vbCrLf & _
+                    "<" & CONST_INTERACTIVITY_ROOT & " name="""" path="""" date="""" version="""" eVersion="""" importexportflag=""False"">" & vbCrLf & _
+                    "  <" & CONST_INTERACTIVITY_NODENAME & " swfName="""" dllName="""" height="""" width="""" left="""" top="""" swfHeight="""" swfWidth="""" outPutType="""" />" & vbCrLf & _
+                    "</" & CONST_INTERACTIVITY_ROOT & ">" & vbCrLf)
+            End If
+            _Path = strNewPath
+            Return True
+        Catch ex As Exception
+            LogException(ex, CLASSNAME & ".CreateDirectoryStructre")
+            Return False
+        End Try
+    End Function
+#End Region
+
+#Region " Delete "
+    ''' <summary>
+    ''' Deletes the interactivity's folder with everything in it.
+    ''' </summary>
+    Public Function Delete() As Boolean
+        Try
+            If Directory.Exists(_FolderPath) Then
+                DeleteReadOnlyFiles(_FolderPath)
+            End If
+            Return Not Directory.Exists(_FolderPath)
+        Catch ex As Exception
+            LogException(ex, CLASSNAME & ".Delete")
+            Return False
+        End Try
+    End Function
+#End Region
+
+#Region " Preview "
+    ''' <summary>
+    ''' Writes the preview page and its script into &lt;folder&gt;\Preview; the page loads the movie and
+    ''' its files from ..\Activities, ..\Pics, ..\Waves and ..\Video. An HTML5 interactivity gets its
+    ''' HTML5 files as well. PreviewedOutput holds the page, or Nothing when writing fails.
+    ''' </summary>
+    Public Function Preview() As Boolean
+        Dim strPreviewFolder As String
+        Try
+            _IsPreview = True
+            If _isHTML5Enabled Then
+                CopyHtml5Files(_FolderPath)
+            End If
+            strPreviewFolder = _FolderPath & "\Preview"
+            Directory.CreateDirectory(strPreviewFolder)
+            File.WriteAllText(strPreviewFolder & "\" & _InteractivityName & ".js", GetJSFileCode("", "Preview", _OutPutType))
+            File.WriteAllText(strPreviewFolder & "\" & _InteractivityName & ".html", _
+                "<HTML><HEAD><script Language=""Javascript"" src=""" & _InteractivityName & ".js""></script>" & vbCrLf & _
+                "<TITLE>" & AppendMsgIfResaleVerExists() & "</TITLE></HEAD>" & vbCrLf & _
+                GetHTMLCode("", "Preview", GlobalVars.InteractionManager.GetComplianceFlag(_FolderPath & "\Activities\" & _DLLName)))
+            _PreviewOutput = strPreviewFolder & "\" & _InteractivityName & ".html"
+            Return True
+        Catch ex As Exception
+            LogException(ex, CLASSNAME & ".Preview")
+            _PreviewOutput = Nothing
+            Return False
+        Finally
+            _IsPreview = False
+        End Try
+    End Function
+#End Region
+
+#Region " Publish "
+    ''' <summary>
+    ''' Publishes into &lt;folder&gt;\Publish&lt;PublishFolderName&gt; with the options set on this object. SFO
+    ''' makes one swf (SFOPublish); otherwise the movie and its files go into the publish folder,
+    ''' or into its AssetFolderName subfolder when IsMediaAssetsInPublishFolder is False, with the
+    ''' page and its script beside them. SCORM and AICC add their schema, course and script files.
+    ''' PublishedOutput holds the page (the swf for SFO), or Nothing when publishing fails.
+    ''' </summary>
+    Public Function Publish() As Boolean
+        Dim strPublishPath As String
+        Dim strAssetsPath As String
+        Dim lassetsPath As String
+        Dim blnCompliance As Boolean
+        Dim blnTracking As Boolean
+        Try
+            _IsPreview = False
+            strPublishPath = _FolderPath & "\Publish" & PublishFolderName
+            blnCompliance = GlobalVars.InteractionManager.GetComplianceFlag(_FolderPath & "\Activities\" & _DLLName)
+            blnTracking = _IsToPublishWithSCORM1_2 Or _IsToPublishWithSCORM2004 Or _IsToPublishWithAICC Or _IsTrackInJavaScript Or _IsTrackInSharedObject
+
+            If _IsToPublishWithSFO Then
+                ' SFOPublish empties the folder and sets PublishedOutput to the swf.
+                SFOPublish()
+                If _PublishedOutput Is Nothing Then
+                    Return False
+                End If
+                If blnTracking Then
+                    File.WriteAllText(strPublishPath & "\" & _InteractivityName & ".js", GetJSFileCode("", "", _OutPutType) & GetJSFileCodeForTracking())
+                    File.WriteAllText(strPublishPath & "\" & _InteractivityName & ".html", GetHTMLCodeForSFOAndSCORM("", "", blnCompliance))
+                End If
+            Else
+                If Directory.Exists(strPublishPath) Then
+                    Directory.Delete(strPublishPath, True)
+                End If
+                If _IsMediaAssetsInPublishFolder Or StrComp(Trim(_AssetFolderName), "", CompareMethod.Text) = 0 Then
+                    lassetsPath = ""
+                    strAssetsPath = strPublishPath
+                Else
+                    lassetsPath = _AssetFolderName & "/"
+                    strAssetsPath = strPublishPath & "\" & _AssetFolderName
+                End If
+                Directory.CreateDirectory(strAssetsPath)
+                ' The movie, its activity file (the .xml beside it for xml output) and the media
+                File.Copy(_FolderPath & "\Activities\" & _SWFName, strAssetsPath & "\" & _SWFName, True)
+                If StrComp(_OutPutType, "xml", CompareMethod.Text) = 0 Then
+                    File.Copy(_FolderPath & "\Activities\" & _InteractivityName & ".xml", strAssetsPath & "\" & _InteractivityName & ".xml", True)
+                Else
+                    File.Copy(_FolderPath & "\Activities\" & _DLLName, strAssetsPath & "\" & _DLLName, True)
+                End If
+                For Each strMediaFolder As String In New String() {"\Pics", "\Waves", "\Video"}
+                    If Directory.Exists(_FolderPath & strMediaFolder) Then
+                        For Each strFile As String In Directory.GetFiles(_FolderPath & strMediaFolder)
+                            File.Copy(strFile, strAssetsPath & "\" & ParseFileName(strFile), True)
+                        Next
+                    End If
+                Next
+                File.WriteAllText(strPublishPath & "\" & _InteractivityName & ".js", GetJSFileCode(lassetsPath, "", _OutPutType))
+                File.WriteAllText(strPublishPath & "\" & _InteractivityName & ".html", GetHTMLCode(lassetsPath, "", blnCompliance))
+            End If
+
+            If _IsToPublishWithSCORM1_2 Or _IsToPublishWithSCORM2004 Then
+                CopyScoFilesToPublish(strPublishPath)
+                CopyScoAiccJSFilesToPublish(strPublishPath)
+            ElseIf _IsToPublishWithAICC Then
+                CreateAICCFiles(strPublishPath)
+                CopyAICCFilesToPublish(strPublishPath)
+                CopyScoAiccJSFilesToPublish(strPublishPath)
+            End If
+            If Not _IsToPublishWithSFO Then
+                _PublishedOutput = strPublishPath & "\" & _InteractivityName & ".html"
+            End If
+            Return True
+        Catch ex As Exception
+            LogException(ex, CLASSNAME & ".Publish")
+            _PublishedOutput = Nothing
+            Return False
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Copies the published files to SendToPath, the asset subfolder's files into the same
+    ''' subfolder there. Files that already exist there are not copied: their paths come back for
+    ''' the overwrite check (FileCheckForOverWrite), those of the asset subfolder marked with a
+    ''' trailing "\A\", and CopyFiles then copies the ones chosen. Nothing when none exists.
+    ''' </summary>
+    Public Function SendTo() As ArrayList
+        Dim alstExisting As New ArrayList
+        Dim strPublishPath As String
+        Try
+            strPublishPath = _FolderPath & "\Publish" & PublishFolderName
+            Directory.CreateDirectory(_SendToPath)
+            For Each strFile As String In Directory.GetFiles(strPublishPath)
+                If File.Exists(_SendToPath & "\" & ParseFileName(strFile)) Then
+                    alstExisting.Add(_SendToPath & "\" & ParseFileName(strFile))
+                Else
+                    File.Copy(strFile, _SendToPath & "\" & ParseFileName(strFile))
+                End If
+            Next
+            If StrComp(Trim(_AssetFolderName), "", CompareMethod.Text) <> 0 AndAlso Directory.Exists(strPublishPath & "\" & _AssetFolderName) Then
+                Directory.CreateDirectory(_SendToPath & "\" & _AssetFolderName)
+                For Each strFile As String In Directory.GetFiles(strPublishPath & "\" & _AssetFolderName)
+                    If File.Exists(_SendToPath & "\" & _AssetFolderName & "\" & ParseFileName(strFile)) Then
+                        alstExisting.Add(_SendToPath & "\" & _AssetFolderName & "\" & ParseFileName(strFile) & "\A\")
+                    Else
+                        File.Copy(strFile, _SendToPath & "\" & _AssetFolderName & "\" & ParseFileName(strFile))
+                    End If
+                Next
+            End If
+            If alstExisting.Count = 0 Then
+                Return Nothing
+            End If
+            Return alstExisting
+        Catch ex As Exception
+            LogException(ex, CLASSNAME & ".SendTo")
+            Return Nothing
+        End Try
+    End Function
+#End Region
+
 #Region "Get OutPutTyoe"
     ''' <summary>
     ''' Reads the output type from the activity file through the interaction manager, creating the

@@ -77,14 +77,14 @@ Public Class MyBelrivoExplorer
             ' The preview is blanked before the file dialog opens, so a cancelled browse does not
             ' leave the previous file showing.
             axInteractivity.Movie = " "
-            If GlobalVars.MyBelrivoExplorerViewInst.SelectCIMFile() Then
-                If GlobalVars.MyBelrivoExplorerViewInst.CIMFilePath <> "" Then
+            If GlobalVars.MyRaptivityExplorerViewInst.SelectCIMFile() Then
+                If GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath <> "" Then
                     axInteractivity.Movie = ""
-                    cimPath = Utils.GetFolderPath(GlobalVars.MyBelrivoExplorerViewInst.CIMFilePath) + "content\" + Utils.GetName(Utils.ParseFileName(GlobalVars.MyBelrivoExplorerViewInst.CIMFilePath)) + ".swf"
+                    cimPath = Utils.GetFolderPath(GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath) + "content\" + Utils.GetName(Utils.ParseFileName(GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath)) + ".swf"
                     ' The preview movie is expected in a content folder next to the CIM file. If
                     ' it is absent, the preview stays blank.
-                    If System.IO.File.Exists(Utils.GetFolderPath(GlobalVars.MyBelrivoExplorerViewInst.CIMFilePath) + "content\" + Utils.GetName(Utils.ParseFileName(GlobalVars.MyBelrivoExplorerViewInst.CIMFilePath)) + ".swf") Then
-                        axInteractivity.Movie = Utils.GetFolderPath(GlobalVars.MyBelrivoExplorerViewInst.CIMFilePath) + "content\" + Utils.GetName(Utils.ParseFileName(GlobalVars.MyBelrivoExplorerViewInst.CIMFilePath)) + ".swf"
+                    If System.IO.File.Exists(Utils.GetFolderPath(GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath) + "content\" + Utils.GetName(Utils.ParseFileName(GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath)) + ".swf") Then
+                        axInteractivity.Movie = Utils.GetFolderPath(GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath) + "content\" + Utils.GetName(Utils.ParseFileName(GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath)) + ".swf"
                     End If
                 End If
             End If
@@ -102,17 +102,17 @@ Public Class MyBelrivoExplorer
         Try
             Select Case e.command
                 Case "getvar"
-                    xmlPath = Utils.GetFolderPath(GlobalVars.MyBelrivoExplorerViewInst.CIMFilePath) + "content\" + Utils.GetName(Utils.ParseFileName(GlobalVars.MyBelrivoExplorerViewInst.CIMFilePath)) + ".xml"
+                    xmlPath = Utils.GetFolderPath(GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath) + "content\" + Utils.GetName(Utils.ParseFileName(GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath)) + ".xml"
                     sender.SetVariable("xmlPath", xmlPath)
-                    sender.SetVariable("picPath", Utils.GetFolderPath(GlobalVars.MyBelrivoExplorerViewInst.CIMFilePath) + "content\")
+                    sender.SetVariable("picPath", Utils.GetFolderPath(GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath) + "content\")
                     ' Sound stays off unless Utils.IsActive is true.
                     If Not Utils.IsActive Then
                         sender.SetVariable("soundPath", "")
                     Else
-                        sender.SetVariable("soundPath", Utils.GetFolderPath(GlobalVars.MyBelrivoExplorerViewInst.CIMFilePath) + "content\")
+                        sender.SetVariable("soundPath", Utils.GetFolderPath(GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath) + "content\")
 
                     End If
-                    sender.SetVariable("videoPath", Utils.GetFolderPath(GlobalVars.MyBelrivoExplorerViewInst.CIMFilePath) + "content\")
+                    sender.SetVariable("videoPath", Utils.GetFolderPath(GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath) + "content\")
                     ' If neither tracking mode is set, outputType is never sent.
                     If GlobalVars.InteractivityInst.IsTrackInJavaScript Then
                         sender.SetVariable("outputType", Utils.GetString("Tracking_HTML"))
@@ -184,7 +184,7 @@ Public Class MyBelrivoExplorer
     Private Sub picOk_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles picOk.Click, cmdOk1.Click, picokover.Click
         Try
             _ToOpen = True
-            GlobalVars.MyBelrivoExplorerViewInst.OpenCIMFile()
+            GlobalVars.MyRaptivityExplorerViewInst.OpenCIMFile()
         Catch ex As Exception
         End Try
     End Sub
@@ -246,11 +246,11 @@ Public Class MyBelrivoExplorer
             ' The tooltip shows the full path, because the list item may be shortened.
             ToolTip1.SetToolTip(listRecentCIMFiles, CStr(_RecentCIMFilePathList(listRecentCIMFiles.SelectedIndex)))
 
-            GlobalVars.MyBelrivoExplorerViewInst.SelectCIMFileFromRecent()
-            If GlobalVars.MyBelrivoExplorerViewInst.CIMFilePath <> "" Then
+            GlobalVars.MyRaptivityExplorerViewInst.SelectCIMFileFromRecent()
+            If GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath <> "" Then
                 axInteractivity.Movie = ""
-                If System.IO.File.Exists(Utils.GetFolderPath(GlobalVars.MyBelrivoExplorerViewInst.CIMFilePath) + "content\" + Utils.GetName(Utils.ParseFileName(GlobalVars.MyBelrivoExplorerViewInst.CIMFilePath)) + ".swf") Then
-                    axInteractivity.Movie = Utils.GetFolderPath(GlobalVars.MyBelrivoExplorerViewInst.CIMFilePath) + "content\" + Utils.GetName(Utils.ParseFileName(GlobalVars.MyBelrivoExplorerViewInst.CIMFilePath)) + ".swf"
+                If System.IO.File.Exists(Utils.GetFolderPath(GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath) + "content\" + Utils.GetName(Utils.ParseFileName(GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath)) + ".swf") Then
+                    axInteractivity.Movie = Utils.GetFolderPath(GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath) + "content\" + Utils.GetName(Utils.ParseFileName(GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath)) + ".swf"
                 End If
             End If
         Catch ex As Exception

@@ -11,7 +11,7 @@ Public Class MyRaptivityExplorerView
 
     'Storyboarded
     '[Contains]
-    Private _MyRaptivityExplorer As MyRaptivityExplorer
+    Private _MyRaptivityExplorer As MyBelrivoExplorer
 
 
     Private _CIMFilePath As String
@@ -29,13 +29,13 @@ Public Class MyRaptivityExplorerView
 
 #Region "MyRaptivityExplorerView's Properties"
 
-    Public Property MyRaptivityExplorer() As MyRaptivityExplorer
+    Public Property MyRaptivityExplorer() As MyBelrivoExplorer
 
         Get
             Return _MyRaptivityExplorer
         End Get
 
-        Set(ByVal Value As MyRaptivityExplorer)
+        Set(ByVal Value As MyBelrivoExplorer)
             _MyRaptivityExplorer = Value
         End Set
 
@@ -90,7 +90,7 @@ Public Class MyRaptivityExplorerView
     ''' </summary>
     Public Function Load()
         Try
-            _MyRaptivityExplorer = New MyRaptivityExplorer
+            _MyRaptivityExplorer = New MyBelrivoExplorer
             _MyRaptivityExplorer.ToOpen = False
         Catch ex As Exception
             LogException(ex, "MyRaptivityExplorerView.Load")

@@ -9,6 +9,38 @@ Public Class SettingsView
         AddHandler chkGlobalSettings.CheckedChanged, AddressOf chkGlobalSettings_CheckedChanged
     End Sub
 
+    ''' <summary>
+    ''' Right-to-left text for the interaction. The customization library reads the choice from
+    ''' the default form's box (REngineCustomization.Utils.chkRightLeft), so it is copied there
+    ''' first; an open wizard then applies it as its own box does.
+    ''' </summary>
+    Private Sub chkAlignment_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+        Try
+            If Not REngineCustomization.Utils.chkRightLeft Is Nothing Then
+                REngineCustomization.Utils.chkRightLeft.Checked = chkAlignment.Checked
+            End If
+            If Not REngineCustomization.Utils.gfrmInteractivityWizard Is Nothing AndAlso Not REngineCustomization.Utils.gfrmInteractivityWizard.IsDisposed Then
+                REngineCustomization.Utils.gfrmInteractivityWizard.chkRightLeftAlign_Click(sender, e)
+            Else
+                REngineCustomization.Utils.RightLeftAlign = chkAlignment.Checked
+            End If
+        Catch ex As Exception
+            Utils.LogException(ex, "SettingsView.chkAlignment_CheckedChanged")
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Offers the global settings (the Global Settings button of the customization toolbar) on
+    ''' the interactivities customized from now on.
+    ''' </summary>
+    Private Sub chkGlobalSettings_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+        Try
+            REngineCustomization.Utils.ShowApplyGlobalSettings = chkGlobalSettings.Checked
+        Catch ex As Exception
+            Utils.LogException(ex, "SettingsView.chkGlobalSettings_CheckedChanged")
+        End Try
+    End Sub
+
     Private Sub picSettingsClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles picSettingsClose.Click
         Try
             Me.Close()

@@ -393,6 +393,31 @@ Public Class StartUp
     End Sub
 #End Region
 
+#Region "Open"
+    ''' <summary>
+    ''' A recent link: its Tag holds the interactivity's path without the extension.
+    ''' </summary>
+    Private Sub OpenInteractivity(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
+        Try
+            StartupViewInst.SelectedInteractivity = CStr(CType(sender, LinkLabel).Tag) & Utils.INIManager.FileExtension
+            StartupViewInst.OpenInteractivity()
+        Catch ex As Exception
+            REnginePermitManager.Utils.LogException(ex, CLASSNAME & ".OpenInteractivity")
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Opens an existing interactivity through the file dialog, as the main window's Open does.
+    ''' </summary>
+    Private Sub lblOpenExisting_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
+        Try
+            EverestMainInst.tlbOpen_Click(sender, e)
+        Catch ex As Exception
+            REnginePermitManager.Utils.LogException(ex, CLASSNAME & ".lblOpenExisting_LinkClicked")
+        End Try
+    End Sub
+#End Region
+
 #Region "Help"
 
     'Raised when help label is pressed.
