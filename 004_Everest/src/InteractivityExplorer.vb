@@ -212,7 +212,7 @@ Public Class InteractivityExplorer
                 ' Collapsing while any node other than the opened-interactivities group is
                 ' selected marks the next click or selection as expand or collapse only, so that
                 ' it is not processed.
-                If StrComp(CStr(tvWorkspaceTree.SelectedNode.Tag), GetString("Opened Interactivities"), CompareMethod.Binary) <> 0 Then
+                If StrComp(CStr(tvWorkspaceTree.SelectedNode.Tag), GetString("OpenedInteractivities"), CompareMethod.Binary) <> 0 Then
                     Me._ExpandFlag = True
                 Else
                     Me._ExpandFlag = False
@@ -225,7 +225,7 @@ Public Class InteractivityExplorer
 
     Private Sub tvWorkspaceTree_AfterExpand(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles tvWorkspaceTree.AfterExpand
         If Not tvWorkspaceTree.SelectedNode Is Nothing AndAlso Not tvWorkspaceTree.SelectedNode.Tag Is Nothing Then
-            If StrComp(CStr(tvWorkspaceTree.SelectedNode.Tag), GetString("Opened Interactivities"), CompareMethod.Binary) <> 0 Then
+            If StrComp(CStr(tvWorkspaceTree.SelectedNode.Tag), GetString("OpenedInteractivities"), CompareMethod.Binary) <> 0 Then
                 Me._ExpandFlag = True
             Else
                 Me._ExpandFlag = False

@@ -28,6 +28,11 @@ Public Class InteractionInfo
     Private mstrInteractivityDestinationPath As String
     Private mstrOutputtype As String
     Private mstrPackPath As String
+    Private mintSwfHeight As Integer
+    Private mintSwfWidth As Integer
+    Private mblnIsDefaultView As Boolean
+    Private mstrTextFontName As String
+    Private mstrTextFontSize As String
 
 
 #End Region
@@ -168,6 +173,58 @@ Public Class InteractionInfo
         End Get
         Set(ByVal Value As String)
             mstrPackPath = Value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' The movie's own size, and the view size and default-view choice in Height, Width and
+    ''' IsDefaultView, that customization starts from and gives back.
+    ''' </summary>
+    Public Property SwfHeight() As Integer
+        Get
+            Return mintSwfHeight
+        End Get
+        Set(ByVal Value As Integer)
+            mintSwfHeight = Value
+        End Set
+    End Property
+
+    Public Property SwfWidth() As Integer
+        Get
+            Return mintSwfWidth
+        End Get
+        Set(ByVal Value As Integer)
+            mintSwfWidth = Value
+        End Set
+    End Property
+
+    Public Property IsDefaultView() As Boolean
+        Get
+            Return mblnIsDefaultView
+        End Get
+        Set(ByVal Value As Boolean)
+            mblnIsDefaultView = Value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' The text font of the main window's font settings, for the customization editor.
+    ''' </summary>
+    Public Property TextFontName() As String
+        Get
+            Return mstrTextFontName
+        End Get
+        Set(ByVal Value As String)
+            mstrTextFontName = Value
+        End Set
+    End Property
+
+    Public Property TextFontSize() As String
+        Get
+            Return mstrTextFontSize
+        End Get
+        Set(ByVal Value As String)
+            mstrTextFontSize = Value
         End Set
     End Property
 

@@ -4,8 +4,9 @@ Option Explicit On
 Imports System.IO
 Imports System.Xml
 Imports InteractivityExplorer
-Imports InteractivityCustomization
-Imports IBLicensing
+Imports InteractivityCustomization = REngineCustomization
+Imports REngineCustomization
+Imports REnginePermitManager.REnginePermitManager
 
 ''' <summary>
 ''' Wraps the explorer, customization and licensing libraries. Each public member logs any exception
@@ -13,7 +14,59 @@ Imports IBLicensing
 ''' instead of throwing. Callers therefore cannot tell a failure from a negative answer.
 ''' </summary>
 Public Class InteractionManager
+    Inherits REnginePublisher.Interaction_Manager
     Private Const CLASSNAME As String = "InteractionManager"
+
+    ''' <summary>
+    ''' The program's settings, handed to the customization library's Interaction.
+    ''' </summary>
+    Private _INIManager As REnginePathManager.REnginePathManager.INIFile
+    Private _LicenseObject As License
+    Private _ImportXMLPath As String
+
+    ''' <summary>
+    ''' Raised when an export to XLS, which runs in the background, has finished.
+    ''' </summary>
+    Public Event WorkerCompleted As EventHandler
+
+    ''' <summary>
+    ''' The licence whose packs may be used; the customization library reads it from here.
+    ''' </summary>
+    Public Property LicenseObject() As License
+        Get
+            If _LicenseObject Is Nothing Then
+                Return License.getInstance()
+            End If
+            Return _LicenseObject
+        End Get
+        Set(ByVal Value As License)
+            _LicenseObject = Value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' The exported interactivity XML whose values Customize imports when asked to.
+    ''' </summary>
+    Public Property ImportXMLPath() As String
+        Get
+            Return _ImportXMLPath
+        End Get
+        Set(ByVal Value As String)
+            _ImportXMLPath = Value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Whether the global background image is applied to the interactivities customized.
+    ''' </summary>
+    Public Property SetBackGroundImage() As Boolean
+        Get
+            Return REngineCustomization.Utils.SetBGImage
+        End Get
+        Set(ByVal Value As Boolean)
+            REngineCustomization.Utils.SetBGImage = Value
+        End Set
+    End Property
 
     Dim _interactionInfoInst As InteractionInfo
     Public Property InteractionInfoInst() As InteractionInfo
@@ -85,9 +138,6 @@ Public Class InteractionManager
         If (Utils.SetPathVariables()) Then
             InteractivityExplorer.Utils.InteractivityBuilderPath = Utils.mgstrActivityBuilderPath
             InteractivityCustomization.Utils.InteractivityBuilderPath = Utils.mgstrActivityBuilderPath
-            IBLicensing.Utils.InteractivityBuilderPath = Utils.mgstrActivityBuilderPath
-            ' To Set the OS User Path
-            IBLicensing.Utils.SetPathVariables()
 
         End If
     End Sub
@@ -99,9 +149,22 @@ Public Class InteractionManager
         If (Utils.SetPathVariables()) Then
             InteractivityExplorer.Utils.InteractivityBuilderPath = Utils.mgstrActivityBuilderPath
             InteractivityCustomization.Utils.InteractivityBuilderPath = Utils.mgstrActivityBuilderPath
-            IBLicensing.Utils.InteractivityBuilderPath = Utils.mgstrActivityBuilderPath
-            IBLicensing.Utils.SetPathVariables()
         End If
+    End Sub
+
+    ''' <summary>
+    ''' The paths come from the program's settings: the builder path is the essential pack's
+    ''' folder, &lt;install&gt;\IM_Packs\&lt;essential pack&gt;\, as ApplicationController.SetPathVariables
+    ''' builds it. The settings also go to the publisher's helpers that this class inherits.
+    ''' </summary>
+    Public Sub New(ByVal pobjINIManager As REnginePathManager.REnginePathManager.INIFile)
+        _INIManager = pobjINIManager
+        REnginePublisher.Utils.INIManager = pobjINIManager
+        Utils.mgstrActivityBuilderPath = pobjINIManager.ApplicationInstallPath & "\IM_Packs\" & pobjINIManager.EssentialPackName & "\"
+        Utils.mgstrFlashPath = Utils.mgstrActivityBuilderPath + "Flash"
+        Utils.mgstrXMLPath = Utils.mgstrActivityBuilderPath + "IDX"
+        InteractivityExplorer.Utils.InteractivityBuilderPath = Utils.mgstrActivityBuilderPath
+        InteractivityCustomization.Utils.InteractivityBuilderPath = Utils.mgstrActivityBuilderPath
     End Sub
 
     ''' <summary>
@@ -111,7 +174,7 @@ Public Class InteractionManager
     ''' </summary>
     Public Function ShowMediaExplorer() As InteractionInfo
         Dim loInfo As InteractionInfo
-        Dim loThumbnail As InteractivityExplorer.InteractionThumbnail
+        Dim loThumbnail As RaptivityObjects.InteractionThumbnail
         Dim loExplorer As InteractivityExplorer.MediaExplorer
         Try
             loExplorer = New InteractivityExplorer.MediaExplorer()
@@ -232,7 +295,7 @@ Public Class InteractionManager
             doc = New XmlDocument()
 
             If Not IsNothing(doc) Then
-                doc.Load(pobjInteractionInfo.XMLSource)
+                doc = LoadInteractionXML(pobjInteractionInfo.XMLSource)
                 If Not IsNothing(doc) Then
 
                     ' Reading the basic info about the interactivity and storing within the internal structure within the object.
@@ -308,7 +371,7 @@ Public Class InteractionManager
         Try
             doc = New XmlDocument()
             If (Not IsNothing(doc)) Then
-                doc.Load(destinationFileName)
+                doc = LoadInteractionXML(destinationFileName)
 
                 If (Not IsNothing(doc)) Then
                     objInteractionInfo = New InteractionInfo()
@@ -337,16 +400,177 @@ Public Class InteractionManager
         End Try
     End Function
 
+#Region "Members of the interaction manager that the program calls"
+
+    ''' <summary>
+    ''' Activity and definition files are kept encrypted (FusionCryptography's IDX option); a
+    ''' plain file is read as it is. Nothing when the file cannot be read.
+    ''' </summary>
+    Private Function LoadInteractionXML(ByVal pstrXmlFileName As String) As XmlDocument
+        Dim doc As XmlDocument
+        If REnginePublisher.Utils.CheckIfEncrypted(pstrXmlFileName) Then
+            Return REnginePublisher.Utils.LoadXML(pstrXmlFileName)
+        End If
+        doc = New XmlDocument()
+        doc.XmlResolver = Nothing
+        doc.Load(pstrXmlFileName)
+        Return doc
+    End Function
+
+    ''' <summary>
+    ''' A customization library Interaction for the given definition, with this manager's settings
+    ''' and licence.
+    ''' </summary>
+    Private Function CreateInteraction(ByVal pstrXmlFileName As String) As InteractivityCustomization.Interaction
+        Dim loInteraction As New InteractivityCustomization.Interaction(If(_INIManager, InteractivityCustomization.Utils.INIManager))
+        loInteraction.interactionMgr = Me
+        If Not _LicenseObject Is Nothing Then
+            InteractivityCustomization.Interaction.LicenseObject = _LicenseObject
+        End If
+        loInteraction.InteractionXMLSource = pstrXmlFileName
+        loInteraction.InteractionXMLSaveLocation = pstrXmlFileName
+        Return loInteraction
+    End Function
+
+    ''' <summary>
+    ''' The media explorer for a new interactivity: as ShowMediaExplorer(), and unless the caller
+    ''' has already checked the pack (pblnIsPackChecked), a model whose pack the licence has not
+    ''' activated is refused with a message and Nothing comes back.
+    ''' </summary>
+    Public Function ShowMediaExplorer(ByVal pblnIsPackChecked As Boolean) As InteractionInfo
+        Dim loInfo As InteractionInfo
+        Dim lblnExtendedDays As Boolean
+        Try
+            loInfo = ShowMediaExplorer()
+            If Not pblnIsPackChecked AndAlso Not IsNothing(loInfo) AndAlso Not IsNothing(_LicenseObject) Then
+                If StrComp(loInfo.Pack, "IT Pack", CompareMethod.Text) <> 0 AndAlso Not _LicenseObject.isPackActivated(loInfo.Pack, lblnExtendedDays) Then
+                    MsgBox(String.Format(Utils.GetString("PackNotActivated"), loInfo.Pack), MsgBoxStyle.Information, _LicenseObject.AppName)
+                    Return Nothing
+                End If
+            End If
+            Return loInfo
+        Catch objException As System.Exception
+            Utils.LogException(CLASSNAME & ".ShowMediaExplorer, " & objException.Source, objException.Message)
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' True when the pack of the interactivity's activity file is installed and licensed; the
+    ''' customization library tells the user otherwise.
+    ''' </summary>
+    Public Function CheckIfPackInstalled(ByVal pstrDatFilePath As String) As Boolean
+        Try
+            Return CreateInteraction(pstrDatFilePath).CheckIfPackInstalled(pstrDatFilePath)
+        Catch objException As System.Exception
+            Utils.LogException(CLASSNAME & ".CheckIfPackInstalled, " & objException.Source, objException.Message)
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Brings an interactivity made with an older version up to its pack's current definition.
+    ''' </summary>
+    Public Sub UpgradeOpenedOldinteractivity(ByVal pstrFolderPath As String, ByVal pstrDLLName As String, ByVal pstrVersion As String)
+        Try
+            CreateInteraction(pstrFolderPath & "\Activities\" & pstrDLLName).UpdateOpenedOldInteractivity(pstrFolderPath, pstrDLLName, pstrVersion)
+        Catch objException As System.Exception
+            Utils.LogException(CLASSNAME & ".UpgradeOpenedOldinteractivity, " & objException.Source, objException.Message)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Exports the values of InteractionInfoInst's interactivity to an XML or XLS file. An XLS
+    ''' export finishes in the background and then raises WorkerCompleted.
+    ''' </summary>
+    Public Sub ExportInteractivity(ByVal pFileType As REngineCustomization.Utils.ExportFileType)
+        Dim loInteraction As InteractivityCustomization.Interaction
+        Try
+            loInteraction = CreateInteraction(InteractionInfoInst.XMLSource)
+            AddHandler loInteraction.WorkerCompleted, AddressOf Interaction_WorkerCompleted
+            loInteraction.PopulateFromIDXML(True)
+            loInteraction.ExportInteractivity(pFileType)
+        Catch objException As System.Exception
+            Utils.LogException(CLASSNAME & ".ExportInteractivity, " & objException.Source, objException.Message)
+        End Try
+    End Sub
+
+    Private Sub Interaction_WorkerCompleted(ByVal sender As Object, ByVal e As EventArgs)
+        RaiseEvent WorkerCompleted(sender, e)
+    End Sub
+
+    ''' <summary>
+    ''' The customization library calls this when the global settings (or their undo) have been
+    ''' applied and the editor has closed: the interactivity is customized again with them.
+    ''' </summary>
+    Public Function CustomizeForGlobalSettings() As Boolean
+        Try
+            Return Customize(CustomizationOptions.DetailedCustomization)
+        Catch objException As System.Exception
+            Utils.LogException(CLASSNAME & ".CustomizeForGlobalSettings, " & objException.Source, objException.Message)
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Decrypts data that was encrypted with the program's CAPICOM secret.
+    ''' </summary>
+    Public Function Manager_Decrypt(ByVal pstrData As String) As String
+        Try
+            Return Utils.DecryptXML(pstrData)
+        Catch objException As System.Exception
+            Utils.LogException(CLASSNAME & ".Manager_Decrypt, " & objException.Source, objException.Message)
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' The help attribute of an activity or definition file; "" when it has none.
+    ''' </summary>
+    Public Function GetInteractionHelp(ByVal pstrXmlFileName As String) As String
+        Return GetRootAttribute(pstrXmlFileName, "help", "")
+    End Function
+
+    ''' <summary>
+    ''' The version attribute of an activity file: the version of the pack it was made with.
+    ''' </summary>
+    Public Function GetPackVersion(ByVal pstrXmlFileName As String) As String
+        Return GetRootAttribute(pstrXmlFileName, "version", "")
+    End Function
+
+    ''' <summary>
+    ''' True when the activity file is marked HTML5 enabled (ishtml5enabled).
+    ''' </summary>
+    Public Function GetHTML5Flag(ByVal pstrXmlFileName As String) As Boolean
+        Return StrComp(GetRootAttribute(pstrXmlFileName, "ishtml5enabled", "false"), "true", CompareMethod.Text) = 0
+    End Function
+
+    Private Function GetRootAttribute(ByVal pstrXmlFileName As String, ByVal pstrAttribute As String, ByVal pstrDefault As String) As String
+        Dim doc As XmlDocument
+        Try
+            doc = LoadInteractionXML(pstrXmlFileName)
+            If Not IsNothing(doc) AndAlso Not IsNothing(doc.DocumentElement.Attributes(pstrAttribute)) Then
+                Return doc.DocumentElement.Attributes(pstrAttribute).Value
+            End If
+        Catch objException As System.Exception
+            Utils.LogException(CLASSNAME & ".GetRootAttribute, " & objException.Source, objException.Message)
+        End Try
+        Return pstrDefault
+    End Function
+
+#End Region
+
     Public Enum CustomizationOptions
         enumWizardBasedCustomization
         enumDetailedCustomization
+        Wizard = enumWizardBasedCustomization
+        DetailedCustomization = enumDetailedCustomization
     End Enum
 
     ''' <summary>
     ''' Customization saves over the activity XML it reads, since source and save location are both
     ''' XMLSource. A mode outside the two enum values returns False without opening any editor.
+    ''' The interaction takes the view size, fonts and pack folder of InteractionInfoInst, and
+    ''' gives back the view size it ends with. With pblnIsImport the working copy takes the values
+    ''' of ImportXMLPath before the editor opens.
     ''' </summary>
-    Public Function Customize(ByVal mode As CustomizationOptions) As Boolean
+    Public Function Customize(ByVal mode As CustomizationOptions, Optional ByVal pblnIsImport As Boolean = False) As Boolean
         Dim lblnResult As Boolean
         Dim loInteraction As InteractivityCustomization.Interaction
         Dim lpdts As ParameterDataTypes
@@ -354,8 +578,9 @@ Public Class InteractionManager
 
         Try
             lblnResult = False
-            loInteraction = New InteractivityCustomization.Interaction
+            loInteraction = New InteractivityCustomization.Interaction(If(_INIManager, InteractivityCustomization.Utils.INIManager))
             If Not IsNothing(loInteraction) Then
+                loInteraction.interactionMgr = Me
                 Dim strIDXPath As String
                 ' mgstrActivityBuilderPath is joined with no separator, so it must end with a
                 ' backslash, unlike mgstrXMLPath, which is joined with "\".
@@ -370,12 +595,35 @@ Public Class InteractionManager
                 loInteraction.PictureFilesPath = PictureFilesPath
                 loInteraction.SoundFilesPath = SoundFilesPath
                 loInteraction.VideoFilesPath = VideoFilesPath
+                loInteraction.Path = InteractionInfoInst.PackPath
+                loInteraction.TextFontName = InteractionInfoInst.TextFontName
+                loInteraction.TextFontSize = InteractionInfoInst.TextFontSize
+                loInteraction.swfHeight = InteractionInfoInst.SwfHeight
+                loInteraction.swfWidth = InteractionInfoInst.SwfWidth
+                loInteraction.Height = CStr(InteractionInfoInst.Height)
+                loInteraction.Width = CStr(InteractionInfoInst.Width)
+                loInteraction.IsDefaultView = InteractionInfoInst.IsDefaultView
                 loInteraction.PopulateFromIDXML(True)
+                If pblnIsImport AndAlso File.Exists(_ImportXMLPath) Then
+                    ' The editor keeps an existing working copy, so the imported values stay.
+                    Directory.CreateDirectory(InteractivityCustomization.Utils.mstrTempFolderPath)
+                    File.Copy(InteractionInfoInst.XMLSource, InteractivityCustomization.Utils.mstrTempFolderPath & "\trial.dll", True)
+                    If loInteraction.UpdateDatFile(_ImportXMLPath, Path.GetDirectoryName(_ImportXMLPath)) Then
+                        InteractivityCustomization.Utils.IsXmlImport = True
+                        loInteraction.PopulateFromIDXML(True, InteractivityCustomization.Utils.mstrTempFolderPath & "\trial.dll")
+                    End If
+                End If
                 If mode = InteractionManager.CustomizationOptions.enumDetailedCustomization Then
                     lblnResult = loInteraction.Customize
                 ElseIf mode = InteractionManager.CustomizationOptions.enumWizardBasedCustomization Then
                     lblnResult = loInteraction.CustomizeWizard
                 End If
+                InteractivityCustomization.Utils.IsXmlImport = False
+                If IsNumeric(loInteraction.Height) And IsNumeric(loInteraction.Width) Then
+                    InteractionInfoInst.Height = CInt(loInteraction.Height)
+                    InteractionInfoInst.Width = CInt(loInteraction.Width)
+                End If
+                InteractionInfoInst.IsDefaultView = loInteraction.IsDefaultView
             End If
             Return lblnResult
         Catch objException As System.Exception
@@ -397,7 +645,7 @@ Public Class InteractionManager
         Try
             doc = New XmlDocument()
             If Not IsNothing(doc) Then
-                doc.Load(pstrXmlFileName)
+                doc = LoadInteractionXML(pstrXmlFileName)
 
                 objResourceNodes = doc.SelectNodes("//Parameter[@type='" & "Image" & "']")
                 If IsNothing(objResourceList) Then
@@ -658,7 +906,7 @@ Public Class InteractionManager
     Public Function CheckFormStatus() As Boolean
         Try
             ' False here can mean either a negative status or a caught exception.
-            CheckFormStatus = IBLicensing.Validate.CheckFormStatus()
+            CheckFormStatus = (LicenseObject.ActionPending = "")
         Catch objException As System.Exception
             Utils.LogException(CLASSNAME & ".CheckFormStatus, " & objException.Source, objException.Message)
         End Try
@@ -667,7 +915,7 @@ Public Class InteractionManager
     Public Function CheckLicensePresent() As Boolean
         Try
             Dim blnLicenseExists As Boolean = False
-            blnLicenseExists = IBLicensing.Validate.CheckLicenseFileExists()
+            blnLicenseExists = File.Exists(LicenseObject.LicenseFilePath)
             Return blnLicenseExists
         Catch objException As System.Exception
             Utils.LogException(CLASSNAME & ".CheckLicensePresent, " & objException.Source, objException.Message)
@@ -675,6 +923,10 @@ Public Class InteractionManager
     End Function
 
 
+#If False Then
+    ' The licence part counts the interactivities made from each pack but holds no count that
+    ' may remain, so this and GetInteractionFromLicense and MainInvoke(TrialOptions) have nothing
+    ' to point at and stay out of the build.
     ''' <summary>
     ''' Returns 0 when an exception is caught, the same value as a used-up count.
     ''' </summary>
@@ -686,14 +938,17 @@ Public Class InteractionManager
         End Try
     End Function
 
+#End If
+
     Public Function GetInteractionDaysFromLicense() As Long
         Try
-            GetInteractionDaysFromLicense = IBLicensing.Validate.GetRemainingDays
+            GetInteractionDaysFromLicense = LicenseObject.PackList(LicenseObject.GetEssentialPackIndex).ExtendedDays
         Catch objException As System.Exception
             Utils.LogException(CLASSNAME & ".GetInteractionDaysFromLicense, " & objException.Source, objException.Message)
         End Try
     End Function
 
+#If False Then
     Public Function GetInteractionFromLicense() As Long
         Try
             GetInteractionFromLicense = IBLicensing.Validate.GetInteractionFromLicense
@@ -702,9 +957,11 @@ Public Class InteractionManager
         End Try
     End Function
 
+#End If
+
     Public Function GetTrialLicense() As Boolean
         Try
-            GetTrialLicense = IBLicensing.Validate.GetTrialLicense
+            GetTrialLicense = LicenseObject.Mode.ToLower.Equals("trial")
         Catch objException As System.Exception
             Utils.LogException(CLASSNAME & ".GetTrialLicense, " & objException.Source, objException.Message)
         End Try
@@ -712,12 +969,13 @@ Public Class InteractionManager
 
     Public Sub MainInvoke()
         Try
-            IBLicensing.Validate.MainInvoke()
+            LicenseObject.ActivateProduct()
         Catch objException As System.Exception
             Utils.LogException(CLASSNAME & ".MainInvoke, " & objException.Source, objException.Message)
         End Try
     End Sub
 
+#If False Then
     Public Sub MainInvoke(ByVal invokeType As IBLicensing.Utils.TrialOptions)
         Try
             IBLicensing.Validate.MainInvoke(invokeType)
@@ -725,6 +983,7 @@ Public Class InteractionManager
             Utils.LogException(CLASSNAME & ".MainInvoke, " & objException.Source, objException.Message)
         End Try
     End Sub
+#End If
 
     ''' <summary>
     ''' Goes through CheckIfTrialVersion so IsNFR is refreshed as well.
@@ -743,7 +1002,7 @@ Public Class InteractionManager
     ''' </summary>
     Public Function Manager_UpdateCountLiscense() As Boolean
         Try
-            IBLicensing.Validate.UpdateCountLicenseDecrement()
+            LicenseObject.UpdateInteractivityInsertCount(InteractionInfoInst.Pack)
         Catch objException As System.Exception
             Utils.LogException(CLASSNAME & ".Manager_UpdateCountLiscense, " & objException.Source, objException.Message)
         End Try
@@ -753,11 +1012,11 @@ Public Class InteractionManager
         Try
             ' If this throws, IsNFR keeps its previous value, because the NFR flag is read only
             ' after the trial check returns.
-            CheckIfTrialVersion = IBLicensing.Validate.CheckIfTrialVersion
+            CheckIfTrialVersion = LicenseObject.Mode.ToLower.Equals("trial")
             'PVCS Bug id 100796
             'When an NFR key is copied from another system,
             'the installation should open in NFR mode.
-            IsNFR = IBLicensing.Validate.mgbNFR
+            IsNFR = LicenseObject.Mode.ToLower.Equals("nfr")
         Catch objException As System.Exception
             Utils.LogException(CLASSNAME & ".CheckIfTrialVersion, " & objException.Source, objException.Message)
         End Try
@@ -765,7 +1024,8 @@ Public Class InteractionManager
 
     Public Function IsValidateLicense() As Boolean
         Try
-            IsValidateLicense = IBLicensing.Validate.IsValidateLicense
+            ' The licence is valid when it reads and its Essential Pack is activated.
+            IsValidateLicense = LicenseObject.ReloadLicenceData() AndAlso LicenseObject.GetEssentialPackIndex >= 0 AndAlso LicenseObject.PackList(LicenseObject.GetEssentialPackIndex).Activated
         Catch objException As System.Exception
             Utils.LogException(CLASSNAME & ".IsValidateLicense, " & objException.Source, objException.Message)
         End Try
@@ -776,7 +1036,8 @@ Public Class InteractionManager
     ''' </summary>
     Public Function ShowTPIDocument() As Boolean
         Try
-            Call IBLicensing.Utils.ShowTPIDocument()
+            ' The third-party integration document, in the install folder
+            Process.Start(LicenseObject.ApplicationInstalledPath & "\" & Utils.GetString("TPI_DOCUMENT"))
             ShowTPIDocument = True
 
         Catch objException As System.Exception
