@@ -401,7 +401,7 @@ Public Class ActivationWizardHandler
         Try
             strReq = _ActivationForm.tbRequest.Text
             Dim req As System.Net.WebRequest = _
-                System.Net.WebRequest.Create("http://activation.example/License/Page1.aspx?ClientInfo=" + strReq)
+                System.Net.WebRequest.Create(Utils.OnlineActivationUrl + "?ClientInfo=" + strReq)
             Dim res As System.Net.WebResponse = req.GetResponse()
 
             'Use a StreamReader for easy access to the Response stream.

@@ -405,7 +405,7 @@ Public Class DeactivationWizardHandler
         Dim sResult As String
         Try
             sREQ = _ActivationForm.tbRequest.Text
-            request = System.Net.WebRequest.Create("http://www.license.example/License/Page1.aspx" & "?ClientInfo=" & sREQ)
+            request = System.Net.WebRequest.Create(Utils.OnlineActivationUrl & "?ClientInfo=" & sREQ)
             response = request.GetResponse()
             stream = response.GetResponseStream()
             read = New System.IO.StreamReader(stream)

@@ -1103,13 +1103,29 @@ Public Class FileManager
     End Function
 
     'To check whether any Pack file exists.
+    'A pack that trial.dat lists and that is not activated is one that can still be activated.
     Public Function IsAnyPackExists() As Boolean
 
+        Dim lsPackName As String
+
+        If Not ReadPacks() Then Return False
+        For Each lsPackName In _DeactivatedPackInfo
+            If Not lsPackName Is Nothing Then Return True
+        Next
+        Return False
 
     End Function
 
-
+    'Write every activated pack of trial.dat back as not activated
     Public Function DeactivateAllPacks() As Boolean
+
+        Dim lsPackName As String
+
+        If Not ReadPacks() Then Return False
+        For Each lsPackName In _ActivatedPackInfo
+            If Not lsPackName Is Nothing Then UpdateFileEntry(lsPackName, "False")
+        Next
+        Return True
 
     End Function
 

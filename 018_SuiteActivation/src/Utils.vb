@@ -29,6 +29,11 @@ Public Class Utils
 
     Public Shared AllUsersApplicationDataPath As String = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData)
 
+    '******************Server addresses, handed in from the settings by the licence manager*****
+
+    Public Shared OnlineActivationUrl As String
+    Public Shared LicenseServerPort As String
+
     Sub New()
 
         Enc = New Encrypt
@@ -159,7 +164,7 @@ Public Class Utils
             Dim XmlNode As XmlNode
             Dim XmlNodeList As XmlNodeList
             XmlDoc = New XmlDocument
-            XmlDoc.Load(Utils.GetRaptivityPath() + "/PackInfoXml.xml")
+            XmlDoc.Load(Utils.GetBelrivoPath() + "/PackInfoXml.xml")
             XmlNodeList = XmlDoc.DocumentElement.SelectNodes("//PackInfo")
             XmlNode = XmlNodeList.Item(0) 'only the first PackInfo node is read
             ReDim aServerAddress(XmlNode.ChildNodes.Count - 1)
@@ -261,6 +266,7 @@ Shared Function LogException(ByVal pstrErrorSource As String, ByVal pstrErrorDes
         & "/" & CInt(DateTime.Now.Year()).ToString & " " & DateTime.Now.ToShortTimeString()
 
     'Create and open the log file. 
+    Directory.CreateDirectory(Path.GetDirectoryName(sErrorFile))
     If System.IO.File.Exists(sErrorFile) Then
         swLogFile = File.AppendText(sErrorFile)
     Else
@@ -278,10 +284,10 @@ Shared Function LogException(ByVal pstrErrorSource As String, ByVal pstrErrorDes
 End Function
 
 '***************************************************************************************
-'Function Name		: GetRaptivityPath
+'Function Name		: GetBelrivoPath
 'Purpose			: This function is for get the Raptivity Application Path
 '***************************************************************************************
-Public Shared Function GetRaptivityPath() As String
+Public Shared Function GetBelrivoPath() As String
     Try
         Dim lbReturn As Boolean = True
         Dim strDefAppPath As String
@@ -299,14 +305,14 @@ Public Shared Function GetRaptivityPath() As String
             Return Application.StartupPath
         End If
     Catch ex As Exception
-        Utils.LogException(CLASSNAME & ".GetRaptivityPath, " & ex.Source, ex.Message)
+        Utils.LogException(CLASSNAME & ".GetBelrivoPath, " & ex.Source, ex.Message)
     End Try
 End Function
 '***************************************************************************************
-'Function Name		: GetRaptivityVersion
+'Function Name		: GetBelrivoVersion
 'Purpose			: This function is for get the Raptivity Version Number
 '***************************************************************************************
-Public Shared Function GetRaptivityVersion() As String
+Public Shared Function GetBelrivoVersion() As String
 
     Dim xmlAssemblyInfo As XmlDocument = New XmlDocument()
     Try
@@ -320,7 +326,7 @@ Public Shared Function GetRaptivityVersion() As String
             Return nodeAssemblyInfo.FirstChild.Attributes("version").Value
         End If
     Catch ex As Exception
-        Utils.LogException(CLASSNAME & ".GetRaptivityVersion, " & ex.Source, ex.Message)
+        Utils.LogException(CLASSNAME & ".GetBelrivoVersion, " & ex.Source, ex.Message)
     Finally
         xmlAssemblyInfo = Nothing
     End Try
