@@ -7,7 +7,7 @@ Imports LearningTheoryCreation
 Imports REnginePathManager
 Imports REnginePermitManager
 Imports BelrivoObjects
-Imports BelrivoButton
+Imports RaptivityButton
 Imports BasicContorls
 Imports ThumbnailInterface
 Imports System.Resources
