@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Xml
 Imports System.Collections
 Imports System.Runtime.InteropServices
-Imports BelrivoObjects
+Imports RaptivityObjects
 Imports System.Windows.Forms
 Imports AxShockwaveFlashObjects
 Imports REngineSkinsManager
@@ -47,7 +47,7 @@ Public Class PanMediaExplorerView
         objINIFile = New REnginePathManager.REnginePathManager.INIFile
         Dim strBaseInstPath As String = ""
         Try
-            objINIFile = BelrivoObjects.Common.INIObject
+            objINIFile = RaptivityObjects.Common.INIObject
             With objINIFile
                 prsObjSkinManager = New REngineSkinsManager.SkinManager(.ApplicationName)
             End With
@@ -62,7 +62,7 @@ Public Class PanMediaExplorerView
             prsObjSkinManager = Nothing
 
         Catch ex As Exception
-            BelrivoObjects.Common.LogException(ex, _proc)
+            RaptivityObjects.Common.LogException(ex, _proc)
         End Try
         panIntContainer.Visible = True
         panCatContainer.Visible = False
@@ -100,14 +100,14 @@ Public Class PanMediaExplorerView
                     tmpIntact = CType(prmObj, Interactivity)
                     ''UTD-3679
                     If tmpIntact.CategoryName.ToLower.Contains("favorites") Then
-                        btnAddRemove.Text = BelrivoObjects.Common.GetString("RemovefromMyFavoritesCtxText")
+                        btnAddRemove.Text = RaptivityObjects.Common.GetString("RemovefromMyFavoritesCtxText")
                     ElseIf tmpIntact.CategoryName.ToLower.Contains("examples") Then
-                        btnAddRemove.Text = BelrivoObjects.Common.GetString("RemovefromMyExamplesCtxText")
+                        btnAddRemove.Text = RaptivityObjects.Common.GetString("RemovefromMyExamplesCtxText")
                     Else
-                        btnAddRemove.Text = BelrivoObjects.Common.GetString("AddToMyFavoritesText")
+                        btnAddRemove.Text = RaptivityObjects.Common.GetString("AddToMyFavoritesText")
                     End If
                 Catch ex As Exception
-                    BelrivoObjects.Common.LogException(ex, "PanMediaExplorerView.vb.ShowView")
+                    RaptivityObjects.Common.LogException(ex, "PanMediaExplorerView.vb.ShowView")
                 End Try
                 ''''''''''''''''''''''''''''''''''''''''''''''''''''''
             ElseIf TypeOf prmObj Is Category Then
@@ -127,7 +127,7 @@ Public Class PanMediaExplorerView
             '' Filling view with representation data
             FillViewData()
         Catch ex As Exception
-            BelrivoObjects.Common.LogException(ex, "PanMediaExplorerView.vb.ShowView")
+            RaptivityObjects.Common.LogException(ex, "PanMediaExplorerView.vb.ShowView")
         End Try
 
     End Function
@@ -274,19 +274,19 @@ Public Class PanMediaExplorerView
                     Me.lblCatagoryTitle.Text = "All Packs"
                     ' "<AppName>" in the resource string is replaced by the application name.
                     Me.lblCatagoryDesc.Text = Common.GetString("AllPacksMainDescription").Replace("<AppName>", Common.LicObject.INIManager.ApplicationName)
-                    Dim allPacksImgPath As String = Path.Combine(Common.BelrivoCoreImagesPath, "AllPacksImage.png")
+                    Dim allPacksImgPath As String = Path.Combine(Common.RaptivityCoreImagesPath, "AllPacksImage.png")
                     Me.picCatImage.Image = Image.FromFile(allPacksImgPath)
 
             End Select
 
         Catch ex As Exception
-            BelrivoObjects.Common.LogException(ex, "PanMediaExplorerView.vb.FillViewData")
+            RaptivityObjects.Common.LogException(ex, "PanMediaExplorerView.vb.FillViewData")
         End Try
     End Function
 
     Private Sub ShowMyExamples(ByVal prmObjThumnail As Interactivity)
         Try
-            Dim obj As BelrivoObjects.InteractionThumbnail
+            Dim obj As RaptivityObjects.InteractionThumbnail
             obj = Common.GetThumbnailFromInteractivity(prmObjThumnail)
             If (Not IsNothing(obj) AndAlso _
                StrComp(obj.CategoryName, "My Examples", CompareMethod.Text) = 0) Then
@@ -344,14 +344,14 @@ Public Class PanMediaExplorerView
 
             End If
         Catch ex As Exception
-            BelrivoObjects.Common.LogException(ex, "PanMediaExplorerView.vb.ShowMyExamples")
+            RaptivityObjects.Common.LogException(ex, "PanMediaExplorerView.vb.ShowMyExamples")
         End Try
     End Sub
     Public Function ReCreateFlashControl() As Boolean
         Try
 
-            Dim ax As ComponentModel.ComponentResourceManager =
-                       New ComponentModel.ComponentResourceManager(GetType(PanMediaExplorerView))
+            Dim ax As System.ComponentModel.ComponentResourceManager =
+                       New System.ComponentModel.ComponentResourceManager(GetType(PanMediaExplorerView))
             With Me.AxShockwaveFlash1
                 .Enabled = True
                 .Location = New System.Drawing.Point(0, 0)
@@ -366,7 +366,7 @@ Public Class PanMediaExplorerView
             End With
 
         Catch ex As Exception
-            BelrivoObjects.Common.LogException(ex, "PanMediaExplorerView.vb.ReCreateFlashControl")
+            RaptivityObjects.Common.LogException(ex, "PanMediaExplorerView.vb.ReCreateFlashControl")
         End Try
 
     End Function
@@ -407,7 +407,7 @@ Public Class PanMediaExplorerView
             Me.AxShockwaveFlash1.Dock = DockStyle.Fill
 
         Catch ex As Exception
-            BelrivoObjects.Common.LogException(ex, "PanMediaExplorerView.vb.StartMovie")
+            RaptivityObjects.Common.LogException(ex, "PanMediaExplorerView.vb.StartMovie")
         End Try
 
     End Function
@@ -421,7 +421,7 @@ Public Class PanMediaExplorerView
                 Me.AxShockwaveFlash1.Stop()
             End If
         Catch ex As Exception
-            BelrivoObjects.Common.LogException(ex, "PanMediaExplorerView.vb.StopMovie")
+            RaptivityObjects.Common.LogException(ex, "PanMediaExplorerView.vb.StopMovie")
         End Try
 
     End Function
@@ -461,7 +461,7 @@ Public Class PanMediaExplorerView
                     End If
             End Select
         Catch ex As Exception
-            BelrivoObjects.Common.LogException(ex, "PanMediaExplorerView.vb.FSCommandHandler")
+            RaptivityObjects.Common.LogException(ex, "PanMediaExplorerView.vb.FSCommandHandler")
         End Try
     End Sub
 
@@ -485,7 +485,7 @@ Public Class PanMediaExplorerView
             Common.SelectedInteractivity = Nothing
 
             If MyBase.Tag.IsPreviewOnly Then
-                MessageBox.Show((BelrivoObjects.Common.GetString("AvailabilityMessage") & _
+                MessageBox.Show((RaptivityObjects.Common.GetString("AvailabilityMessage") & _
                           " ") + Me.Tag.PackName, _
                           Common.INIObject.ApplicationName, MessageBoxButtons.OK, _
                           MessageBoxIcon.Information)
@@ -494,7 +494,7 @@ Public Class PanMediaExplorerView
                 ' Uses the trimmed name with its original case.
                 If (Common.LicObject.NonActivatedPacks.Contains(strPackName)) Then
                     Dim message As String = strPackName & _
-                                    " " & BelrivoObjects.Common.GetString("powerpackActivate") & _
+                                    " " & RaptivityObjects.Common.GetString("powerpackActivate") & _
                                     strPackName & "."
                     MessageBox.Show(message, Common.GetAppName(), _
                                     MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -525,7 +525,7 @@ Public Class PanMediaExplorerView
 
             End If
         Catch ex As Exception
-            BelrivoObjects.Common.LogException(ex, "PanMediaExplorerView.vb.btnInsert_Click")
+            RaptivityObjects.Common.LogException(ex, "PanMediaExplorerView.vb.btnInsert_Click")
         End Try
     End Sub
 
@@ -547,7 +547,7 @@ Public Class PanMediaExplorerView
                 If (btnAddRemove.Text.ToLower.Contains("favorites")) Then
                     ' The preview is stopped before the entry is removed, and for examples before
                     ' its folder is deleted.
-                    If (MessageBox.Show(BelrivoObjects.Common.GetString("DeleteInteractivityFromFavoritesAlert"), Common.LicObject.INIManager.ApplicationName, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = System.Windows.Forms.DialogResult.Yes) Then
+                    If (MessageBox.Show(RaptivityObjects.Common.GetString("DeleteInteractivityFromFavoritesAlert"), Common.LicObject.INIManager.ApplicationName, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = System.Windows.Forms.DialogResult.Yes) Then
                         ''''''''''''''''''''''''''''''''''''''''''''
                         Me.StopMovie()
                         ''''''''''''''''''''''''''''''''''''''''''''
@@ -555,7 +555,7 @@ Public Class PanMediaExplorerView
                         Me.RemoveFromFavorites(CType(MyBase.Tag, Interactivity))
                     End If
                 Else
-                    If (MessageBox.Show(BelrivoObjects.Common.GetString("DeleteInteractivityAlert"), Common.LicObject.INIManager.ApplicationName, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = System.Windows.Forms.DialogResult.Yes) Then
+                    If (MessageBox.Show(RaptivityObjects.Common.GetString("DeleteInteractivityAlert"), Common.LicObject.INIManager.ApplicationName, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = System.Windows.Forms.DialogResult.Yes) Then
                         Me.StopMovie()
                         ''''''''''''''''''''''''''''''''''''''''''''
                         '' Remove interaction from examples
@@ -564,7 +564,7 @@ Public Class PanMediaExplorerView
                 End If
             End If
         Catch ex As Exception
-            BelrivoObjects.Common.LogException(ex, "PanMediaExplorerView.vb.btnAddRemove_Click")
+            RaptivityObjects.Common.LogException(ex, "PanMediaExplorerView.vb.btnAddRemove_Click")
         End Try
     End Sub
 
@@ -581,7 +581,7 @@ Public Class PanMediaExplorerView
         Dim xNodeInteraction As XmlNode
         Try
             If interactivityItem.IsPreviewOnly Then
-                MessageBox.Show(BelrivoObjects.Common.GetString("AvailabilityMessage") & _
+                MessageBox.Show(RaptivityObjects.Common.GetString("AvailabilityMessage") & _
                                 " " + Common.SelectedInteractivity.PackName, _
                                 Common.GetAppName())
             Else
@@ -658,16 +658,16 @@ Public Class PanMediaExplorerView
                             _xmlDoc.Save(Common.AllUsersMyFavoritesXmlPath)
                             _frm = Me.FindForm
                             _frm.UpdateUI(Me, "MyFavorites")
-                            MsgBox(BelrivoObjects.Common.GetString("InteractionModelAddedText"), MsgBoxStyle.Information, Common.GetAppName())
+                            MsgBox(RaptivityObjects.Common.GetString("InteractionModelAddedText"), MsgBoxStyle.Information, Common.GetAppName())
                         Else
-                            MsgBox(BelrivoObjects.Common.GetString("InteractionModelAlreadyPresentText"), MsgBoxStyle.Information, Common.GetAppName())
+                            MsgBox(RaptivityObjects.Common.GetString("InteractionModelAlreadyPresentText"), MsgBoxStyle.Information, Common.GetAppName())
                         End If
                     End If
                 End If
             End If
 
         Catch ex As Exception
-            BelrivoObjects.Common.LogException(ex, _proc)
+            RaptivityObjects.Common.LogException(ex, _proc)
         End Try
     End Sub
 
@@ -716,7 +716,7 @@ Public Class PanMediaExplorerView
                 _frm.UpdateUI(Me, "MyExamples")
             End If
         Catch ex As Exception
-            BelrivoObjects.Common.LogException(ex, _proc)
+            RaptivityObjects.Common.LogException(ex, _proc)
         End Try
     End Sub
 
@@ -760,7 +760,7 @@ Public Class PanMediaExplorerView
                 _frm.UpdateUI(Me, "MyFavorites")
             End If
         Catch ex As Exception
-            BelrivoObjects.Common.LogException(ex, _proc)
+            RaptivityObjects.Common.LogException(ex, _proc)
         End Try
     End Sub
 
@@ -787,7 +787,7 @@ Public Class PanMediaExplorerView
             ''Adding the newly created attribute to the new node
             xNode.Attributes.SetNamedItem(xNewAttribute)
         Catch ex As Exception
-            BelrivoObjects.Common.LogException(ex, _proc)
+            RaptivityObjects.Common.LogException(ex, _proc)
         End Try
     End Sub
 
@@ -802,15 +802,15 @@ Public Class PanMediaExplorerView
             If Not ipInt Is Nothing Then
                 ''UTD-3679
                 If ipInt.CategoryName.ToLower.Contains("favorites") Then
-                    btnAddRemove.Text = BelrivoObjects.Common.GetString("RemovefromMyFavoritesCtxText")
+                    btnAddRemove.Text = RaptivityObjects.Common.GetString("RemovefromMyFavoritesCtxText")
                 ElseIf ipInt.CategoryName.ToLower.Contains("examples") Then
-                    btnAddRemove.Text = BelrivoObjects.Common.GetString("RemovefromMyExamplesCtxText")
+                    btnAddRemove.Text = RaptivityObjects.Common.GetString("RemovefromMyExamplesCtxText")
                 Else
-                    btnAddRemove.Text = BelrivoObjects.Common.GetString("AddToMyFavoritesText")
+                    btnAddRemove.Text = RaptivityObjects.Common.GetString("AddToMyFavoritesText")
                 End If
             End If
         Catch ex As Exception
-            BelrivoObjects.Common.LogException(ex, _proc)
+            RaptivityObjects.Common.LogException(ex, _proc)
         End Try
     End Sub
 
@@ -824,7 +824,7 @@ Public Class PanMediaExplorerView
             _frm = Me.FindForm
             _frm.ShowAssetInfo(Me)
         Catch ex As Exception
-            BelrivoObjects.Common.LogException(ex, _proc)
+            RaptivityObjects.Common.LogException(ex, _proc)
         End Try
     End Sub
 

@@ -1,5 +1,5 @@
-Imports BelrivoObjects
-Imports BelrivoObjects.Common
+Imports RaptivityObjects
+Imports RaptivityObjects.Common
 Imports AxShockwaveFlashObjects
 Imports ThumbnailInterface
 
@@ -234,7 +234,7 @@ Public Class IntThumbNail : Inherits ThumbnailBase
                         'QC #9862: IT Pack thumbnail sample jpg group[06 Jun 2012]
                         If CStr(Me.AxShockwaveFlash1.Parent.Parent.Tag.packname.ToString().ToLower()) = "it pack" Then
                             Dim strSampleImagePath As String = String.Empty
-                            strSampleImagePath = BelrivoCorePackPath & "\SampleImages"
+                            strSampleImagePath = RaptivityCorePackPath & "\SampleImages"
                             SampleImagePath = strSampleImagePath
                         End If
                     Catch ex As Exception
@@ -276,7 +276,7 @@ Public Class IntThumbNail : Inherits ThumbnailBase
         Dim i As Integer
         Dim objThumbnail As InteractionThumbnail
         Try
-            objThumbnail = BelrivoObjects.Common.GetThumbnailFromInteractivity(prmObjThumnail)
+            objThumbnail = RaptivityObjects.Common.GetThumbnailFromInteractivity(prmObjThumnail)
             If (Not IsNothing(objThumbnail)) AndAlso StrComp(objThumbnail.CategoryName, "My Examples", Microsoft.VisualBasic.CompareMethod.Text) = 0 Then
                 Dim idfDoc As New Xml.XmlDocument
                 idfDoc.Load(AllUsersMyExamplesXmlPath)
@@ -435,7 +435,7 @@ Public Class IntThumbNail : Inherits ThumbnailBase
     Public Sub New()
         InitializeComponent()
     End Sub
-    Public Sub New(ByVal interactivityItem As BelrivoObjects.Interactivity)
+    Public Sub New(ByVal interactivityItem As RaptivityObjects.Interactivity)
         InitializeComponent()
         Try
             ' Only the first tile fills the slots, so designer changes to icon positions reach all
@@ -468,7 +468,7 @@ Public Class IntThumbNail : Inherits ThumbnailBase
 
             ' Copied once here, so later changes to Common.CurrentCategory do not reach this tile
             ' unless CurrentCategory is set.
-            _currentCategoryName = BelrivoObjects.Common.CurrentCategory
+            _currentCategoryName = RaptivityObjects.Common.CurrentCategory
             ' Only the label gets the suffix. NameOfInteractivity still returns "" until it is
             ' set.
             Me.lblIntName.Text = interactivityItem.Name + IIf(interactivityItem.IsPreviewOnly, " (Preview Only) ", "")

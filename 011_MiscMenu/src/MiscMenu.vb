@@ -6,7 +6,7 @@ Imports System.IO
 Imports LearningTheoryCreation
 Imports REnginePathManager
 Imports REnginePermitManager
-Imports BelrivoObjects
+Imports RaptivityObjects
 Imports RaptivityButton
 Imports BasicContorls
 Imports ThumbnailInterface
@@ -66,12 +66,12 @@ Public Class MiscMenu
         'create local list
         Dim listControls As New ArrayList
         'declare control
-        Dim menuControl As BelrivoMenu
+        Dim menuControl As RaptivityMenu
         Try
             'loop thruogh each menu item
-            For Each item As BelrivoObjects.MenuItem In menuItems
+            For Each item As RaptivityObjects.MenuItem In menuItems
                 'create new instance
-                menuControl = New BelrivoMenu
+                menuControl = New RaptivityMenu
                 ' Only spaces are removed, so "My Learning Theories" becomes "MyLearningTheories".
                 ' The refresh loops in ShowTheoryWizard, ModifyTheory_Click and DeleteTheory_Click
                 ' find the menu control by that name.
@@ -127,7 +127,7 @@ Public Class MiscMenu
                 End If
             End If
             'Else show thumbnails of menu item
-        ElseIf TypeOf (sender.Tag) Is BelrivoMenu Then
+        ElseIf TypeOf (sender.Tag) Is RaptivityMenu Then
             ' This must match exactly the text given to the link in menuControl_Click for My
             ' Learning Theories. That link's Tag is the menu control, which is why it arrives in
             ' this branch.
@@ -139,7 +139,7 @@ Public Class MiscMenu
                 ShowTheoryWizard(sender)
             Else
 
-                ' sender.Tag is the BelrivoMenu and its Tag is the MenuItem. Its Name is what
+                ' sender.Tag is the RaptivityMenu and its Tag is the MenuItem. Its Name is what
                 ' menuControl_Click stores in CurrentPage.
                 If (sender.Tag.Tag.Name <> CurrentPage) Then
                     menuControl_Click(sender.Tag, Nothing)
@@ -168,7 +168,7 @@ Public Class MiscMenu
             'Changes to show the beak image on selcted menu
             RaiseEvent Selected(Me, sender)
             'get collection of menu from its tag property
-            Dim item As BelrivoObjects.MenuItem = DirectCast(sender.Tag, BelrivoObjects.MenuItem)
+            Dim item As RaptivityObjects.MenuItem = DirectCast(sender.Tag, RaptivityObjects.MenuItem)
             ' ViewWebSiteSample_Click opens a sample only when CurrentParent is one of the three
             ' menu names handled below.
             CurrentParent = item.Name
@@ -341,7 +341,7 @@ Public Class MiscMenu
             'give display name and attach a reference of menu item to it
             _nextLinkControl.Text = controlText
             ' Link_Click decides what to replay from the type of this Tag: VistaButton or
-            ' BelrivoMenu.
+            ' RaptivityMenu.
             _nextLinkControl.Tag = controlTag
             _nextLinkControl.Font = _
                 New Font("Arial",
@@ -1310,7 +1310,7 @@ Public Class MiscMenu
                         Next
                     Next
                     RaiseEvent Display(Me, listControls)
-                    RaiseEvent ShowInfo(Me, New String(1) {BelrivoObjects.AllPacks.Item(0).Categories(0).Interactivities(0).Name, BelrivoObjects.AllPacks.Item(0).Categories(0).Interactivities(0).Description})
+                    RaiseEvent ShowInfo(Me, New String(1) {RaptivityObjects.Common.AllPacks.Item(0).Categories(0).Interactivities(0).Name, RaptivityObjects.Common.AllPacks.Item(0).Categories(0).Interactivities(0).Description})
                 Else
 
                     listControlstemp = CreateThumbnailsForCategories(globalPackItem)

@@ -459,6 +459,73 @@ Public Class XmlDataObjectsFiller
         Common.MyExamples = category
     End Sub
     ''' <summary>
+    ''' Counts one more insert of the interaction model whose swf is given in the latest-used file
+    ''' (an Interactions element of Interaction entries: name, swf, PackName, noofinserts), adding
+    ''' its entry on first use. The name and pack come from Common.AllPacks; a model not found there
+    ''' is entered under its swf name. A missing file is created.
+    ''' </summary>
+    Public Sub AddToLatestUsedFile(ByVal strLatestUsedFilePath As String, ByVal strSwfName As String)
+        _proc = ".XmlDataObjectsFiller.AddToLatestUsedFile"
+        Dim latestUsedDocument As XmlDocument = New XmlDocument
+        Dim interactionsNode As XmlNode
+        Dim interactionNode As XmlElement = Nothing
+        Try
+            If File.Exists(strLatestUsedFilePath) Then
+                latestUsedDocument.Load(strLatestUsedFilePath)
+            Else
+                latestUsedDocument.LoadXml("<Interactions/>")
+            End If
+            interactionsNode = latestUsedDocument.SelectSingleNode("//Interactions")
+            For Each xmlNode As XmlNode In interactionsNode.ChildNodes
+                If TypeOf xmlNode Is XmlElement AndAlso CType(xmlNode, XmlElement).GetAttribute("swf").Equals(strSwfName, StringComparison.OrdinalIgnoreCase) Then
+                    interactionNode = CType(xmlNode, XmlElement)
+                    Exit For
+                End If
+            Next
+            If interactionNode Is Nothing Then
+                interactionNode = latestUsedDocument.CreateElement("Interaction")
+                interactionNode.SetAttribute("name", Path.GetFileNameWithoutExtension(strSwfName))
+                interactionNode.SetAttribute("swf", strSwfName)
+                interactionNode.SetAttribute("PackName", "")
+                interactionNode.SetAttribute("noofinserts", "0")
+                If Not Common.AllPacks Is Nothing Then
+                    For Each pack As Pack In Common.AllPacks
+                        For Each category As Category In pack.Categories
+                            For Each interactivity As Interactivity In category.Interactivities
+                                If Path.GetFileName(interactivity.Codebase).Equals(strSwfName, StringComparison.OrdinalIgnoreCase) Then
+                                    interactionNode.SetAttribute("name", interactivity.Name)
+                                    interactionNode.SetAttribute("PackName", interactivity.PackName)
+                                End If
+                            Next
+                        Next
+                    Next
+                End If
+                interactionsNode.AppendChild(interactionNode)
+            End If
+            interactionNode.SetAttribute("noofinserts", (GetIntegerValue(interactionNode.GetAttribute("noofinserts")) + 1).ToString())
+            Directory.CreateDirectory(Path.GetDirectoryName(strLatestUsedFilePath))
+            latestUsedDocument.Save(strLatestUsedFilePath)
+        Catch ex As Exception
+            Common.LogException(ex, _proc)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Gives the thumbnail name of an interaction model in the given pack: the model's name when
+    ''' the pack's thumbnail folder holds its picture (name.jpg), else an empty string.
+    ''' </summary>
+    Public Function ThumbnailImageName(ByVal strInteractionName As String, ByVal strPackName As String) As String
+        _proc = ".XmlDataObjectsFiller.ThumbnailImageName"
+        Try
+            If File.Exists(Path.Combine(Common.IMPacksFolderPath, strPackName & "/" & Common.GetString("ThumbnailImagePath") & strInteractionName & ".jpg")) Then
+                Return strInteractionName
+            End If
+        Catch ex As Exception
+            Common.LogException(ex, _proc)
+        End Try
+        Return String.Empty
+    End Function
+    ''' <summary>
     ''' Fill data for My Theories pack from XML.
     ''' </summary>
     Public Sub FillDataForMyTheories()
