@@ -134,7 +134,7 @@ Public Class MiscMenu
             If sender.Text = "New Learning Theory" Then
                 ' The flag is cleared before adding a theory; ModifyTheory_Click sets it to True
                 ' before modifying one.
-                Utils.mgblnIsTheoryModified = False
+                LearningTheoryCreation.Utils.mgblnIsTheoryModified = False
 
                 ShowTheoryWizard(sender)
             Else
@@ -305,7 +305,7 @@ Public Class MiscMenu
         ' or a MissingMemberException is thrown. This method has no handler of its own.
         Frm = sender.Parent.FindForm()
 
-        Utils.mgTvExplorer = Frm.trvExplorerView
+        LearningTheoryCreation.Utils.mgTvExplorer = Frm.trvExplorerView
         Dim objWizard As New LTWizardController()
        
         objWizard.AddNewTheory()
@@ -984,10 +984,10 @@ Public Class MiscMenu
             ' The form is found through the first menu control, so CreateMenuItems must have built
             ' at least one item.
             frm = _menuControlList.Item(0).FindForm()
-            Utils.mgTvExplorer = frm.trvExplorerView
+            LearningTheoryCreation.Utils.mgTvExplorer = frm.trvExplorerView
             ' The selected theory is stored before ModifyLearningTheory is called.
-            Utils.mgstrSelectedTheory = sender.Owner.Tag.Name
-            Utils.mgblnIsTheoryModified = True
+            LearningTheoryCreation.Utils.mgstrSelectedTheory = sender.Owner.Tag.Name
+            LearningTheoryCreation.Utils.mgblnIsTheoryModified = True
             objWizard.ModifyLearningTheory(sender.Owner.Tag.Name)
 
             For Each ctr As Control In _menuControlList

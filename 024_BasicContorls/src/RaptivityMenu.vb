@@ -100,4 +100,9 @@ Public Class RaptivityMenu
         RaiseEvent MenuClick(Me, e)
     End Sub
 
+    ''' <summary>Raises MenuClick as a click would: the explorer's search and refresh use it.</summary>
+    Public Sub PerformClick()
+        RaiseEvent MenuClick(Me, EventArgs.Empty)
+    End Sub
+
 End Class

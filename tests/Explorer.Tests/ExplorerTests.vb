@@ -1,0 +1,69 @@
+Imports System.IO
+Imports System.Xml
+Imports InteractivityExplorer
+Imports RaptivityObjects
+Imports RaptivityButton
+Imports ThumbnailInterface
+Imports Xunit
+
+<Collection("Explorer")>
+Public Class ExplorerTests
+    Private Function OpenExplorer() As MediaExplorer
+        ExplorerData.Start()
+        Dim objExplorer As New MediaExplorer()
+        objExplorer.Show()
+        Application.DoEvents()
+        Return objExplorer
+    End Function
+
+    <Fact>
+    Public Sub ManifestMenusBuildTheirItems()
+        Using objExplorer As MediaExplorer = OpenExplorer()
+            Dim strNames As String() = objExplorer.Controls.Cast(Of Control).SelectMany(Function(c) c.Controls.Cast(Of Control)) _
+                .Where(Function(c) TypeOf c Is FlowLayoutPanel AndAlso c.Controls.Count > 0 AndAlso TypeOf c.Controls(0) Is BasicContorls.RaptivityMenu) _
+                .SelectMany(Function(p) p.Controls.Cast(Of Control)).Select(Function(c) c.Name).ToArray()
+            Assert.Equal({"AllPacks", "AllCategories", "AllSelectPacks", "AllSelectCategories", "AllInteractionModels", "SearchedInteractivities",
+                          "FirstPrinciplesofInstruction", "MyExamples", "MyFavorites", "MyLearningTheories"}, strNames)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub BrowsingPackCategoryTileAndClickingTheTileInsertsIt()
+        Dim objExplorer As MediaExplorer = OpenExplorer()
+        ' The default menu (All Packs) shows the packs.
+        Find(Of VistaButton)(objExplorer, "Essential Pack").PerformClick()
+        Find(Of VistaButton)(objExplorer, "Questions").PerformClick()
+        Dim objTile As ThumbnailBase = Find(Of ThumbnailBase)(objExplorer)
+        Assert.Equal("Quiz Question", CType(objTile.Tag, Interactivity).Name)
+        Ui.Click(objTile)
+        Assert.Equal("Quiz Question", Common.SelectedInteractivity.Name)
+        Assert.False(objExplorer.Visible)
+        Assert.Equal("QuizQuestion.xml", Common.GetThumbnailFromInteractivity(Common.SelectedInteractivity).XMLSource)
+        objExplorer.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub PreviewPaneAddsToAndRemovesFromMyFavorites()
+        Using objExplorer As MediaExplorer = OpenExplorer()
+            Dim objPane As RenreVan.PanMediaExplorerView = Find(Of RenreVan.PanMediaExplorerView)(objExplorer)
+            Dim objButton As ToolStripButton = Find(Of ToolStrip)(objPane).Items.OfType(Of ToolStripButton).First()
+            Dim objShown As Object = Common.AllPacks(0).Categories(0).Interactivities(0)
+            objPane.ShowView(objShown)
+            Ui.Answering("OK", Sub() objButton.PerformClick())
+            Assert.Equal({"Text Slide", "Quiz Question"}, FavoriteNames())
+
+            Call New XmlDataObjectsFiller().FillDataForMyFavorites()
+            objShown = Common.MyFavorites.Interactivities(1)
+            objPane.ShowView(objShown)
+            Assert.Equal("Remove from My Favorites", objButton.Text)
+            Ui.Answering("Yes", Sub() objButton.PerformClick())
+            Assert.Equal({"Text Slide"}, FavoriteNames())
+        End Using
+    End Sub
+
+    Private Function FavoriteNames() As String()
+        Dim objDoc As New XmlDocument
+        objDoc.Load(Common.AllUsersMyFavoritesXmlPath)
+        Return objDoc.SelectNodes("//Catagory/Interaction").Cast(Of XmlElement).Select(Function(n) n.GetAttribute("name")).ToArray()
+    End Function
+End Class
