@@ -582,7 +582,7 @@ Public Class PanMediaExplorerView
         Try
             If interactivityItem.IsPreviewOnly Then
                 MessageBox.Show(RaptivityObjects.Common.GetString("AvailabilityMessage") & _
-                                " " + Common.SelectedInteractivity.PackName, _
+                                " " + interactivityItem.PackName, _
                                 Common.GetAppName())
             Else
                 '' Loading xml into xml dom

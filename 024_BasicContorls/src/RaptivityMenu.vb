@@ -24,6 +24,7 @@ Public Class RaptivityMenu
         picSeparator.Height = 1
         picSeparator.SizeMode = PictureBoxSizeMode.StretchImage
         picSeparator.Visible = False
+        picSeparator.BackColor = SystemColors.ControlDark
         Controls.Add(lblMenu)
         Controls.Add(picSeparator)
         Size = New Size(232, 26)
