@@ -7,6 +7,7 @@ Imports LearningTheoryCreation
 Imports REnginePathManager
 Imports REnginePermitManager
 Imports RaptivityObjects
+Imports Pack = RaptivityObjects.Pack
 Imports RaptivityButton
 Imports BasicContorls
 Imports ThumbnailInterface
