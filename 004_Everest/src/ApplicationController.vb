@@ -1098,7 +1098,7 @@ Partial Public Class ApplicationController
                     ' "it pack" is enabled outright. The other packs need a licensed pack of
                     ' the same name.
                     If packName.ToString().ToLower <> "it pack" Then
-                        For Each pck As Pack In LicenseObject.PackList
+                        For Each pck As REnginePermitManager.Pack In LicenseObject.PackList
 
                             ' The name match here is exact and case-sensitive, unlike the
                             ' lowercased list above. The version must be above 7.0, so a

@@ -394,7 +394,7 @@ Public Class PublishSettingsView
     ''' are logged and False is returned.
     ''' </summary>
     Private Function ZipDir(ByRef strmZipOutputStream As ICSharpCode.SharpZipLib.Zip.ZipOutputStream, ByVal SourcePath As String, ByRef srcPath As String) As Boolean
-        Dim crc As New ICSharpCode.SharpZipLib.Checksums.Crc32()
+        Dim crc As New ICSharpCode.SharpZipLib.Checksum.Crc32()
         Try
             Dim zipEnt As ICSharpCode.SharpZipLib.Zip.ZipEntry
             Dim iPostion As Integer
