@@ -1,0 +1,51 @@
+Imports System.IO
+Imports Everest
+Imports Xunit
+
+''' <summary>
+''' The start of the program (issue 7): the licence check ends it without a licence; the server
+''' settings of the network edition; the recent and opened interactivities.
+''' </summary>
+Public Class ProgramTests
+
+    <Fact>
+    Public Sub StartWithoutLicenceShowsTheRefusalAndNeverOpensTheMainWindow()
+        Dim lstLines = RunFolder.Run("StartApp")
+        Assert.Equal("True", RunFolder.Value(lstLines, "refused"))
+        Assert.Equal("True", RunFolder.Value(lstLines, "mainMade"))
+        Assert.Equal("False", RunFolder.Value(lstLines, "mainShown"))
+        Assert.Equal("False", RunFolder.Value(lstLines, "result"))
+    End Sub
+
+    <Fact>
+    Public Sub ServerSettingsAreSavedAndParsedAndABadAddressIsRefused()
+        Dim strFile As String = Path.Combine(Path.GetTempPath(), "program-tests-" & Guid.NewGuid().ToString("N"), "SeverSettings.xml")
+        Dim objSettings As New ServerSettings With {.ServerXml = strFile}
+        Assert.False(objSettings.ParseServerXML())
+        objSettings.IPAddress = "127.0.0.1"
+        objSettings.MachineName = "licenceserver"
+        objSettings.IsRemote = True
+        Assert.True(objSettings.SaveServerXml())
+
+        Dim objRead As New ServerSettings With {.ServerXml = strFile}
+        Assert.True(objRead.ParseServerXML())
+        Assert.Equal("127.0.0.1", objRead.IPAddress)
+        Assert.Equal("licenceserver", objRead.MachineName)
+        Assert.True(objRead.IsRemote)
+
+        Assert.True(objRead.ValidateIPAddress("192.168.0.10"))
+        For Each strBad As String In {"256.1.1.1", "10.0.0", "10.0.0.1.5", "a.b.c.d", "10..0.1", ""}
+            Assert.False(objRead.ValidateIPAddress(strBad), strBad)
+        Next
+        Assert.Equal("", objRead.GetIpAddressFromMachineName("no-such-host.invalid"))
+    End Sub
+
+    <Fact>
+    Public Sub RecentListKeepsTheLastFourNewestFirstAndOpenedListRemoves()
+        Dim lstLines = RunFolder.Run("RecentList")
+        Assert.Equal("Quiz3|Quiz5|Quiz4|Quiz2", RunFolder.Value(lstLines, "recent"))
+        Assert.Equal("True", RunFolder.Value(lstLines, "removed"))
+        Assert.Equal("False", RunFolder.Value(lstLines, "removedAgain"))
+        Assert.Equal("True", RunFolder.Value(lstLines, "untitledDiscarded"))
+    End Sub
+End Class

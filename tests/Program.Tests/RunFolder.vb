@@ -1,0 +1,60 @@
+Imports System.IO
+
+''' <summary>
+''' The test output folder, laid out once as the program's run folder (data/ encrypted where
+''' data/encrypt.lst says, the plug-ins where the program loads them), and the child process that
+''' runs a scenario there: "mono Program.Tests.exe scenario", whose lines "key=value" come back.
+''' </summary>
+Public Module RunFolder
+    Public ReadOnly Folder As String = AppDomain.CurrentDomain.BaseDirectory
+    Private ReadOnly _lock As New Object
+    Private _laidOut As Boolean
+
+    Public Sub LayOut()
+        SyncLock _lock
+            If _laidOut Then Exit Sub
+            Dim strRepo As String = Folder
+            Do Until File.Exists(Path.Combine(strRepo, "Everest.slnx"))
+                strRepo = Path.GetDirectoryName(strRepo.TrimEnd(Path.DirectorySeparatorChar))
+            Loop
+            Global.Layout.Layout.LayOut(Path.Combine(strRepo, "data"), Folder)
+            Place({"REngineScoAgent.dll", "REngineScriptAgent.dll"}, "Publish")
+            Place({"FenroRex.dll"}, Path.Combine("Select", "Thumbnails"))
+            Place({"LeftMediaPaneBasicMenu.dll", "MiscMenu.dll", "TheoriesMenu.dll"}, Path.Combine("Select", "MenuExtensions"))
+            _laidOut = True
+        End SyncLock
+    End Sub
+
+    Private Sub Place(ByVal astrFiles() As String, ByVal strFolder As String)
+        Directory.CreateDirectory(Path.Combine(Folder, strFolder))
+        For Each strFile As String In astrFiles
+            File.Copy(Path.Combine(Folder, strFile), Path.Combine(Folder, strFolder, strFile), True)
+        Next
+    End Sub
+
+    ''' <summary>Runs a scenario in its own process; gives its "key=value" lines (a key may repeat).</summary>
+    Public Function Run(ByVal strScenario As String) As List(Of KeyValuePair(Of String, String))
+        LayOut()
+        Dim objInfo As New ProcessStartInfo("mono", """" & Path.Combine(Folder, "Program.Tests.exe") & """ " & strScenario)
+        objInfo.WorkingDirectory = Folder
+        objInfo.UseShellExecute = False
+        objInfo.RedirectStandardOutput = True
+        objInfo.RedirectStandardError = True
+        Using objProcess As Process = Process.Start(objInfo)
+            Dim strError As Threading.Tasks.Task(Of String) = objProcess.StandardError.ReadToEndAsync()
+            Dim strOutput As String = objProcess.StandardOutput.ReadToEnd()
+            If Not objProcess.WaitForExit(180000) Then objProcess.Kill()
+            Dim lstLines As New List(Of KeyValuePair(Of String, String))
+            For Each strLine As String In strOutput.Split(ControlChars.Lf)
+                Dim intEqual As Integer = strLine.IndexOf("="c)
+                If intEqual > 0 Then lstLines.Add(New KeyValuePair(Of String, String)(strLine.Substring(0, intEqual), strLine.Substring(intEqual + 1).TrimEnd(ControlChars.Cr)))
+            Next
+            If objProcess.ExitCode <> 0 Then Throw New Exception("The scenario " & strScenario & " failed:" & vbLf & strOutput & strError.Result)
+            Return lstLines
+        End Using
+    End Function
+
+    Public Function Value(ByVal lstLines As List(Of KeyValuePair(Of String, String)), ByVal strKey As String) As String
+        Return lstLines.Where(Function(l) l.Key = strKey).Select(Function(l) l.Value).LastOrDefault()
+    End Function
+End Module
