@@ -110,10 +110,10 @@ Partial Class ScriptWorker
     Me.PerformLayout()
 
   End Sub
-  Friend WithEvents rbtJavascript As System.Windows.Forms.RadioButton
-  Friend WithEvents rbtSharedObject As System.Windows.Forms.RadioButton
+  Public WithEvents rbtJavascript As System.Windows.Forms.RadioButton
+  Public WithEvents rbtSharedObject As System.Windows.Forms.RadioButton
   Friend WithEvents lblShredObjName As System.Windows.Forms.Label
-  Friend WithEvents txtSharedObjName As System.Windows.Forms.TextBox
+  Public WithEvents txtSharedObjName As System.Windows.Forms.TextBox
   Friend WithEvents lblTracking_Notes As System.Windows.Forms.Label
   Friend WithEvents btnPublish As RaptivityButton.VistaButton
 End Class

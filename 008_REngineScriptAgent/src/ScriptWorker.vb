@@ -154,7 +154,7 @@ Public Class ScriptWorker
     ''' _Path must be set before the control loads, or details are not loaded here. Choosing the
     ''' shared object option loads them again.
     ''' </summary>
-    Private Sub ScriptWorker_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Public Sub ScriptWorker_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
 
             rbtJavascript.Text = GetString("JavaScript_Tracking")
@@ -179,7 +179,7 @@ Public Class ScriptWorker
     ''' <param name="e"></param>
     ''' <remarks></remarks>
 
-    Private Sub rbtJavascript_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbtJavascript.CheckedChanged
+    Public Sub rbtJavascript_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbtJavascript.CheckedChanged
         Try
 
 
@@ -205,7 +205,7 @@ Public Class ScriptWorker
     ''' <param name="e"></param>
     ''' <remarks></remarks>
 
-    Private Sub rbtSharedObject_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbtSharedObject.CheckedChanged
+    Public Sub rbtSharedObject_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbtSharedObject.CheckedChanged
         Try
 
             If rbtSharedObject.Checked Then
@@ -559,7 +559,7 @@ Public Class ScriptWorker
 
     End Function
 
-    Private Sub btnPublish_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPublish.Click
+    Public Sub btnPublish_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPublish.Click
         Try
             Dim blnResult As Boolean
             Dim lstrpckName As String = String.Empty

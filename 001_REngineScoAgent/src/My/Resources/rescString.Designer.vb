@@ -28,7 +28,7 @@ Namespace My.Resources
         Friend Shared ReadOnly Property ResourceManager() As Global.System.Resources.ResourceManager
             Get
                 If Object.ReferenceEquals(resourceMan, Nothing) Then
-                    Dim temp As Global.System.Resources.ResourceManager = New Global.System.Resources.ResourceManager("ScormOptions.rescString", GetType(rescString).Assembly)
+                    Dim temp As Global.System.Resources.ResourceManager = New Global.System.Resources.ResourceManager("REngineScoAgent.rescString", GetType(rescString).Assembly)
                     resourceMan = temp
                 End If
                 Return resourceMan
