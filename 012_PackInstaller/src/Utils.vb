@@ -85,7 +85,7 @@ Public Class Utils
     '''                         program) and sets BelrivoApplicationPath from them
     Public Shared Function GetBelrivoApplicationPath() As String
         Try
-            _iniManager = New INIFile(Application.StartupPath & "\resources.xml")
+            _iniManager = New INIFile(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "resources.xml"))
             If _iniManager.parseINIFile() Then
                 BelrivoApplicationPath = _iniManager.ApplicationInstallPath
             End If
