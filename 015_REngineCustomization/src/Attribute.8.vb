@@ -24,7 +24,7 @@ Partial Public Class Attribute
             Dim intAttributeCounter_L As Int32
             Dim intControlCounter_L As Int32
             Dim intAttributeLength_L As Int32
-            Dim Inparam As REngine.InterActionz.InputParameter
+            Dim Inparam As InputParameter
             Dim objControlGrp As GroupBox
             Dim strControl_L As String
             Dim objAttribute As Attribute

@@ -5,7 +5,6 @@ Partial Public Class Interaction
     Implements System.ICloneable
 
 #Region " Class Member Declarations "
-    Private mstrXmldestination As String
 
 #End Region
 

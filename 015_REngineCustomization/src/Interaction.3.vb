@@ -13,8 +13,6 @@ Partial Public Class Interaction
     Implements ICloneable
 
 #Region "Class Variables"
-    Private mstrXmlSource As String
-    Private mstrXmldestination As String
 #End Region
 
 #Region "Other Members"
@@ -449,21 +447,6 @@ Partial Public Class Interaction
         End Try
     End Function
 
-    ''' <summary>
-    ''' Returns True only when baseFolder joined with fileName resolves to a location inside
-    ''' baseFolder once "..\" and similar segments are resolved. The trailing "\" on the base
-    ''' stops a sibling such as "Pics2" from matching "Pics".
-    ''' </summary>
-    Private Shared Function IsInsideFolder(ByVal baseFolder As String, ByVal fileName As String) As Boolean
-        Try
-            Dim baseFull As String = System.IO.Path.GetFullPath(baseFolder & "\")
-            Dim targetFull As String = System.IO.Path.GetFullPath(baseFolder & "\" & fileName)
-            Return targetFull.StartsWith(baseFull, StringComparison.OrdinalIgnoreCase)
-        Catch ex As Exception
-            ' Invalid characters or an over-long path give False, so no copy is attempted.
-            Return False
-        End Try
-    End Function
 
 #End Region
 

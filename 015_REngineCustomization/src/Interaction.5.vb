@@ -7,16 +7,6 @@ Imports REnginePermitManager.REnginePermitManager
 Partial Public Class Interaction
     Implements ICloneable
 
-    Dim musrInputParameters() As InputParameter
-    Dim mstrName As String
-    Dim mstrType As String
-    Dim mstrCategory As String
-    Dim mstrCodebase As String
-    Dim mstrXmlSource As String
-    Dim musrPatatypes As ParameterDataTypes
-    Dim mstrShowWizard As String
-    Dim mbRtoLflag As Boolean
-    Public mbShowProperty As Boolean
 
     ''' <summary>
     ''' Builds one Attribute per child element of attributesNode, in document order. A collection

@@ -4,12 +4,6 @@ Partial Public Class Interaction
     Implements ICloneable
 #Region "Private Declarations"
 
-    Private mstrHelp As String
-    Private mstrVersion As String
-    Private mstrPack As String
-    Private mstrOutputType As String
-    Public mstrPath As String
-    Private lusrInteractionInterface As InteractionInterface
 
 #End Region
 

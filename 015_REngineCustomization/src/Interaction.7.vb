@@ -10,8 +10,6 @@ Imports REngineInteractionManager
 Partial Public Class Interaction
     Implements ICloneable
 
-    Private lobjXMLDoc As Xml.XmlDocument
-    Private smallXMLDoc As Xml.XmlDocument
 
     Public Function UpdateOpenedOldInteractivity(ByVal pstrFolderPath As String, ByVal pstrDLLName As String, ByVal pstrVersion As String)
         Dim lobjXMLDoc As Xml.XmlDocument

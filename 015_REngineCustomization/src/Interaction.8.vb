@@ -13,11 +13,8 @@ Imports Microsoft.Office.Interop
 Partial Public Class Interaction
     Implements ICloneable
 
-    Public OnlyFilename As String
 
-    Private _frmExport As frmExport
 
-    Private worker As BackgroundWorker
     ''' <summary>
     ''' for exporting the interactivity data in an Xls or Xml file.
     ''' </summary>
@@ -156,8 +153,6 @@ Partial Public Class Interaction
     End Function
 #Region "Excel Export"
     Public Event WorkerCompleted As System.EventHandler
-    Private _xlsExportResult As Boolean
-    Private _xlsExportFileName As String
     Public Sub StartExcelExport(ByVal prmsFilename As String)
         _frmExport = New frmExport()
         _frmExport.Filename = prmsFilename

@@ -14,7 +14,7 @@ Partial Public Class InteractionInterface
     ''' returns Nothing. A non-zero pintCollectionCounter marks the call as building a collection
     ''' item, and the lookup keys then get the item's collection identifier appended.
     ''' </summary>
-    Private Function CustomizeParameters(ByVal parrParemeters() As Interaction.BuilderObjects.InputParameter, ByVal pintMaxRight As Integer, ByVal pintTop As Integer, ByVal pintLeft As Integer, Optional ByVal pObjContainer As Control = Nothing, Optional ByVal pObjContainerTreeNode As System.Windows.Forms.TreeNode = Nothing, Optional ByVal pintCollectionCounter As Integer = 0) As Integer()
+    Private Function CustomizeParameters(ByVal parrParemeters() As InputParameter, ByVal pintMaxRight As Integer, ByVal pintTop As Integer, ByVal pintLeft As Integer, Optional ByVal pObjContainer As Control = Nothing, Optional ByVal pObjContainerTreeNode As System.Windows.Forms.TreeNode = Nothing, Optional ByVal pintCollectionCounter As Integer = 0) As Integer()
         Try
             Dim larrATCounter, llngTop As Integer
             Dim llngCounter As Integer
@@ -24,13 +24,13 @@ Partial Public Class InteractionInterface
             Dim intLeft As Integer = 0
             Dim objGB As GroupBox
             Dim strControl As String
-            Dim larrySubParameter() As Interaction.BuilderObjects.InputParameter
+            Dim larrySubParameter() As InputParameter
             Dim larrAttributes() As Interaction.Attribute
             Dim larrATCount As Integer
             Dim strGroupName As String = String.Empty
             Dim objAT As Interaction.Attribute
             Dim objTempAT As Interaction.Attribute
-            Dim objPT As Interaction.BuilderObjects.InputParameter
+            Dim objPT As InputParameter
             Dim objTmp As Object
 
             Dim pnlContainerPanel, pnlNode As Panel

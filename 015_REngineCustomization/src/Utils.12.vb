@@ -48,7 +48,6 @@ Partial Public NotInheritable Class Utils
 #Region " Constants  "
 
     'New constants in REngine6.2
-    Public Const Directory As Int16 = 16
     Public Enum ExportFileType
         XML
         XLS

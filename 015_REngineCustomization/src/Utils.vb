@@ -19,7 +19,6 @@ Partial Public NotInheritable Class Utils
     Private Shared _showApplyGlobalSettings As Boolean = False
     Private Shared _applyGlobalSettings As Boolean = False
 
-    Public Shared Property INIManager As INIFile
     'Global Variable
     Public Shared lObjAryLst As New System.Collections.ArrayList
     Public Shared TitleFont As String = ""

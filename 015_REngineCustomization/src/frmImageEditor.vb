@@ -96,12 +96,6 @@ Partial Public Class frmImageEditor
 
     Private mstrParametervalue As String
 
-    'Variables to store the original height and width of picture selected.
-    ''' <summary>
-    ''' This pair is separate from mintOriginalHeight and mintOriginalWidth above, and the two pairs
-    ''' are not tied together here.
-    ''' </summary>
-    Private originalWidth As Int32
 
     '-----variables used for cropping functionality------
     'true or false

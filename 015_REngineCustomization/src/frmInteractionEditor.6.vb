@@ -16,7 +16,6 @@ Partial Public Class frmInteractionEditor
     'if the control is RichText Control we will hold its RTF in the value
 #End Region
 
-    Public Property AttributeValue As String
 
 #Region "MenuStrip and ToolStrip Handlers"
 
