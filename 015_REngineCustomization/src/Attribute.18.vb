@@ -38,7 +38,7 @@ Partial Public Class Attribute
         Dim validate As Integer
         Dim frmXml As New frmInteractionEditor
         mfrmXmlEditor = CType(CType(sender, Control).FindForm, frmInteractionEditor)
-        Dim InteractionObject As REngineInteractionManager.Interaction = mfrmXmlEditor.InteractionObject
+        Dim InteractionObject As Interaction = mfrmXmlEditor.InteractionObject
         Dim rootPanel As Panel = Nothing
         Dim paraentNode As TreeNode = Nothing
         Try

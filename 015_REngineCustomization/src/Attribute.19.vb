@@ -215,7 +215,7 @@ Partial Public Class Attribute
                 End If
             Else
                 ' The message text is followed by the maximum and a full stop.
-                MessageBox.Show(Utils.GetString(REN_RaptivitySettings_ChoicesMsgBox) & mintMaxValue & ".", Utils.GetString(GEN_REngineStr), MessageBoxButtons.OK, MessageBoxIcon.Information)
+                MessageBox.Show(Utils.GetString("REN_RaptivitySettings_ChoicesMsgBox") & mintMaxValue & ".", Utils.GetString("GEN_REngineStr"), MessageBoxButtons.OK, MessageBoxIcon.Information)
             End If
             ' The following statement will make the newly created node selected.
             If clnNewCloneNode IsNot Nothing Then

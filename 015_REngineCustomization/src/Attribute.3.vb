@@ -243,8 +243,8 @@ Partial Public Class Attribute
                                         objCombo.SelectedIndex = mtxtTextBox.Text - 1
                                         ' When the second attribute in Pparent's list is a
                                         ' reference, its value follows the new selection.
-                                        If Pparent.GetAttributeList().Item(1).AttributeType.ToLower = "reference" Then
-                                            Pparent.GetAttributeList().Item(1).AttributeValue = objCombo.SelectedItem.ToString()
+                                        If Pparent.GetAttributeList()(1).AttributeType.ToLower = "reference" Then
+                                            Pparent.GetAttributeList()(1).AttributeValue = objCombo.SelectedItem.ToString()
                                         End If
 
                                     ElseIf CInt(mtxtTextBox.Text) <> 1 Then

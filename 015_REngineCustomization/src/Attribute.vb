@@ -807,4 +807,139 @@ Partial Public Class Attribute
 
 #End Region
 
+#Region " Layout, References and Snapshots "
+
+    ''' <summary>
+    ''' Builds the controls of a list of parameters into a panel. The interaction interface that
+    ''' built this attribute's own control does the work.
+    ''' </summary>
+    Private Function CustomizeParameters(ByVal parrParemeters() As InputParameter, ByVal pintMaxRight As Integer, ByVal pintTop As Integer, ByVal pintLeft As Integer, Optional ByVal pObjContainer As Control = Nothing, Optional ByVal pObjContainerTreeNode As System.Windows.Forms.TreeNode = Nothing, Optional ByVal pintCollectionCounter As Integer = 0) As Integer()
+        Return clsInteractionInterface.CustomizeParameters(parrParemeters, pintMaxRight, pintTop, pintLeft, pObjContainer, pObjContainerTreeNode, pintCollectionCounter)
+    End Function
+
+    ''' <summary>
+    ''' Lays a panel (or group box) out again after controls were shown, hidden or resized: its
+    ''' labels, help icons and value controls, and those inside its group boxes, go to
+    ''' CorrectControlPosition.
+    ''' </summary>
+    Public Shared Sub RearrangePanelControls(ByVal pctlContainer As Control)
+        Dim arrLabel As New System.Collections.ArrayList
+        Dim arrValueControl As New System.Collections.ArrayList
+        Dim arrPictureBox As New System.Collections.ArrayList
+        Try
+            If pctlContainer Is Nothing Then Exit Sub
+            CollectPanelControls(pctlContainer, arrLabel, arrValueControl, arrPictureBox)
+            CorrectControlPosition(arrLabel, arrValueControl, arrPictureBox)
+        Catch ex As Exception
+            Utils.LogException(ex, "Arrtibute.RearrangePanelControls")
+        End Try
+    End Sub
+
+    Private Shared Sub CollectPanelControls(ByVal pctlContainer As Control, ByVal arrLabel As System.Collections.ArrayList, ByVal arrValueControl As System.Collections.ArrayList, ByVal arrPictureBox As System.Collections.ArrayList)
+        For Each lctlControl As Control In pctlContainer.Controls
+            If TypeOf lctlControl Is Label Then
+                arrLabel.Add(lctlControl)
+            ElseIf TypeOf lctlControl Is PictureBox Then
+                ' Help icons are named "N hlp_Name"; other pictures follow their owner's Tag.
+                If lctlControl.Name.Contains(" hlp_") Then arrPictureBox.Add(lctlControl)
+            Else
+                arrValueControl.Add(lctlControl)
+                If TypeOf lctlControl Is GroupBox Then
+                    CollectPanelControls(lctlControl, arrLabel, arrValueControl, arrPictureBox)
+                End If
+            End If
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Places one row at pintTop: the label named "N Name" and its help icon, then the value
+    ''' control under the label (with the companion control held in its Tag). pintTop moves on
+    ''' to the next row, 15 below the control.
+    ''' </summary>
+    Private Shared Sub ArragneControls(ByVal pctlValueControl As Control, ByVal arrLabel As System.Collections.ArrayList, ByVal arrPictureBox As System.Collections.ArrayList, ByVal pstrIndex As String, ByVal pstrName As String, ByRef pintTop As Integer, ByVal pgrpGroupBox As GroupBox)
+        Dim lctlLabel As Control = Nothing
+        For Each lctlControl As Control In arrLabel
+            If lctlControl.Name = pstrIndex & " " & pstrName Then lctlLabel = lctlControl
+        Next
+        If lctlLabel IsNot Nothing AndAlso lctlLabel.Visible Then
+            lctlLabel.Top = pintTop
+            For Each lctlControl As Control In arrPictureBox
+                If lctlControl.Name = pstrIndex & " hlp_" & pstrName.Replace(" ", "_") Then lctlControl.Top = pintTop
+            Next
+            pintTop = pintTop + lctlLabel.Height
+        End If
+        pctlValueControl.Top = pintTop
+        If TypeOf pctlValueControl.Tag Is Control Then
+            CType(pctlValueControl.Tag, Control).Top = pintTop
+        End If
+        pintTop = pintTop + pctlValueControl.Height + 15
+    End Sub
+
+    ''' <summary>
+    ''' The group box among the controls whose name, after its leading number, is pstrName.
+    ''' </summary>
+    Private Shared Function GetControlAgainstString(ByVal arrControls As System.Collections.ArrayList, ByVal pstrName As String) As Control
+        For Each lctlControl As Control In arrControls
+            If TypeOf lctlControl Is GroupBox AndAlso lctlControl.Name.Substring(lctlControl.Name.IndexOf(" ") + 1) = pstrName Then
+                Return lctlControl
+            End If
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>
+    ''' For a Reference list: shows the controls of the chosen reference, hides those of the other
+    ''' choices, and lays the panel out again.
+    ''' </summary>
+    Public Sub UpdateReferenceParameters()
+        Try
+            ShowHideReferenceParameters(mstrAttrvalue, mstrCollectionIdentifier, mstrChoices.Split(","))
+            If mcboComboBox IsNot Nothing Then RearrangePanelControls(mcboComboBox.Parent)
+        Catch ex As Exception
+            Utils.LogException(ex, "Arrtibute.UpdateReferenceParameters")
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The snapshot control: its capture button takes a picture of the screen into the pictures
+    ''' folder, and the file name becomes the value (undoable as a file change).
+    ''' </summary>
+    Public Function GetSnapControl(Optional ByVal pObjContainer As Control = Nothing) As Control
+        Try
+            msnapControl = New SnapControl
+            msnapControl.Left = 135
+            AddHandler msnapControl.cmdCapture.Click, AddressOf SnapCapture_Click
+            Return msnapControl
+        Catch ex As Exception
+            Utils.LogException(ex, "Arrtibute.GetSnapControl")
+            Return Nothing
+        End Try
+    End Function
+
+    Private Sub SnapCapture_Click(ByVal sender As Object, ByVal e As EventArgs)
+        Try
+            Dim lrecBounds As Rectangle = Screen.PrimaryScreen.Bounds
+            Dim lstrFile As String = "Snap_" & Now.ToString("yyyyMMddHHmmss") & ".png"
+            Using lbmpSnap As New Bitmap(lrecBounds.Width, lrecBounds.Height)
+                Using lgrpSnap As Graphics = Graphics.FromImage(lbmpSnap)
+                    lgrpSnap.CopyFromScreen(lrecBounds.Location, Point.Empty, lrecBounds.Size)
+                End Using
+                lbmpSnap.Save(System.IO.Path.Combine(mgstrPicturePath, lstrFile), System.Drawing.Imaging.ImageFormat.Png)
+            End Using
+            Dim lobjCommand As New FileChangeCommand
+            lobjCommand.TargetObject = Me
+            lobjCommand.OriginalValue = mstrAttrvalue
+            mstrAttrvalue = lstrFile
+            lobjCommand.NewValue = mstrAttrvalue
+            UndoStack.Push(lobjCommand)
+            RedoStack.DeleteStack()
+            mblnChangedFlag = True
+            clsInteractionInterface.ShowPreviewForDetailMode(sender, e)
+        Catch ex As Exception
+            Utils.LogException(ex, "Arrtibute.SnapCapture_Click")
+        End Try
+    End Sub
+
+#End Region
+
 End Class

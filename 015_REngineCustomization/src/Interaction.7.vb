@@ -390,7 +390,7 @@ Partial Public Class Interaction
         Dim innerText As String
         Dim regpattern As Regex
         Dim linkPattern As Regex
-        Dim ASCIIEncoder As Text.ASCIIEncoding
+        Dim ASCIIEncoder As System.Text.ASCIIEncoding
         Dim nFontSize As Integer, allTagsRegex, regcheck As Regex
         Dim tagsMatch As MatchCollection
         Dim testLinkPattern As String

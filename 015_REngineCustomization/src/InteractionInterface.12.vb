@@ -140,7 +140,7 @@ Partial Public Class InteractionInterface
 
                     If (gblnIsColorThemeApplied = True) Then
 
-                        If (ApplyGlobalSettings = False) Then objImgFileBrowseNode = pObjSeletedThemeNode.SelectSingleNode("./element[@name='" & Trim(objInputParameter.PName) & "']")
+                        If (Utils.ApplyGlobalSettings = False) Then objImgFileBrowseNode = pObjSeletedThemeNode.SelectSingleNode("./element[@name='" & Trim(objInputParameter.PName) & "']")
 
                         If UCase(objInputParameter.PType) = "IMAGE" Or UCase(objInputParameter.PType) = "COLOR" Then
                             If (Not IsNothing(pObjSeletedThemeNode)) Then

@@ -14,7 +14,7 @@ Partial Public Class InteractionInterface
     ''' returns Nothing. A non-zero pintCollectionCounter marks the call as building a collection
     ''' item, and the lookup keys then get the item's collection identifier appended.
     ''' </summary>
-    Private Function CustomizeParameters(ByVal parrParemeters() As InputParameter, ByVal pintMaxRight As Integer, ByVal pintTop As Integer, ByVal pintLeft As Integer, Optional ByVal pObjContainer As Control = Nothing, Optional ByVal pObjContainerTreeNode As System.Windows.Forms.TreeNode = Nothing, Optional ByVal pintCollectionCounter As Integer = 0) As Integer()
+    Friend Function CustomizeParameters(ByVal parrParemeters() As InputParameter, ByVal pintMaxRight As Integer, ByVal pintTop As Integer, ByVal pintLeft As Integer, Optional ByVal pObjContainer As Control = Nothing, Optional ByVal pObjContainerTreeNode As System.Windows.Forms.TreeNode = Nothing, Optional ByVal pintCollectionCounter As Integer = 0) As Integer()
         Try
             Dim larrATCounter, llngTop As Integer
             Dim llngCounter As Integer
@@ -25,11 +25,11 @@ Partial Public Class InteractionInterface
             Dim objGB As GroupBox
             Dim strControl As String
             Dim larrySubParameter() As InputParameter
-            Dim larrAttributes() As Interaction.Attribute
+            Dim larrAttributes() As Attribute
             Dim larrATCount As Integer
             Dim strGroupName As String = String.Empty
-            Dim objAT As Interaction.Attribute
-            Dim objTempAT As Interaction.Attribute
+            Dim objAT As Attribute
+            Dim objTempAT As Attribute
             Dim objPT As InputParameter
             Dim objTmp As Object
 

@@ -413,7 +413,7 @@ Partial Public Class InteractionInterface
 
     End Function
 
-    Private Function CreateInteractionTree(ByVal pTreeNodeName As String, pIsInteractionNodeCreated As Boolean) As TreeNode
+    Private Function CreateInteractionTree(ByVal pTreeNodeName As String, Optional ByVal pIsInteractionNodeCreated As Boolean = False) As TreeNode
         Dim objTreeNode As TreeNode
         Try
 

@@ -344,7 +344,7 @@ jump:
                             Case "h"
                                 .AttributeValue = "Highlight"
                             Case Else
-                                If Utility.gfrmInteractivityEditor.InteractionObject.InteractionName.Equals("System Path Custom Animation") Then
+                                If Utils.gfrmInteractivityEditor.InteractionObject.InteractionName.Equals("System Path Custom Animation") Then
                                     .AttributeValue = parrParamList(6)
                                 Else
                                     .AttributeValue = pusrAttributes(plstSelected).AttributeDefaultValue

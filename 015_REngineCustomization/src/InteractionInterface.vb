@@ -447,7 +447,7 @@ Partial Public Class InteractionInterface
                 Dim redoflag As Boolean = False
                 ' Existing stacks are kept only when reopening for global settings or a GS undo or
                 ' redo, and only if they hold items. Otherwise both start empty.
-                If Not (IsGSUndoRedo Or ApplyGlobalSettings) Then
+                If Not (IsGSUndoRedo Or Utils.ApplyGlobalSettings) Then
 
                     UndoStack = New Stack()
                     RedoStack = New Stack()

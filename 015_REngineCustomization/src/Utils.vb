@@ -468,7 +468,7 @@ Partial Public NotInheritable Class Utils
         End Try
     End Function
 
-    Public Shared Function ReturnFont(ByVal pstrName As String, ByVal pintSize As Integer, ByVal pbBold As Boolean, ByVal pbItalics As Boolean, ByVal pbUnderLine As Boolean) As Font
+    Public Shared Function ReturnFont(ByVal pstrName As String, ByVal pintSize As Integer, ByVal pbBold As Boolean, ByVal pbItalics As Boolean, Optional ByVal pbUnderLine As Boolean = False) As Font
         ' This starts at FontStyle.Regular, which is 0. Each flag is added at most once, so
         ' the sum equals Or-ing the flags. For example, bold with underline gives 1 + 4 = 5.
         Dim lobjFontstyle As FontStyle

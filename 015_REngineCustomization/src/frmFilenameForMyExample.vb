@@ -215,11 +215,11 @@ Partial Public Class frmFilenameForMyExample
             Dim xmlNodeCatagories, xmlCat As XmlNode
             Dim xNodes As XmlNodeList
             objfso = CreateObject("Scripting.FileSystemObject")
-            strUserPath = AllUsersApplicationDataPath() & "\" & INIManager.ApplicationName & "\Interactivities\\IDX"
+            strUserPath = AllUsersApplicationDataPath & "\" & INIManager.ApplicationName & "\Interactivities\\IDX"
 
 
             If Not objfso.FolderExists(strUserPath & "\MyExamples") Then
-                Directory.CreateDirectory(strUserPath & "\MyExamples")
+                IO.Directory.CreateDirectory(strUserPath & "\MyExamples")
             End If
 
             ' Failing this check even after the create attempt falls through to the final Return

@@ -154,6 +154,71 @@ Partial Public Class frmImageEditor
         End Try
     End Function
 
+    ''' <summary>
+    ''' Undo the command: the mirror of Redo. The command goes from the undo stack to the redo
+    ''' stack and the picture box gets back the image (and size) from before the command.
+    ''' </summary>
+    Public Function Undo()
+        gblnUndoRedoFlag = True
+        Dim objUndoCommand As Object
+        Try
+            If UndoStack.IsStackEmpty = False Then
+                objUndoCommand = UndoStack.Pop
+                RedoStack.Push(objUndoCommand)
+                objUndoCommand.Undo()
+                Select Case objUndoCommand.GetType.Name
+                    Case "HeightWidthChangeCommand"
+                        txtHeight.Text = objUndoCommand.OriginalHeightValue
+                        txtHeight.Focus() : txtWidth.Focus() : txtHeight.Focus()
+                    Case "FlipImageCommand"
+                        cropPictureBox.Image = objUndoCommand.OriginalImage
+                    Case "RotateImageCommand"
+                        cropPictureBox.Image = objUndoCommand.OriginalImage
+                        ' Sizes are recorded only when the rotation swapped the box.
+                        If Not objUndoCommand.OriginalImageSize.IsEmpty Then
+                            cropPictureBox.Size = objUndoCommand.OriginalImageSize
+                            cropPictureBox.Location = objUndoCommand.OriginalImageLocation
+                            Me.Size = objUndoCommand.OriginalFormSize
+                        End If
+                    Case "ScaleImageCommand", "BrowseImageCommand"
+                        cropPictureBox.Image = objUndoCommand.OriginalImage
+                        If objUndoCommand.GetType.Name = "ScaleImageCommand" Then
+                            txtWidth.Text = objUndoCommand.OriginalImageWidth
+                            txtHeight.Text = objUndoCommand.OriginalImageHeight
+                        End If
+                        ' The same box layout as Redo uses for the new size.
+                        Dim intWidth As Integer = objUndoCommand.OriginalImageWidth
+                        Dim intHeight As Integer = objUndoCommand.OriginalImageHeight
+                        If intWidth < 715 And intHeight > 500 Then
+                            cropPictureBox.Width = intWidth
+                            cropPictureBox.Height = 500
+                            cropPictureBox.Location = New Point(((715 - intWidth) / 2), 0)
+                        ElseIf intWidth > 715 And intHeight < 500 Then
+                            cropPictureBox.Height = intHeight
+                            cropPictureBox.Width = 715
+                            cropPictureBox.Location = New Point(0, ((500 - intHeight) / 2))
+                        ElseIf intWidth > 715 Or intHeight > 500 Then
+                            cropPictureBox.Width = 529
+                            cropPictureBox.Height = 420
+                            cropPictureBox.Location = New Point(0, 0)
+                        Else
+                            cropPictureBox.Width = intWidth
+                            cropPictureBox.Height = intHeight
+                            cropPictureBox.Location = New Point(((523 - intWidth) / 2), ((416 - intHeight) / 2))
+                        End If
+                End Select
+                btnRedo.Enabled = True
+                If UndoStack.IsStackEmpty = True Then
+                    btnUndo.Enabled = False
+                End If
+            End If
+            objUndoCommand = Nothing
+        Catch ex As Exception
+            LogException(ex, "frmImageEditor.Undo")
+            objUndoCommand = Nothing
+        End Try
+    End Function
+
 
     ''' <summary>
     ''' Changed event of picture width.

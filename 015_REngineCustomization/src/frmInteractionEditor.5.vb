@@ -8,7 +8,7 @@ Imports System.Drawing
 Imports REngineSpellChecker
 Imports System.Runtime.InteropServices
 Imports REnginePermitManager
-Imports FusionExceptionHandler.ExceptionHandler
+Imports FusionExceptionHandler
 #End Region
 
 Partial Public Class frmInteractionEditor
@@ -119,8 +119,8 @@ Partial Public Class frmInteractionEditor
             Select Case dr
                 Case "yes", "6"
                     InteractionInterfaceObject.SaveXMLEventHandler(sender, e)
-                    If Directory.Exists(mstrTempFolderPath) = True Then
-                        Directory.Delete(mstrTempFolderPath, True)
+                    If IO.Directory.Exists(mstrTempFolderPath) = True Then
+                        IO.Directory.Delete(mstrTempFolderPath, True)
                     End If
                     BlankTemplate = False
                     SavedImClose = "6"
@@ -135,8 +135,8 @@ Partial Public Class frmInteractionEditor
                     NoFlag = True
                     If checkBlankClick = False Then
                         If Not String.IsNullOrEmpty(strDllbackupFilepth) Then
-                            If Directory.Exists(strTempDialogFolder) = False Then
-                                Directory.CreateDirectory(strTempDialogFolder)
+                            If IO.Directory.Exists(strTempDialogFolder) = False Then
+                                IO.Directory.CreateDirectory(strTempDialogFolder)
                             End If
                             ' Restores the backed-up content: the backup is copied over any
                             ' earlier temp\trial.dll, the interaction is reloaded from that copy
@@ -199,8 +199,8 @@ Partial Public Class frmInteractionEditor
                     SavedImClose = "7"
                     If checkBlankClick = False Then
                         If Not String.IsNullOrEmpty(strDllbackupFilepth) Then
-                            If Directory.Exists(strTempDialogFolder) = False Then
-                                Directory.CreateDirectory(strTempDialogFolder)
+                            If IO.Directory.Exists(strTempDialogFolder) = False Then
+                                IO.Directory.CreateDirectory(strTempDialogFolder)
                             End If
                             File.Copy(strDllbackupFilepth, strTempDialogFolder + "\trial.dll", True)
                             If InteractionObject IsNot Nothing Then
