@@ -493,7 +493,7 @@ Partial Class TextFontSettings
         'picBrowseBG
         '
         Me.picBrowseBG.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.picBrowseBG.Image = My.Resources.Resources.pathfinder
+        Me.picBrowseBG.Image = My.Resources.Resource.pathfinder
         Me.picBrowseBG.Location = New System.Drawing.Point(145, 14)
         Me.picBrowseBG.Name = "picBrowseBG"
         Me.picBrowseBG.Size = New System.Drawing.Size(21, 19)
@@ -653,7 +653,7 @@ Partial Class TextFontSettings
         '
         Me.picGlobalSettingsClose.BackColor = System.Drawing.Color.Transparent
         Me.picGlobalSettingsClose.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.picGlobalSettingsClose.Image = My.Resources.Resources.closebtn_2ndlevel
+        Me.picGlobalSettingsClose.Image = My.Resources.Resource.closebtn_2ndlevel
         Me.picGlobalSettingsClose.Location = New System.Drawing.Point(471, 7)
         Me.picGlobalSettingsClose.Name = "picGlobalSettingsClose"
         Me.picGlobalSettingsClose.Size = New System.Drawing.Size(12, 12)

@@ -73,22 +73,22 @@ Public Class TextFontSettings
             Me.btnHelp.FlatAppearance.MouseDownBackColor = btnMouseOvrColor
             Me.btnHelp.FlatAppearance.MouseOverBackColor = btnMouseOvrColor
             Me.pnlTitle.BackColor = titleColor
-            Me.pnlTitle.BackgroundImage = My.Resources.rescString.publish_screen_topbar
+            Me.pnlTitle.BackgroundImage = My.Resources.Resource.publish_screen_topbar
             Me.btnSelectTitleColor.BackColor = gbtnColor
             Me.btnSelectInstrColor.BackColor = gbtnColor
             Me.btnSelectOtherColor.BackColor = gbtnColor
-            Me.btnSelectTitleColor.BackgroundImage = My.Resources.rescString.Final_Button_gradient
-            Me.btnSelectInstrColor.BackgroundImage = My.Resources.rescString.Final_Button_gradient
-            Me.btnSelectOtherColor.BackgroundImage = My.Resources.rescString.Final_Button_gradient
+            Me.btnSelectTitleColor.BackgroundImage = My.Resources.Resource.Final_Button_gradient
+            Me.btnSelectInstrColor.BackgroundImage = My.Resources.Resource.Final_Button_gradient
+            Me.btnSelectOtherColor.BackgroundImage = My.Resources.Resource.Final_Button_gradient
             Me.btnSelectOtherColor.BackgroundImageLayout = ImageLayout.Stretch
             Me.btnSelectTitleColor.BackgroundImageLayout = ImageLayout.Stretch
             Me.btnSelectInstrColor.BackgroundImageLayout = ImageLayout.Stretch
             Me.pnlTabContainer.BackColor = Color.White
-            Me.btnHelp.BackgroundImage = My.Resources.rescString.Final_Button_gradient
-            Me.btnOK.BackgroundImage = My.Resources.rescString.Final_Button_gradient
+            Me.btnHelp.BackgroundImage = My.Resources.Resource.Final_Button_gradient
+            Me.btnOK.BackgroundImage = My.Resources.Resource.Final_Button_gradient
             Me.btnHelp.BackgroundImageLayout = ImageLayout.Stretch
             Me.btnOK.BackgroundImageLayout = ImageLayout.Stretch
-            Me.btnCancel.BackgroundImage = My.Resources.rescString.Final_Button_gradient
+            Me.btnCancel.BackgroundImage = My.Resources.Resource.Final_Button_gradient
             Me.btnCancel.BackgroundImageLayout = ImageLayout.Stretch
             ' Only the hidden lists are cleared here. The three per-type lists are filled once by
             ' LoadDetailsForGlobalSettings.
@@ -96,7 +96,7 @@ Public Class TextFontSettings
             cboFontSize.Items.Clear()
             LoadDetails()
             ' HelpNamespace must be set before F1 or the Help button can show a topic.
-            hlpTextFontSetting.HelpNamespace = GlobalVars.ApplicationControllerInst.HelpFile
+            hlpTextFontSetting.HelpNamespace = INIManager.ApplicationInstallPath & "\Help\" & gsHelpFileName
             hlpTextFontSetting.SetHelpKeyword(Me, "Text Font Settings.htm")
         Catch ex As Exception
             LogException(ex, CLASSNAME + ".TextFontSettings_Load")
@@ -211,7 +211,7 @@ Public Class TextFontSettings
                     Me.DialogResult = Windows.Forms.DialogResult.None
                     bCanContinue = False
                 Else
-                    GlobalVars.InteractionManager.SetBackGroundImage = gbSetBGImage
+                    SetBGImage = gbSetBGImage
                 End If
             End If
             If bCanContinue Then
@@ -426,7 +426,7 @@ Public Class TextFontSettings
             End If
 
             ' need to load global settings variables again with changed data.
-            GetGlobalSettingsFromFile(EverestMain.GlobalFontObjects, strGlobalSettingsFilePath)
+            GetGlobalSettingsFromFile(frmInteractionEditor.GlobalFontObjects, strGlobalSettingsFilePath)
         Catch ex As Exception
             LogException(ex, CLASSNAME + ".CreateObjectsForGlobalSettings")
         End Try
@@ -471,16 +471,16 @@ Public Class TextFontSettings
             strGlobalSettingsFilePath = INIManager.ApplicationInstallPath + "\" + INIManager.ConfigFileName
             ' The file is reread before filling the controls, so the form shows what was last
             ' saved rather than any in-memory changes.
-            GetGlobalSettingsFromFile(EverestMain.GlobalFontObjects, strGlobalSettingsFilePath)
+            GetGlobalSettingsFromFile(frmInteractionEditor.GlobalFontObjects, strGlobalSettingsFilePath)
 
             'Load Title, Instruction and other - fontname, fontsize and font color variable details if flag is on
-            sFontDetails = EverestMain.GlobalFontObjects("Title")
+            sFontDetails = frmInteractionEditor.GlobalFontObjects("Title")
             LoadFontDetailsForForm(cboTitleFontName, cboTitleFontSize, sFontDetails, chkTitle, chkTitleColor, lbltitleSampleColor, btnSelectTitleColor)
 
-            sFontDetails = EverestMain.GlobalFontObjects("Instruction")
+            sFontDetails = frmInteractionEditor.GlobalFontObjects("Instruction")
             LoadFontDetailsForForm(cboInstrFontName, cboInstrFontSize, sFontDetails, chkInstruction, chkInstrColor, lblInstrSampleColor, btnSelectInstrColor)
 
-            sFontDetails = EverestMain.GlobalFontObjects("Other")
+            sFontDetails = frmInteractionEditor.GlobalFontObjects("Other")
             LoadFontDetailsForForm(cboOtherFontName, cboOtherFontSize, sFontDetails, chkOther, chkOtherColor, lblOtherSampleColor, btnSelectOtherColor)
 
             If chkOther.Checked = True Then
@@ -646,11 +646,11 @@ Public Class TextFontSettings
             If chkSetBG.Checked Then
                 Me.grpBGSettings.Enabled = True
                 gbSetBGImage = True
-                GlobalVars.InteractionManager.SetBackGroundImage = True
+                SetBGImage = True
             Else
                 Me.grpBGSettings.Enabled = False
                 gbSetBGImage = False
-                GlobalVars.InteractionManager.SetBackGroundImage = False
+                SetBGImage = False
             End If
         Catch ex As Exception
 

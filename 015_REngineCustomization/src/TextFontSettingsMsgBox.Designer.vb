@@ -84,7 +84,7 @@ Partial Class TextFontSettingsMsgBox
         '
         Me.picSettingsClose.BackColor = System.Drawing.Color.Transparent
         Me.picSettingsClose.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.picSettingsClose.Image = Global.Everest.My.Resources.Resources.closebtn_2ndlevel
+        Me.picSettingsClose.Image = Global.REngineCustomization.My.Resources.Resource.closebtn_2ndlevel
         Me.picSettingsClose.Location = New System.Drawing.Point(606, 6)
         Me.picSettingsClose.Name = "picSettingsClose"
         Me.picSettingsClose.Size = New System.Drawing.Size(11, 12)

@@ -23,13 +23,13 @@ Public Class TextFontSettingsMsgBox
             Me.BackColor = formBackColor
             btnOk.BackColor = formButtonColor
             pnlTitle.BackColor = formTitleColor
-            pnlTitle.BackgroundImage = My.Resources.rescString.publish_screen_topbar
+            pnlTitle.BackgroundImage = My.Resources.Resource.publish_screen_topbar
             ' Pressing the button shows the same colour as hovering over it.
             btnOk.FlatAppearance.MouseDownBackColor = formButtonMouseOverColor
             btnOk.FlatAppearance.MouseOverBackColor = formButtonMouseOverColor
             pnlTextContainer.BackColor = Color.White
 
-            btnOk.BackgroundImage = My.Resources.rescString.Final_Button_gradient
+            btnOk.BackgroundImage = My.Resources.Resource.Final_Button_gradient
             btnOk.BackgroundImageLayout = ImageLayout.Stretch
 
 

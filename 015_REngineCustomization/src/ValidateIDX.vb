@@ -33,7 +33,7 @@ Public Class ValidateIDX
     End Sub
 
     '------------------------------------------------------------------------------------------------
-    'ValidateIDX
+    'ValidateInteractionDefinationXML
     'Purpose            :This Function is used for validating the IDX against the Schema(XSD)
     'Arguments          :The xmlDocument Object as first parameter and the XLM Source File as 
     '                    string as second parameter. 
@@ -41,7 +41,7 @@ Public Class ValidateIDX
     '                    it will return true else false
     '------------------------------------------------------------------------------------------------
 
-    Public Function ValidateIDX(ByVal pxmlXMLDocument As XmlDocument, _
+    Public Function ValidateInteractionDefinationXML(ByVal pxmlXMLDocument As XmlDocument, _
                                      ByVal pstrXmlSource As String) As Boolean
         Try
 

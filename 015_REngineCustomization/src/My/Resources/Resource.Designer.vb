@@ -609,6 +609,18 @@ Namespace My.Resources
             End Get
         End Property
 
+        Friend Shared ReadOnly Property Final_Button_gradient() As Global.System.Drawing.Bitmap
+            Get
+                Return CType(ResourceManager.GetObject("Final_Button_gradient"), Global.System.Drawing.Bitmap)
+            End Get
+        End Property
+
+        Friend Shared ReadOnly Property pathfinder() As Global.System.Drawing.Bitmap
+            Get
+                Return CType(ResourceManager.GetObject("pathfinder"), Global.System.Drawing.Bitmap)
+            End Get
+        End Property
+
     End Class
 
 End Namespace
