@@ -7,6 +7,5 @@ namespace MCI
 	/// exactly.
 	/// </summary>
 	[ComVisible(false)]
-	[TypeLibType(16)]
 	public delegate void DmciEvents_BackClickEventHandler(ref short Cancel);
 }

@@ -6,6 +6,5 @@ namespace MCI
 	/// Delegate for BackLostFocus. It takes no arguments.
 	/// </summary>
 	[ComVisible(false)]
-	[TypeLibType(16)]
 	public delegate void DmciEvents_BackLostFocusEventHandler();
 }

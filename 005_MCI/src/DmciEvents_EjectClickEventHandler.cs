@@ -5,6 +5,6 @@ namespace MCI
 	/// <summary>
 	/// Delegate for EjectClick. Cancel is passed by reference.
 	/// </summary>
-	[TypeLibType(16), ComVisible(false)]
+	[ComVisible(false)]
 	public delegate void DmciEvents_EjectClickEventHandler(ref short Cancel);
 }

@@ -6,6 +6,5 @@ namespace MCI
 	/// Delegate for NextCompleted. Errorcode is passed by reference.
 	/// </summary>
 	[ComVisible(false)]
-	[TypeLibType(16)]
 	public delegate void DmciEvents_NextCompletedEventHandler(ref int Errorcode);
 }

@@ -5,6 +5,6 @@ namespace MCI
 	/// <summary>
 	/// Delegate for OLECompleteDrag. Effect is in/out.
 	/// </summary>
-	[TypeLibType(16), ComVisible(false)]
+	[ComVisible(false)]
 	public delegate void DmciEvents_OLECompleteDragEventHandler([In, Out] ref int Effect);
 }

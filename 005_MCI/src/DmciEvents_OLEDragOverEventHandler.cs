@@ -5,6 +5,6 @@ namespace MCI
 	/// <summary>
 	/// Delegate for OLEDragOver. It has the drop arguments plus State, all in/out.
 	/// </summary>
-	[TypeLibType(16), ComVisible(false)]
+	[ComVisible(false)]
 	public delegate void DmciEvents_OLEDragOverEventHandler([In, Out, MarshalAs(UnmanagedType.Interface)] ref DataObject Data, [In, Out] ref int Effect, [In, Out] ref short Button, [In, Out] ref short Shift, [In, Out] ref float X, [In, Out] ref float Y, [In, Out] ref short State);
 }

@@ -5,6 +5,6 @@ namespace MCI
 	/// <summary>
 	/// Delegate for OLEGiveFeedback. Both arguments are in/out.
 	/// </summary>
-	[TypeLibType(16), ComVisible(false)]
+	[ComVisible(false)]
 	public delegate void DmciEvents_OLEGiveFeedbackEventHandler([In, Out] ref int Effect, [In, Out] ref bool DefaultCursors);
 }

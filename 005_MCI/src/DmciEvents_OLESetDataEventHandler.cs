@@ -5,6 +5,6 @@ namespace MCI
 	/// <summary>
 	/// Delegate for OLESetData. Data and DataFormat are in/out.
 	/// </summary>
-	[TypeLibType(16), ComVisible(false)]
+	[ComVisible(false)]
 	public delegate void DmciEvents_OLESetDataEventHandler([In, Out, MarshalAs(UnmanagedType.Interface)] ref DataObject Data, [In, Out] ref short DataFormat);
 }

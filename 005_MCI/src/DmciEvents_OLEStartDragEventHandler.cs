@@ -6,6 +6,5 @@ namespace MCI
 	/// Delegate for OLEStartDrag. Data and AllowedEffects are in/out.
 	/// </summary>
 	[ComVisible(false)]
-	[TypeLibType(16)]
 	public delegate void DmciEvents_OLEStartDragEventHandler([In, Out, MarshalAs(UnmanagedType.Interface)] ref DataObject Data, [In, Out] ref int AllowedEffects);
 }

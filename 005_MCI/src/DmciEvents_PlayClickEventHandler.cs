@@ -6,6 +6,5 @@ namespace MCI
 	/// Delegate for PlayClick. Cancel is passed by reference.
 	/// </summary>
 	[ComVisible(false)]
-	[TypeLibType(16)]
 	public delegate void DmciEvents_PlayClickEventHandler(ref short Cancel);
 }

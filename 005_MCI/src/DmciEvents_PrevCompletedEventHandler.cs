@@ -6,6 +6,5 @@ namespace MCI
 	/// Delegate for PrevCompleted. Errorcode is passed by reference.
 	/// </summary>
 	[ComVisible(false)]
-	[TypeLibType(16)]
 	public delegate void DmciEvents_PrevCompletedEventHandler(ref int Errorcode);
 }

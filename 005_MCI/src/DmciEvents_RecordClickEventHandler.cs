@@ -6,6 +6,5 @@ namespace MCI
 	/// Delegate for RecordClick. Cancel is passed by reference.
 	/// </summary>
 	[ComVisible(false)]
-	[TypeLibType(16)]
 	public delegate void DmciEvents_RecordClickEventHandler(ref short Cancel);
 }

@@ -5,6 +5,6 @@ namespace MCI
 	/// <summary>
 	/// Delegate for StatusUpdate. It takes no arguments.
 	/// </summary>
-	[TypeLibType(16), ComVisible(false)]
+	[ComVisible(false)]
 	public delegate void DmciEvents_StatusUpdateEventHandler();
 }

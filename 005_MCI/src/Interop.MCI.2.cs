@@ -328,33 +328,26 @@ namespace MCI
     /// as Cancel on a stop click.
     /// </summary>
     [ComVisible(false)]
-    [TypeLibType(TypeLibTypeFlags.FHidden)]
     public delegate void DmciEvents_StepCompletedEventHandler(ref int Errorcode);
     
     [ComVisible(false)]
-    [TypeLibType(TypeLibTypeFlags.FHidden)]
     public delegate void DmciEvents_StepGotFocusEventHandler();
     
     [ComVisible(false)]
-    [TypeLibType(TypeLibTypeFlags.FHidden)]
     public delegate void DmciEvents_StepLostFocusEventHandler();
     
     /// <summary>
     /// Cancel is a short by reference; setting it to nonzero asks the control to cancel the click.
     /// </summary>
     [ComVisible(false)]
-    [TypeLibType(TypeLibTypeFlags.FHidden)]
     public delegate void DmciEvents_StopClickEventHandler(ref short Cancel);
     
     [ComVisible(false)]
-    [TypeLibType(TypeLibTypeFlags.FHidden)]
     public delegate void DmciEvents_StopCompletedEventHandler(ref int Errorcode);
     
     [ComVisible(false)]
-    [TypeLibType(TypeLibTypeFlags.FHidden)]
     public delegate void DmciEvents_StopGotFocusEventHandler();
     
     [ComVisible(false)]
-    [TypeLibType(TypeLibTypeFlags.FHidden)]
     public delegate void DmciEvents_StopLostFocusEventHandler();
 }
