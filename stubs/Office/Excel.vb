@@ -3,7 +3,7 @@
 ' with NPOI (.xls and .xlsx) instead of a running Excel. Only the members that 015 calls.
 Imports NPOI.SS.UserModel
 
-Namespace Microsoft.Office.Interop.Excel
+Namespace Global.Microsoft.Office.Interop.Excel
 
     Public Enum XlPlatform
         xlMacintosh = 1

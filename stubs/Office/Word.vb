@@ -1,7 +1,7 @@
 ' Stand-in for Microsoft.Office.Interop.Word: Word, a host program, is not on this platform.
 ' Starting it fails as it does where Word is not installed, so HTMLtoRTF.IsWordInstalled answers
 ' False and the editor takes its own path. Only the members that 015 calls.
-Namespace Microsoft.Office.Interop.Word
+Namespace Global.Microsoft.Office.Interop.Word
 
     Public Enum WdSaveFormat
         wdFormatDocument = 0
