@@ -10,8 +10,6 @@ Imports REngineInteractionManager
 Partial Public Class Interaction
     Implements ICloneable
 
-    Private lobjXMLDoc As Xml.XmlDocument
-    Private smallXMLDoc As Xml.XmlDocument
 
     Public Function UpdateOpenedOldInteractivity(ByVal pstrFolderPath As String, ByVal pstrDLLName As String, ByVal pstrVersion As String)
         Dim lobjXMLDoc As Xml.XmlDocument
@@ -392,7 +390,7 @@ Partial Public Class Interaction
         Dim innerText As String
         Dim regpattern As Regex
         Dim linkPattern As Regex
-        Dim ASCIIEncoder As Text.ASCIIEncoding
+        Dim ASCIIEncoder As System.Text.ASCIIEncoding
         Dim nFontSize As Integer, allTagsRegex, regcheck As Regex
         Dim tagsMatch As MatchCollection
         Dim testLinkPattern As String
