@@ -162,7 +162,7 @@ Public Class Interaction_Manager
                 lobjInteractionNode = lobjSmallXMLDoc.SelectSingleNode(GetString("INTERACTION_NODE"))
                 If Not IsNothing(lobjInteractionNode) Then
 
-                    lobjXmlAttrib = lobjInteractionNode.Attributes.Item("trackingThrough")
+                    lobjXmlAttrib = lobjInteractionNode.Attributes("trackingThrough")
 
                     If Not IsNothing(lobjXmlAttrib) Then
                         If StrComp(lobjXmlAttrib.Value, lsTrackingThrough) <> 0 Then
@@ -172,7 +172,7 @@ Public Class Interaction_Manager
 
                     End If
 
-                    lobjXmlAttrib = lobjInteractionNode.Attributes.Item("SharedObjectName")
+                    lobjXmlAttrib = lobjInteractionNode.Attributes("SharedObjectName")
 
                     If Not IsNothing(lobjXmlAttrib) Then
                         If StrComp(lobjXmlAttrib.Value, lsSharedObjectName) <> 0 Then
@@ -569,8 +569,8 @@ Public Class Interaction_Manager
                 lobjParameterNode = parametersNode.ChildNodes.Item(lintXmlCounter)
 
                 ''''GET IMAGES
-                If lobjParameterNode.Attributes.Item("type").Value = "Image" Or lobjParameterNode.Attributes.Item("type").Value = "SnapControl" Then
-                    lstrImageName = lobjParameterNode.Attributes.Item("value").Value
+                If lobjParameterNode.Attributes("type").Value = "Image" Or lobjParameterNode.Attributes("type").Value = "SnapControl" Then
+                    lstrImageName = lobjParameterNode.Attributes("value").Value
 
                     If StrComp(lstrImageName, "", CompareMethod.Text) <> 0 Then
                         ' Only the text before the first "*" is the file name. For example,
@@ -583,40 +583,40 @@ Public Class Interaction_Manager
 
                     ' At the top level the counter is Nothing, so the key is just the name. Inside
                     ' the second block of a collection, "Pic" becomes "Pic2".
-                    ldictParameter = New DictionaryEntry(lobjParameterNode.Attributes.Item("name").Value & pintCollectionCounter, lstrImageName)
+                    ldictParameter = New DictionaryEntry(lobjParameterNode.Attributes("name").Value & pintCollectionCounter, lstrImageName)
                     ImagesCollection.Add(ldictParameter)
                 End If
 
                 ''''GET SOUNDS
-                If lobjParameterNode.Attributes.Item("type").Value = "Sound" Then
-                    lsSoundName = lobjParameterNode.Attributes.Item("value").Value
+                If lobjParameterNode.Attributes("type").Value = "Sound" Then
+                    lsSoundName = lobjParameterNode.Attributes("value").Value
                     'In case the resource name doesn't have file name extension.mp3 then dont Add it to the Sounds Collection
                     If lsSoundName.Contains(".mp3") Then
-                        ldictSoundParameter = New DictionaryEntry(lobjParameterNode.Attributes.Item("name").Value & pintCollectionCounter, lsSoundName)
+                        ldictSoundParameter = New DictionaryEntry(lobjParameterNode.Attributes("name").Value & pintCollectionCounter, lsSoundName)
                         SoundsCollection.Add(ldictSoundParameter)
                     End If
                 End If
 
                 ''''GET Video
-                If lobjParameterNode.Attributes.Item("type").Value = "Video" Then
-                    lsVideoName = lobjParameterNode.Attributes.Item("value").Value
-                    ldictVideoParameter = New DictionaryEntry(lobjParameterNode.Attributes.Item("name").Value & pintCollectionCounter, lsVideoName)
+                If lobjParameterNode.Attributes("type").Value = "Video" Then
+                    lsVideoName = lobjParameterNode.Attributes("value").Value
+                    ldictVideoParameter = New DictionaryEntry(lobjParameterNode.Attributes("name").Value & pintCollectionCounter, lsVideoName)
                     VideosCollection.Add(ldictVideoParameter)
                 End If
 
                 ''''GET FlashFile
-                If lobjParameterNode.Attributes.Item("type").Value = "FlashInteractivity" Then
-                    lsFlashFileName = lobjParameterNode.Attributes.Item("value").Value
-                    ldictFlashParameter = New DictionaryEntry(lobjParameterNode.Attributes.Item("name").Value & pintCollectionCounter, lsFlashFileName)
+                If lobjParameterNode.Attributes("type").Value = "FlashInteractivity" Then
+                    lsFlashFileName = lobjParameterNode.Attributes("value").Value
+                    ldictFlashParameter = New DictionaryEntry(lobjParameterNode.Attributes("name").Value & pintCollectionCounter, lsFlashFileName)
                     ' Flash files share VideosCollection with videos, so readers of that list get
                     ' both kinds.
                     VideosCollection.Add(ldictFlashParameter)
                 End If
 
                 ''''GET PdfFile
-                If lobjParameterNode.Attributes.Item("type").Value = "PdfFile" Then
-                    lsPdfFileName = lobjParameterNode.Attributes.Item("value").Value
-                    ldictPdfFileParameter = New DictionaryEntry(lobjParameterNode.Attributes.Item("name").Value & pintCollectionCounter, lsPdfFileName)
+                If lobjParameterNode.Attributes("type").Value = "PdfFile" Then
+                    lsPdfFileName = lobjParameterNode.Attributes("value").Value
+                    ldictPdfFileParameter = New DictionaryEntry(lobjParameterNode.Attributes("name").Value & pintCollectionCounter, lsPdfFileName)
                     ' PDF files also go into VideosCollection.
                     VideosCollection.Add(ldictPdfFileParameter)
                 End If
@@ -624,7 +624,7 @@ Public Class Interaction_Manager
 
                 ' A Collection can hold several Parameters blocks. Each block is walked with its
                 ' own 1-based number appended to the parent's counter.
-                If lobjParameterNode.Attributes.Item("type").Value = "Collection" Or lobjParameterNode.Attributes.Item("type").Value = "FixedCollection" Then
+                If lobjParameterNode.Attributes("type").Value = "Collection" Or lobjParameterNode.Attributes("type").Value = "FixedCollection" Then
 
                     lobjCollectionAttributesNode = lobjParameterNode.SelectSingleNode("./Attributes")
 
@@ -716,8 +716,8 @@ Public Class Interaction_Manager
                 lobjAttributeNode = attributesNode.ChildNodes.Item(lintXmlCounter)
 
                 ''''GET IMAGES
-                If lobjAttributeNode.Attributes.Item("type").Value = "Image" Or lobjAttributeNode.Attributes.Item("type").Value = "SnapControl" Then
-                    lstrImageName = lobjAttributeNode.Attributes.Item("value").Value
+                If lobjAttributeNode.Attributes("type").Value = "Image" Or lobjAttributeNode.Attributes("type").Value = "SnapControl" Then
+                    lstrImageName = lobjAttributeNode.Attributes("value").Value
 
                     If StrComp(lstrImageName, "", CompareMethod.Text) <> 0 Then
                         If lstrImageName.IndexOf("*") <> -1 Then
@@ -726,39 +726,39 @@ Public Class Interaction_Manager
                     End If
 
 
-                    ldictParameter = New DictionaryEntry(lobjAttributeNode.Attributes.Item("name").Value & pintCollectionCounter, lstrImageName)
+                    ldictParameter = New DictionaryEntry(lobjAttributeNode.Attributes("name").Value & pintCollectionCounter, lstrImageName)
                     ImagesCollection.Add(ldictParameter)
 
                 End If
 
                 ''''GET SOUNDS
-                If lobjAttributeNode.Attributes.Item("type").Value = "Sound" Then
-                    lsSoundName = lobjAttributeNode.Attributes.Item("value").Value
+                If lobjAttributeNode.Attributes("type").Value = "Sound" Then
+                    lsSoundName = lobjAttributeNode.Attributes("value").Value
                     'In case the resource name doesn't have file name extension.mp3 then dont Add it to the Sounds Collection
                     If lsSoundName.Contains(".mp3") Then
-                        ldictSoundParameter = New DictionaryEntry(lobjAttributeNode.Attributes.Item("name").Value & pintCollectionCounter, lsSoundName)
+                        ldictSoundParameter = New DictionaryEntry(lobjAttributeNode.Attributes("name").Value & pintCollectionCounter, lsSoundName)
                         SoundsCollection.Add(ldictSoundParameter)
                     End If
                 End If
 
                 ''''GET Video
-                If lobjAttributeNode.Attributes.Item("type").Value = "Video" Then
-                    lsVideoName = lobjAttributeNode.Attributes.Item("value").Value
-                    ldictVideoParameter = New DictionaryEntry(lobjAttributeNode.Attributes.Item("name").Value & pintCollectionCounter, lsVideoName)
+                If lobjAttributeNode.Attributes("type").Value = "Video" Then
+                    lsVideoName = lobjAttributeNode.Attributes("value").Value
+                    ldictVideoParameter = New DictionaryEntry(lobjAttributeNode.Attributes("name").Value & pintCollectionCounter, lsVideoName)
                     VideosCollection.Add(ldictVideoParameter)
                 End If
 
                 ''''GET FlashFile
-                If lobjAttributeNode.Attributes.Item("type").Value = "FlashInteractivity" Then
-                    lsFlashFileName = lobjAttributeNode.Attributes.Item("value").Value
-                    ldictFlashParameter = New DictionaryEntry(lobjAttributeNode.Attributes.Item("name").Value & pintCollectionCounter, lsFlashFileName)
+                If lobjAttributeNode.Attributes("type").Value = "FlashInteractivity" Then
+                    lsFlashFileName = lobjAttributeNode.Attributes("value").Value
+                    ldictFlashParameter = New DictionaryEntry(lobjAttributeNode.Attributes("name").Value & pintCollectionCounter, lsFlashFileName)
                     VideosCollection.Add(ldictFlashParameter)
                 End If
 
                 ''''GET PdfFileFile
-                If lobjAttributeNode.Attributes.Item("type").Value = "PdfFile" Then
-                    lsPdfFileName = lobjAttributeNode.Attributes.Item("value").Value
-                    ldictPdfFileParameter = New DictionaryEntry(lobjAttributeNode.Attributes.Item("name").Value & pintCollectionCounter, lsPdfFileName)
+                If lobjAttributeNode.Attributes("type").Value = "PdfFile" Then
+                    lsPdfFileName = lobjAttributeNode.Attributes("value").Value
+                    ldictPdfFileParameter = New DictionaryEntry(lobjAttributeNode.Attributes("name").Value & pintCollectionCounter, lsPdfFileName)
                     VideosCollection.Add(ldictPdfFileParameter)
                 End If
             Next

@@ -41,6 +41,15 @@ Public Class SampleInteraction
     ''' </summary>
     Public Shared Function Settings() As REnginePathManager.REnginePathManager.INIFile
         Dim objSettings As New REnginePathManager.REnginePathManager.INIFile
+        ' The test host's base folder has no trailing separator, so the publishers'
+        ' BaseDirectory & "Publish\Template" names a folder beside it: the templates go there too.
+        Dim strTemplates As String = AppDomain.CurrentDomain.BaseDirectory & "Publish\Template"
+        If Not Directory.Exists(strTemplates) Then
+            Directory.CreateDirectory(strTemplates)
+            For Each strFile As String In Directory.GetFiles(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Publish", "Template"))
+                File.Copy(strFile, strTemplates & "\" & Path.GetFileName(strFile))
+            Next
+        End If
         objSettings.ApplicationName = "Everest"
         ' The install path ends in a separator: the publisher finds its strings beside it.
         objSettings.ApplicationInstallPath = AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c, "\"c) & "\"

@@ -1,0 +1,129 @@
+Imports System.IO
+Imports System.Xml
+Imports REngineScoAgent
+Imports Xunit
+
+Public Class ScormAiccWorkerTests
+
+    Private Function NewWorker(ByVal pobjSample As SampleInteraction, ByVal pstrOption As String) As ScormAiccWorker
+        Dim objWorker As New ScormAiccWorker
+        objWorker.InteractivityPath = pobjSample.IntPath
+        objWorker.OptionSelected = pstrOption
+        Return objWorker
+    End Function
+
+    Private Function LoadManifest(ByVal pstrFolder As String) As XmlDocument
+        Dim objManifest As New XmlDocument
+        objManifest.Load(pstrFolder & "\imsmanifest.xml")
+        Return objManifest
+    End Function
+
+    <Fact>
+    Public Sub Scorm12SingleFileWritesAManifestLaunchingThePage()
+        Using objSample As New SampleInteraction
+            Dim objWorker = NewWorker(objSample, "SFO")
+            objWorker.rbtScorm12.Checked = True
+            Dim lstMessages = PluginHost.Publish(objWorker, Sub() objWorker.cmdPublish_Click(Nothing, EventArgs.Empty))
+
+            Dim strFolder As String = objSample.PublishFolder("SCORM1_2_AS2")
+            Dim objManifest = LoadManifest(strFolder)
+            Assert.Equal("http://www.imsproject.org/xsd/imscp_rootv1p1p2", objManifest.DocumentElement.NamespaceURI)
+            Dim objResource As XmlElement = objManifest.GetElementsByTagName("resource")(0)
+            Assert.Equal("Quiz.html", objResource.GetAttribute("href"))
+            Assert.Equal("sco", objResource.GetAttribute("scormtype", "http://www.adlnet.org/xsd/adlcp_rootv1p2"))
+            For Each strFile In {"Quiz.html", "Quiz.js", "Quiz.swf", "APIWrapper.js", "SCOFunctions.js"}
+                Assert.True(File.Exists(strFolder & "\" & strFile), strFile)
+            Next
+            Assert.True(File.Exists(strFolder & "\adlcp_rootv1p2.xsd"))
+            Assert.Contains("SCORM 1.2", String.Join("|", lstMessages))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Scorm2004MultiFileWritesAManifestListingTheAssetsFolder()
+        Using objSample As New SampleInteraction
+            Dim objWorker = NewWorker(objSample, "MFO")
+            objWorker.rbtScorm2004.Checked = True
+            objWorker.IsMediaAssetsInPublishFolder = False
+            objWorker.AssetsFolderName = "media"
+            PluginHost.Publish(objWorker, Sub() objWorker.cmdPublish_Click(Nothing, EventArgs.Empty))
+
+            Dim strFolder As String = objSample.PublishFolder("SCORM2004_AS2")
+            Dim objManifest = LoadManifest(strFolder)
+            Assert.Equal("http://www.imsglobal.org/xsd/imscp_v1p1", objManifest.DocumentElement.NamespaceURI)
+            Dim objResource As XmlElement = objManifest.GetElementsByTagName("resource")(0)
+            Assert.Equal("Quiz.html", objResource.GetAttribute("href"))
+            Dim lstFiles As New List(Of String)
+            For Each objFile As XmlElement In objManifest.GetElementsByTagName("file")
+                lstFiles.Add(objFile.GetAttribute("href"))
+            Next
+            For Each strFile In {"Quiz.html", "media/Quiz.js", "media/QuizQuestion.swf", "media/Quiz.xml", "media/bg.png", "media/APIWrapper2004.js", "media/SCOFunctions2004.js"}
+                Assert.Contains(strFile, lstFiles)
+                Assert.True(File.Exists(strFolder & "\" & strFile), strFile)
+            Next
+            Assert.Contains("media/Quiz.js", File.ReadAllText(strFolder & "\Quiz.html"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AiccWritesTheCourseFilesAndTheLaunchFrameset()
+        Using objSample As New SampleInteraction
+            Dim objWorker = NewWorker(objSample, "SFO")
+            objWorker.rbtAicc.Checked = True
+            PluginHost.Publish(objWorker, Sub() objWorker.cmdPublish_Click(Nothing, EventArgs.Empty))
+
+            Dim strFolder As String = objSample.PublishFolder("AICC_AS2")
+            For Each strFile In {"Quiz.crs", "Quiz.des", "Quiz.cst", "Aicc.js", "Top.html", "Track.htm", "Loading.html"}
+                Assert.True(File.Exists(strFolder & "\" & strFile), strFile)
+            Next
+            ' The unit is launched by the frameset, and its maximum is the interaction's Max Score.
+            Assert.Contains("""AiccIndex.html"",""10""", File.ReadAllText(strFolder & "\Quiz.au"))
+            Assert.Contains("<Title>Quiz</Title>", File.ReadAllText(strFolder & "\AiccIndex.html"))
+            Assert.Contains("<Title>Quiz</Title>", File.ReadAllText(strFolder & "\Index.html"))
+            Assert.Contains("hidAiccScore", File.ReadAllText(strFolder & "\Quiz.js"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TinCanWritesTincanXmlLaunchingThePage()
+        Using objSample As New SampleInteraction
+            Dim objWorker = NewWorker(objSample, "SFO")
+            objWorker.rbtTincan.Checked = True
+            PluginHost.Publish(objWorker, Sub() objWorker.cmdPublish_Click(Nothing, EventArgs.Empty))
+
+            Dim strFolder As String = objSample.PublishFolder("TinCan_AS2")
+            Dim objTincan As New XmlDocument
+            objTincan.Load(strFolder & "\tincan.xml")
+            Assert.Equal("Quiz.html", objTincan.GetElementsByTagName("launch")(0).InnerText)
+            Assert.True(File.Exists(strFolder & "\tincan-min.js"))
+            Assert.Contains("new TinCan", File.ReadAllText(strFolder & "\TincanFunctions.js"))
+            Assert.Contains("TincanFunctions.js", File.ReadAllText(strFolder & "\Quiz.html"))
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Publishing again into an existing output asks first: No leaves the output as it was, Yes
+    ''' publishes it anew.
+    ''' </summary>
+    <Fact>
+    Public Sub ARepublishOverwritesTheOutputOnlyWhenTheUserAgrees()
+        Using objSample As New SampleInteraction
+            Dim strFolder As String = objSample.PublishFolder("TinCan_AS2")
+            Dim objWorker = NewWorker(objSample, "SFO")
+            PluginHost.Publish(objWorker, Sub() objWorker.cmdPublish_Click(Nothing, EventArgs.Empty))
+            File.WriteAllText(strFolder & "\stale.txt", "from before")
+
+            objWorker = NewWorker(objSample, "SFO")
+            Dim lstMessages = PluginHost.Publish(objWorker, Sub() objWorker.cmdPublish_Click(Nothing, EventArgs.Empty), Windows.Forms.DialogResult.No)
+            Assert.Contains("already exists", String.Join("|", lstMessages))
+            Assert.True(File.Exists(strFolder & "\stale.txt"))
+
+            objWorker = NewWorker(objSample, "SFO")
+            PluginHost.Publish(objWorker, Sub() objWorker.cmdPublish_Click(Nothing, EventArgs.Empty), Windows.Forms.DialogResult.Yes)
+            Assert.False(File.Exists(strFolder & "\stale.txt"))
+            Assert.True(File.Exists(strFolder & "\tincan.xml"))
+            Assert.True(File.Exists(strFolder & "\Quiz.swf"))
+        End Using
+    End Sub
+
+End Class
