@@ -26,4 +26,19 @@ Public Class InteractionModelTests
         End Using
     End Sub
 
+    ''' <summary>The publish form offers Tin Can only for interactions of version 7.4 or later.</summary>
+    <Fact>
+    Public Sub TinCanIsOfferedFromInteractionVersion74()
+        Using objSample As New SampleInteraction
+            Dim objModel As New InteractionModel
+            objModel.InteractivityPath = objSample.IntPath
+            objModel.GetDetails()
+            Assert.True(objModel.checkIfTincanEnabled())
+
+            Dim strDefinition As String = objSample.FolderPath & "\Activities\Quiz.idx"
+            File.WriteAllText(strDefinition, File.ReadAllText(strDefinition).Replace("version=""7.5""", "version=""7.0"""))
+            Assert.False(objModel.checkIfTincanEnabled())
+        End Using
+    End Sub
+
 End Class

@@ -1,0 +1,72 @@
+Imports System.IO
+Imports REngineScriptAgent
+Imports Xunit
+
+Public Class ScriptWorkerTests
+
+    Private Function NewWorker(ByVal pobjSample As SampleInteraction, ByVal pstrOption As String) As ScriptWorker
+        Dim objWorker As New ScriptWorker
+        objWorker.InteractivityPath = pobjSample.IntPath
+        objWorker.OptionSelected = pstrOption
+        Return objWorker
+    End Function
+
+    <Fact>
+    Public Sub JavaScriptTrackingWritesTheScriptAndThePage()
+        Using objSample As New SampleInteraction
+            Dim objWorker = NewWorker(objSample, "MFO")
+            objWorker.rbtJavascript.Checked = True
+            Dim lstMessages = PluginHost.Publish(objWorker, Sub() objWorker.btnPublish_Click(Nothing, EventArgs.Empty))
+
+            Dim strFolder As String = objSample.PublishFolder("JavaScript_Tracking_AS2")
+            Dim strScript As String = File.ReadAllText(strFolder & "\Quiz.js")
+            ' The movie is told to track through the page, whose script keeps the results.
+            Assert.Contains("#@@R@@#HTML';", strScript)
+            Assert.Contains("raptivity_score = args", strScript)
+            Assert.Contains("src=""Quiz.js""", File.ReadAllText(strFolder & "\Quiz.html"))
+            Assert.True(File.Exists(strFolder & "\QuizQuestion.swf"))
+            Assert.Contains("trackingThrough=""HTML""", File.ReadAllText(objSample.FolderPath & "\Activities\Quiz.xml"))
+            Assert.Contains("published", String.Join("|", lstMessages))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Html5WritesThePageWithTheTrackingScript()
+        Using objSample As New SampleInteraction
+            Dim objWorker = NewWorker(objSample, "HTML5")
+            objWorker.rbtJavascript.Checked = True
+            Dim lstMessages = PluginHost.Publish(objWorker, Sub() objWorker.btnPublish_Click(Nothing, EventArgs.Empty))
+
+            Dim strFolder As String = objSample.PublishFolder("JavaScript_Tracking_Html5")
+            Dim strPage As String = File.ReadAllText(strFolder & "\Quiz.html")
+            Assert.Contains("<script src=""./LMSTracking.js"" type=""text/javascript""></script></head>", strPage)
+            Assert.Contains("<body onload=""javascript:IMProgressStatus='incomplete';"">", strPage)
+            Assert.Contains("<script src=""player.js""", strPage)
+            For Each strFile In {"LMSTracking.js", "player.js", "Quiz.xml", "bg.png"}
+                Assert.True(File.Exists(strFolder & "\" & strFile), strFile)
+            Next
+            Assert.Contains("HTML5", String.Join("|", lstMessages))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AnInvalidSharedObjectNameIsRefused()
+        Using objSample As New SampleInteraction
+            Dim objWorker = NewWorker(objSample, "MFO")
+            ' As the publish form does when the shared-object option is chosen.
+            Dim lstMessages = PluginHost.Publish(objWorker,
+                Sub()
+                    objWorker.ScriptWorker_Load(Nothing, EventArgs.Empty)
+                    objWorker.rbtSharedObject.Checked = True
+                    objWorker.txtSharedObjName.Text = "quiz.results"
+                    objWorker.btnPublish_Click(Nothing, EventArgs.Empty)
+                End Sub)
+
+            Assert.Equal(1, lstMessages.Count)
+            Assert.Contains("cannot contain", lstMessages(0))
+            Assert.Equal("", objWorker.txtSharedObjName.Text)
+            Assert.False(Directory.Exists(objSample.FolderPath & "\Publish"))
+        End Using
+    End Sub
+
+End Class
