@@ -515,7 +515,6 @@ Public Class RPathManager
 #Region " Copy Files "
     Public Function CopyAlluserFiles() As Boolean
         Try
-            MsgBox("calling SA1")
             If Not CreateRaptivityFolder() Then
                 Return (False)
             End If
@@ -533,13 +532,11 @@ Public Class RPathManager
             If Not CreateRaptivityIDXFolder() Then
                 Return (False)
             End If
-            MsgBox("calling SA2")
 
             ' check if trial version registry entry is present
             CreateRegistryEntryForTrialVersion()
             SetFilePermission()
 
-            MsgBox("calling SA3")
 
             ' It is neccessary to update the pack info xml at this stage
             ' otherwise it wont be recored in case the installation succeeds but
@@ -547,7 +544,6 @@ Public Class RPathManager
             If Not (CheckAndUpdatePackInfoXmlFile()) Then
                 Return (False)
             End If
-            MsgBox("calling SA")
             Return True
         Catch
             Return False

@@ -9,7 +9,7 @@ Module Register
 
     Private _PathManager As RPathManager
     Private _TrialFilePath As String
-    Private Const ENCRYPTION_PASSWORD As String = "<encryption-password>"
+    Private Const ENCRYPTION_PASSWORD As String = "<ENCRYPTION_PASSWORD>"
     Private Const CLASSNAME As String = "Register"
 
 #End Region
