@@ -72,6 +72,18 @@ Public Class PackInstallerTests
         Return objDoc.SelectNodes("//Packs/Pack").Cast(Of XmlElement)().Select(Function(e) e.GetAttribute("Name")).ToArray()
     End Function
 
+    ' The packs as the program's explorer reads them (014, from the metadata path under the settings' registry key).
+    Private Function ProgramPacks() As String()
+        Dim objINI As New REnginePathManager.REnginePathManager.INIFile
+        objINI.RegistryKey = REGISTRY_KEY
+        objINI.ApplicationInstallPath = _folder
+        objINI.EssentialPackName = "Essential Pack"
+        RaptivityObjects.Common.INIObject = objINI
+        RaptivityObjects.Common.SetPathVariables()
+        Call New RaptivityObjects.XmlDataObjectsFiller().LoadAllPacks()
+        Return RaptivityObjects.Common.AllPacks.Select(Function(p) p.Name & "|" & p.RootDirectory & "|" & p.Description).ToArray()
+    End Function
+
     Private Function PackNode(ByVal strName As String) As XmlElement
         Dim objDoc As New XmlDocument()
         objDoc.Load(_metaData)
@@ -91,10 +103,7 @@ Public Class PackInstallerTests
         Assert.Equal(CStr(Date.Today), objPack.GetAttribute("InstallDate"))
         Assert.Equal("1", objPack("Version").GetAttribute("Major"))
         Assert.Equal("0", objPack("Version").GetAttribute("Minor"))
-        Using objKey As RegistryKey = Registry.LocalMachine.OpenSubKey(REGISTRY_KEY)
-            Assert.Equal(_packsFolder & "\PackMetaData.xml", objKey.GetValue("IMPackMetaDataPath"))
-            Assert.Equal(_folder, objKey.GetValue("ApplicationPath"))
-        End Using
+        Assert.Equal({"Test Pack|" & _packsFolder & "|A pack for the tests", "Essential Pack|" & _packsFolder & "|Core"}, ProgramPacks())
 
         ' Installing it again changes nothing.
         Dim strBefore As String = File.ReadAllText(_metaData)
@@ -144,9 +153,7 @@ Public Class PackInstallerTests
         ' ...but the two main packs stand in for each other.
         Uninstall("Zest Pack")
         Assert.False(File.Exists(_metaData))
-        Using objKey As RegistryKey = Registry.LocalMachine.OpenSubKey(REGISTRY_KEY)
-            Assert.Null(objKey.GetValue("IMPackMetaDataPath"))
-        End Using
+        Assert.Empty(ProgramPacks())
     End Sub
 
 End Class
