@@ -93,7 +93,7 @@ Public Class ActivationWizard
 
     Private Sub linkActivate_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles linkActivate.LinkClicked
         Try
-            System.Diagnostics.Process.Start("http://www.vendor.example/License/Activate.aspx")
+            System.Diagnostics.Process.Start(Utils.OfflineActivationUrl)
         Catch ex As Exception
             Utils.LogException("ActivationWizard.linkActivate_LinkClicked, " & ex.Source, ex.Message, False)
         End Try

@@ -77,7 +77,7 @@ Public Class DeactivationWizard
 
     Private Sub linkActivate_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
         Try
-            System.Diagnostics.Process.Start("http://www.vendor.example/License/Deactivate.aspx")
+            System.Diagnostics.Process.Start(Utils.OfflineDeactivationUrl)
         Catch ex As Exception
             Utils.LogException("DeactivationWizard.btnExit2_Click, " & ex.Source, ex.Message, False)
         End Try
@@ -185,7 +185,7 @@ Public Class DeactivationWizard
 
     Private Sub linkActivate_LinkClicked_1(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles linkDeactivate.LinkClicked
         Try
-            System.Diagnostics.Process.Start("http://www.vendor.example/License/Deactivate.aspx")
+            System.Diagnostics.Process.Start(Utils.OfflineDeactivationUrl)
         Catch ex As Exception
             Utils.LogException("DeactivationWizard.linkActivate_LinkClicked, " & ex.Source, ex.Message, False)
         End Try

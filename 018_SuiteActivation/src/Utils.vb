@@ -32,6 +32,8 @@ Public Class Utils
     '******************Server addresses, handed in from the settings by the licence manager*****
 
     Public Shared OnlineActivationUrl As String
+    Public Shared OfflineActivationUrl As String
+    Public Shared OfflineDeactivationUrl As String
     Public Shared LicenseServerPort As String
 
     Sub New()

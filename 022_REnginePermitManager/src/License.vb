@@ -433,6 +433,8 @@ Namespace REnginePermitManager
         Private Sub SetServerAddresses()
             If _iniManager Is Nothing Then Exit Sub
             SuiteActivation.Utils.OnlineActivationUrl = _iniManager.OnlineActivationUrl
+            SuiteActivation.Utils.OfflineActivationUrl = _iniManager.OfflineActivationUrl
+            SuiteActivation.Utils.OfflineDeactivationUrl = _iniManager.OfflineDeactivationUrl
             SuiteActivation.Utils.LicenseServerPort = _iniManager.GetNodeValue("License Server Port")
         End Sub
 
