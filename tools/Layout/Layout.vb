@@ -3,7 +3,8 @@ Imports System.IO
 ''' <summary>
 ''' Copies the data folder into a run folder. Each line of encrypt.lst names an encryption option
 ''' (Categories, IDX or Licence) and a path relative to the data folder; such a file is kept as plain
-''' text in the repo and written encrypted. The text {RunFolder} in a file becomes the run folder.
+''' text in the repo and written encrypted. The text {RunFolder} in a file becomes the run folder's full
+''' path, with no separator at its end.
 ''' </summary>
 Public Module Layout
     Public Function Main(ByVal args() As String) As Integer
@@ -21,7 +22,7 @@ Public Module Layout
                 If intSpace > 0 AndAlso Not strLine.StartsWith("#") Then dicEncrypt(strLine.Trim().Substring(intSpace + 1).Replace("\", "/")) = strLine.Trim().Substring(0, intSpace)
             Next
         End If
-        strRunFolder = Path.GetFullPath(strRunFolder)
+        strRunFolder = Path.GetFullPath(strRunFolder).TrimEnd("/"c, "\"c)
         For Each strFile As String In Directory.GetFiles(strDataFolder, "*", SearchOption.AllDirectories)
             Dim strRelative As String = strFile.Substring(strDataFolder.TrimEnd("/"c).Length + 1)
             If strRelative = "encrypt.lst" Then Continue For
