@@ -278,7 +278,7 @@ Partial Public Class ApplicationController
                 ElseIf Directory.Exists(strFolderPath) Then
                     ' An interactivity that is open is not replaced
                     If Not GlobalVars.InteractivityManagerInst.OpenedInteractivitiesList Is Nothing AndAlso _
-                       GlobalVars.InteractivityInst.InteractivityFolderPath.Equals(strFolderPath.ToLower) Then
+                       String.Equals(GlobalVars.InteractivityInst.InteractivityFolderPath, strFolderPath, StringComparison.OrdinalIgnoreCase) Then
                         MsgBox(GetString("AllreadyOpen_Message"), MsgBoxStyle.Information, INIManager.ApplicationName)
                     ElseIf MsgBox(GetString("InteractivityReplace_Message"), MsgBoxStyle.Question + MsgBoxStyle.YesNo, INIManager.ApplicationName) = MsgBoxResult.Yes Then
                         DeleteReadOnlyFiles(strFolderPath)

@@ -271,13 +271,12 @@ Public Class InteractivityModel
         ' Purpose  :   To Set/Get the FolderPath
 
         Get
-            ' The getter lowercases again because GetDetails and SaveAs assign _FolderPath
-            ' directly. The field may therefore hold mixed case, but the property never does.
-            ' Paths built from the field keep the original case.
-            Return _FolderPath.ToLower
+            ' The path keeps its case: the file system may tell cases apart. Callers that compare
+            ' paths ignore case.
+            Return _FolderPath
         End Get
         Set(ByVal Value As String)
-            _FolderPath = Value.ToLower
+            _FolderPath = Value
         End Set
     End Property
 

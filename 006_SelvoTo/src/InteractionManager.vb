@@ -190,9 +190,10 @@ Public Class InteractionManager
                         If (loThumbnail.IDXFilePath <> "") Then
                             loInfo.XMLSource = loThumbnail.IDXFilePath & "\" & loThumbnail.XMLSource
                             ' The pack root is the IDX folder minus its last segment, e.g.
-                            ' "C:\Packs\Quiz\IDX" gives "C:\Packs\Quiz". A path with no backslash
-                            ' makes Substring throw, and the method returns Nothing.
-                            loInfo.PackPath = loThumbnail.IDXFilePath.Substring(0, loThumbnail.IDXFilePath.LastIndexOf("\"))
+                            ' "C:\Packs\Quiz\IDX" gives "C:\Packs\Quiz"; either separator ends a
+                            ' segment. A path with neither makes Substring throw, and the method
+                            ' returns Nothing.
+                            loInfo.PackPath = loThumbnail.IDXFilePath.Substring(0, loThumbnail.IDXFilePath.LastIndexOfAny(New Char() {"\"c, "/"c}))
                         Else
                             loInfo.XMLSource = Utils.mgstrXMLPath & "\" & loThumbnail.XMLSource
                             ' An empty PackPath makes InsertInteractivity take the Flash file from

@@ -8,11 +8,10 @@ Imports System.IO
 Public Module RunFolder
     Public ReadOnly Folder As String = AppDomain.CurrentDomain.BaseDirectory
     Private ReadOnly _lock As New Object
-    Private _laidOut As Boolean
 
+    ''' <summary>Lays the run folder out again (each scenario starts from the shipped data).</summary>
     Public Sub LayOut()
         SyncLock _lock
-            If _laidOut Then Exit Sub
             Dim strRepo As String = Folder
             Do Until File.Exists(Path.Combine(strRepo, "Everest.slnx"))
                 strRepo = Path.GetDirectoryName(strRepo.TrimEnd(Path.DirectorySeparatorChar))
@@ -21,7 +20,6 @@ Public Module RunFolder
             Place({"REngineScoAgent.dll", "REngineScriptAgent.dll"}, "Publish")
             Place({"FenroRex.dll"}, Path.Combine("Select", "Thumbnails"))
             Place({"LeftMediaPaneBasicMenu.dll", "MiscMenu.dll", "TheoriesMenu.dll"}, Path.Combine("Select", "MenuExtensions"))
-            _laidOut = True
         End SyncLock
     End Sub
 
@@ -40,6 +38,8 @@ Public Module RunFolder
         objInfo.UseShellExecute = False
         objInfo.RedirectStandardOutput = True
         objInfo.RedirectStandardError = True
+        ' The registry the scenario writes (where the installer records the packs) is its own.
+        objInfo.EnvironmentVariables("MONO_REGISTRY_PATH") = Path.Combine(Folder, "registry")
         Using objProcess As Process = Process.Start(objInfo)
             Dim strError As Threading.Tasks.Task(Of String) = objProcess.StandardError.ReadToEndAsync()
             Dim strOutput As String = objProcess.StandardOutput.ReadToEnd()

@@ -13,6 +13,8 @@ Public Module Scenarios
             Select Case astrArgs(0)
                 Case "StartApp" : StartApp()
                 Case "RecentList" : RecentList()
+                Case "Explore" : Explore()
+                Case "NewFromExplorer" : NewFromExplorer()
             End Select
             Return 0
         Catch ex As Exception
@@ -41,6 +43,97 @@ Public Module Scenarios
             Report("refused", objDialogs.Messages.Any(Function(m) m.StartsWith(REnginePermitManager.Utils.GetString("LICENCE_NOT_FOUND"))))
             Report("mainMade", Not GlobalVars.EverestMainInst Is Nothing)
             Report("mainShown", Not GlobalVars.EverestMainInst Is Nothing AndAlso GlobalVars.EverestMainInst.Visible)
+        End Using
+    End Sub
+
+    Private Sub Pump(ByVal intMilliseconds As Integer)
+        Dim dtEnd As Date = Now.AddMilliseconds(intMilliseconds)
+        While Now < dtEnd
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        End While
+    End Sub
+
+    ''' <summary>
+    ''' Behind the licence check: after the refused start the licence is handed its pack list (the
+    ''' Essential Pack, activated), the packs are recorded where the installer records them, and
+    ''' the main window opens as PostConnectionProcessing opens it.
+    ''' </summary>
+    Private Function OpenMain(ByVal pstrAnswers As String, Optional ByVal pfnStep As Func(Of Form, Boolean) = Nothing) As Dialogs
+        Start().Dispose()
+        REnginePermitManager.REnginePermitManager.License.getInstance().PackList = New List(Of REnginePermitManager.Pack) From {New REnginePermitManager.Pack("Essential Pack", "7.0", True, False, 0)}
+        Using objKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(Utils.INIManager.RegistryKey)
+            objKey.SetValue("ApplicationPath", Utils.INIManager.ApplicationInstallPath)
+            objKey.SetValue("IMPackMetaDataPath", Utils.INIManager.InteractivitesFolder & "\PackMetaData.xml")
+        End Using
+        ' The explorer's data as the media explorer starts it, with its all-users folder (My
+        ' Favorites, My Examples, as the installer leaves them) in the laid-out one.
+        RaptivityObjects.Common.LicObject = REnginePermitManager.Utils.LicenseObject
+        RaptivityObjects.Common.INIObject = Utils.INIManager
+        RaptivityObjects.Common.SetPathVariables()
+        RaptivityObjects.Common.AllUsersIDXPath = Path.Combine(Utils.AllUsersApplicationDataPath, "Raptivity", "Interactivities", "IDX")
+        For Each strFile As String In {"MyFavorites.dll", "MyExamples.dll"}
+            File.Copy(Path.Combine(RunFolder.Folder, strFile), Path.Combine(RaptivityObjects.Common.AllUsersIDXPath, strFile), True)
+        Next
+        RaptivityObjects.Common.AllUsersMyFavoritesXmlPath = Path.Combine(RaptivityObjects.Common.AllUsersIDXPath, "MyFavorites.dll")
+        RaptivityObjects.Common.AllUsersMyExamplesXmlPath = Path.Combine(RaptivityObjects.Common.AllUsersIDXPath, "MyExamples.dll")
+        Call New RaptivityObjects.XmlDataObjectsFiller().LoadMediaExplorerXML()
+        Dim objDialogs As New Dialogs(pstrAnswers, pfnStep)
+        GlobalVars.EverestMainInst.Show()
+        Pump(1000)
+        Return objDialogs
+    End Function
+
+    Private Sub Explore()
+        Using objDialogs As Dialogs = OpenMain("")
+            Pump(8000)
+            For Each strMessage As String In objDialogs.Messages
+                Report("message", strMessage)
+            Next
+        End Using
+    End Sub
+
+    ''' <summary>Finds a control of a form by type and, when given, its text.</summary>
+    Private Function Find(Of T As Control)(ByVal objRoot As Control, Optional ByVal strText As String = Nothing) As T
+        For Each objChild As Control In objRoot.Controls
+            If TypeOf objChild Is T AndAlso (strText Is Nothing OrElse objChild.Text = strText) Then Return CType(objChild, T)
+            Dim objFound As T = Find(Of T)(objChild, strText)
+            If Not objFound Is Nothing Then Return objFound
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>In the media explorer: Essential Pack, Questions, then the Quiz Question tile.</summary>
+    Private Function PickQuizQuestion(ByVal objForm As Form) As Boolean
+        If Not TypeOf objForm Is InteractivityExplorer.MediaExplorer Then Return False
+        Find(Of RaptivityButton.VistaButton)(objForm, "Essential Pack").PerformClick()
+        Find(Of RaptivityButton.VistaButton)(objForm, "Questions").PerformClick()
+        Dim objTile As Control = Find(Of ThumbnailInterface.ThumbnailBase)(objForm)
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(objTile, {EventArgs.Empty})
+        Return True
+    End Function
+
+    Private Sub ReportInteractivity()
+        Dim objInt As InteractivityModel = GlobalVars.InteractivityInst
+        If objInt Is Nothing Then Exit Sub
+        Report("name", objInt.InteractivityName)
+        Report("folder", objInt.InteractivityFolderPath)
+        Report("status", objInt.InteractivityStatus)
+        Report("file", File.Exists(objInt.InteractivityPath))
+        Report("dll", objInt.InteractivityDLL)
+        Report("activity", File.Exists(Path.Combine(objInt.InteractivityFolderPath, "Activities", objInt.InteractivityDLL)))
+        Report("editorShown", GlobalVars.EverestMainInst.pnlDCContainer.Visible AndAlso Not REngineCustomization.Utils.gfrmInteractivityEditor Is Nothing AndAlso GlobalVars.EverestMainInst.pnlDCContainer.Controls.Contains(REngineCustomization.Utils.gfrmInteractivityEditor))
+    End Sub
+
+    ''' <summary>Job 1: File, New, from the media explorer.</summary>
+    Private Sub NewFromExplorer()
+        Using objDialogs As Dialogs = OpenMain("", AddressOf PickQuizQuestion)
+            GlobalVars.EverestMainInst.mnuFromMediaExplorer.PerformClick()
+            Pump(1000)
+            ReportInteractivity()
+            For Each strMessage As String In objDialogs.Messages
+                Report("message", strMessage)
+            Next
         End Using
     End Sub
 
