@@ -431,7 +431,9 @@ Partial Public Class CreateInteractivity
             lobjInteractionInfo.CategoryName = interactionNode.Attributes.GetNamedItem("CategoryName").Value
             lobjInteractionInfo.Name = interactionNode.Attributes.GetNamedItem("name").Value
             lobjInteractionInfo.XMLSource = Utils.ApplicationInstallPath & "\IM_Packs\" & interactionNode.Attributes.GetNamedItem("PackName").Value & "\IDX\" & interactionNode.Attributes.GetNamedItem("xmlFile").Value
-            lobjInteractionInfo.PackPath = Utils.ApplicationInstallPath & "\IM_Packs\" & interactionNode.Attributes.GetNamedItem("PackName").Value & "\Flash"
+            ' The pack root, as the media explorer gives it: InsertInteractivity and the editor add
+            ' "\Flash\" and the codebase to it.
+            lobjInteractionInfo.PackPath = Utils.ApplicationInstallPath & "\IM_Packs\" & interactionNode.Attributes.GetNamedItem("PackName").Value
             lobjInteractionInfo.Pack = interactionNode.Attributes.GetNamedItem("PackName").Value
 
             ' If the skin file cannot be loaded, only the node-derived fields above are filled.

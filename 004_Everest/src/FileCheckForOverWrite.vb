@@ -86,7 +86,7 @@ Public Class FileCheckForOverWrite
             If count = _FileList.Count Then
                 Me.Close()
             Else
-                _FileList(count) = (_FileList(count) & "*$*")
+                ' No leaves the entry unmarked, so the file is not replaced.
                 _count += 1
                 If _count = _FileList.Count Then
                     Me.Close()

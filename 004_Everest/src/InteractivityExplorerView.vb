@@ -63,7 +63,9 @@ Public Class InteractivityExplorerView
 
     Public Function Show()
         Try
-            _InteractivityExplorer.MdiParent = GlobalVars.EverestMainInst
+            ' A child form inside a panel: TopLevel False, as an MDI child would be. Mono refuses a
+            ' form with an MdiParent in a panel's Controls, so MdiParent is not set.
+            _InteractivityExplorer.TopLevel = False
             _InteractivityExplorer.Parent = GlobalVars.EverestMainInst.panExplorer
             _InteractivityExplorer.Dock = System.Windows.Forms.DockStyle.Fill
             GlobalVars.EverestMainInst.panExplorer.Controls.Add(_InteractivityExplorer)

@@ -88,7 +88,9 @@ Public Class InteractivitySettingView
         Try
             ' Needs Load first, or the form is Nothing and the error is only logged. The form is
             ' hosted inside panSettings and fills it.
-            _InteractivitySetting.MdiParent = GlobalVars.EverestMainInst
+            ' A child form inside a panel: TopLevel False, as an MDI child would be. Mono refuses a
+            ' form with an MdiParent in a panel's Controls, so MdiParent is not set.
+            _InteractivitySetting.TopLevel = False
             _InteractivitySetting.Parent = GlobalVars.EverestMainInst.panSettings
             _InteractivitySetting.Dock = DockStyle.Fill
             GlobalVars.EverestMainInst.panSettings.Controls.Add(_InteractivitySetting)
