@@ -30,7 +30,7 @@ Partial Public Class Interaction
                 pobjAttribute = New Attribute
                 ' The name, type, source, value, help and mandatory attributes are required. If
                 ' any is missing, the exception loses the whole list.
-                pobjAttribute.AttributeName = pobjNode.Attributes.Item("name").Value
+                pobjAttribute.AttributeName = pobjNode.Attributes("name").Value
                 pobjAttribute.AttributeType = pobjNode.Attributes.Item("type").Value
                 pobjAttribute.AttributeSource = pobjNode.Attributes.Item("source").Value
                 pobjAttribute.AttributeValue = pobjNode.Attributes.Item("value").Value

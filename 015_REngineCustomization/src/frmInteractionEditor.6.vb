@@ -197,7 +197,7 @@ Partial Public Class frmInteractionEditor
                     If Not IsNothing(objXmlNode) Then
                         ' A Theme node without a name attribute throws here; the exception is
                         ' logged and themes after it are not added.
-                        ColorThemeName = objXmlNode.Attributes.Item("name").Value
+                        ColorThemeName = objXmlNode.Attributes("name").Value
                         ' For the CIM pack the theme named Default, in any letter case, is left
                         ' out of the menu.
                         If UCase(InteractionObject.InteractionPack) = "CIM" And UCase(ColorThemeName) = "DEFAULT" Then
@@ -570,7 +570,7 @@ Partial Public Class frmInteractionEditor
                     ' The match is exact and case-sensitive on the name attribute of the first
                     ' AddOns element's children; a child without that attribute throws, is logged,
                     ' and the function returns False.
-                    If lxmlnodedef.ChildNodes.Item(IntCount).Attributes.Item("name").Value = "Spell Checker" Then
+                    If lxmlnodedef.ChildNodes.Item(IntCount).Attributes("name").Value = "Spell Checker" Then
                         Return True
                     End If
                 Next

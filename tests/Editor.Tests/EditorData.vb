@@ -1,0 +1,127 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports Microsoft.Win32
+Imports REngineCustomization
+Imports Xunit
+
+''' <summary>
+''' Lays out data/ once in a temporary run folder (encrypted as the build does), gives the editor
+''' its settings as the interaction manager does (the install folder holds REngineStringsManager.dll
+''' and IDX\), hands the licence object its settings and its pack list, and opens a sample
+''' interaction as InteractionManager.Customize does. Paths go to the code in its own form, with
+''' backslashes.
+''' </summary>
+Public Module EditorData
+    Public RunFolder As String
+    Public WorkFolder As String
+    Private mblnStarted As Boolean
+
+    Public Sub Start()
+        If mblnStarted Then Exit Sub
+        mblnStarted = True
+        Dim strBin As String = AppDomain.CurrentDomain.BaseDirectory
+        Dim strRepo As String = strBin
+        Do Until File.Exists(Path.Combine(strRepo, "data", "encrypt.lst"))
+            strRepo = Path.GetDirectoryName(strRepo.TrimEnd("/"c, "\"c))
+        Loop
+        Dim strTemp As String = Path.Combine(Path.GetTempPath(), "editor-tests-" & Guid.NewGuid().ToString("N"))
+        RunFolder = Path.Combine(strTemp, "run")
+        Layout.Layout.LayOut(Path.Combine(strRepo, "data"), RunFolder)
+        File.Copy(Path.Combine(strBin, "REngineStringsManager.dll"), Path.Combine(RunFolder, "REngineStringsManager.dll"))
+        WorkFolder = Path.Combine(strTemp, "work")
+        Directory.CreateDirectory(WorkFolder)
+
+        Dim objINI As New REnginePathManager.REnginePathManager.INIFile
+        objINI.ApplicationName = "EditorTests"
+        objINI.ApplicationInstallPath = RunFolder
+        objINI.EssentialPackName = "Essential Pack"
+        objINI.RegistryKey = "SOFTWARE\EditorTests"
+        Using objKey As RegistryKey = Registry.LocalMachine.CreateSubKey(objINI.RegistryKey)
+            objKey.SetValue("IMPackMetaDataPath", RunFolder & "\IM_Packs\PackMetaData.xml")
+        End Using
+        Dim objLicense = REnginePermitManager.REnginePermitManager.License.getInstance()
+        objLicense.INIManager = objINI
+        objLicense.PackList = New List(Of REnginePermitManager.Pack) From {New REnginePermitManager.Pack("Essential Pack", "1.0", True, False, 0)}
+        Utils.LicenseObject = objLicense
+        Interaction.LicenseObject = objLicense
+        Utils.AllUsersApplicationDataPath = Path.Combine(strTemp, "AllUsers")
+        Utils.mgstrActivityBuilderPath = RunFolder & "\"
+        Utils.INIManager = objINI
+        ' The program's toolbar hands the editor its undo and redo buttons.
+        Utils.UndoToolstripButton = New ToolStripButton()
+        Utils.RedoToolstripButton = New ToolStripButton()
+        Utils.FittoViewRadioButton = New RadioButton()
+        Utils.DefaultViewRadioButton = New RadioButton() With {.Checked = True}
+        Utils.chkRightLeft = New CheckBox()
+        Utils.MoveRightRadioButton = New RadioButton() With {.Checked = True}
+        Utils.MoveLeftRadioButton = New RadioButton()
+    End Sub
+
+    ''' <summary>A working copy of a sample definition, the file the editor saves to.</summary>
+    Public Function WorkingCopy(ByVal pstrIDX As String) As String
+        Start()
+        Dim strCopy As String = WorkFolder & "\" & Guid.NewGuid().ToString("N") & ".dll"
+        File.Copy(RunFolder & "\IM_Packs\Essential Pack\IDX\" & pstrIDX, strCopy)
+        Return strCopy
+    End Function
+
+    ''' <summary>The interaction of a definition file, loaded as InteractionManager.Customize loads it.</summary>
+    Public Function Load(ByVal pstrFile As String) As Interaction
+        Start()
+        If Directory.Exists(Utils.mstrTempFolderPath & "") Then Directory.Delete(Utils.mstrTempFolderPath, True)
+        Dim objInteraction As New Interaction(Utils.INIManager)
+        Dim objTypes As New ParameterDataTypes()
+        objTypes.PopulateFromXML(Utils.mgstrActivityBuilderPath & "IDX\ParameterDataTypes.dll")
+        objInteraction.ParameterDataTypes = objTypes
+        objInteraction.InteractionXMLSource = pstrFile
+        objInteraction.InteractionXMLSaveLocation = pstrFile
+        objInteraction.PictureFilesPath = WorkFolder
+        objInteraction.SoundFilesPath = WorkFolder
+        objInteraction.VideoFilesPath = WorkFolder
+        Assert.True(objInteraction.PopulateFromIDXML(True))
+        Return objInteraction
+    End Function
+
+    ''' <summary>Opens the detailed editor on a definition and shows it, as the program does.</summary>
+    Public Function OpenEditor(ByVal pstrFile As String) As frmInteractionEditor
+        Dim objInteraction As Interaction = Load(pstrFile)
+        Dim frmEditor As frmInteractionEditor
+        Using New DialogAnswerer(DialogResult.OK)
+        Assert.True(objInteraction.Customize())
+        frmEditor = Utils.gfrmInteractivityEditor
+        ' The program hosts the editor in its main window's container, beside the tooltip panel.
+        Dim frmHost As New Form With {.Width = 1024, .Height = 768}
+        Dim pnlContainer As New Panel With {.Name = "pnlDCContainer", .Dock = DockStyle.Fill}
+        frmHost.Controls.Add(New Panel With {.Name = "pnlTooltip"})
+        frmHost.Controls.Add(pnlContainer)
+        frmEditor.TopLevel = False
+        pnlContainer.Controls.Add(frmEditor)
+        frmHost.Show()
+        frmEditor.Show()
+        End Using
+        Return frmEditor
+    End Function
+
+    ''' <summary>The editor control of an attribute, found by the attribute's name.</summary>
+    Public Function AttributeOf(ByVal frmEditor As Form, ByVal pstrName As String) As Attribute
+        For Each objControl As Control In AllControls(frmEditor)
+            Dim objAttribute As Attribute = TryCast(objControl.Tag, Attribute)
+            If objAttribute IsNot Nothing AndAlso objAttribute.AttributeName = pstrName Then Return objAttribute
+        Next
+        Return Nothing
+    End Function
+
+    Public Iterator Function AllControls(ByVal objParent As Control) As IEnumerable(Of Control)
+        For Each objControl As Control In objParent.Controls
+            Yield objControl
+            For Each objChild As Control In AllControls(objControl)
+                Yield objChild
+            Next
+        Next
+    End Function
+
+    ''' <summary>Raises a control's focus event as the user's moving into or out of it does.</summary>
+    Public Sub Raise(ByVal objControl As Control, ByVal pstrEvent As String)
+        GetType(Control).GetMethod("On" & pstrEvent, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(objControl, New Object() {EventArgs.Empty})
+    End Sub
+End Module

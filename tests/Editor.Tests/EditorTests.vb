@@ -1,0 +1,138 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports REngineCustomization
+Imports Xunit
+
+''' <summary>
+''' The editor's jobs on the sample pack's definitions, through Interaction.Customize as the
+''' interaction manager calls it. The editor keeps its state in shared fields, so the tests run
+''' one after another.
+''' </summary>
+<Collection("Editor")>
+Public Class EditorTests
+
+    <Fact>
+    Public Sub DetailedEditorBuildsTheTreeOfTheDefinition()
+        Dim frmEditor As frmInteractionEditor = OpenEditor(WorkingCopy("QuizQuestion.xml"))
+        Try
+            Dim lstNodes As New List(Of String)
+            For Each objNode As TreeNode In frmEditor.tvwInputTree.Nodes
+                lstNodes.Add(objNode.Text)
+                For Each objChild As TreeNode In objNode.Nodes
+                    lstNodes.Add(objChild.Text)
+                Next
+            Next
+            Assert.Contains("Question", lstNodes)
+            Assert.Contains("Feedback", lstNodes)
+            Assert.Equal("Which planet is known as the red planet?", AttributeOf(frmEditor, "Question Text").mtxtTextBox.Text)
+        Finally
+            frmEditor.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TextAndColourChangesUndoRedoAndSave()
+        Dim strFile As String = WorkingCopy("QuizQuestion.xml")
+        Dim frmEditor As frmInteractionEditor = OpenEditor(strFile)
+        Try
+            Dim objText As Attribute = AttributeOf(frmEditor, "Question Text")
+            Raise(objText.mtxtTextBox, "Enter")
+            objText.mtxtTextBox.Text = "Which planet has rings?"
+            Raise(objText.mtxtTextBox, "Leave")
+            Assert.Equal("Which planet has rings?", objText.AttributeValue)
+
+            Dim objColour As Attribute = AttributeOf(frmEditor, "Background Color")
+            Using New DialogAnswerer(DialogResult.OK, Sub(f) Attribute.mdlgColorDialog.Color = Drawing.Color.FromArgb(255, 0, 0))
+                objColour.mcmdButton.PerformClick()
+            End Using
+            Assert.Equal("#FF0000", objColour.AttributeValue.ToUpper())
+
+            frmEditor.Undo()
+            Assert.Equal("#FFFFFF", objColour.AttributeValue.ToUpper())
+            frmEditor.Undo()
+            Assert.Equal("Which planet is known as the red planet?", objText.AttributeValue)
+            Assert.Equal("Which planet is known as the red planet?", objText.mtxtTextBox.Text)
+            frmEditor.Redo()
+            Assert.Equal("Which planet has rings?", objText.AttributeValue)
+            frmEditor.Redo()
+            Assert.Equal("#FF0000", objColour.AttributeValue.ToUpper())
+
+            Assert.True(frmEditor.InteractionInterfaceObject.Save())
+        Finally
+            frmEditor.Close()
+        End Try
+        ' The saved file is encrypted; reopened, it shows the changes.
+        Assert.DoesNotContain("Which planet has rings?", File.ReadAllText(strFile))
+        Dim frmReopened As frmInteractionEditor = OpenEditor(strFile)
+        Try
+            Assert.Equal("Which planet has rings?", AttributeOf(frmReopened, "Question Text").mtxtTextBox.Text)
+            Assert.Equal("#FF0000", AttributeOf(frmReopened, "Background Color").AttributeValue.ToUpper())
+        Finally
+            frmReopened.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ExpressWizardOpensOnTheDefinition()
+        Dim objInteraction As Interaction = Load(WorkingCopy("TextSlide.xml"))
+        Dim lstLabels As New List(Of String)
+        Using objAnswerer As New DialogAnswerer(DialogResult.Cancel, Sub(f) lstLabels.AddRange(AllControls(f).Select(Function(c) c.Text)))
+            objInteraction.CustomizeWizard()
+            Assert.Contains(objAnswerer.Seen, Function(f) TypeOf f Is frmInteractionWizard)
+        End Using
+        Assert.Contains("Title", lstLabels)
+    End Sub
+
+    <Fact>
+    Public Sub ValidateIDXRefusesADefinitionThatBreaksTheSchema()
+        Start()
+        Dim strGood As String = WorkingCopy("TextSlide.xml")
+        Assert.True(New Interaction(Utils.INIManager) With {.InteractionXMLSource = strGood}.IsValidInteractionDefinitionXML(Utils.LoadXML(strGood)))
+        ' The same definition without a parameter's "mandatory" attribute.
+        Dim strText As String = Utils.LoadXML(strGood).OuterXml.Replace("<Parameter name=""Slide"" type=""Screen"" source=""User"" value="""" help=""The title and text of the slide and how they look."" mandatory=""True"">", "<Parameter name=""Slide"" type=""Screen"" source=""User"" value="""" help=""The title and text of the slide and how they look."">")
+        Assert.DoesNotContain("mandatory=""True"">", strText.Substring(strText.IndexOf("<Parameter "), 200))
+        Dim strBad As String = WorkFolder & "\bad.dll"
+        Call New FusionCryptoLayer.FusionCryptography().EncryptIDX(strText, strBad)
+        Assert.False(New Interaction(Utils.INIManager) With {.InteractionXMLSource = strBad}.IsValidInteractionDefinitionXML(Utils.LoadXML(strBad)))
+    End Sub
+
+    <Fact>
+    Public Sub SpellCheckerFlagsAMisspeltWord()
+        Start()
+        Dim frmChecker As New Spell_Checker.frmSpellChecker("The red planit is Mars.", "", New Utils(), Nothing, Nothing, Nothing)
+        Assert.Null(frmChecker.ex)
+        Assert.False(frmChecker.noSuggestions)
+        Assert.False(frmChecker.sentenceFinished)
+        Assert.Equal("planit", frmChecker.CurrentWord)
+        Assert.Contains("planet", frmChecker.Suggestions)
+        frmChecker.restartSpellChecker("The red planet is Mars.", Nothing)
+        Assert.True(frmChecker.noSuggestions)
+    End Sub
+
+    <Fact>
+    Public Sub ImageEditorFlipsAndUndoRestoresTheImage()
+        Start()
+        Dim strImage As String = Path.Combine(WorkFolder, "two.png")
+        Using objBitmap As New Drawing.Bitmap(2, 1)
+            objBitmap.SetPixel(0, 0, Drawing.Color.Red)
+            objBitmap.SetPixel(1, 0, Drawing.Color.Blue)
+            objBitmap.Save(strImage, Drawing.Imaging.ImageFormat.Png)
+        End Using
+        Utils.mgstrPicturePath = WorkFolder & "/"
+        Dim frmEditor As New frmImageEditor With {.FileName = "two.png"}
+        frmEditor.Show()
+        Application.DoEvents()
+        Try
+            Dim picImage As PictureBox = frmEditor.Controls.Find("cropPictureBox", True).Cast(Of PictureBox)().Single()
+            Dim btnFlip As Control = frmEditor.Controls.Find("btnFlipHorizontal", True).Single()
+            Assert.Equal(Drawing.Color.Red.ToArgb(), CType(picImage.Image, Drawing.Bitmap).GetPixel(0, 0).ToArgb())
+            CType(btnFlip, Object).PerformClick()
+            Assert.Equal(Drawing.Color.Blue.ToArgb(), CType(picImage.Image, Drawing.Bitmap).GetPixel(0, 0).ToArgb())
+            frmEditor.Undo()
+            Assert.Equal(Drawing.Color.Red.ToArgb(), CType(picImage.Image, Drawing.Bitmap).GetPixel(0, 0).ToArgb())
+        Finally
+            frmEditor.Close()
+        End Try
+    End Sub
+
+End Class
