@@ -439,8 +439,9 @@ Public NotInheritable Class Utils
 
     Public Shared Function GetName(ByVal sPath As String) As String
         Try
-            ' Cuts at the last dot anywhere in the string: "a.b.txt" gives "a.b". With no dot,
-            ' Substring gets -1, throws, and Nothing is returned.
+            ' Cuts at the last dot anywhere in the string: "a.b.txt" gives "a.b". A name with no
+            ' dot comes back whole: the callers also pass an interactivity's folder, "Untitled1".
+            If sPath.LastIndexOf(".") < 0 Then Return sPath
             Return sPath.Substring(0, sPath.LastIndexOf("."))
         Catch ex As Exception
             LogException(ex, CLASSNAME + ".GetName")

@@ -150,7 +150,9 @@ Partial Public Class frmInteractionEditor
                     e.Graphics.DrawString(e.Node.Text, tvwInputTree.Font, Brushes.Black, e.Bounds.Left + 2, e.Bounds.Top + 5)
                 End If
 
-                e.Node.ForeColor = Color.Black
+                ' Set only when it differs: Mono repaints the node on every set, and a set here
+                ' would paint again without end.
+                If e.Node.ForeColor <> Color.Black Then e.Node.ForeColor = Color.Black
 
             End If
         Catch ex As Exception

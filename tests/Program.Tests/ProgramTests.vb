@@ -48,4 +48,16 @@ Public Class ProgramTests
         Assert.Equal("False", RunFolder.Value(lstLines, "removedAgain"))
         Assert.Equal("True", RunFolder.Value(lstLines, "untitledDiscarded"))
     End Sub
+
+    <Fact>
+    Public Sub Job1NewFromTheMediaExplorerOpensUntitled1InTheEditor()
+        Dim lstLines = RunFolder.Run("NewFromExplorer")
+        Assert.Equal("Untitled1", RunFolder.Value(lstLines, "name"))
+        Assert.EndsWith("Untitled1", RunFolder.Value(lstLines, "folder"))
+        Assert.Equal("0", RunFolder.Value(lstLines, "status"))
+        Assert.Equal("True", RunFolder.Value(lstLines, "file"))
+        Assert.Equal("True", RunFolder.Value(lstLines, "activity"))
+        Assert.Equal("Quiz Question - Untitled1", RunFolder.Value(lstLines, "editorTitle"))
+        Assert.Equal("True", RunFolder.Value(lstLines, "editorShown"))
+    End Sub
 End Class

@@ -10,6 +10,7 @@ Public Module Scenarios
         Try
             ' The common application data folder of the program is the laid-out one.
             Utils.AllUsersApplicationDataPath = Path.Combine(RunFolder.Folder, "ProgramData")
+            REngineCustomization.Utils.AllUsersApplicationDataPath = Utils.AllUsersApplicationDataPath
             Select Case astrArgs(0)
                 Case "StartApp" : StartApp()
                 Case "RecentList" : RecentList()
@@ -122,6 +123,7 @@ Public Module Scenarios
         Report("file", File.Exists(objInt.InteractivityPath))
         Report("dll", objInt.InteractivityDLL)
         Report("activity", File.Exists(Path.Combine(objInt.InteractivityFolderPath, "Activities", objInt.InteractivityDLL)))
+        If Not REngineCustomization.Utils.gfrmInteractivityEditor Is Nothing Then Report("editorTitle", REngineCustomization.Utils.gfrmInteractivityEditor.lblInteractivityName.Text.Trim())
         Report("editorShown", GlobalVars.EverestMainInst.pnlDCContainer.Visible AndAlso Not REngineCustomization.Utils.gfrmInteractivityEditor Is Nothing AndAlso GlobalVars.EverestMainInst.pnlDCContainer.Controls.Contains(REngineCustomization.Utils.gfrmInteractivityEditor))
     End Sub
 
