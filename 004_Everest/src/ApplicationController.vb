@@ -2723,6 +2723,9 @@ Partial Public Class ApplicationController
 
             'Initialize all paths from INI and CDT files 
             InitialiseAllPaths(lObjLicense)
+            ' The editor's settings object, which CreateInteractivity and the editor's strings read
+            ' before any interaction is customized.
+            REngineCustomization.Utils.INIManager = lObjLicense.INIManager
             ' SetPathVariables reads lObjLicense.INIManager, so the licence object and
             ' InitialiseAllPaths must come first.
             SetPathVariables()

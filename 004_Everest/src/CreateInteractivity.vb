@@ -211,7 +211,7 @@ Partial Public Class CreateInteractivity
                     ' Every thumbnail is loaded from the essential pack's ThumbnailImagePath
                     ' folder. For example, "quiz_a.swf" becomes "quiz_a.jpg". A missing file
                     ' throws and ends the method in the Catch.
-                    PicBoxFreqUsed1.Image = Image.FromFile(ApplicationInstallPath & "\IM_Packs\" & EssentialPackName & "\" & GetString("ThumbnailImagePath") & System.IO.Path.GetFileNameWithoutExtension(llistPathList(0)) & ".jpg")
+                    PicBoxFreqUsed1.Image = LoadImage(ApplicationInstallPath & "\IM_Packs\" & EssentialPackName & "\" & GetString("ThumbnailImagePath") & System.IO.Path.GetFileNameWithoutExtension(llistPathList(0)) & ".jpg")
                     FreqUsed1.Text = llistNameList(0)
 
                     ' The node is stored on both the picture and its label, because clicking
@@ -224,13 +224,13 @@ Partial Public Class CreateInteractivity
                     PicBoxFreqUsed2.Visible = True
                     FreqUsed2.Visible = True
 
-                    PicBoxFreqUsed1.Image = Image.FromFile(ApplicationInstallPath & "\IM_Packs\" & EssentialPackName & "\" & GetString("ThumbnailImagePath") & System.IO.Path.GetFileNameWithoutExtension(llistPathList(0)) & ".jpg")
+                    PicBoxFreqUsed1.Image = LoadImage(ApplicationInstallPath & "\IM_Packs\" & EssentialPackName & "\" & GetString("ThumbnailImagePath") & System.IO.Path.GetFileNameWithoutExtension(llistPathList(0)) & ".jpg")
                     FreqUsed1.Text = llistNameList(0)
                     PicBoxFreqUsed1.Tag = sortedNodes(0)
                     FreqUsed1.Tag = sortedNodes(0)
 
                     FreqUsed2.Text = llistNameList(1)
-                    PicBoxFreqUsed2.Image = Image.FromFile(ApplicationInstallPath & "\IM_Packs\" & EssentialPackName & "\" & GetString("ThumbnailImagePath") & System.IO.Path.GetFileNameWithoutExtension(llistPathList(1)) & ".jpg")
+                    PicBoxFreqUsed2.Image = LoadImage(ApplicationInstallPath & "\IM_Packs\" & EssentialPackName & "\" & GetString("ThumbnailImagePath") & System.IO.Path.GetFileNameWithoutExtension(llistPathList(1)) & ".jpg")
                     PicBoxFreqUsed2.Tag = sortedNodes(1)
                     FreqUsed2.Tag = sortedNodes(1)
                 Case 3
@@ -241,17 +241,17 @@ Partial Public Class CreateInteractivity
                     PicBoxFreqUsed3.Visible = True
                     FreqUsed3.Visible = True
 
-                    PicBoxFreqUsed1.Image = Image.FromFile(ApplicationInstallPath & "\IM_Packs\" & EssentialPackName & "\" & GetString("ThumbnailImagePath") & System.IO.Path.GetFileNameWithoutExtension(llistPathList(0)) & ".jpg")
+                    PicBoxFreqUsed1.Image = LoadImage(ApplicationInstallPath & "\IM_Packs\" & EssentialPackName & "\" & GetString("ThumbnailImagePath") & System.IO.Path.GetFileNameWithoutExtension(llistPathList(0)) & ".jpg")
                     FreqUsed1.Text = llistNameList(0)
                     PicBoxFreqUsed1.Tag = sortedNodes(0)
                     FreqUsed1.Tag = sortedNodes(0)
 
-                    PicBoxFreqUsed2.Image = Image.FromFile(ApplicationInstallPath & "\IM_Packs\" & EssentialPackName & "\" & GetString("ThumbnailImagePath") & System.IO.Path.GetFileNameWithoutExtension(llistPathList(1)) & ".jpg")
+                    PicBoxFreqUsed2.Image = LoadImage(ApplicationInstallPath & "\IM_Packs\" & EssentialPackName & "\" & GetString("ThumbnailImagePath") & System.IO.Path.GetFileNameWithoutExtension(llistPathList(1)) & ".jpg")
                     FreqUsed2.Text = llistNameList(1)
                     PicBoxFreqUsed2.Tag = sortedNodes(1)
                     FreqUsed2.Tag = sortedNodes(1)
 
-                    PicBoxFreqUsed3.Image = Image.FromFile(ApplicationInstallPath & "\IM_Packs\" & EssentialPackName & "\" & GetString("ThumbnailImagePath") & System.IO.Path.GetFileNameWithoutExtension(llistPathList(2)) & ".jpg")
+                    PicBoxFreqUsed3.Image = LoadImage(ApplicationInstallPath & "\IM_Packs\" & EssentialPackName & "\" & GetString("ThumbnailImagePath") & System.IO.Path.GetFileNameWithoutExtension(llistPathList(2)) & ".jpg")
                     FreqUsed3.Text = llistNameList(2)
                     PicBoxFreqUsed3.Tag = sortedNodes(2)
                     FreqUsed3.Tag = sortedNodes(2)
@@ -265,22 +265,22 @@ Partial Public Class CreateInteractivity
                     PicBoxFreqUsed4.Visible = True
                     FreqUsed4.Visible = True
 
-                    PicBoxFreqUsed1.Image = Image.FromFile(ApplicationInstallPath & "\IM_Packs\" & EssentialPackName & "\" & GetString("ThumbnailImagePath") & System.IO.Path.GetFileNameWithoutExtension(llistPathList(0)) & ".jpg")
+                    PicBoxFreqUsed1.Image = LoadImage(ApplicationInstallPath & "\IM_Packs\" & EssentialPackName & "\" & GetString("ThumbnailImagePath") & System.IO.Path.GetFileNameWithoutExtension(llistPathList(0)) & ".jpg")
                     FreqUsed1.Text = llistNameList(0)
                     PicBoxFreqUsed1.Tag = sortedNodes(0)
                     FreqUsed1.Tag = sortedNodes(0)
 
-                    PicBoxFreqUsed2.Image = Image.FromFile(ApplicationInstallPath & "\IM_Packs\" & EssentialPackName & "\" & GetString("ThumbnailImagePath") & System.IO.Path.GetFileNameWithoutExtension(llistPathList(1)) & ".jpg")
+                    PicBoxFreqUsed2.Image = LoadImage(ApplicationInstallPath & "\IM_Packs\" & EssentialPackName & "\" & GetString("ThumbnailImagePath") & System.IO.Path.GetFileNameWithoutExtension(llistPathList(1)) & ".jpg")
                     FreqUsed2.Text = llistNameList(1)
                     PicBoxFreqUsed2.Tag = sortedNodes(1)
                     FreqUsed2.Tag = sortedNodes(1)
 
-                    PicBoxFreqUsed3.Image = Image.FromFile(ApplicationInstallPath & "\IM_Packs\" & EssentialPackName & "\" & GetString("ThumbnailImagePath") & System.IO.Path.GetFileNameWithoutExtension(llistPathList(2)) & ".jpg")
+                    PicBoxFreqUsed3.Image = LoadImage(ApplicationInstallPath & "\IM_Packs\" & EssentialPackName & "\" & GetString("ThumbnailImagePath") & System.IO.Path.GetFileNameWithoutExtension(llistPathList(2)) & ".jpg")
                     FreqUsed3.Text = llistNameList(2)
                     PicBoxFreqUsed3.Tag = sortedNodes(2)
                     FreqUsed3.Tag = sortedNodes(2)
 
-                    PicBoxFreqUsed4.Image = Image.FromFile(ApplicationInstallPath & "\IM_Packs\" & EssentialPackName & "\" & GetString("ThumbnailImagePath") & System.IO.Path.GetFileNameWithoutExtension(llistPathList(3)) & ".jpg")
+                    PicBoxFreqUsed4.Image = LoadImage(ApplicationInstallPath & "\IM_Packs\" & EssentialPackName & "\" & GetString("ThumbnailImagePath") & System.IO.Path.GetFileNameWithoutExtension(llistPathList(3)) & ".jpg")
                     FreqUsed4.Text = llistNameList(3)
                     PicBoxFreqUsed4.Tag = sortedNodes(3)
                     FreqUsed4.Tag = sortedNodes(3)
@@ -296,27 +296,27 @@ Partial Public Class CreateInteractivity
                     PicBoxFreqUsed5.Visible = True
                     FreqUsed5.Visible = True
 
-                    PicBoxFreqUsed1.Image = Image.FromFile(ApplicationInstallPath & "\IM_Packs\" & EssentialPackName & "\" & GetString("ThumbnailImagePath") & System.IO.Path.GetFileNameWithoutExtension(llistPathList(0)) & ".jpg")
+                    PicBoxFreqUsed1.Image = LoadImage(ApplicationInstallPath & "\IM_Packs\" & EssentialPackName & "\" & GetString("ThumbnailImagePath") & System.IO.Path.GetFileNameWithoutExtension(llistPathList(0)) & ".jpg")
                     FreqUsed1.Text = llistNameList(0)
                     PicBoxFreqUsed1.Tag = sortedNodes(0)
                     FreqUsed1.Tag = sortedNodes(0)
 
-                    PicBoxFreqUsed2.Image = Image.FromFile(ApplicationInstallPath & "\IM_Packs\" & EssentialPackName & "\" & GetString("ThumbnailImagePath") & System.IO.Path.GetFileNameWithoutExtension(llistPathList(1)) & ".jpg")
+                    PicBoxFreqUsed2.Image = LoadImage(ApplicationInstallPath & "\IM_Packs\" & EssentialPackName & "\" & GetString("ThumbnailImagePath") & System.IO.Path.GetFileNameWithoutExtension(llistPathList(1)) & ".jpg")
                     FreqUsed2.Text = llistNameList(1)
                     PicBoxFreqUsed2.Tag = sortedNodes(1)
                     FreqUsed2.Tag = sortedNodes(1)
 
-                    PicBoxFreqUsed3.Image = Image.FromFile(ApplicationInstallPath & "\IM_Packs\" & EssentialPackName & "\" & GetString("ThumbnailImagePath") & System.IO.Path.GetFileNameWithoutExtension(llistPathList(2)) & ".jpg")
+                    PicBoxFreqUsed3.Image = LoadImage(ApplicationInstallPath & "\IM_Packs\" & EssentialPackName & "\" & GetString("ThumbnailImagePath") & System.IO.Path.GetFileNameWithoutExtension(llistPathList(2)) & ".jpg")
                     FreqUsed3.Text = llistNameList(2)
                     PicBoxFreqUsed3.Tag = sortedNodes(2)
                     FreqUsed3.Tag = sortedNodes(2)
 
-                    PicBoxFreqUsed4.Image = Image.FromFile(ApplicationInstallPath & "\IM_Packs\" & EssentialPackName & "\" & GetString("ThumbnailImagePath") & System.IO.Path.GetFileNameWithoutExtension(llistPathList(3)) & ".jpg")
+                    PicBoxFreqUsed4.Image = LoadImage(ApplicationInstallPath & "\IM_Packs\" & EssentialPackName & "\" & GetString("ThumbnailImagePath") & System.IO.Path.GetFileNameWithoutExtension(llistPathList(3)) & ".jpg")
                     FreqUsed4.Text = llistNameList(3)
                     PicBoxFreqUsed4.Tag = sortedNodes(3)
                     FreqUsed4.Tag = sortedNodes(3)
 
-                    PicBoxFreqUsed5.Image = Image.FromFile(ApplicationInstallPath & "\IM_Packs\" & EssentialPackName & "\" & GetString("ThumbnailImagePath") & System.IO.Path.GetFileNameWithoutExtension(llistPathList(4)) & ".jpg")
+                    PicBoxFreqUsed5.Image = LoadImage(ApplicationInstallPath & "\IM_Packs\" & EssentialPackName & "\" & GetString("ThumbnailImagePath") & System.IO.Path.GetFileNameWithoutExtension(llistPathList(4)) & ".jpg")
                     FreqUsed5.Text = llistNameList(4)
                     PicBoxFreqUsed5.Tag = sortedNodes(4)
                     FreqUsed5.Tag = sortedNodes(4)
@@ -334,32 +334,32 @@ Partial Public Class CreateInteractivity
                     PicBoxFreqUsed6.Visible = True
                     FreqUsed6.Visible = True
 
-                    PicBoxFreqUsed1.Image = Image.FromFile(ApplicationInstallPath & "\IM_Packs\" & EssentialPackName & "\" & GetString("ThumbnailImagePath") & System.IO.Path.GetFileNameWithoutExtension(llistPathList(0)) & ".jpg")
+                    PicBoxFreqUsed1.Image = LoadImage(ApplicationInstallPath & "\IM_Packs\" & EssentialPackName & "\" & GetString("ThumbnailImagePath") & System.IO.Path.GetFileNameWithoutExtension(llistPathList(0)) & ".jpg")
                     FreqUsed1.Text = llistNameList(0)
                     PicBoxFreqUsed1.Tag = sortedNodes(0)
                     FreqUsed1.Tag = sortedNodes(0)
 
-                    PicBoxFreqUsed2.Image = Image.FromFile(ApplicationInstallPath & "\IM_Packs\" & EssentialPackName & "\" & GetString("ThumbnailImagePath") & System.IO.Path.GetFileNameWithoutExtension(llistPathList(1)) & ".jpg")
+                    PicBoxFreqUsed2.Image = LoadImage(ApplicationInstallPath & "\IM_Packs\" & EssentialPackName & "\" & GetString("ThumbnailImagePath") & System.IO.Path.GetFileNameWithoutExtension(llistPathList(1)) & ".jpg")
                     FreqUsed2.Text = llistNameList(1)
                     PicBoxFreqUsed2.Tag = sortedNodes(1)
                     FreqUsed2.Tag = sortedNodes(1)
 
-                    PicBoxFreqUsed3.Image = Image.FromFile(ApplicationInstallPath & "\IM_Packs\" & EssentialPackName & "\" & GetString("ThumbnailImagePath") & System.IO.Path.GetFileNameWithoutExtension(llistPathList(2)) & ".jpg")
+                    PicBoxFreqUsed3.Image = LoadImage(ApplicationInstallPath & "\IM_Packs\" & EssentialPackName & "\" & GetString("ThumbnailImagePath") & System.IO.Path.GetFileNameWithoutExtension(llistPathList(2)) & ".jpg")
                     FreqUsed3.Text = llistNameList(2)
                     PicBoxFreqUsed3.Tag = sortedNodes(2)
                     FreqUsed3.Tag = sortedNodes(2)
 
-                    PicBoxFreqUsed4.Image = Image.FromFile(ApplicationInstallPath & "\IM_Packs\" & EssentialPackName & "\" & GetString("ThumbnailImagePath") & System.IO.Path.GetFileNameWithoutExtension(llistPathList(3)) & ".jpg")
+                    PicBoxFreqUsed4.Image = LoadImage(ApplicationInstallPath & "\IM_Packs\" & EssentialPackName & "\" & GetString("ThumbnailImagePath") & System.IO.Path.GetFileNameWithoutExtension(llistPathList(3)) & ".jpg")
                     FreqUsed4.Text = llistNameList(3)
                     PicBoxFreqUsed4.Tag = sortedNodes(3)
                     FreqUsed4.Tag = sortedNodes(3)
 
-                    PicBoxFreqUsed5.Image = Image.FromFile(ApplicationInstallPath & "\IM_Packs\" & EssentialPackName & "\" & GetString("ThumbnailImagePath") & System.IO.Path.GetFileNameWithoutExtension(llistPathList(4)) & ".jpg")
+                    PicBoxFreqUsed5.Image = LoadImage(ApplicationInstallPath & "\IM_Packs\" & EssentialPackName & "\" & GetString("ThumbnailImagePath") & System.IO.Path.GetFileNameWithoutExtension(llistPathList(4)) & ".jpg")
                     FreqUsed5.Text = llistNameList(4)
                     PicBoxFreqUsed5.Tag = sortedNodes(4)
                     FreqUsed5.Tag = sortedNodes(4)
 
-                    PicBoxFreqUsed6.Image = Image.FromFile(ApplicationInstallPath & "\IM_Packs\" & EssentialPackName & "\" & GetString("ThumbnailImagePath") & System.IO.Path.GetFileNameWithoutExtension(llistPathList(5)) & ".jpg")
+                    PicBoxFreqUsed6.Image = LoadImage(ApplicationInstallPath & "\IM_Packs\" & EssentialPackName & "\" & GetString("ThumbnailImagePath") & System.IO.Path.GetFileNameWithoutExtension(llistPathList(5)) & ".jpg")
                     FreqUsed6.Text = llistNameList(5)
                     PicBoxFreqUsed6.Tag = sortedNodes(5)
                     FreqUsed6.Tag = sortedNodes(5)

@@ -449,11 +449,11 @@ Partial Public Class EverestMain
                     splitMain.SplitPosition = 230
                     ' EvrestPath is joined directly to "Images\...", so it must end with a path
                     ' separator.
-                    _image = Bitmap.FromFile(GlobalVars.ApplicationControllerInst.EvrestPath & "Images\Left.gif")
+                    _image = LoadImage(GlobalVars.ApplicationControllerInst.EvrestPath & "Images\Left.gif")
                     cmdMainSplit.Image = _image
                 Else
                     splitMain.SplitPosition = 0
-                    _image = Bitmap.FromFile(GlobalVars.ApplicationControllerInst.EvrestPath & "Images\Right.gif")
+                    _image = LoadImage(GlobalVars.ApplicationControllerInst.EvrestPath & "Images\Right.gif")
                     cmdMainSplit.Image = _image
                 End If
             End If
@@ -483,10 +483,10 @@ Partial Public Class EverestMain
                 ' Position 0 means the left panel is collapsed, so the arrow points right to offer
                 ' expanding it. This matches the images set in cmdMainSplit_Click.
                 If (splitMain.SplitPosition = 0) Then
-                    _image = Bitmap.FromFile(GlobalVars.ApplicationControllerInst.EvrestPath & "Images\Right.gif")
+                    _image = LoadImage(GlobalVars.ApplicationControllerInst.EvrestPath & "Images\Right.gif")
                     cmdMainSplit.Image = _image
                 Else
-                    _image = Bitmap.FromFile(GlobalVars.ApplicationControllerInst.EvrestPath & "Images\Left.gif")
+                    _image = LoadImage(GlobalVars.ApplicationControllerInst.EvrestPath & "Images\Left.gif")
                     cmdMainSplit.Image = _image
                 End If
             End If
@@ -506,7 +506,7 @@ Partial Public Class EverestMain
                     'When ExplorerSettingSplitPosition is set to "_ExplorerSettingSplitPosition", 
                     'then toobar cmdSplitExpSettings should be set to down arrow 
                     splitExplorerSettings.SplitPosition = 500
-                    _image = Bitmap.FromFile(GlobalVars.ApplicationControllerInst.EvrestPath & "Images\Down.gif")
+                    _image = LoadImage(GlobalVars.ApplicationControllerInst.EvrestPath & "Images\Down.gif")
                     cmdSplitExpSettings.Image = _image
                 Else
                     'When ExplorerSettingSplitPosition is set to Screen.PrimaryScreen.Bounds.Height, 
@@ -517,7 +517,7 @@ Partial Public Class EverestMain
                     ' starts at 0, so while the panel sits at 0 the first click takes the restore
                     ' branch.
                     _ExplorerSettingSplitPosition = splitExplorerSettings.SplitPosition
-                    _image = Bitmap.FromFile(GlobalVars.ApplicationControllerInst.EvrestPath & "Images\Up.gif")
+                    _image = LoadImage(GlobalVars.ApplicationControllerInst.EvrestPath & "Images\Up.gif")
                     cmdSplitExpSettings.Image = _image
                 End If
             End If
@@ -537,11 +537,11 @@ Partial Public Class EverestMain
                 ' position, including the 500 set by the click handler, shows Down.
                 If splitExplorerSettings.SplitPosition = 661 Then
                     Dim _image As Image
-                    _image = Bitmap.FromFile(GlobalVars.ApplicationControllerInst.EvrestPath & "Images\Up.gif")
+                    _image = LoadImage(GlobalVars.ApplicationControllerInst.EvrestPath & "Images\Up.gif")
                     cmdSplitExpSettings.Image = _image
                 Else
                     Dim _image As Image
-                    _image = Bitmap.FromFile(GlobalVars.ApplicationControllerInst.EvrestPath & "Images\Down.gif")
+                    _image = LoadImage(GlobalVars.ApplicationControllerInst.EvrestPath & "Images\Down.gif")
                     cmdSplitExpSettings.Image = _image
                 End If
             End If

@@ -401,6 +401,17 @@ Public NotInheritable Class Utils
         End Try
     End Function
 
+    ''' <summary>
+    ''' Image.FromFile, read through the file API: on Mono, MONO_IOMAP maps "\" and the letter case
+    ''' of a path there but not in GDI+, which then fails (OutOfMemoryException) on a Windows path.
+    ''' The image is a copy, so the file is not held open. A missing file throws as FromFile does.
+    ''' </summary>
+    Public Shared Function LoadImage(ByVal strPath As String) As Image
+        Using objStream As New MemoryStream(File.ReadAllBytes(strPath)), objImage As Image = Image.FromStream(objStream)
+            Return New Bitmap(objImage)
+        End Using
+    End Function
+
     Public Shared Function ParseFileName(ByRef sPath As String) As String
         Try
             Dim pos As Integer

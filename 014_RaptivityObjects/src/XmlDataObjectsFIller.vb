@@ -495,6 +495,9 @@ Public Class XmlDataObjectsFiller
                                 If Path.GetFileName(interactivity.Codebase).Equals(strSwfName, StringComparison.OrdinalIgnoreCase) Then
                                     interactionNode.SetAttribute("name", interactivity.Name)
                                     interactionNode.SetAttribute("PackName", interactivity.PackName)
+                                    ' CreateInteractivity (004) reads these two back to open the model again.
+                                    interactionNode.SetAttribute("xmlFile", Path.GetFileName(interactivity.IDXFilePath))
+                                    interactionNode.SetAttribute("CategoryName", interactivity.CategoryName)
                                 End If
                             Next
                         Next

@@ -60,4 +60,14 @@ Public Class ProgramTests
         Assert.Equal("Quiz Question - Untitled1", RunFolder.Value(lstLines, "editorTitle"))
         Assert.Equal("True", RunFolder.Value(lstLines, "editorShown"))
     End Sub
+
+    <Fact>
+    Public Sub Job2NewFromFrequentlyUsedOpensTheModelAsUntitled1()
+        Dim lstLines = RunFolder.Run("NewFromFrequentlyUsed")
+        Assert.Equal("Quiz Question", RunFolder.Value(lstLines, "frequent"))
+        Assert.Equal("Untitled1", RunFolder.Value(lstLines, "name"))
+        Assert.Equal("True", RunFolder.Value(lstLines, "activity"))
+        Assert.Equal("Quiz Question - Untitled1", RunFolder.Value(lstLines, "editorTitle"))
+        Assert.Equal("True", RunFolder.Value(lstLines, "editorShown"))
+    End Sub
 End Class

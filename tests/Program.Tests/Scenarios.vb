@@ -16,6 +16,7 @@ Public Module Scenarios
                 Case "RecentList" : RecentList()
                 Case "Explore" : Explore()
                 Case "NewFromExplorer" : NewFromExplorer()
+                Case "NewFromFrequentlyUsed" : NewFromFrequentlyUsed()
             End Select
             Return 0
         Catch ex As Exception
@@ -109,9 +110,23 @@ Public Module Scenarios
         If Not TypeOf objForm Is InteractivityExplorer.MediaExplorer Then Return False
         Find(Of RaptivityButton.VistaButton)(objForm, "Essential Pack").PerformClick()
         Find(Of RaptivityButton.VistaButton)(objForm, "Questions").PerformClick()
-        Dim objTile As Control = Find(Of ThumbnailInterface.ThumbnailBase)(objForm)
-        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(objTile, {EventArgs.Empty})
+        Click(Find(Of ThumbnailInterface.ThumbnailBase)(objForm))
         Return True
+    End Function
+
+    ''' <summary>A click on a control that has no PerformClick, as its own Click handlers get it.</summary>
+    Private Sub Click(ByVal objControl As Control)
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(objControl, {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>A button of the main window's toolbar, by its tooltip.</summary>
+    Private Function ToolButton(ByVal strToolTip As String) As ToolStripItem
+        For Each objStrip As ToolStrip In GlobalVars.EverestMainInst.ToolStripPanel1.Controls
+            For Each objItem As ToolStripItem In objStrip.Items
+                If objItem.ToolTipText = strToolTip Then Return objItem
+            Next
+        Next
+        Return Nothing
     End Function
 
     Private Sub ReportInteractivity()
@@ -131,6 +146,27 @@ Public Module Scenarios
     Private Sub NewFromExplorer()
         Using objDialogs As Dialogs = OpenMain("", AddressOf PickQuizQuestion)
             GlobalVars.EverestMainInst.mnuFromMediaExplorer.PerformClick()
+            Pump(1000)
+            ReportInteractivity()
+            For Each strMessage As String In objDialogs.Messages
+                Report("message", strMessage)
+            Next
+        End Using
+    End Sub
+
+    ''' <summary>In the New dialog: the first frequently used model.</summary>
+    Private Function PickFrequentlyUsed(ByVal objForm As Form) As Boolean
+        If Not TypeOf objForm Is CreateInteractivity Then Return False
+        Report("frequent", CType(objForm, CreateInteractivity).FreqUsed1.Text)
+        Click(CType(objForm, CreateInteractivity).FreqUsed1)
+        Return True
+    End Function
+
+    ''' <summary>Job 2: the toolbar's New, then a frequently used model (LatestUsed as a save leaves it).</summary>
+    Private Sub NewFromFrequentlyUsed()
+        Using objDialogs As Dialogs = OpenMain("", AddressOf PickFrequentlyUsed)
+            Call New RaptivityObjects.XmlDataObjectsFiller().AddToLatestUsedFile(Path.Combine(RaptivityObjects.Common.AllUsersIDXPath, "LatestUsed.dll"), "QuizQuestion.swf")
+            ToolButton(RaptivityToolstrip.NewToolTip).PerformClick()
             Pump(1000)
             ReportInteractivity()
             For Each strMessage As String In objDialogs.Messages
