@@ -271,7 +271,8 @@ Partial Public Class ApplicationController
                 If objSaveDialog.ShowDialog() <> DialogResult.OK Then
                     Return ""
                 End If
-                strFolderPath = Path.Combine(Path.GetDirectoryName(objSaveDialog.FileName), Path.GetFileNameWithoutExtension(objSaveDialog.FileName))
+                ' The program splits paths at "\"; Mono's dialog gives "/" (MONO_IOMAP maps "\" back).
+                strFolderPath = Path.Combine(Path.GetDirectoryName(objSaveDialog.FileName), Path.GetFileNameWithoutExtension(objSaveDialog.FileName)).Replace("/"c, "\"c)
                 strName = Path.GetFileName(strFolderPath)
                 If strName.Trim() = "" Or Not ValidFileName(strName) Or Not CheckFolderName(strName) Then
                     MsgBox(GetString("FileName_ErrorMessage"), MsgBoxStyle.Information, INIManager.ApplicationName)
@@ -2056,6 +2057,8 @@ Partial Public Class ApplicationController
                 ' interactivityName is used as a folder here. D:\Work\Quiz2 points the editor
                 ' at D:\Work\Quiz2\Activities\ followed by the DLL name.
                 REngineCustomization.Utils.gfrmInteractivityEditor.InteractionObject.InteractionXMLSaveLocation = interactivityName & "\Activities\" & GlobalVars.InteractivityInst.InteractivityDLL
+                ' The editor reads the new copy from now on too: the untitled one is gone.
+                REngineCustomization.Utils.gfrmInteractivityEditor.InteractionObject.InteractionXMLSource = REngineCustomization.Utils.gfrmInteractivityEditor.InteractionObject.InteractionXMLSaveLocation
             ElseIf GlobalVars.InteractivityInst.InteractivityStatus = 0 And interactivityName = "" Then
                 REngineCustomization.Utils.SaveFlag = "cancel"
                 REngineCustomization.Utils.SavedImClose = "2"

@@ -116,22 +116,24 @@ Public Class InteractivityManagerModel
     End Function
 
     ''' <summary>
-    ''' Takes the selected interactivity (ApplicationController.SelectedInteractivity) out of the
-    ''' opened list. False when it was not open.
+    ''' Takes the selected interactivity (ApplicationController.SelectedInteractivity, its file or
+    ''' its folder) out of the opened list. One that is not in the list (the list is cleared when the
+    ''' editor closes, and Save As does not add the new name) is closed already: True as well. False
+    ''' only on an error, for which CloseInteractivity reports that it could not close.
     ''' </summary>
     Public Function Remove() As Boolean
         Try
             If _OpenedInteractivitiesList Is Nothing Then
-                Return False
+                Return True
             End If
             For intCount As Integer = 0 To _OpenedInteractivitiesList.Count - 1
                 If StrComp(_OpenedInteractivitiesList(intCount), ApplicationControllerInst.SelectedInteractivity, CompareMethod.Text) = 0 Or _
                    StrComp(GetFolderPath(_OpenedInteractivitiesList(intCount)).TrimEnd("\"c), ApplicationControllerInst.SelectedInteractivity, CompareMethod.Text) = 0 Then
                     _OpenedInteractivitiesList.RemoveAt(intCount)
-                    Return True
+                    Exit For
                 End If
             Next
-            Return False
+            Return True
         Catch ex As Exception
             LogException(ex, CLASSNAME & ".Remove")
             Return False

@@ -349,11 +349,15 @@ Public Class MenuToolbarView
                         If (System.IO.File.Exists(objFile.FileName)) Then
                             ' Both sides are upper-cased before the binary compare, so the
                             ' extension check ignores case.
-                            If StrComp(GetExtension(objFile.FileName).ToUpper(), INIManager.FileExtension.ToUpper(), CompareMethod.Binary) <> 0 Then
+                            ' The program's GetExtension (".int", with its dot, as FileExtension), not the
+                            ' editor's that this file imports ("int", through Scripting.FileSystemObject).
+                            If StrComp(Everest.Utils.GetExtension(objFile.FileName).ToUpper(), INIManager.FileExtension.ToUpper(), CompareMethod.Binary) <> 0 Then
                                 MsgBox(GetString("InvalidFile_ErrorMessage") & INIManager.FileExtension, MsgBoxStyle.Information, INIManager.ApplicationName)
                                 Exit Function
                             End If
-                            MenuToolbarViewInst.SeletedInteractivity = objFile.FileName
+                            ' The program splits paths at "\"; Mono's dialog gives "/", which MONO_IOMAP
+                            ' maps back when the files are read.
+                            MenuToolbarViewInst.SeletedInteractivity = objFile.FileName.Replace("/"c, "\"c)
                         Else
                             MsgBox(GetString("ErrorFileOpen_Message"), MsgBoxStyle.Information, INIManager.ApplicationName)
                             Exit Function

@@ -385,7 +385,8 @@ Public NotInheritable Class Utils
     Public Shared Function GetFolderPath(ByRef sPath As String) As String
         Try
             Dim pos As Integer
-            pos = InStrRev(sPath, "\")
+            ' The last separator of either kind: Mono's dialogs and file lists give "/".
+            pos = Math.Max(InStrRev(sPath, "\"), InStrRev(sPath, "/"))
 
             If pos >= 0 Then
                 ' Returns the part up to and including the last backslash: "C:\a\b.txt" gives pos
@@ -415,7 +416,8 @@ Public NotInheritable Class Utils
     Public Shared Function ParseFileName(ByRef sPath As String) As String
         Try
             Dim pos As Integer
-            pos = InStrRev(sPath, "\")
+            ' The last separator of either kind: Mono's dialogs and file lists give "/".
+            pos = Math.Max(InStrRev(sPath, "\"), InStrRev(sPath, "/"))
 
             If pos >= 0 Then
                 ' "C:\a\b.txt" gives "b.txt". With no backslash, the whole string comes back, and

@@ -11,13 +11,19 @@ Friend Class Dialogs
     Public ReadOnly Messages As New List(Of String)
     Private ReadOnly _answers As New Queue(Of String)
     Private ReadOnly _step As Func(Of Form, Boolean)
+    Private _default As String = "OK"
     Private WithEvents _timer As New Windows.Forms.Timer With {.Interval = 200}
 
-    ''' <param name="pstrAnswers">The buttons to press on the message boxes, in turn; OK when none is left.</param>
+    ''' <param name="pstrAnswers">The buttons to press on the message boxes, in turn ("Yes,No"); OK when none
+    ''' is left, or the one marked with "*" ("Yes*": Yes to every message box).</param>
     ''' <param name="pfnStep">Handles a form other than a message box; True once it has dealt with it.</param>
     Public Sub New(ByVal pstrAnswers As String, Optional ByVal pfnStep As Func(Of Form, Boolean) = Nothing)
         For Each strAnswer As String In pstrAnswers.Split(","c)
-            If strAnswer <> "" Then _answers.Enqueue(strAnswer)
+            If strAnswer.EndsWith("*") Then
+                _default = strAnswer.TrimEnd("*"c)
+            ElseIf strAnswer <> "" Then
+                _answers.Enqueue(strAnswer)
+            End If
         Next
         _step = pfnStep
         _timer.Start()
@@ -29,7 +35,7 @@ Friend Class Dialogs
             If objForm.GetType().Name = "MessageBoxForm" Then
                 objForm.Tag = "done"
                 Messages.Add(CStr(objForm.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(objForm)))
-                Dim strAnswer As String = If(_answers.Count > 0, _answers.Dequeue(), "OK")
+                Dim strAnswer As String = If(_answers.Count > 0, _answers.Dequeue(), _default)
                 Dim objButton As Button = Nothing
                 For Each strText As String In {strAnswer, "OK", "Cancel"}
                     objButton = objForm.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Text = strText)

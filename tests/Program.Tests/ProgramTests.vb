@@ -45,7 +45,6 @@ Public Class ProgramTests
         Dim lstLines = RunFolder.Run("RecentList")
         Assert.Equal("Quiz3|Quiz5|Quiz4|Quiz2", RunFolder.Value(lstLines, "recent"))
         Assert.Equal("True", RunFolder.Value(lstLines, "removed"))
-        Assert.Equal("False", RunFolder.Value(lstLines, "removedAgain"))
         Assert.Equal("True", RunFolder.Value(lstLines, "untitledDiscarded"))
     End Sub
 
@@ -69,5 +68,34 @@ Public Class ProgramTests
         Assert.Equal("True", RunFolder.Value(lstLines, "activity"))
         Assert.Equal("Quiz Question - Untitled1", RunFolder.Value(lstLines, "editorTitle"))
         Assert.Equal("True", RunFolder.Value(lstLines, "editorShown"))
+    End Sub
+
+    <Fact>
+    Public Sub Job4SaveWritesTheFolderEncryptedAndSaveAsMakesACopy()
+        Dim lstLines = RunFolder.Run("SaveAndSaveAs")
+        Assert.Equal("Save As", RunFolder.Value(lstLines, "fileDialog"))
+        Assert.Equal("True", RunFolder.Value(lstLines, "savedEncrypted"))
+        Assert.Equal("True", RunFolder.Value(lstLines, "latestUsed"))
+        Assert.Equal("True", RunFolder.Value(lstLines, "usageFile"))
+        Assert.Equal("Quiz1", RunFolder.Value(lstLines, "recent"))
+        Assert.Equal("True", RunFolder.Value(lstLines, "savedAgain"))
+        Assert.Equal("True", RunFolder.Value(lstLines, "savedAs"))
+        Assert.Equal("Quiz2", RunFolder.Value(lstLines, "name"))
+        Assert.Equal("Quiz Question - Quiz2", RunFolder.Value(lstLines, "editorTitle"))
+        Assert.DoesNotContain(lstLines, Function(l) l.Key = "message")
+    End Sub
+
+    <Fact>
+    Public Sub Job3OpenFromTheDialogAndTheRecentListAndRefuseOtherFiles()
+        Dim lstLines = RunFolder.Run("OpenSaved")
+        Assert.Equal("(none)", RunFolder.Value(lstLines, "afterClose"))
+        Assert.Equal("Quiz Question - Quiz1", RunFolder.Value(lstLines, "opened"))
+        Assert.Equal("1", RunFolder.Value(lstLines, "openedStatus"))
+        Assert.StartsWith("Quiz1|", RunFolder.Value(lstLines, "recentItems"))
+        Assert.Equal("Quiz Question - Quiz1", RunFolder.Value(lstLines, "openedFromRecent"))
+        ' A file of another extension is refused; one of the extension that is no interactivity
+        ' opens nothing (the error is logged).
+        Assert.Equal({"Please select an interactivity file: .ini"}, lstLines.Where(Function(l) l.Key = "refusal").Select(Function(l) l.Value).ToArray())
+        Assert.Equal("(none)", RunFolder.Value(lstLines, "afterRefusals"))
     End Sub
 End Class

@@ -17,6 +17,8 @@ Public Module Scenarios
                 Case "Explore" : Explore()
                 Case "NewFromExplorer" : NewFromExplorer()
                 Case "NewFromFrequentlyUsed" : NewFromFrequentlyUsed()
+                Case "SaveAndSaveAs" : SaveAndSaveAs()
+                Case "OpenSaved" : OpenSaved()
             End Select
             Return 0
         Catch ex As Exception
@@ -175,6 +177,117 @@ Public Module Scenarios
         End Using
     End Sub
 
+    ''' <summary>The steps tried in turn on each new form, until one deals with it.</summary>
+    Private Function Steps(ByVal ParamArray afnSteps() As Func(Of Form, Boolean)) As Func(Of Form, Boolean)
+        Return Function(objForm) afnSteps.Any(Function(fnStep) fnStep(objForm))
+    End Function
+
+    ''' <summary>In a file dialog (Mono's): types the paths given ("{ext}": the interactivity file extension), one per dialog, and presses Save or Open.</summary>
+    Private Function FileDialog(ByVal ParamArray astrPaths() As String) As Func(Of Form, Boolean)
+        Dim objPaths As New Queue(Of String)(astrPaths)
+        Return Function(objForm)
+                   If Not objForm.GetType().FullName = "System.Windows.Forms.CommonDialog+DialogForm" OrElse objPaths.Count = 0 Then Return False
+                   Report("fileDialog", objForm.Text)
+                   objForm.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = objPaths.Dequeue().Replace("{ext}", Utils.INIManager.FileExtension)
+                   objForm.Controls.OfType(Of Button)().First(Function(b) b.Text = "Save" OrElse b.Text = "Open").PerformClick()
+                   Return True
+               End Function
+    End Function
+
+    ''' <summary>A folder for the interactivities a scenario saves.</summary>
+    Private ReadOnly Property WorkFolder() As String
+        Get
+            Return Path.Combine(RunFolder.Folder, "Work")
+        End Get
+    End Property
+
+    ''' <summary>New from the media explorer (job 1), as the jobs on an open interactivity start.</summary>
+    Private Function NewQuiz(ByVal pstrAnswers As String, ByVal ParamArray afnSteps() As Func(Of Form, Boolean)) As Dialogs
+        Dim objDialogs As Dialogs = OpenMain(pstrAnswers, Steps(New Func(Of Form, Boolean)() {AddressOf PickQuizQuestion}.Concat(afnSteps).ToArray()))
+        GlobalVars.EverestMainInst.mnuFromMediaExplorer.PerformClick()
+        Pump(500)
+        Return objDialogs
+    End Function
+
+    ''' <summary>Job 4: Save (the untitled one goes to Save As), Save again, Save As another name.</summary>
+    Private Sub SaveAndSaveAs()
+        If Directory.Exists(WorkFolder) Then Directory.Delete(WorkFolder, True)
+        Directory.CreateDirectory(WorkFolder)
+        Using objDialogs As Dialogs = NewQuiz("", FileDialog(Path.Combine(WorkFolder, "Quiz1"), Path.Combine(WorkFolder, "Quiz2")))
+            GlobalVars.EverestMainInst.mnuSave.PerformClick()
+            Pump(500)
+            ReportInteractivity()
+            Dim strFile As String = Path.Combine(WorkFolder, "Quiz1", "Activities", "Quiz1.dat")
+            Report("savedEncrypted", File.Exists(strFile) AndAlso Not File.ReadAllText(strFile).TrimStart().StartsWith("<"))
+            Report("latestUsed", File.ReadAllText(Path.Combine(RaptivityObjects.Common.AllUsersIDXPath, "LatestUsed.dll")).Contains("QuizQuestion.swf"))
+            Report("usageFile", File.ReadAllText(Path.Combine(Utils.AllUsersApplicationDataPath, "Raptivity", "UserIMDetails.dll")).Contains("QuizQuestion.swf"))
+            GlobalVars.InteractivityManagerInst.GetRecentInteractivities()
+            Report("recent", String.Join("|", GlobalVars.InteractivityManagerInst.RecentInteractivityPathList.Cast(Of String)().Select(Function(p) Utils.ParseFileName(p))))
+            GlobalVars.EverestMainInst.mnuSave.PerformClick()
+            Pump(500)
+            Report("savedAgain", GlobalVars.InteractivityEditorViewInst.SelectedInteractivityForm.IsSaved)
+            GlobalVars.EverestMainInst.mnuSaveas.PerformClick()
+            Pump(500)
+            Report("savedAs", File.Exists(Path.Combine(WorkFolder, "Quiz2", "Quiz2" & Utils.INIManager.FileExtension)))
+            ReportInteractivity()
+            For Each strMessage As String In objDialogs.Messages
+                Report("message", strMessage)
+            Next
+        End Using
+    End Sub
+
+    ''' <summary>A new work folder.</summary>
+    Private Sub ClearWorkFolder()
+        If Directory.Exists(WorkFolder) Then Directory.Delete(WorkFolder, True)
+        Directory.CreateDirectory(WorkFolder)
+    End Sub
+
+    Private Function EditorTitle() As String
+        If GlobalVars.EverestMainInst.pnlDCContainer.Visible AndAlso Not REngineCustomization.Utils.gfrmInteractivityEditor Is Nothing AndAlso GlobalVars.EverestMainInst.pnlDCContainer.Controls.Contains(REngineCustomization.Utils.gfrmInteractivityEditor) Then
+            Return REngineCustomization.Utils.gfrmInteractivityEditor.lblInteractivityName.Text.Trim()
+        End If
+        Return "(none)"
+    End Function
+
+    ''' <summary>Job 3: Open from the file dialog and from the recent list; files that are not interactivities.</summary>
+    Private Sub OpenSaved()
+        ClearWorkFolder()
+        Using objDialogs As Dialogs = NewQuiz("Yes*", FileDialog(Path.Combine(WorkFolder, "Quiz1"), Path.Combine(WorkFolder, "Quiz1", "Quiz1{ext}"), Path.Combine(WorkFolder, "notes.txt"), Path.Combine(WorkFolder, "Broken", "Broken{ext}")))
+            File.WriteAllText(Path.Combine(WorkFolder, "notes.txt"), "not an interactivity")
+            Directory.CreateDirectory(Path.Combine(WorkFolder, "Broken"))
+            File.WriteAllText(Path.Combine(WorkFolder, "Broken", "Broken" & Utils.INIManager.FileExtension), "not an interactivity")
+            GlobalVars.EverestMainInst.mnuSave.PerformClick()
+            Pump(500)
+            GlobalVars.EverestMainInst.mnuClose.PerformClick()
+            Pump(500)
+            Report("afterClose", EditorTitle())
+            GlobalVars.EverestMainInst.mnuOpen.PerformClick()
+            Pump(500)
+            Report("opened", EditorTitle())
+            Report("openedStatus", GlobalVars.InteractivityInst.InteractivityStatus)
+            GlobalVars.EverestMainInst.mnuClose.PerformClick()
+            Pump(500)
+            Report("recentItems", String.Join("|", GlobalVars.EverestMainInst.mnuRecentFile.DropDownItems.Cast(Of ToolStripItem)().Select(Function(i) Utils.ParseFileName(i.Text))))
+            GlobalVars.EverestMainInst.mnuRecentFile.DropDownItems(0).PerformClick()
+            Pump(500)
+            Report("openedFromRecent", EditorTitle())
+            GlobalVars.EverestMainInst.mnuClose.PerformClick()
+            Pump(500)
+            Dim intBefore As Integer = objDialogs.Messages.Count
+            GlobalVars.EverestMainInst.mnuOpen.PerformClick()
+            Pump(500)
+            GlobalVars.EverestMainInst.mnuOpen.PerformClick()
+            Pump(500)
+            For Each strMessage As String In objDialogs.Messages.Skip(intBefore)
+                Report("refusal", strMessage)
+            Next
+            Report("afterRefusals", EditorTitle())
+            For Each strMessage As String In objDialogs.Messages.Take(intBefore)
+                Report("message", strMessage)
+            Next
+        End Using
+    End Sub
+
     ''' <summary>The recent list and the opened list of InteractivityManagerModel, after the start.</summary>
     Private Sub RecentList()
         Start().Dispose()
@@ -192,8 +305,7 @@ Public Module Scenarios
         ' The opened list: Remove takes out the selected interactivity (its folder after a load).
         objManager.OpenedInteractivitiesList = New ArrayList({strWork & "\Quiz5\Quiz5.int"})
         GlobalVars.ApplicationControllerInst.SelectedInteractivity = strWork & "\Quiz5"
-        Report("removed", objManager.Remove())
-        Report("removedAgain", objManager.Remove())
+        Report("removed", objManager.Remove() AndAlso objManager.OpenedInteractivitiesList.Count = 0)
 
         ' The untitled interactivity's working folder is discarded.
         Directory.CreateDirectory(Path.Combine(strWork, "untitled1", "Activities"))
