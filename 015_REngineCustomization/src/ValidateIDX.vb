@@ -116,9 +116,6 @@ Public Class ValidateIDX
             mxmlReader = New XmlTextReader(lxmlDocumentToValidate.OuterXml, XmlNodeType.Document, Nothing)
 
             mxmlValidateReader = New XmlValidatingReader(mxmlReader)
-            ' With no resolver, external references are not fetched. The schema comes only from
-            ' the collection added below.
-            mxmlValidateReader.XmlResolver = Nothing
             mxmlValidateReader.ValidationType = ValidationType.Schema
 
             'Adding the XSD to the Schema Collection

@@ -150,7 +150,8 @@ Partial Public Class frmInteractionEditor
                     e.Graphics.DrawString(e.Node.Text, tvwInputTree.Font, Brushes.Black, e.Bounds.Left + 2, e.Bounds.Top + 5)
                 End If
 
-                e.Node.ForeColor = Color.Black
+                ' Setting a node's colour repaints the tree, so it is set only when it differs.
+                If e.Node.ForeColor <> Color.Black Then e.Node.ForeColor = Color.Black
 
             End If
         Catch ex As Exception

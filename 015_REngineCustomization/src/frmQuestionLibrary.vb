@@ -1289,7 +1289,8 @@ Public Class frmQuestionLibrary
                     e.Graphics.FillRectangle(Brushes.White, e.Bounds.X, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height)
                     e.Graphics.DrawString(e.Node.Text, Me.gblQuestionTreeView.Font, Brushes.Black, (e.Bounds.Left + 2), (e.Bounds.Top + 2))
                 End If
-                e.Node.ForeColor = Color.Black
+                ' Setting a node's colour repaints the tree, so it is set only when it differs.
+                If e.Node.ForeColor <> Color.Black Then e.Node.ForeColor = Color.Black
             End If
         Catch ex As Exception
             LogException(ex, ":tvwInputTree_DrawNode")

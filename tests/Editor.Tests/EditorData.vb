@@ -32,8 +32,8 @@ Public Module EditorData
         Directory.CreateDirectory(WorkFolder)
 
         Dim objINI As New REnginePathManager.REnginePathManager.INIFile
-        objINI.ApplicationName = "EditorTests"
-        objINI.ApplicationInstallPath = RunFolder
+        objINI.ApplicationName = "Raptivity"
+        objINI.ApplicationInstallPath = RunFolder & "\"
         objINI.EssentialPackName = "Essential Pack"
         objINI.RegistryKey = "SOFTWARE\EditorTests"
         Using objKey As RegistryKey = Registry.LocalMachine.CreateSubKey(objINI.RegistryKey)
@@ -45,7 +45,8 @@ Public Module EditorData
         Utils.LicenseObject = objLicense
         Interaction.LicenseObject = objLicense
         Utils.AllUsersApplicationDataPath = Path.Combine(strTemp, "AllUsers")
-        Utils.mgstrActivityBuilderPath = RunFolder & "\"
+        ' As the interaction manager sets it: the essential pack's folder.
+        Utils.mgstrActivityBuilderPath = RunFolder & "\IM_Packs\Essential Pack\"
         Utils.INIManager = objINI
         ' The program's toolbar hands the editor its undo and redo buttons.
         Utils.UndoToolstripButton = New ToolStripButton()

@@ -119,6 +119,9 @@ Public Class EditorTests
             objBitmap.Save(strImage, Drawing.Imaging.ImageFormat.Png)
         End Using
         Utils.mgstrPicturePath = WorkFolder & "/"
+        ' The editor's undo stacks, which Customize makes before the image editor can open.
+        Utils.UndoStack = New Stack()
+        Utils.RedoStack = New Stack()
         Dim frmEditor As New frmImageEditor With {.FileName = "two.png"}
         frmEditor.Show()
         Application.DoEvents()
