@@ -103,13 +103,20 @@ Public Module EditorData
         Return frmEditor
     End Function
 
+    ''' <summary>Closes the editor, answering its question about unsaved changes.</summary>
+    Public Sub CloseEditor(ByVal frmEditor As Form, Optional ByVal penmAnswer As DialogResult = DialogResult.No)
+        Dim frmHost As Form = frmEditor.ParentForm
+        Using New DialogAnswerer(penmAnswer)
+            frmEditor.Close()
+        End Using
+        If frmHost IsNot Nothing Then frmHost.Close()
+    End Sub
+
     ''' <summary>The editor control of an attribute, found by the attribute's name.</summary>
-    Public Function AttributeOf(ByVal frmEditor As Form, ByVal pstrName As String) As Attribute
-        For Each objControl As Control In AllControls(frmEditor)
-            Dim objAttribute As Attribute = TryCast(objControl.Tag, Attribute)
-            If objAttribute IsNot Nothing AndAlso objAttribute.AttributeName = pstrName Then Return objAttribute
-        Next
-        Return Nothing
+    Public Function AttributeOf(ByVal frmEditor As frmInteractionEditor, ByVal pstrName As String) As Attribute
+        Dim objInteraction As Object = frmEditor.InteractionInterfaceObject.InteractionObject
+        Dim arrParameters As InputParameter() = objInteraction.GetType().GetMethod("GetInputParameterList", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(objInteraction, Nothing)
+        Return arrParameters.SelectMany(Function(p) p.GetAttributeList()).Single(Function(a) a.AttributeName = pstrName)
     End Function
 
     Public Iterator Function AllControls(ByVal objParent As Control) As IEnumerable(Of Control)

@@ -26,7 +26,7 @@ Public Class EditorTests
             Assert.Contains("Feedback", lstNodes)
             Assert.Equal("Which planet is known as the red planet?", AttributeOf(frmEditor, "Question Text").mtxtTextBox.Text)
         Finally
-            frmEditor.Close()
+            CloseEditor(frmEditor)
         End Try
     End Sub
 
@@ -41,6 +41,9 @@ Public Class EditorTests
             Raise(objText.mtxtTextBox, "Leave")
             Assert.Equal("Which planet has rings?", objText.AttributeValue)
 
+            ' The user opens the Question node, whose panel holds the colour button.
+            frmEditor.tvwInputTree.SelectedNode = frmEditor.tvwInputTree.Nodes(0).Nodes.Cast(Of TreeNode)().Single(Function(n) n.Text = "Question")
+            Application.DoEvents()
             Dim objColour As Attribute = AttributeOf(frmEditor, "Background Color")
             Using New DialogAnswerer(DialogResult.OK, Sub(f) Attribute.mdlgColorDialog.Color = Drawing.Color.FromArgb(255, 0, 0))
                 objColour.mcmdButton.PerformClick()
@@ -57,9 +60,10 @@ Public Class EditorTests
             frmEditor.Redo()
             Assert.Equal("#FF0000", objColour.AttributeValue.ToUpper())
 
-            Assert.True(frmEditor.InteractionInterfaceObject.Save())
+            ' Closed, the editor asks whether to save the changes: yes.
+            CloseEditor(frmEditor, DialogResult.Yes)
         Finally
-            frmEditor.Close()
+            If Not frmEditor.IsDisposed Then CloseEditor(frmEditor)
         End Try
         ' The saved file is encrypted; reopened, it shows the changes.
         Assert.DoesNotContain("Which planet has rings?", File.ReadAllText(strFile))
@@ -68,7 +72,7 @@ Public Class EditorTests
             Assert.Equal("Which planet has rings?", AttributeOf(frmReopened, "Question Text").mtxtTextBox.Text)
             Assert.Equal("#FF0000", AttributeOf(frmReopened, "Background Color").AttributeValue.ToUpper())
         Finally
-            frmReopened.Close()
+            CloseEditor(frmReopened)
         End Try
     End Sub
 
@@ -134,7 +138,7 @@ Public Class EditorTests
             frmEditor.Undo()
             Assert.Equal(Drawing.Color.Red.ToArgb(), CType(picImage.Image, Drawing.Bitmap).GetPixel(0, 0).ToArgb())
         Finally
-            frmEditor.Close()
+            CloseEditor(frmEditor)
         End Try
     End Sub
 
