@@ -31,17 +31,17 @@ Partial Public Class Interaction
                 ' The name, type, source, value, help and mandatory attributes are required. If
                 ' any is missing, the exception loses the whole list.
                 pobjAttribute.AttributeName = pobjNode.Attributes("name").Value
-                pobjAttribute.AttributeType = pobjNode.Attributes.Item("type").Value
-                pobjAttribute.AttributeSource = pobjNode.Attributes.Item("source").Value
-                pobjAttribute.AttributeValue = pobjNode.Attributes.Item("value").Value
+                pobjAttribute.AttributeType = pobjNode.Attributes("type").Value
+                pobjAttribute.AttributeSource = pobjNode.Attributes("source").Value
+                pobjAttribute.AttributeValue = pobjNode.Attributes("value").Value
 
-                If Not IsNothing(pobjNode.Attributes.Item("defaultvalue")) Then
-                    pobjAttribute.AttributeDefaultValue = pobjNode.Attributes.Item("defaultvalue").Value
+                If Not IsNothing(pobjNode.Attributes("defaultvalue")) Then
+                    pobjAttribute.AttributeDefaultValue = pobjNode.Attributes("defaultvalue").Value
                 Else
                     pobjAttribute.AttributeDefaultValue = ""
                 End If
-                pobjAttribute.AttributeHelp = pobjNode.Attributes.Item("help").Value
-                pobjAttribute.AttributeMandatory = pobjNode.Attributes.Item("mandatory").Value
+                pobjAttribute.AttributeHelp = pobjNode.Attributes("help").Value
+                pobjAttribute.AttributeMandatory = pobjNode.Attributes("mandatory").Value
                 pobjAttribute.InteractionXMLPath = Left(mstrXmldestination, InStrRev(mstrXmldestination, "\") + 1)
                 ' For these types the element's inner text replaces the value attribute. The
                 ' comparison ignores case.
@@ -52,12 +52,12 @@ Partial Public Class Interaction
                     pobjAttribute.AttributeValue = pobjNode.InnerText
                 End If
                 '' if condition for the collection type.
-                If Not IsNothing(pobjNode.Attributes.Item("relation")) Then
+                If Not IsNothing(pobjNode.Attributes("relation")) Then
                     'for the collection type 
 
                     If Not pintCollectionCounter = Nothing Then
                         Dim pstrRelation As String
-                        pstrRelation = pobjNode.Attributes.Item("relation").Value
+                        pstrRelation = pobjNode.Attributes("relation").Value
                         Dim pstrArray As String()
                         pstrArray = pstrRelation.Split(",")
                         If IsVarArrayFilled(pstrArray) Then
@@ -74,73 +74,73 @@ Partial Public Class Interaction
                             Next
                             pobjAttribute.AttributeRelation = Left(pobjAttribute.AttributeRelation, pobjAttribute.AttributeRelation.Length - 1)
                         Else
-                            pobjAttribute.AttributeRelation = pobjNode.Attributes.Item("relation").Value + CStr(pintCollectionCounter)
+                            pobjAttribute.AttributeRelation = pobjNode.Attributes("relation").Value + CStr(pintCollectionCounter)
                         End If
                     Else
-                        pobjAttribute.AttributeRelation = pobjNode.Attributes.Item("relation").Value
+                        pobjAttribute.AttributeRelation = pobjNode.Attributes("relation").Value
                     End If
                 Else
                     'if the parameter is not the collection type
 
                     pobjAttribute.AttributeRelation = ""
                 End If
-                If Not IsNothing(pobjNode.Attributes.Item("relationindex")) Then
-                    pobjAttribute.AttributeRelationIndex = pobjNode.Attributes.Item("relationindex").Value
+                If Not IsNothing(pobjNode.Attributes("relationindex")) Then
+                    pobjAttribute.AttributeRelationIndex = pobjNode.Attributes("relationindex").Value
                 Else
                     pobjAttribute.AttributeRelationIndex = "0"
                 End If
                 ''dependenton
-                If Not IsNothing(pobjNode.Attributes.Item("dependenton")) Then
+                If Not IsNothing(pobjNode.Attributes("dependenton")) Then
                     If Not pintCollectionCounter = Nothing Then
                         Dim pstrText As String
-                        pstrText = pobjNode.Attributes.Item("dependenton").Value
+                        pstrText = pobjNode.Attributes("dependenton").Value
                         ' Every entry gets the counter, including empty ones, e.g. "x,y" with
                         ' counter 2 gives "x2,y2" and "x," gives "x2,2".
                         pstrText = Replace(pstrText, ",", CStr(pintCollectionCounter) & ",")
                         pstrText = pstrText & CStr(pintCollectionCounter)
                         pobjAttribute.AttributeDependentOn = pstrText
                     Else
-                        pobjAttribute.AttributeDependentOn = pobjNode.Attributes.Item("dependenton").Value
+                        pobjAttribute.AttributeDependentOn = pobjNode.Attributes("dependenton").Value
                     End If
                 Else
                     pobjAttribute.AttributeDependentOn = ""
                 End If
 
-                If Not IsNothing(pobjNode.Attributes.Item("countrelation")) Then
+                If Not IsNothing(pobjNode.Attributes("countrelation")) Then
                     If Not pintCollectionCounter = Nothing Then
                         ' The counter is appended once to the whole value, without splitting, so
                         ' "n,m" with counter 2 gives "n,m2".
-                        pobjAttribute.AttributeCountRelation = pobjNode.Attributes.Item("countrelation").Value & CStr(pintCollectionCounter)
+                        pobjAttribute.AttributeCountRelation = pobjNode.Attributes("countrelation").Value & CStr(pintCollectionCounter)
                     Else
-                        pobjAttribute.AttributeCountRelation = pobjNode.Attributes.Item("countrelation").Value
+                        pobjAttribute.AttributeCountRelation = pobjNode.Attributes("countrelation").Value
                     End If
                 Else
                     'if the parameter is not the collection type
                     pobjAttribute.AttributeCountRelation = ""
                 End If
-                If Not IsNothing(pobjNode.Attributes.Item("countrelationindex")) Then
-                    pobjAttribute.AttributeCountRelationIndex = pobjNode.Attributes.Item("countrelationindex").Value
+                If Not IsNothing(pobjNode.Attributes("countrelationindex")) Then
+                    pobjAttribute.AttributeCountRelationIndex = pobjNode.Attributes("countrelationindex").Value
                 Else
                     pobjAttribute.AttributeCountRelationIndex = "0"
                 End If
-                If Not IsNothing(pobjNode.Attributes.Item("countdependenton")) Then
+                If Not IsNothing(pobjNode.Attributes("countdependenton")) Then
                     If Not pintCollectionCounter = Nothing Then
-                        pobjAttribute.AttributeCountDependentOn = pobjNode.Attributes.Item("countdependenton").Value & CStr(pintCollectionCounter)
+                        pobjAttribute.AttributeCountDependentOn = pobjNode.Attributes("countdependenton").Value & CStr(pintCollectionCounter)
                     Else
-                        pobjAttribute.AttributeCountDependentOn = pobjNode.Attributes.Item("countdependenton").Value
+                        pobjAttribute.AttributeCountDependentOn = pobjNode.Attributes("countdependenton").Value
                     End If
                 Else
                     'if the parameter is not the collection type
                     pobjAttribute.AttributeCountDependentOn = ""
                 End If
 
-                If Not IsNothing(pobjNode.Attributes.Item("referenceid")) Then
-                    pobjAttribute.ReferenceID = pobjNode.Attributes.Item("referenceid").Value
+                If Not IsNothing(pobjNode.Attributes("referenceid")) Then
+                    pobjAttribute.ReferenceID = pobjNode.Attributes("referenceid").Value
                 Else
                     pobjAttribute.ReferenceID = ""
                 End If
-                If Not IsNothing(pobjNode.Attributes.Item("iscompliantparameter")) Then
-                    pobjAttribute.IsCompliantParameter = pobjNode.Attributes.Item("iscompliantparameter").Value
+                If Not IsNothing(pobjNode.Attributes("iscompliantparameter")) Then
+                    pobjAttribute.IsCompliantParameter = pobjNode.Attributes("iscompliantparameter").Value
                 Else
                     pobjAttribute.IsCompliantParameter = False
                 End If
@@ -214,32 +214,32 @@ Partial Public Class Interaction
                     pobjAttribute.Pparent = pParameter
                 End If
 
-                If pobjNode.Attributes.Item("choices") Is Nothing Then
+                If pobjNode.Attributes("choices") Is Nothing Then
                     'do nothing
                 Else
-                    pobjAttribute.AttributeChoices = pobjNode.Attributes.Item("choices").Value
+                    pobjAttribute.AttributeChoices = pobjNode.Attributes("choices").Value
                 End If
-                If pobjNode.Attributes.Item("max") Is Nothing Then
+                If pobjNode.Attributes("max") Is Nothing Then
                     pobjAttribute.PMax = 0
                 Else
                     ' CInt throws on a non-numeric max or min, which loses the whole list.
-                    pobjAttribute.PMax = CInt(pobjNode.Attributes.Item("max").Value)
+                    pobjAttribute.PMax = CInt(pobjNode.Attributes("max").Value)
                 End If
-                If pobjNode.Attributes.Item("min") Is Nothing Then
+                If pobjNode.Attributes("min") Is Nothing Then
                     pobjAttribute.PMin = 0
                 Else
-                    pobjAttribute.PMin = CInt(pobjNode.Attributes.Item("min").Value)
+                    pobjAttribute.PMin = CInt(pobjNode.Attributes("min").Value)
                 End If
 
                 'code added for assigning the display text if the display text is selected for the parameter type string.
-                If Not pobjNode.Attributes.Item("displaytext") Is Nothing Then
-                    pobjAttribute.AttributeDisplayText = pobjNode.Attributes.Item("displaytext").Value
+                If Not pobjNode.Attributes("displaytext") Is Nothing Then
+                    pobjAttribute.AttributeDisplayText = pobjNode.Attributes("displaytext").Value
                 Else
                     pobjAttribute.AttributeDisplayText = ""
                 End If
                 'if attribute key is there
-                If Not pobjNode.Attributes.Item("key") Is Nothing Then
-                    pobjAttribute.AttributeKey = pobjNode.Attributes.Item("key").Value
+                If Not pobjNode.Attributes("key") Is Nothing Then
+                    pobjAttribute.AttributeKey = pobjNode.Attributes("key").Value
                 End If
                 'end of code added for atribute key 
                 pobjAttributeList(pintAttributecounter) = pobjAttribute
