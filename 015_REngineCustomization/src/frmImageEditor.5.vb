@@ -391,10 +391,10 @@ Partial Public Class frmImageEditor
             'Set the crop form.
             gObjScaleObject.TargetObject = Me
             'Get the original image.
-            gObjScaleObject.OriginalImage = CType(CroppedImagePicBox.Image.Clone, Image)
+            gObjScaleObject.OriginalImage = CType(cropPictureBox.Image.Clone, Image)
             'Get the original image height and width.
-            gObjScaleObject.OriginalImageWidth = CroppedImagePicBox.Image.Width
-            gObjScaleObject.OriginalImageHeight = CroppedImagePicBox.Image.Height
+            gObjScaleObject.OriginalImageWidth = cropPictureBox.Image.Width
+            gObjScaleObject.OriginalImageHeight = cropPictureBox.Image.Height
             'Initialize image bitmap.
             Dim bmpImage As New Bitmap(CroppedImagePicBox.Image)
             ' An empty or zero selection size fails here because CInt or the Bitmap constructor

@@ -112,9 +112,12 @@ Public Module EditorData
         If frmHost IsNot Nothing Then frmHost.Close()
     End Sub
 
-    ''' <summary>The editor control of an attribute, found by the attribute's name.</summary>
+    ''' <summary>An attribute of the interaction's parameters, found by its name.</summary>
     Public Function AttributeOf(ByVal frmEditor As frmInteractionEditor, ByVal pstrName As String) As Attribute
-        Dim objInteraction As Object = frmEditor.InteractionInterfaceObject.InteractionObject
+        Return AttributeOf(CType(frmEditor.InteractionInterfaceObject.InteractionObject, Interaction), pstrName)
+    End Function
+
+    Public Function AttributeOf(ByVal objInteraction As Interaction, ByVal pstrName As String) As Attribute
         Dim arrParameters As InputParameter() = objInteraction.GetType().GetMethod("GetInputParameterList", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(objInteraction, Nothing)
         Return arrParameters.SelectMany(Function(p) p.GetAttributeList()).Single(Function(a) a.AttributeName = pstrName)
     End Function
@@ -128,8 +131,8 @@ Public Module EditorData
         Next
     End Function
 
-    ''' <summary>Raises a control's focus event as the user's moving into or out of it does.</summary>
-    Public Sub Raise(ByVal objControl As Control, ByVal pstrEvent As String)
-        GetType(Control).GetMethod("On" & pstrEvent, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(objControl, New Object() {EventArgs.Empty})
+    ''' <summary>Raises a control's event (Enter, Leave, Click, MouseDown...) as the user's action does.</summary>
+    Public Sub Raise(ByVal objControl As Control, ByVal pstrEvent As String, Optional ByVal objArgs As EventArgs = Nothing)
+        GetType(Control).GetMethod("On" & pstrEvent, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(objControl, New Object() {If(objArgs, EventArgs.Empty)})
     End Sub
 End Module

@@ -114,29 +114,93 @@ Public Class EditorTests
     End Sub
 
     <Fact>
-    Public Sub ImageEditorFlipsAndUndoRestoresTheImage()
+    Public Sub ImageEditorRotatesFlipsScalesCropsAndUndoRestores()
         Start()
-        Dim strImage As String = Path.Combine(WorkFolder, "two.png")
-        Using objBitmap As New Drawing.Bitmap(2, 1)
-            objBitmap.SetPixel(0, 0, Drawing.Color.Red)
-            objBitmap.SetPixel(1, 0, Drawing.Color.Blue)
-            objBitmap.Save(strImage, Drawing.Imaging.ImageFormat.Png)
+        ' Four by two pixels: the left half red, the right half blue.
+        Using objBitmap As New Drawing.Bitmap(4, 2)
+            For x As Integer = 0 To 3
+                For y As Integer = 0 To 1
+                    objBitmap.SetPixel(x, y, If(x < 2, Drawing.Color.Red, Drawing.Color.Blue))
+                Next
+            Next
+            objBitmap.Save(Path.Combine(WorkFolder, "four.png"), Drawing.Imaging.ImageFormat.Png)
         End Using
         Utils.mgstrPicturePath = WorkFolder & "/"
         ' The editor's undo stacks, which Customize makes before the image editor can open.
         Utils.UndoStack = New Stack()
         Utils.RedoStack = New Stack()
-        Dim frmEditor As New frmImageEditor With {.FileName = "two.png"}
+        Dim frmEditor As New frmImageEditor With {.FileName = "four.png"}
         frmEditor.Show()
         Application.DoEvents()
         Try
-            Dim picImage As PictureBox = frmEditor.Controls.Find("cropPictureBox", True).Cast(Of PictureBox)().Single()
-            Dim btnFlip As Control = frmEditor.Controls.Find("btnFlipHorizontal", True).Single()
-            Assert.Equal(Drawing.Color.Red.ToArgb(), CType(picImage.Image, Drawing.Bitmap).GetPixel(0, 0).ToArgb())
-            CType(btnFlip, Object).PerformClick()
-            Assert.Equal(Drawing.Color.Blue.ToArgb(), CType(picImage.Image, Drawing.Bitmap).GetPixel(0, 0).ToArgb())
+            Dim picImage As PictureBox = CType(frmEditor.Controls.Find("cropPictureBox", True).Single(), PictureBox)
+            Dim Click As Action(Of String) = Sub(n) Raise(frmEditor.Controls.Find(n, True).Single(), "Click")
+            Dim Pixel As Func(Of Integer) = Function() CType(picImage.Image, Drawing.Bitmap).GetPixel(0, 0).ToArgb()
+            Assert.Equal(Drawing.Color.Red.ToArgb(), Pixel())
+
+            Click("btnFlipHorizontal")
+            Assert.Equal(Drawing.Color.Blue.ToArgb(), Pixel())
             frmEditor.Undo()
-            Assert.Equal(Drawing.Color.Red.ToArgb(), CType(picImage.Image, Drawing.Bitmap).GetPixel(0, 0).ToArgb())
+            Assert.Equal(Drawing.Color.Red.ToArgb(), Pixel())
+
+            Click("btnRotateClockwise")
+            Assert.Equal(New Drawing.Size(2, 4), picImage.Image.Size)
+            frmEditor.Undo()
+            Assert.Equal(New Drawing.Size(4, 2), picImage.Image.Size)
+
+            frmEditor.Controls.Find("txtWidth", True).Single().Text = "8"
+            frmEditor.Controls.Find("txtHeight", True).Single().Text = "4"
+            Click("btnScale")
+            Assert.Equal(New Drawing.Size(8, 4), picImage.Image.Size)
+            frmEditor.Undo()
+            Assert.Equal(New Drawing.Size(4, 2), picImage.Image.Size)
+
+            ' Crop: the user drags a two by one selection from the corner, then applies it.
+            Click("btnCropImage")
+            Raise(picImage, "MouseDown", New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+            Raise(picImage, "MouseMove", New MouseEventArgs(MouseButtons.Left, 0, 2, 1, 0))
+            Click("btnCropScale")
+            Assert.Equal(New Drawing.Size(2, 1), picImage.Image.Size)
+            frmEditor.Undo()
+            Assert.Equal(New Drawing.Size(4, 2), picImage.Image.Size)
+        Finally
+            CloseEditor(frmEditor)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ExportToXMLWritesTheValuesAndImportAppliesThem()
+        Dim strFile As String = WorkingCopy("QuizQuestion.xml")
+        Dim objInteraction As Interaction = Load(strFile)
+        Dim strExport As String = WorkFolder & "\" & Guid.NewGuid().ToString("N") & ".xml"
+        Assert.True(objInteraction.ExportXMLMain(strExport))
+        Dim strText As String = File.ReadAllText(strExport)
+        Assert.Contains("Which planet is known as the red planet?", strText)
+
+        ' The user edits the exported file and imports it: as the interaction manager does, the
+        ' working copy in the temp folder takes the file's values and the interaction is read again.
+        File.WriteAllText(strExport, strText.Replace("Which planet is known as the red planet?", "Which planet has rings?"))
+        Directory.CreateDirectory(Utils.mstrTempFolderPath)
+        File.Copy(strFile, Utils.mstrTempFolderPath & "\trial.dll", True)
+        Assert.True(objInteraction.UpdateDatFile(strExport, WorkFolder))
+        Assert.True(objInteraction.PopulateFromIDXML(True, Utils.mstrTempFolderPath & "\trial.dll"))
+        Assert.Equal("Which planet has rings?", AttributeOf(objInteraction, "Question Text").AttributeValue)
+    End Sub
+
+    <Fact>
+    Public Sub EmptiedNumberIsRefusedAndSetToItsMinimum()
+        Dim frmEditor As frmInteractionEditor = OpenEditor(WorkingCopy("QuizQuestion.xml"))
+        Try
+            Dim objPoints As Attribute = AttributeOf(frmEditor, "Points")
+            Raise(objPoints.mtxtTextBox, "Enter")
+            objPoints.mtxtTextBox.Text = ""
+            Using objAnswerer As New DialogAnswerer(DialogResult.OK)
+                Raise(objPoints.mtxtTextBox, "Leave")
+                ' The user is told to enter a value.
+                Assert.Single(objAnswerer.Seen)
+            End Using
+            Assert.Equal("1", objPoints.AttributeValue)
+            Assert.Equal("1", objPoints.mtxtTextBox.Text)
         Finally
             CloseEditor(frmEditor)
         End Try
