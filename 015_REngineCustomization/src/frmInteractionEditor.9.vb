@@ -150,8 +150,7 @@ Partial Public Class frmInteractionEditor
                     e.Graphics.DrawString(e.Node.Text, tvwInputTree.Font, Brushes.Black, e.Bounds.Left + 2, e.Bounds.Top + 5)
                 End If
 
-                ' Set only when it differs: Mono repaints the node on every set, and a set here
-                ' would paint again without end.
+                ' Setting a node's colour repaints the tree, so it is set only when it differs.
                 If e.Node.ForeColor <> Color.Black Then e.Node.ForeColor = Color.Black
 
             End If

@@ -32,8 +32,8 @@ Public Module EditorData
         Directory.CreateDirectory(WorkFolder)
 
         Dim objINI As New REnginePathManager.REnginePathManager.INIFile
-        objINI.ApplicationName = "EditorTests"
-        objINI.ApplicationInstallPath = RunFolder
+        objINI.ApplicationName = "Raptivity"
+        objINI.ApplicationInstallPath = RunFolder & "\"
         objINI.EssentialPackName = "Essential Pack"
         objINI.RegistryKey = "SOFTWARE\EditorTests"
         Using objKey As RegistryKey = Registry.LocalMachine.CreateSubKey(objINI.RegistryKey)
@@ -45,7 +45,8 @@ Public Module EditorData
         Utils.LicenseObject = objLicense
         Interaction.LicenseObject = objLicense
         Utils.AllUsersApplicationDataPath = Path.Combine(strTemp, "AllUsers")
-        Utils.mgstrActivityBuilderPath = RunFolder & "\"
+        ' As the interaction manager sets it: the essential pack's folder.
+        Utils.mgstrActivityBuilderPath = RunFolder & "\IM_Packs\Essential Pack\"
         Utils.INIManager = objINI
         ' The program's toolbar hands the editor its undo and redo buttons.
         Utils.UndoToolstripButton = New ToolStripButton()
@@ -102,13 +103,23 @@ Public Module EditorData
         Return frmEditor
     End Function
 
-    ''' <summary>The editor control of an attribute, found by the attribute's name.</summary>
-    Public Function AttributeOf(ByVal frmEditor As Form, ByVal pstrName As String) As Attribute
-        For Each objControl As Control In AllControls(frmEditor)
-            Dim objAttribute As Attribute = TryCast(objControl.Tag, Attribute)
-            If objAttribute IsNot Nothing AndAlso objAttribute.AttributeName = pstrName Then Return objAttribute
-        Next
-        Return Nothing
+    ''' <summary>Closes the editor, answering its question about unsaved changes.</summary>
+    Public Sub CloseEditor(ByVal frmEditor As Form, Optional ByVal penmAnswer As DialogResult = DialogResult.No)
+        Dim frmHost As Form = frmEditor.ParentForm
+        Using New DialogAnswerer(penmAnswer)
+            frmEditor.Close()
+        End Using
+        If frmHost IsNot Nothing Then frmHost.Close()
+    End Sub
+
+    ''' <summary>An attribute of the interaction's parameters, found by its name.</summary>
+    Public Function AttributeOf(ByVal frmEditor As frmInteractionEditor, ByVal pstrName As String) As Attribute
+        Return AttributeOf(CType(frmEditor.InteractionInterfaceObject.InteractionObject, Interaction), pstrName)
+    End Function
+
+    Public Function AttributeOf(ByVal objInteraction As Interaction, ByVal pstrName As String) As Attribute
+        Dim arrParameters As InputParameter() = objInteraction.GetType().GetMethod("GetInputParameterList", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(objInteraction, Nothing)
+        Return arrParameters.SelectMany(Function(p) p.GetAttributeList()).Single(Function(a) a.AttributeName = pstrName)
     End Function
 
     Public Iterator Function AllControls(ByVal objParent As Control) As IEnumerable(Of Control)
@@ -120,8 +131,8 @@ Public Module EditorData
         Next
     End Function
 
-    ''' <summary>Raises a control's focus event as the user's moving into or out of it does.</summary>
-    Public Sub Raise(ByVal objControl As Control, ByVal pstrEvent As String)
-        GetType(Control).GetMethod("On" & pstrEvent, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(objControl, New Object() {EventArgs.Empty})
+    ''' <summary>Raises a control's event (Enter, Leave, Click, MouseDown...) as the user's action does.</summary>
+    Public Sub Raise(ByVal objControl As Control, ByVal pstrEvent As String, Optional ByVal objArgs As EventArgs = Nothing)
+        GetType(Control).GetMethod("On" & pstrEvent, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(objControl, New Object() {If(objArgs, EventArgs.Empty)})
     End Sub
 End Module
