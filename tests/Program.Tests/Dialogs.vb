@@ -11,7 +11,8 @@ Friend Class Dialogs
     Public ReadOnly Messages As New List(Of String)
     Private ReadOnly _answers As New Queue(Of String)
     Private ReadOnly _step As Func(Of Form, Boolean)
-    Private _default As String = "OK"
+    ''' <summary>The button pressed when no answer is left in the queue.</summary>
+    Public DefaultAnswer As String = "OK"
     Private WithEvents _timer As New Windows.Forms.Timer With {.Interval = 200}
 
     ''' <param name="pstrAnswers">The buttons to press on the message boxes, in turn ("Yes,No"); OK when none
@@ -20,7 +21,7 @@ Friend Class Dialogs
     Public Sub New(ByVal pstrAnswers As String, Optional ByVal pfnStep As Func(Of Form, Boolean) = Nothing)
         For Each strAnswer As String In pstrAnswers.Split(","c)
             If strAnswer.EndsWith("*") Then
-                _default = strAnswer.TrimEnd("*"c)
+                DefaultAnswer = strAnswer.TrimEnd("*"c)
             ElseIf strAnswer <> "" Then
                 _answers.Enqueue(strAnswer)
             End If
@@ -35,7 +36,7 @@ Friend Class Dialogs
             If objForm.GetType().Name = "MessageBoxForm" Then
                 objForm.Tag = "done"
                 Messages.Add(CStr(objForm.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(objForm)))
-                Dim strAnswer As String = If(_answers.Count > 0, _answers.Dequeue(), _default)
+                Dim strAnswer As String = If(_answers.Count > 0, _answers.Dequeue(), DefaultAnswer)
                 Dim objButton As Button = Nothing
                 For Each strText As String In {strAnswer, "OK", "Cancel"}
                     objButton = objForm.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Text = strText)

@@ -98,4 +98,15 @@ Public Class ProgramTests
         Assert.Equal({"Please select an interactivity file: .ini"}, lstLines.Where(Function(l) l.Key = "refusal").Select(Function(l) l.Value).ToArray())
         Assert.Equal("(none)", RunFolder.Value(lstLines, "afterRefusals"))
     End Sub
+
+    <Fact>
+    Public Sub Job5CloseAsksAndDiscardsAnUntitledOneAndDeleteRemovesTheFiles()
+        Dim lstLines = RunFolder.Run("CloseAndDelete")
+        Assert.Equal("Do you want to save the Untitled1 interactivity? If you choose No, it will be discarded.", RunFolder.Value(lstLines, "closeMessage"))
+        Assert.Equal("(none)", RunFolder.Value(lstLines, "closedUntitled"))
+        Assert.Equal("False", RunFolder.Value(lstLines, "untitledKept"))
+        Assert.Equal("True", RunFolder.Value(lstLines, "saved"))
+        Assert.Equal("Do you want to delete this interactivity? Its files will be removed.", RunFolder.Value(lstLines, "deleteMessage"))
+        Assert.Equal("True", RunFolder.Value(lstLines, "deleted"))
+    End Sub
 End Class

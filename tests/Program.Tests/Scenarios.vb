@@ -19,6 +19,7 @@ Public Module Scenarios
                 Case "NewFromFrequentlyUsed" : NewFromFrequentlyUsed()
                 Case "SaveAndSaveAs" : SaveAndSaveAs()
                 Case "OpenSaved" : OpenSaved()
+                Case "CloseAndDelete" : CloseAndDelete()
             End Select
             Return 0
         Catch ex As Exception
@@ -284,6 +285,41 @@ Public Module Scenarios
             Report("afterRefusals", EditorTitle())
             For Each strMessage As String In objDialogs.Messages.Take(intBefore)
                 Report("message", strMessage)
+            Next
+        End Using
+    End Sub
+
+    ''' <summary>Job 5: Close of an untitled one (its changes not saved), Delete of a saved one.</summary>
+    Private Sub CloseAndDelete()
+        ClearWorkFolder()
+        Using objDialogs As Dialogs = NewQuiz("No*", FileDialog(Path.Combine(WorkFolder, "Quiz1")))
+            Dim strUntitled As String = GlobalVars.InteractivityInst.InteractivityFolderPath
+            GlobalVars.EverestMainInst.mnuClose.PerformClick()
+            Pump(500)
+            Report("closedUntitled", EditorTitle())
+            Report("untitledKept", Directory.Exists(strUntitled))
+            For Each strMessage As String In objDialogs.Messages
+                Report("closeMessage", strMessage)
+            Next
+            objDialogs.Messages.Clear()
+            objDialogs.DefaultAnswer = "Yes"
+            GlobalVars.EverestMainInst.mnuFromMediaExplorer.PerformClick()
+            Pump(500)
+            GlobalVars.EverestMainInst.mnuSave.PerformClick()
+            Pump(500)
+            Report("saved", Directory.Exists(Path.Combine(WorkFolder, "Quiz1", "Activities")))
+            ' Delete is offered for an opened interactivity (Save As of an untitled one leaves it off).
+            GlobalVars.EverestMainInst.mnuClose.PerformClick()
+            Pump(500)
+            GlobalVars.EverestMainInst.mnuRecentFile.DropDownItems(0).PerformClick()
+            Pump(500)
+            objDialogs.Messages.Clear()
+            GlobalVars.EverestMainInst.mnuDelete.PerformClick()
+            Pump(500)
+            Report("deleted", Not Directory.Exists(Path.Combine(WorkFolder, "Quiz1")))
+            Report("afterDelete", EditorTitle())
+            For Each strMessage As String In objDialogs.Messages
+                Report("deleteMessage", strMessage)
             Next
         End Using
     End Sub
