@@ -1469,49 +1469,7 @@ Partial Public Class ApplicationController
             ' After a first load _SelectedInteractivity is the folder, so the name shown here
             ' comes from the folder path.
             REngineCustomization.Utils.InteractivityName = GetName(ParseFileName(_SelectedInteractivity))
-            ' The customization form is embedded only when the panel is empty, or when its
-            ' single child is the previous frmInteractionEditor, which is closed and removed
-            ' first. Any other panel content leaves the form unembedded.
-            If (GlobalVars.EverestMainInst.pnlDCContainer.Controls.Count = 0) Then
-                If (GlobalVars.InteractivityEditorViewInst.DetailedCustomization()) Then
-                    GlobalVars.EverestMainInst.pnlDCContainer.Visible = True
-                    ' A Form can be added to another control's Controls only with TopLevel set
-                    ' to False; Windows Forms refuses a top-level form as a child.
-                    REngineCustomization.Utils.gfrmInteractivityEditor.TopLevel = False
-                    REngineCustomization.Utils.gfrmInteractivityEditor.Left = 0
-                    REngineCustomization.Utils.gfrmInteractivityEditor.Top = 0
-                    GlobalVars.EverestMainInst.pnlDCContainer.Controls.Add(REngineCustomization.Utils.gfrmInteractivityEditor)
-                    REngineCustomization.Utils.IsHTML5Enabled = GlobalVars.InteractivityInst.IsHTML5Enabled
-                    REngineCustomization.Utils.gfrmInteractivityEditor.Show()
-                    GlobalVars.EverestMainInst.pnlUpdateScreen.Visible = False
-                    GlobalVars.EverestMainInst.pnlDCContainer.BringToFront()
-                    RaptivityToolstripMenu.InvisibleToolstripbuttons(True)
-
-                End If
-            ElseIf GlobalVars.EverestMainInst.pnlDCContainer.Controls.Count = 1 And GlobalVars.EverestMainInst.pnlDCContainer.Controls.Item(0).Name = "frmInteractionEditor" Then
-                REngineCustomization.Utils.gfrmInteractivityEditor.Close()
-                REngineCustomization.Utils.gfrmInteractivityEditor.Left = 0
-                REngineCustomization.Utils.gfrmInteractivityEditor.Top = 0
-                GlobalVars.EverestMainInst.pnlDCContainer.Controls.Remove(REngineCustomization.Utils.gfrmInteractivityEditor)
-                If (GlobalVars.InteractivityEditorViewInst.DetailedCustomization()) Then
-                    GlobalVars.EverestMainInst.pnlDCContainer.Visible = True
-                    REngineCustomization.Utils.gfrmInteractivityEditor.TopLevel = False
-                    GlobalVars.EverestMainInst.pnlDCContainer.Controls.Add(REngineCustomization.Utils.gfrmInteractivityEditor)
-                    REngineCustomization.Utils.IsHTML5Enabled = GlobalVars.InteractivityInst.IsHTML5Enabled
-                    REngineCustomization.Utils.gfrmInteractivityEditor.Show()
-                    GlobalVars.EverestMainInst.pnlUpdateScreen.Visible = False
-                    GlobalVars.EverestMainInst.pnlDCContainer.BringToFront()
-                    RaptivityToolstripMenu.InvisibleToolstripbuttons(True)
-
-                End If
-            End If
-            ' Clicking picClose on the customization form runs InteractionEditorClose. A form
-            ' without a picClose control yields Nothing, and AddHandler then throws into the
-            ' general handler.
-            Dim myPictureBox As PictureBox = CType(REngineCustomization.Utils.gfrmInteractivityEditor.Controls.Item("picClose"), PictureBox)
-
-
-            AddHandler myPictureBox.Click, AddressOf InteractionEditorClose
+            ShowCustomizationEditor()
 
             Cursor.Current = Cursors.Arrow
             Exit Sub
@@ -1522,6 +1480,57 @@ Partial Public Class ApplicationController
         Finally
             Cursor.Current = Cursors.Arrow
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Shows the detailed editor of the open interactivity in the main window (pnlDCContainer), as a
+    ''' load does, and as Detailed Customization of the menu and toolbar does again. Errors go to
+    ''' the caller (a load reports a missing Flash player).
+    ''' </summary>
+    Public Sub ShowCustomizationEditor()
+        ' The customization form is embedded only when the panel is empty, or when its
+        ' single child is the previous frmInteractionEditor, which is closed and removed
+        ' first. Any other panel content leaves the form unembedded.
+        If (GlobalVars.EverestMainInst.pnlDCContainer.Controls.Count = 0) Then
+            If (GlobalVars.InteractivityEditorViewInst.DetailedCustomization()) Then
+                GlobalVars.EverestMainInst.pnlDCContainer.Visible = True
+                ' A Form can be added to another control's Controls only with TopLevel set
+                ' to False; Windows Forms refuses a top-level form as a child.
+                REngineCustomization.Utils.gfrmInteractivityEditor.TopLevel = False
+                REngineCustomization.Utils.gfrmInteractivityEditor.Left = 0
+                REngineCustomization.Utils.gfrmInteractivityEditor.Top = 0
+                GlobalVars.EverestMainInst.pnlDCContainer.Controls.Add(REngineCustomization.Utils.gfrmInteractivityEditor)
+                REngineCustomization.Utils.IsHTML5Enabled = GlobalVars.InteractivityInst.IsHTML5Enabled
+                REngineCustomization.Utils.gfrmInteractivityEditor.Show()
+                GlobalVars.EverestMainInst.pnlUpdateScreen.Visible = False
+                GlobalVars.EverestMainInst.pnlDCContainer.BringToFront()
+                RaptivityToolstripMenu.InvisibleToolstripbuttons(True)
+
+            End If
+        ElseIf GlobalVars.EverestMainInst.pnlDCContainer.Controls.Count = 1 And GlobalVars.EverestMainInst.pnlDCContainer.Controls.Item(0).Name = "frmInteractionEditor" Then
+            REngineCustomization.Utils.gfrmInteractivityEditor.Close()
+            REngineCustomization.Utils.gfrmInteractivityEditor.Left = 0
+            REngineCustomization.Utils.gfrmInteractivityEditor.Top = 0
+            GlobalVars.EverestMainInst.pnlDCContainer.Controls.Remove(REngineCustomization.Utils.gfrmInteractivityEditor)
+            If (GlobalVars.InteractivityEditorViewInst.DetailedCustomization()) Then
+                GlobalVars.EverestMainInst.pnlDCContainer.Visible = True
+                REngineCustomization.Utils.gfrmInteractivityEditor.TopLevel = False
+                GlobalVars.EverestMainInst.pnlDCContainer.Controls.Add(REngineCustomization.Utils.gfrmInteractivityEditor)
+                REngineCustomization.Utils.IsHTML5Enabled = GlobalVars.InteractivityInst.IsHTML5Enabled
+                REngineCustomization.Utils.gfrmInteractivityEditor.Show()
+                GlobalVars.EverestMainInst.pnlUpdateScreen.Visible = False
+                GlobalVars.EverestMainInst.pnlDCContainer.BringToFront()
+                RaptivityToolstripMenu.InvisibleToolstripbuttons(True)
+
+            End If
+        End If
+        ' Clicking picClose on the customization form runs InteractionEditorClose. A form
+        ' without a picClose control yields Nothing, and AddHandler then throws into the
+        ' general handler.
+        Dim myPictureBox As PictureBox = CType(REngineCustomization.Utils.gfrmInteractivityEditor.Controls.Item("picClose"), PictureBox)
+
+
+        AddHandler myPictureBox.Click, AddressOf InteractionEditorClose
     End Sub
 
 

@@ -560,7 +560,8 @@ Public Class MenuToolbarView
     Public Function DetailedCustomization()
         Try
             BlankTemplate = False
-            ApplicationControllerInst.ExecuteCommand("DetailedCustomization")
+            ' The editor made anew takes the place of the one shown, as when an interactivity loads.
+            ApplicationControllerInst.ShowCustomizationEditor()
         Catch ex As Exception
             LogException(ex, "MenuToolbarView.DetailedCustomization")
         End Try

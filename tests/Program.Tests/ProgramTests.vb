@@ -109,4 +109,12 @@ Public Class ProgramTests
         Assert.Equal("Do you want to delete this interactivity? Its files will be removed.", RunFolder.Value(lstLines, "deleteMessage"))
         Assert.Equal("True", RunFolder.Value(lstLines, "deleted"))
     End Sub
+
+    <Fact>
+    Public Sub Job6ExpressOpensTheWizardAndDetailedTheEditor()
+        Dim lstLines = RunFolder.Run("Customization")
+        Assert.Equal("Express Customization - Quiz Question", RunFolder.Value(lstLines, "wizard"))
+        Assert.Equal("Quiz Question - Untitled1", RunFolder.Value(lstLines, "afterWizard"))
+        Assert.Equal("Quiz Question - Untitled1", RunFolder.Value(lstLines, "detailed"))
+    End Sub
 End Class

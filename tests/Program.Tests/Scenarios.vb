@@ -20,6 +20,7 @@ Public Module Scenarios
                 Case "SaveAndSaveAs" : SaveAndSaveAs()
                 Case "OpenSaved" : OpenSaved()
                 Case "CloseAndDelete" : CloseAndDelete()
+                Case "Customization" : Customization()
             End Select
             Return 0
         Catch ex As Exception
@@ -320,6 +321,30 @@ Public Module Scenarios
             Report("afterDelete", EditorTitle())
             For Each strMessage As String In objDialogs.Messages
                 Report("deleteMessage", strMessage)
+            Next
+        End Using
+    End Sub
+
+    ''' <summary>In the express wizard: its title, then Cancel.</summary>
+    Private Function CancelWizard(ByVal objForm As Form) As Boolean
+        If Not TypeOf objForm Is REngineCustomization.frmInteractionWizard Then Return False
+        Report("wizard", objForm.Text)
+        Find(Of Button)(objForm, "&Cancel").PerformClick()
+        Return True
+    End Function
+
+    ''' <summary>Job 6: Express customization (the wizard) and Detailed customization (the editor) of the open interactivity.</summary>
+    Private Sub Customization()
+        ClearWorkFolder()
+        Using objDialogs As Dialogs = NewQuiz("Yes*", AddressOf CancelWizard)
+            GlobalVars.EverestMainInst.mnuExpressCustomization.PerformClick()
+            Pump(500)
+            Report("afterWizard", EditorTitle())
+            GlobalVars.EverestMainInst.mnuDetailedCustomization.PerformClick()
+            Pump(500)
+            Report("detailed", EditorTitle())
+            For Each strMessage As String In objDialogs.Messages
+                Report("message", strMessage)
             Next
         End Using
     End Sub
