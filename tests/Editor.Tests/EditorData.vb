@@ -27,7 +27,9 @@ Public Module EditorData
         Dim strTemp As String = Path.Combine(Path.GetTempPath(), "editor-tests-" & Guid.NewGuid().ToString("N"))
         RunFolder = Path.Combine(strTemp, "run")
         Layout.Layout.LayOut(Path.Combine(strRepo, "data"), RunFolder)
-        File.Copy(Path.Combine(strBin, "REngineStringsManager.dll"), Path.Combine(RunFolder, "REngineStringsManager.dll"))
+        For Each strLibrary As String In {"REngineStringsManager.dll", "ExcelReaderWriter.dll"}
+            File.Copy(Path.Combine(strBin, strLibrary), Path.Combine(RunFolder, strLibrary))
+        Next
         WorkFolder = Path.Combine(strTemp, "work")
         Directory.CreateDirectory(WorkFolder)
 

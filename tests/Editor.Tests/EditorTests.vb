@@ -169,13 +169,22 @@ Public Class EditorTests
     End Sub
 
     <Fact>
-    Public Sub ExportToXMLWritesTheValuesAndImportAppliesThem()
+    Public Sub ExportToXMLAndXLSWritesTheValuesAndImportAppliesThem()
         Dim strFile As String = WorkingCopy("QuizQuestion.xml")
         Dim objInteraction As Interaction = Load(strFile)
         Dim strExport As String = WorkFolder & "\" & Guid.NewGuid().ToString("N") & ".xml"
         Assert.True(objInteraction.ExportXMLMain(strExport))
         Dim strText As String = File.ReadAllText(strExport)
         Assert.Contains("Which planet is known as the red planet?", strText)
+
+        ' The workbook, written from the exported XML by ExcelReaderWriter.dll in the install folder.
+        Assert.True(objInteraction.IsExcelInstalled())
+        Dim strWorkbook As String = Path.ChangeExtension(strExport, ".xls")
+        Assert.True(objInteraction.ExportXMLFileAsXLS(strExport, strWorkbook))
+        Using objStream As New FileStream(strWorkbook.Replace("\", "/"), FileMode.Open, FileAccess.Read)
+            Dim objRow = New NPOI.HSSF.UserModel.HSSFWorkbook(objStream).GetSheetAt(0).GetRow(1)
+            Assert.Equal({"Question Text", "Which planet is known as the red planet?"}, {objRow.GetCell(0).StringCellValue, objRow.GetCell(1).StringCellValue})
+        End Using
 
         ' The user edits the exported file and imports it: as the interaction manager does, the
         ' working copy in the temp folder takes the file's values and the interaction is read again.
