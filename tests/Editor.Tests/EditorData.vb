@@ -93,7 +93,7 @@ Public Module EditorData
         Assert.True(objInteraction.Customize())
         frmEditor = Utils.gfrmInteractivityEditor
         ' The program hosts the editor in its main window's container, beside the tooltip panel.
-        Dim frmHost As New Form With {.Width = 1024, .Height = 768}
+        Dim frmHost As New Form With {.Size = Screen.PrimaryScreen.Bounds.Size}
         Dim pnlContainer As New Panel With {.Name = "pnlDCContainer", .Dock = DockStyle.Fill}
         frmHost.Controls.Add(New Panel With {.Name = "pnlTooltip"})
         frmHost.Controls.Add(pnlContainer)
