@@ -278,7 +278,7 @@ Partial Public Class ApplicationController
                 ElseIf Directory.Exists(strFolderPath) Then
                     ' An interactivity that is open is not replaced
                     If Not GlobalVars.InteractivityManagerInst.OpenedInteractivitiesList Is Nothing AndAlso _
-                       GlobalVars.InteractivityInst.InteractivityFolderPath.Equals(strFolderPath.ToLower) Then
+                       String.Equals(GlobalVars.InteractivityInst.InteractivityFolderPath, strFolderPath, StringComparison.OrdinalIgnoreCase) Then
                         MsgBox(GetString("AllreadyOpen_Message"), MsgBoxStyle.Information, INIManager.ApplicationName)
                     ElseIf MsgBox(GetString("InteractivityReplace_Message"), MsgBoxStyle.Question + MsgBoxStyle.YesNo, INIManager.ApplicationName) = MsgBoxResult.Yes Then
                         DeleteReadOnlyFiles(strFolderPath)
@@ -2723,6 +2723,9 @@ Partial Public Class ApplicationController
 
             'Initialize all paths from INI and CDT files 
             InitialiseAllPaths(lObjLicense)
+            ' The editor's settings object, which CreateInteractivity and the editor's strings read
+            ' before any interaction is customized.
+            REngineCustomization.Utils.INIManager = lObjLicense.INIManager
             ' SetPathVariables reads lObjLicense.INIManager, so the licence object and
             ' InitialiseAllPaths must come first.
             SetPathVariables()

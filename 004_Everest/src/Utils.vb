@@ -401,6 +401,17 @@ Public NotInheritable Class Utils
         End Try
     End Function
 
+    ''' <summary>
+    ''' Image.FromFile, read through the file API: on Mono, MONO_IOMAP maps "\" and the letter case
+    ''' of a path there but not in GDI+, which then fails (OutOfMemoryException) on a Windows path.
+    ''' The image is a copy, so the file is not held open. A missing file throws as FromFile does.
+    ''' </summary>
+    Public Shared Function LoadImage(ByVal strPath As String) As Image
+        Using objStream As New MemoryStream(File.ReadAllBytes(strPath)), objImage As Image = Image.FromStream(objStream)
+            Return New Bitmap(objImage)
+        End Using
+    End Function
+
     Public Shared Function ParseFileName(ByRef sPath As String) As String
         Try
             Dim pos As Integer
@@ -439,8 +450,9 @@ Public NotInheritable Class Utils
 
     Public Shared Function GetName(ByVal sPath As String) As String
         Try
-            ' Cuts at the last dot anywhere in the string: "a.b.txt" gives "a.b". With no dot,
-            ' Substring gets -1, throws, and Nothing is returned.
+            ' Cuts at the last dot anywhere in the string: "a.b.txt" gives "a.b". A name with no
+            ' dot comes back whole: the callers also pass an interactivity's folder, "Untitled1".
+            If sPath.LastIndexOf(".") < 0 Then Return sPath
             Return sPath.Substring(0, sPath.LastIndexOf("."))
         Catch ex As Exception
             LogException(ex, CLASSNAME + ".GetName")
