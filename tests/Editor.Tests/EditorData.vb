@@ -27,7 +27,9 @@ Public Module EditorData
         Dim strTemp As String = Path.Combine(Path.GetTempPath(), "editor-tests-" & Guid.NewGuid().ToString("N"))
         RunFolder = Path.Combine(strTemp, "run")
         Layout.Layout.LayOut(Path.Combine(strRepo, "data"), RunFolder)
-        File.Copy(Path.Combine(strBin, "REngineStringsManager.dll"), Path.Combine(RunFolder, "REngineStringsManager.dll"))
+        For Each strLibrary As String In {"REngineStringsManager.dll", "ExcelReaderWriter.dll"}
+            File.Copy(Path.Combine(strBin, strLibrary), Path.Combine(RunFolder, strLibrary))
+        Next
         WorkFolder = Path.Combine(strTemp, "work")
         Directory.CreateDirectory(WorkFolder)
 
@@ -91,7 +93,7 @@ Public Module EditorData
         Assert.True(objInteraction.Customize())
         frmEditor = Utils.gfrmInteractivityEditor
         ' The program hosts the editor in its main window's container, beside the tooltip panel.
-        Dim frmHost As New Form With {.Width = 1024, .Height = 768}
+        Dim frmHost As New Form With {.Size = Screen.PrimaryScreen.Bounds.Size}
         Dim pnlContainer As New Panel With {.Name = "pnlDCContainer", .Dock = DockStyle.Fill}
         frmHost.Controls.Add(New Panel With {.Name = "pnlTooltip"})
         frmHost.Controls.Add(pnlContainer)
