@@ -117,4 +117,14 @@ Public Class ProgramTests
         Assert.Equal("Quiz Question - Untitled1", RunFolder.Value(lstLines, "afterWizard"))
         Assert.Equal("Quiz Question - Untitled1", RunFolder.Value(lstLines, "detailed"))
     End Sub
+
+    <Fact>
+    Public Sub Job7PreviewWritesThePageAndShowsIt()
+        Dim lstLines = RunFolder.Run("Preview")
+        Assert.Equal("Untitled1.html", RunFolder.Value(lstLines, "page"))
+        Assert.Equal("True", RunFolder.Value(lstLines, "pageWritten"))
+        Assert.StartsWith("True ", RunFolder.Value(lstLines, "previewShown"))
+        Assert.EndsWith("Untitled1.html", RunFolder.Value(lstLines, "previewShown"))
+        Assert.Equal("Quiz Question - Untitled1", RunFolder.Value(lstLines, "afterPreview"))
+    End Sub
 End Class

@@ -21,6 +21,7 @@ Public Module Scenarios
                 Case "OpenSaved" : OpenSaved()
                 Case "CloseAndDelete" : CloseAndDelete()
                 Case "Customization" : Customization()
+                Case "Preview" : Preview()
             End Select
             Return 0
         Catch ex As Exception
@@ -343,6 +344,31 @@ Public Module Scenarios
             GlobalVars.EverestMainInst.mnuDetailedCustomization.PerformClick()
             Pump(500)
             Report("detailed", EditorTitle())
+            For Each strMessage As String In objDialogs.Messages
+                Report("message", strMessage)
+            Next
+        End Using
+    End Sub
+
+    ''' <summary>In the preview window: the page its browser shows, then Close.</summary>
+    Private Function ClosePreview(ByVal objForm As Form) As Boolean
+        If Not TypeOf objForm Is PublishHandler Then Return False
+        Dim objBrowser As AxSHDocVw.AxWebBrowser = CType(objForm, PublishHandler).WebBrowserPreview
+        Report("previewShown", objBrowser.Visible & " " & objBrowser.LocationURL)
+        Report("previewTitle", objBrowser.Document.title)
+        CType(objForm, PublishHandler).btnClose.PerformClick()
+        Return True
+    End Function
+
+    ''' <summary>Job 7: Preview writes the preview page and shows it in the preview window.</summary>
+    Private Sub Preview()
+        Using objDialogs As Dialogs = NewQuiz("Yes*", AddressOf ClosePreview)
+            GlobalVars.EverestMainInst.mnuPreview.PerformClick()
+            Pump(500)
+            Dim strPage As String = GlobalVars.InteractivityInst.PreviewedOutput
+            Report("page", Utils.ParseFileName(strPage))
+            Report("pageWritten", File.Exists(strPage) AndAlso File.ReadAllText(strPage).Contains("Untitled1.js"))
+            Report("afterPreview", EditorTitle())
             For Each strMessage As String In objDialogs.Messages
                 Report("message", strMessage)
             Next
