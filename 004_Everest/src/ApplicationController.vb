@@ -2735,9 +2735,10 @@ Partial Public Class ApplicationController
 
             'Initialize all paths from INI and CDT files 
             InitialiseAllPaths(lObjLicense)
-            ' The editor's settings object, which CreateInteractivity and the editor's strings read
-            ' before any interaction is customized.
+            ' The editor's settings and licence objects, which CreateInteractivity, the publisher and
+            ' the editor's strings read before any interaction is customized.
             REngineCustomization.Utils.INIManager = lObjLicense.INIManager
+            REngineCustomization.Utils.LicenseObject = lObjLicense
             ' SetPathVariables reads lObjLicense.INIManager, so the licence object and
             ' InitialiseAllPaths must come first.
             SetPathVariables()

@@ -204,10 +204,12 @@ Partial Public Class frmIntPublisher
                 Dim ScormOptionsXmlNode As XmlNode = xmlList.Item(i)
                 tabpage = New TabPage
                 tabpage.BackColor = Color.White
-                tabpage.Text = ScormOptionsXmlNode.Attributes.Item("Name").Value
+                ' Attributes(name), the collection's indexer: Attributes.Item is XmlNamedNodeMap.Item,
+                ' which takes a position, so Item("Name") threw.
+                tabpage.Text = ScormOptionsXmlNode.Attributes("Name").Value
 
-                AssemblyPath(i) = strManifestPath + ScormOptionsXmlNode.Attributes.Item("Filename").Value
-                ManifestinstanceName(i) = ScormOptionsXmlNode.Attributes.Item("Instance").Value
+                AssemblyPath(i) = strManifestPath + ScormOptionsXmlNode.Attributes("Filename").Value
+                ManifestinstanceName(i) = ScormOptionsXmlNode.Attributes("Instance").Value
 
                 tabcntrl.TabPages.Add(tabpage)
 

@@ -127,4 +127,14 @@ Public Class ProgramTests
         Assert.EndsWith("Untitled1.html", RunFolder.Value(lstLines, "previewShown"))
         Assert.Equal("Quiz Question - Untitled1", RunFolder.Value(lstLines, "afterPreview"))
     End Sub
+
+    <Fact>
+    Public Sub Job8PublishFromTheToolbarChooserAndTheMenuWithThePlugInTabs()
+        Dim lstLines = RunFolder.Run("Publish")
+        Assert.Equal("True False", RunFolder.Value(lstLines, "chooser"))
+        Assert.Equal(2, lstLines.Where(Function(l) l.Key = "publisher").Count())
+        Assert.Equal("Tracking:ScormAiccWorker|JavaScript Tracking:ScriptWorker", RunFolder.Value(lstLines, "tabs"))
+        Assert.Equal("Multiple files", RunFolder.Value(lstLines, "outputType"))
+        Assert.Equal({"Quiz1.html True", "Quiz1.html True"}, lstLines.Where(Function(l) l.Key = "published").Select(Function(l) l.Value).ToArray())
+    End Sub
 End Class

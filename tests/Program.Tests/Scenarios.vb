@@ -22,6 +22,7 @@ Public Module Scenarios
                 Case "CloseAndDelete" : CloseAndDelete()
                 Case "Customization" : Customization()
                 Case "Preview" : Preview()
+                Case "Publish" : Publish()
             End Select
             Return 0
         Catch ex As Exception
@@ -369,6 +370,48 @@ Public Module Scenarios
             Report("page", Utils.ParseFileName(strPage))
             Report("pageWritten", File.Exists(strPage) AndAlso File.ReadAllText(strPage).Contains("Untitled1.js"))
             Report("afterPreview", EditorTitle())
+            For Each strMessage As String In objDialogs.Messages
+                Report("message", strMessage)
+            Next
+        End Using
+    End Sub
+
+    ''' <summary>The publish chooser: Flash. The publisher: its tabs and the output type, then Publish.</summary>
+    Private Function PublishSteps(ByVal objForm As Form) As Boolean
+        If TypeOf objForm Is frmPublish Then
+            Report("chooser", CType(objForm, frmPublish).rbt_Flash.Enabled & " " & CType(objForm, frmPublish).rbt_HTML5.Enabled)
+            CType(objForm, frmPublish).rbt_Flash.PerformClick()
+            objForm.Close()
+            Return True
+        ElseIf TypeOf objForm Is frmIntPublisher Then
+            Dim objPublisher As frmIntPublisher = CType(objForm, frmIntPublisher)
+            Report("publisher", objPublisher.lblTitle.Text)
+            ' The plug-ins (Publish\*.dll, as the manifest lists them) load into a tab control the form keeps unshown.
+            Dim objTabs As TabControl = CType(GetType(frmIntPublisher).GetField("_tabcntrl", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(objPublisher), TabControl)
+            Report("tabs", String.Join("|", objTabs.TabPages.Cast(Of TabPage)().Select(Function(p) p.Text & ":" & p.Controls(0).GetType().Name)))
+            Report("sendTo", objPublisher.txtSendtopathDisplay.Text)
+            Report("outputType", If(objPublisher.cmbPublishType.SelectedItem, "").ToString())
+            objPublisher.cmdPublish.PerformClick()
+            Return True
+        ElseIf TypeOf objForm Is PublishHandler Then
+            Report("published", Utils.ParseFileName(CType(objForm, PublishHandler).WebBrowserPreview.LocationURL) & " " & File.Exists(CType(objForm, PublishHandler).FilePath))
+            CType(objForm, PublishHandler).btnClose.PerformClick()
+            Return True
+        End If
+        Return False
+    End Function
+
+    ''' <summary>Job 8: Publish from the toolbar (the chooser, then Flash) and from the menu (HTML5).</summary>
+    Private Sub Publish()
+        ClearWorkFolder()
+        Using objDialogs As Dialogs = NewQuiz("Yes*", FileDialog(Path.Combine(WorkFolder, "Quiz1")), AddressOf PublishSteps)
+            GlobalVars.EverestMainInst.mnuSave.PerformClick()
+            Pump(500)
+            ToolButton(Utils.GetString("ToolstripPublish")).PerformClick()
+            Pump(500)
+            GlobalVars.EverestMainInst.mnuFlashPublish.PerformClick()
+            Pump(500)
+            Report("publishFolders", String.Join("|", Directory.GetDirectories(Path.Combine(WorkFolder, "Quiz1")).Select(Function(d) Path.GetFileName(d)).Where(Function(d) d.StartsWith("Publish"))))
             For Each strMessage As String In objDialogs.Messages
                 Report("message", strMessage)
             Next
