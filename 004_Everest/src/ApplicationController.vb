@@ -1999,6 +1999,14 @@ Partial Public Class ApplicationController
                     GlobalVars.InteractivityInst.InteractivityPath = strNewPath
                     GlobalVars.InteractivityInst.GetDetails()
                     _SelectedInteractivity = GlobalVars.InteractivityInst.InteractivityPath
+                    ' The close above left the start page's menus and cleared the settings; the saved
+                    ' interactivity stays open in the editor, so both come back as a load leaves them.
+                    GlobalVars.MenuToolbarViewInst.LoadInteractivityMenu()
+                    GlobalVars.InteractivitySettingViewInst.Height = GlobalVars.InteractivityInst.InteractivityHeight
+                    GlobalVars.InteractivitySettingViewInst.Width = GlobalVars.InteractivityInst.InteractivityWidth
+                    GlobalVars.InteractivitySettingViewInst.Left = GlobalVars.InteractivityInst.InteractivityLeft
+                    GlobalVars.InteractivitySettingViewInst.Top = GlobalVars.InteractivityInst.InteractivityTop
+                    GlobalVars.InteractivitySettingViewInst.ShowValues()
                     GlobalVars.InteractivityManagerInst.UpdateRecentInteractivitiesFile()
                     GlobalVars.InteractivityManagerInst.GetRecentInteractivities()
 

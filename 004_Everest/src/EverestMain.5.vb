@@ -157,7 +157,7 @@ Partial Public Class EverestMain
     ''' <summary>
     ''' Imports the values of an exported interactivity XML into the open interactivity: the
     ''' customization form is closed, and detailed customization opens again on the chosen file's
-    ''' values (the interaction manager applies them) in its place.
+    ''' values (the interaction manager applies them) in its place, as ShowCustomizationEditor does.
     ''' </summary>
     Private Sub ImportInteractivtyFromSmallXML()
         Dim objOpenFile As OpenFileDialog
@@ -169,21 +169,7 @@ Partial Public Class EverestMain
             End If
             GlobalVars.InteractionManager.ImportXMLPath = objOpenFile.FileName
             GlobalVars.ApplicationControllerInst.IsImport = True
-            If pnlDCContainer.Controls.Count = 1 AndAlso Not REngineCustomization.Utils.gfrmInteractivityEditor Is Nothing Then
-                REngineCustomization.Utils.gfrmInteractivityEditor.Close()
-                pnlDCContainer.Controls.Remove(REngineCustomization.Utils.gfrmInteractivityEditor)
-            End If
-            If GlobalVars.InteractivityEditorViewInst.DetailedCustomization() Then
-                pnlDCContainer.Visible = True
-                REngineCustomization.Utils.gfrmInteractivityEditor.TopLevel = False
-                REngineCustomization.Utils.gfrmInteractivityEditor.Left = 0
-                REngineCustomization.Utils.gfrmInteractivityEditor.Top = 0
-                pnlDCContainer.Controls.Add(REngineCustomization.Utils.gfrmInteractivityEditor)
-                REngineCustomization.Utils.gfrmInteractivityEditor.Show()
-                pnlUpdateScreen.Visible = False
-                pnlDCContainer.BringToFront()
-                AddHandler CType(REngineCustomization.Utils.gfrmInteractivityEditor.Controls.Item("picClose"), PictureBox).Click, AddressOf GlobalVars.ApplicationControllerInst.InteractionEditorClose
-            End If
+            GlobalVars.ApplicationControllerInst.ShowCustomizationEditor()
         Catch ex As Exception
             Utils.LogException(ex, "EverestMain.ImportInteractivtyFromSmallXML")
         Finally

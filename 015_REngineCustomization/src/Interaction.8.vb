@@ -201,8 +201,9 @@ Partial Public Class Interaction
     Private Sub CloseExportForm()
         If Not (_frmExport Is Nothing) Then
             _frmExport.Size = New Size(0, 0)
+            ' Closed, not disposed: the form is still in its modal loop here, and under Mono a form
+            ' disposed there hangs the completion message that follows (the collector frees it).
             _frmExport.Close()
-            _frmExport.Dispose()
             _frmExport = Nothing
         End If
     End Sub

@@ -32,6 +32,8 @@ Friend Class Dialogs
 
     Private Sub OnTick(ByVal sender As Object, ByVal e As EventArgs) Handles _timer.Tick
         For Each objForm As Form In Application.OpenForms.Cast(Of Form)().ToList()
+            ' A dialog shown again (Mono's file dialogs keep their form) is answered again.
+            If Not objForm.Visible AndAlso "done".Equals(objForm.Tag) Then objForm.Tag = Nothing
             If Not objForm.Visible OrElse "done".Equals(objForm.Tag) Then Continue For
             If objForm.GetType().Name = "MessageBoxForm" Then
                 objForm.Tag = "done"

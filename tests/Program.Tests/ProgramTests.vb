@@ -137,4 +137,15 @@ Public Class ProgramTests
         Assert.Equal("Multiple files", RunFolder.Value(lstLines, "outputType"))
         Assert.Equal({"Quiz1.html True", "Quiz1.html True"}, lstLines.Where(Function(l) l.Key = "published").Select(Function(l) l.Value).ToArray())
     End Sub
+
+    <Fact>
+    Public Sub Job9ExportToXmlAndXlsAndImportTheXmlBack()
+        Dim lstLines = RunFolder.Run("ExportImport")
+        Assert.Equal("True True", RunFolder.Value(lstLines, "exportEnabled"))
+        Assert.Equal("True", RunFolder.Value(lstLines, "xml"))
+        Assert.Equal("True", RunFolder.Value(lstLines, "xls"))
+        Assert.Equal("True", RunFolder.Value(lstLines, "exported"))
+        Assert.Equal("Quiz Question - Quiz1", RunFolder.Value(lstLines, "afterImport"))
+        Assert.Equal("True", RunFolder.Value(lstLines, "imported"))
+    End Sub
 End Class

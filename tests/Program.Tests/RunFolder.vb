@@ -40,6 +40,9 @@ Public Module RunFolder
         objInfo.RedirectStandardError = True
         ' The registry the scenario writes (where the installer records the packs) is its own.
         objInfo.EnvironmentVariables("MONO_REGISTRY_PATH") = Path.Combine(Folder, "registry")
+        ' A home of its own, whose Desktop (where Mono's file dialogs start) exists.
+        Directory.CreateDirectory(Path.Combine(Folder, "home", "Desktop"))
+        objInfo.EnvironmentVariables("HOME") = Path.Combine(Folder, "home")
         Using objProcess As Process = Process.Start(objInfo)
             Dim strError As Threading.Tasks.Task(Of String) = objProcess.StandardError.ReadToEndAsync()
             Dim strOutput As String = objProcess.StandardOutput.ReadToEnd()

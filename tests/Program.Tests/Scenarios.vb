@@ -23,6 +23,7 @@ Public Module Scenarios
                 Case "Customization" : Customization()
                 Case "Preview" : Preview()
                 Case "Publish" : Publish()
+                Case "ExportImport" : ExportImport()
             End Select
             Return 0
         Catch ex As Exception
@@ -414,6 +415,50 @@ Public Module Scenarios
             Report("publishFolders", String.Join("|", Directory.GetDirectories(Path.Combine(WorkFolder, "Quiz1")).Select(Function(d) Path.GetFileName(d)).Where(Function(d) d.StartsWith("Publish"))))
             For Each strMessage As String In objDialogs.Messages
                 Report("message", strMessage)
+            Next
+        End Using
+    End Sub
+
+    ''' <summary>Reports each other dialog that opens (its type and title) and closes it.</summary>
+    Private Function ReportAndClose(ByVal objForm As Form) As Boolean
+        If Not objForm.Modal Then Return False
+        Report("form", objForm.GetType().Name & ": " & objForm.Text)
+        ' The export's progress window closes itself when the workbook is written.
+        If Not TypeOf objForm Is REngineCustomization.frmExport Then objForm.Close()
+        Return True
+    End Function
+
+    ''' <summary>Job 9: Export to XML and to XLS, Import of the XML with a value changed.</summary>
+    Private Sub ExportImport()
+        ClearWorkFolder()
+        Dim strXml As String = Path.Combine(WorkFolder, "Quiz1Export.xml")
+        Using objDialogs As Dialogs = NewQuiz("Yes*", FileDialog(Path.Combine(WorkFolder, "Quiz1"), strXml, Path.Combine(WorkFolder, "Quiz1Export.xls"), strXml), AddressOf ReportAndClose)
+            GlobalVars.EverestMainInst.mnuSave.PerformClick()
+            Pump(500)
+            Report("exportEnabled", GlobalVars.EverestMainInst.mnuExport.Enabled & " " & GlobalVars.EverestMainInst.mnuImport.Enabled)
+            GlobalVars.EverestMainInst.ExportAsXMLToolStripMenuItem.PerformClick()
+            Pump(500)
+            Report("xml", File.Exists(strXml))
+            GlobalVars.EverestMainInst.ExportAsExcelWorkBookXLSToolStripMenuItem.PerformClick()
+            Pump(500)
+            Report("xls", File.Exists(Path.Combine(WorkFolder, "Quiz1Export.xls")))
+            For Each strMessage As String In objDialogs.Messages
+                Report("message", strMessage)
+            Next
+            ' Import: the exported file with the question changed, then a save.
+            Dim strText As String = File.ReadAllText(strXml)
+            Report("exported", strText.Contains("Which planet is known as the red planet?"))
+            File.WriteAllText(strXml, strText.Replace("Which planet is known as the red planet?", "Imported question"))
+            objDialogs.Messages.Clear()
+            GlobalVars.EverestMainInst.mnuImport.PerformClick()
+            Pump(500)
+            Report("afterImport", EditorTitle())
+            GlobalVars.EverestMainInst.mnuSave.PerformClick()
+            Pump(500)
+            Dim objDecrypt As New FusionCryptoLayer.FusionCryptography
+            Report("imported", objDecrypt.DecryptIDX(Path.Combine(WorkFolder, "Quiz1", "Activities", "Quiz1.dat")).Contains("Imported question"))
+            For Each strMessage As String In objDialogs.Messages
+                Report("importMessage", strMessage)
             Next
         End Using
     End Sub
