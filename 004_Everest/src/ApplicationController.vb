@@ -1943,6 +1943,10 @@ Partial Public Class ApplicationController
                         GlobalVars.InteractivityInst.InteractivityWidth = GlobalVars.InteractivitySettingViewInst.Width
                         GlobalVars.InteractivityInst.InteractivityLeft = GlobalVars.InteractivitySettingViewInst.Left
                         GlobalVars.InteractivityInst.InteractivityTop = GlobalVars.InteractivitySettingViewInst.Top
+                        ' The editor writes the size into the activity files (which a load reads back), so it
+                        ' gets the size of the settings view too.
+                        REngineCustomization.Utils.gfrmInteractivityEditor.InteractionObject.Height = CStr(GlobalVars.InteractivitySettingViewInst.Height)
+                        REngineCustomization.Utils.gfrmInteractivityEditor.InteractionObject.Width = CStr(GlobalVars.InteractivitySettingViewInst.Width)
                         REngineCustomization.Utils.gfrmInteractivityEditor.InteractionInterfaceObject.SaveXMLEventHandler(New Object, New EventArgs)
                         GlobalVars.InteractivityEditorViewInst.SelectedInteractivityForm.IsSaved = True
                         ProcessCommand_SAVEINTERACTIVITY = True

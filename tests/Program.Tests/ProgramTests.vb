@@ -148,4 +148,15 @@ Public Class ProgramTests
         Assert.Equal("Quiz Question - Quiz1", RunFolder.Value(lstLines, "afterImport"))
         Assert.Equal("True", RunFolder.Value(lstLines, "imported"))
     End Sub
+
+    <Fact>
+    Public Sub Job10StageSizeFontAndViewSettingsAreSavedAndApplied()
+        Dim lstLines = RunFolder.Run("Settings")
+        Assert.Equal("624", RunFolder.Value(lstLines, "stageWidth"))
+        Assert.Equal("624x400", RunFolder.Value(lstLines, "stageSaved"))
+        Assert.Equal("624x400", RunFolder.Value(lstLines, "stageOpened"))
+        Assert.Equal(RunFolder.Value(lstLines, "fontPicked") & " 14", RunFolder.Value(lstLines, "font"))
+        Assert.Equal("True", RunFolder.Value(lstLines, "fontSaved"))
+        Assert.Equal("True False", RunFolder.Value(lstLines, "view"))
+    End Sub
 End Class

@@ -24,6 +24,7 @@ Public Module Scenarios
                 Case "Preview" : Preview()
                 Case "Publish" : Publish()
                 Case "ExportImport" : ExportImport()
+                Case "Settings" : Settings()
             End Select
             Return 0
         Catch ex As Exception
@@ -459,6 +460,68 @@ Public Module Scenarios
             Report("imported", objDecrypt.DecryptIDX(Path.Combine(WorkFolder, "Quiz1", "Activities", "Quiz1.dat")).Contains("Imported question"))
             For Each strMessage As String In objDialogs.Messages
                 Report("importMessage", strMessage)
+            Next
+        End Using
+    End Sub
+
+    ''' <summary>A control of a form by its name.</summary>
+    Private Function Named(Of T As Control)(ByVal objForm As Control, ByVal strName As String) As T
+        Return CType(objForm.Controls.Find(strName, True)(0), T)
+    End Function
+
+    ''' <summary>Text font settings: another font, its second name and size, then OK.</summary>
+    Private Function PickFont(ByVal objForm As Form) As Boolean
+        If Not TypeOf objForm Is REngineCustomization.TextFontSettings Then Return False
+        Named(Of CheckBox)(objForm, "chkOther").Checked = True
+        Dim objNames As ComboBox = Named(Of ComboBox)(objForm, "cboOtherFontName")
+        objNames.SelectedIndex = Math.Min(1, objNames.Items.Count - 1)
+        Named(Of ComboBox)(objForm, "cboOtherFontSize").SelectedItem = "14"
+        Report("fontPicked", objNames.SelectedItem)
+        Named(Of Button)(objForm, "btnOK").PerformClick()
+        Return True
+    End Function
+
+    ''' <summary>The view settings: the default size, then close.</summary>
+    Private Function PickDefaultView(ByVal objForm As Form) As Boolean
+        If Not TypeOf objForm Is MenuViewForm Then Return False
+        CType(objForm, MenuViewForm).DefaultView.PerformClick()
+        objForm.Close()
+        Return True
+    End Function
+
+    ''' <summary>Job 10: the stage size, the text font settings and the view settings.</summary>
+    Private Sub Settings()
+        ClearWorkFolder()
+        Using objDialogs As Dialogs = NewQuiz("Yes*", FileDialog(Path.Combine(WorkFolder, "Quiz1")), AddressOf PickFont, AddressOf PickDefaultView, AddressOf ReportAndClose)
+            GlobalVars.EverestMainInst.mnuSave.PerformClick()
+            Pump(500)
+            ' The stage size: a height typed and Enter, the width follows the proportions; then a save.
+            Dim objSize As InteractivitySettings = GlobalVars.InteractivitySettingViewInst.InteractivitySettingForm
+            objSize.txtInteractivityHeight.Text = "400"
+            GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(objSize.txtInteractivityHeight, {New KeyPressEventArgs(ChrW(13))})
+            Report("stageWidth", objSize.txtInteractivityWidth.Text)
+            GlobalVars.EverestMainInst.mnuSave.PerformClick()
+            Pump(500)
+            Dim objSmall As New Xml.XmlDocument
+            objSmall.Load(Path.Combine(WorkFolder, "Quiz1", "Activities", "Quiz1.xml"))
+            Report("stageSaved", objSmall.DocumentElement.Attributes("width").Value & "x" & objSmall.DocumentElement.Attributes("height").Value)
+            ' Opened again, the interactivity has that size.
+            GlobalVars.EverestMainInst.mnuClose.PerformClick()
+            Pump(500)
+            GlobalVars.EverestMainInst.mnuRecentFile.DropDownItems(0).PerformClick()
+            Pump(500)
+            Report("stageOpened", objSize.txtInteractivityWidth.Text & "x" & objSize.txtInteractivityHeight.Text)
+            ' The text font settings apply to the interactivities customized from now on.
+            GlobalVars.EverestMainInst.mnuFontSettings.PerformClick()
+            Pump(500)
+            Report("font", GlobalVars.EverestMainInst.TextFontName & " " & GlobalVars.EverestMainInst.TextFontSize)
+            Report("fontSaved", File.ReadAllText(Path.Combine(RunFolder.Folder, Utils.INIManager.ConfigFileName)).Contains(GlobalVars.EverestMainInst.TextFontName))
+            ' The view settings: the toolbar's View.
+            ToolButton(Utils.GetString("ToolstripView")).PerformClick()
+            Pump(500)
+            Report("view", REngineCustomization.Utils.DefaultViewRadioButton.Checked & " " & REngineCustomization.Utils.FittoViewRadioButton.Checked)
+            For Each strMessage As String In objDialogs.Messages
+                Report("message", strMessage)
             Next
         End Using
     End Sub
