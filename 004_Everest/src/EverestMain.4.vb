@@ -226,23 +226,23 @@ Partial Public Class EverestMain
             Dim objInstances As ManagementObjectCollection
             Dim objInstance As ManagementObject
 
-            objClass = New ManagementClass("Win32_NetworkAdapterConfiguration")
-
-            objInstances = objClass.GetInstances()
-
-            Dim strMacAddr As String
-            For Each objInstance In objInstances
-                If objInstance("IPEnabled") = True Then
-
-                    strMacAddr = objInstance("MacAddress")
-
-                    ' Example: "00:1A:2B:3C:4D:5E" becomes "00-1A-2B-3C-4D-5E". Only the first
-                    ' IP-enabled adapter is read.
-                    strMacAddr = strMacAddr.Replace(":", "-")
-
-                    Exit For
-                End If
-            Next
+            ' The adapters come from WMI, which Mono does not have (NotImplementedException); the
+            ' address is not used further on, so the load goes on without it.
+            Try
+                objClass = New ManagementClass("Win32_NetworkAdapterConfiguration")
+                objInstances = objClass.GetInstances()
+                Dim strMacAddr As String
+                For Each objInstance In objInstances
+                    If objInstance("IPEnabled") = True Then
+                        strMacAddr = objInstance("MacAddress")
+                        ' Example: "00:1A:2B:3C:4D:5E" becomes "00-1A-2B-3C-4D-5E". Only the first
+                        ' IP-enabled adapter is read.
+                        strMacAddr = strMacAddr.Replace(":", "-")
+                        Exit For
+                    End If
+                Next
+            Catch ex As NotImplementedException
+            End Try
 
 
             Dim odt As Date

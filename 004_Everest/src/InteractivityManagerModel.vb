@@ -3,7 +3,8 @@ Imports System.Xml
 
 ''' <summary>
 ''' Keeps the interactivities opened in this session and the recent-interactivity list file
-''' (Data\RecentInteractivities.xml in the install folder, root RecentInteractivities, one
+''' (Data\RecentInteractivities.xml in the program's all-users folder, where the new updates
+''' panel reads it: root RecentInteractivities, one
 ''' Interactivity node per entry with name, path, date and importexportflag, newest first, at most
 ''' CONST_RECENTCOUNT entries). A recent entry is the interactivity's file path without its
 ''' extension, folder and name: D:\Work\Quiz2\Quiz2.
@@ -14,9 +15,9 @@ Public Class InteractivityManagerModel
     Private _OpenedInteractivitiesList As ArrayList
     Private _RecentInteractivityPathList As New ArrayList
     ''' <summary>
-    ''' Set once, when the instance is built, from EvrestPath at that moment.
+    ''' Set once, when the instance is built, from the settings at that moment.
     ''' </summary>
-    Private _RecentFilePath As String = ApplicationControllerInst.EvrestPath & "\Data\RecentInteractivities.xml"
+    Private _RecentFilePath As String = AllUsersApplicationDataPath & "\" & ApplicationName & "\Data\RecentInteractivities.xml"
 
 #Region "Properties"
     ''' <summary>

@@ -265,17 +265,17 @@ Public Class NewUpdatesScreen
             For Each tempvideoNode In _videoNode.SelectNodes("//Video")
                 Select Case Integer.Parse(tempvideoNode.Attributes("id").Value)
                     Case 1
-                        picVideoIcon1.Image = Image.FromFile(LOCAL_PATH & tempvideoNode.Attributes("icon").Value)
+                        picVideoIcon1.Image = LoadImage(LOCAL_PATH & tempvideoNode.Attributes("icon").Value)
                         lblVideoTitle1.Text = tempvideoNode.Attributes("title").Value
                         picVideoIcon1.Tag = tempvideoNode.Attributes("url").Value
                         lblVideoTitle1.Tag = tempvideoNode.Attributes("url").Value
                     Case 2
-                        picVideoIcon2.Image = Image.FromFile(LOCAL_PATH & tempvideoNode.Attributes("icon").Value)
+                        picVideoIcon2.Image = LoadImage(LOCAL_PATH & tempvideoNode.Attributes("icon").Value)
                         lblVideoTitle2.Text = tempvideoNode.Attributes("title").Value
                         picVideoIcon2.Tag = tempvideoNode.Attributes("url").Value
                         lblVideoTitle2.Tag = tempvideoNode.Attributes("url").Value
                     Case 3
-                        picVideoIcon3.Image = Image.FromFile(LOCAL_PATH & tempvideoNode.Attributes("icon").Value)
+                        picVideoIcon3.Image = LoadImage(LOCAL_PATH & tempvideoNode.Attributes("icon").Value)
                         lblVideoTitle3.Text = tempvideoNode.Attributes("title").Value
                         picVideoIcon3.Tag = tempvideoNode.Attributes("url").Value
                         lblVideoTitle3.Tag = tempvideoNode.Attributes("url").Value
@@ -359,12 +359,12 @@ Public Class NewUpdatesScreen
         Dim tempSoftUpdateNode As XmlNode = Nothing
         Try
             tempSoftUpdateNode = _softUpdateNode.SelectSingleNode("//Update")
-            picUpdate1.Image = Image.FromFile(LOCAL_PATH & tempSoftUpdateNode.Attributes("icon").Value)
+            picUpdate1.Image = LoadImage(LOCAL_PATH & tempSoftUpdateNode.Attributes("icon").Value)
             lblUpdate1.Text = tempSoftUpdateNode.Attributes("text").Value
             lnlRdMoreUpdate1.Tag = tempSoftUpdateNode.Attributes("readmore").Value
             lnlRdMoreUpdate1.Text = tempSoftUpdateNode.Attributes("linktext").Value
             lblUpdateTitle.Text = tempSoftUpdateNode.Attributes("title").Value
-            picSoftUpdateBanner.Image = Image.FromFile(LOCAL_PATH & tempSoftUpdateNode.Attributes("titleIcon").Value)
+            picSoftUpdateBanner.Image = LoadImage(LOCAL_PATH & tempSoftUpdateNode.Attributes("titleIcon").Value)
 
             AddHandler lnlRdMoreUpdate1.Click, AddressOf ClickHandler
         Catch ex As Exception
@@ -378,8 +378,8 @@ Public Class NewUpdatesScreen
     ''' <remarks></remarks>
     Private Sub LoadEvolveData()
         Try
-            picEvolveBanner.Image = Image.FromFile(LOCAL_PATH & _evolveNode.Attributes("titleIcon").Value)
-            picEvolveThumbnail.Image = Image.FromFile(LOCAL_PATH & _evolveNode.Attributes("evolveicon").Value)
+            picEvolveBanner.Image = LoadImage(LOCAL_PATH & _evolveNode.Attributes("titleIcon").Value)
+            picEvolveThumbnail.Image = LoadImage(LOCAL_PATH & _evolveNode.Attributes("evolveicon").Value)
             lblEvolveDesc.Text = _evolveNode.Attributes("text").Value
             lblEvolveTitle.Text = _evolveNode.Attributes("title").Value
             lnlEvolveRead.Text = _evolveNode.Attributes("linktext").Value

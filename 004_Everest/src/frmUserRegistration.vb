@@ -17,8 +17,9 @@ Public Class frmUserRegistration
 #Region "Events"
     Private Sub btnRegisterLater_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRegisterLater.Click
         Try
+            ' Closed, not disposed: this form is still in its modal loop here, and under Mono one
+            ' disposed there never leaves it (the main window then does not show).
             Me.Close()
-            Me.Dispose()
             GlobalVars.EverestMainInst.ShowDialog()
         Catch ex As Exception
             LogException(ex, "UserRegistration.btnRegisterLater_Click")
@@ -193,8 +194,9 @@ Public Class frmUserRegistration
             End If
             ' Both server outcomes close this form and open the main window modally. Only an
             ' exception keeps the dialog open.
+            ' Closed, not disposed: this form is still in its modal loop here, and under Mono one
+            ' disposed there never leaves it (the main window then does not show).
             Me.Close()
-            Me.Dispose()
             GlobalVars.EverestMainInst.ShowDialog()
         Catch ex As Exception
             LogException(ex, "UserRegistration.btnRegisterNow_Click")

@@ -1,7 +1,9 @@
 ' Stand-in for the servers the program calls over HTTP: the online activation and deactivation
 ' page and the network edition's licence server (other servers get their pages here as well).
 ' A small HTTP server on 127.0.0.1 whose address comes from the program's settings
-' (resources.xml: Online Activation Url, License Server Port). As a licence server stand-in it
+' (resources.xml: Online Activation Url, License Server Port); it writes each request it gets to
+' its output ("request <path and query>"). The program's user registration, usage report and
+' online check get their answers here too. As a licence server stand-in it
 ' always refuses: each licence or activation request is answered with a 4-character error id,
 ' whose message the activation part (018) looks up in its strings.
 Imports System.Net
@@ -14,6 +16,8 @@ Public Class StandInServer
     Public Const ACTIVATION_REFUSED As String = "1010"
     ''' <summary>The answer of the network edition's licence server.</summary>
     Public Const LICENCE_SERVER_REFUSED As String = "1020"
+    ''' <summary>The answer of the user registration page.</summary>
+    Public Const REGISTERED As String = "Inserted Successfully"
 
     Private _listener As New HttpListener
 
@@ -56,6 +60,7 @@ Public Class StandInServer
             Exit Sub ' stopped
         End Try
         _listener.BeginGetContext(AddressOf OnRequest, Nothing)
+        Console.WriteLine("request " & objContext.Request.Url.PathAndQuery)
         strAnswer = Answer(objContext.Request.Url.AbsolutePath)
         If strAnswer Is Nothing Then
             objContext.Response.StatusCode = 404
@@ -75,6 +80,13 @@ Public Class StandInServer
                 Return ACTIVATION_REFUSED
             Case "/licenseserver.aspx"
                 Return LICENCE_SERVER_REFUSED
+            Case "/register.aspx"
+                ' The user registration of the program (frmUserRegistration) takes this answer.
+                Return REGISTERED
+            Case "/location.aspx", "/updatead.xml"
+                ' The usage report of a save, and the page whose answer tells the program it is
+                ' online (Utils.IsConnectionAvailable): any answer will do.
+                Return "OK"
             Case Else
                 Return Nothing
         End Select

@@ -159,4 +159,34 @@ Public Class ProgramTests
         Assert.Equal("True", RunFolder.Value(lstLines, "fontSaved"))
         Assert.Equal("True False", RunFolder.Value(lstLines, "view"))
     End Sub
+
+    <Fact>
+    Public Sub Job11UpdatesExpiryServerSettingsAboutAndSearch()
+        Dim lstLines = RunFolder.Run("Extras")
+        Assert.Equal("True", RunFolder.Value(lstLines, "updates"))
+        Assert.Equal("True", RunFolder.Value(lstLines, "expiry"))
+        Assert.Equal("True", RunFolder.Value(lstLines, "serverMenu"))
+        Assert.Equal("True", RunFolder.Value(lstLines, "serverSaved"))
+        Assert.Contains(lstLines, Function(l) l.Key = "form" AndAlso l.Value.StartsWith("AboutBox"))
+        Assert.Equal("True", RunFolder.Value(lstLines, "tpi"))
+        Assert.Equal("quiz", RunFolder.Value(lstLines, "search"))
+    End Sub
+
+    <Fact>
+    Public Sub Job11UserRegistrationGoesToTheStandInServer()
+        Dim lstLines = RunFolder.Run("Registration")
+        Assert.StartsWith("Stand-in server listening on http://127.0.0.1:", RunFolder.Value(lstLines, "server"))
+        Assert.Contains(lstLines, Function(l) l.Key = "request" AndAlso l.Value.StartsWith("/Register.aspx?UserName=Test%20User&EmailId=test.user%40example.org&Organization=Tests&Country=France&SerialKey=TEST-0000-0000&LicenseType=Trial"))
+        Assert.Equal("True", RunFolder.Value(lstLines, "mainAfterRegistration"))
+        Assert.Equal("True", RunFolder.Value(lstLines, "registered"))
+    End Sub
+
+    <Fact>
+    Public Sub Job14ExitAsksToSaveDeletesTheTemporaryFilesAndCloses()
+        Dim lstLines = RunFolder.Run("Exit")
+        Assert.Equal("Do you want to save the Untitled1 interactivity? If you choose No, it will be discarded.", RunFolder.Value(lstLines, "message"))
+        Assert.Equal("True", RunFolder.Value(lstLines, "untitledBefore"))
+        Assert.Equal("False", RunFolder.Value(lstLines, "untitledAfter"))
+        Assert.Equal("True", RunFolder.Value(lstLines, "mainClosed"))
+    End Sub
 End Class

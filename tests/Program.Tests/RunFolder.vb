@@ -16,6 +16,11 @@ Public Module RunFolder
             Do Until File.Exists(Path.Combine(strRepo, "Everest.slnx"))
                 strRepo = Path.GetDirectoryName(strRepo.TrimEnd(Path.DirectorySeparatorChar))
             Loop
+            ' What an earlier scenario left (its licence, data, registry and work) goes first.
+            For Each strFolder As String In {"ProgramData", "registry", "Work"}
+                If Directory.Exists(Path.Combine(Folder, strFolder)) Then Directory.Delete(Path.Combine(Folder, strFolder), True)
+            Next
+            File.Delete(Path.Combine(Folder, "License.dat"))
             Global.Layout.Layout.LayOut(Path.Combine(strRepo, "data"), Folder)
             Place({"REngineScoAgent.dll", "REngineScriptAgent.dll"}, "Publish")
             Place({"FenroRex.dll"}, Path.Combine("Select", "Thumbnails"))

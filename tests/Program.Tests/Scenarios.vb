@@ -25,6 +25,9 @@ Public Module Scenarios
                 Case "Publish" : Publish()
                 Case "ExportImport" : ExportImport()
                 Case "Settings" : Settings()
+                Case "Extras" : Extras()
+                Case "Registration" : Registration()
+                Case "Exit" : ExitProgram()
             End Select
             Return 0
         Catch ex As Exception
@@ -69,7 +72,7 @@ Public Module Scenarios
     ''' Essential Pack, activated), the packs are recorded where the installer records them, and
     ''' the main window opens as PostConnectionProcessing opens it.
     ''' </summary>
-    Private Function OpenMain(ByVal pstrAnswers As String, Optional ByVal pfnStep As Func(Of Form, Boolean) = Nothing) As Dialogs
+    Private Function OpenMain(ByVal pstrAnswers As String, Optional ByVal pfnStep As Func(Of Form, Boolean) = Nothing, Optional ByVal pfnBeforeShow As Action = Nothing) As Dialogs
         Start().Dispose()
         REnginePermitManager.REnginePermitManager.License.getInstance().PackList = New List(Of REnginePermitManager.Pack) From {New REnginePermitManager.Pack("Essential Pack", "7.0", True, False, 0)}
         Using objKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(Utils.INIManager.RegistryKey)
@@ -88,6 +91,7 @@ Public Module Scenarios
         RaptivityObjects.Common.AllUsersMyFavoritesXmlPath = Path.Combine(RaptivityObjects.Common.AllUsersIDXPath, "MyFavorites.dll")
         RaptivityObjects.Common.AllUsersMyExamplesXmlPath = Path.Combine(RaptivityObjects.Common.AllUsersIDXPath, "MyExamples.dll")
         Call New RaptivityObjects.XmlDataObjectsFiller().LoadMediaExplorerXML()
+        If Not pfnBeforeShow Is Nothing Then pfnBeforeShow()
         Dim objDialogs As New Dialogs(pstrAnswers, pfnStep)
         GlobalVars.EverestMainInst.Show()
         Pump(1000)
@@ -520,6 +524,122 @@ Public Module Scenarios
             ToolButton(Utils.GetString("ToolstripView")).PerformClick()
             Pump(500)
             Report("view", REngineCustomization.Utils.DefaultViewRadioButton.Checked & " " & REngineCustomization.Utils.FittoViewRadioButton.Checked)
+            For Each strMessage As String In objDialogs.Messages
+                Report("message", strMessage)
+            Next
+        End Using
+    End Sub
+
+    ''' <summary>The server settings: an address, then OK.</summary>
+    Private Function EnterServer(ByVal objForm As Form) As Boolean
+        If Not TypeOf objForm Is frmServersSettings Then Return False
+        CType(objForm, frmServersSettings).txtServerIPAddress.Text = "127.0.0.1"
+        CType(objForm, frmServersSettings).CmdOk.PerformClick()
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' Job 11: with a licence file of the network edition and the Essential Pack in its last
+    ''' extended days, the main window shows the new updates panel and the expiry notice and offers
+    ''' the server settings; About, the TPI document and the search box.
+    ''' </summary>
+    Private Sub Extras()
+        Using objDialogs As Dialogs = OpenMain("OK*", Steps(AddressOf EnterServer, AddressOf ReportAndClose), Sub()
+                                                                                                         Dim objLicence = REnginePermitManager.REnginePermitManager.License.getInstance()
+                                                                                                         Call New FusionCryptoLayer.FusionCryptography().EncryptLicense("<LICENSE><LINFO mode=""NetworkEdition"" userRegistration=""True""><SerialKey>TEST-0000-0000</SerialKey></LINFO></LICENSE>", Utils.LicenceFilePath)
+                                                                                                         objLicence.ReloadLicenceData()
+                                                                                                         objLicence.PackList = New List(Of REnginePermitManager.Pack) From {New REnginePermitManager.Pack("Essential Pack", "7.0", True, True, 5)}
+                                                                                                     End Sub)
+            Report("updates", GlobalVars.EverestMainInst.pnlUpdateScreen.Controls.OfType(Of NewUpdatesScreen)().Any())
+            Report("expiry", GlobalVars.EverestMainInst.Controls.OfType(Of ExpiryNotification)().Any())
+            Report("serverMenu", GlobalVars.EverestMainInst.mnuServerSettings.Available)
+            GlobalVars.EverestMainInst.mnuServerSettings.PerformClick()
+            Pump(500)
+            Dim objServer As New ServerSettings With {.ServerXml = Path.Combine(Utils.AllUsersApplicationDataPath, Utils.INIManager.ApplicationName, "SeverSettings.xml")}
+            Report("serverSaved", objServer.ParseServerXML() AndAlso objServer.IPAddress = "127.0.0.1")
+            GlobalVars.EverestMainInst.mnuAbout.PerformClick()
+            Pump(500)
+            Report("tpi", File.Exists(Path.Combine(RunFolder.Folder, "Help", "ThirdPartyIntegration.html")))
+            GlobalVars.EverestMainInst.mnuContextIndex.PerformClick()
+            Pump(500)
+            Report("help", GlobalVars.ApplicationControllerInst.HelpFile)
+            GlobalVars.EverestMainInst.txtSearchbox.Text = "quiz"
+            GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(GlobalVars.EverestMainInst.txtSearchbox, {New KeyEventArgs(Keys.Enter)})
+            Pump(500)
+            Dim objSearch As frmSearchForm = Application.OpenForms.OfType(Of frmSearchForm)().FirstOrDefault(Function(f) f.Visible)
+            Report("search", If(objSearch Is Nothing, "(none)", objSearch.SearchString))
+            For Each strMessage As String In objDialogs.Messages
+                Report("message", strMessage)
+            Next
+        End Using
+    End Sub
+
+    ''' <summary>Runs the stand-in server (stubs/StandInServer) on the run folder's settings.</summary>
+    Private Function StartServer() As Process
+        Dim objInfo As New ProcessStartInfo("mono", """" & Path.Combine(RunFolder.Folder, "StandInServer.exe") & """ """ & Path.Combine(RunFolder.Folder, "resources.xml") & """")
+        objInfo.UseShellExecute = False
+        objInfo.RedirectStandardOutput = True
+        Dim objServer As Process = Process.Start(objInfo)
+        Report("server", objServer.StandardOutput.ReadLine())
+        Return objServer
+    End Function
+
+    ''' <summary>Stops the stand-in server and reports the requests it got.</summary>
+    Private Sub StopServer(ByVal objServer As Process)
+        objServer.Kill()
+        For Each strLine As String In objServer.StandardOutput.ReadToEnd().Split(ControlChars.Lf)
+            If strLine.StartsWith("request ") Then Report("request", strLine.Substring(8).Trim())
+        Next
+    End Sub
+
+    ''' <summary>The registration form filled in and sent; the main window it then opens is closed.</summary>
+    Private Function RegisterUser(ByVal objForm As Form) As Boolean
+        If TypeOf objForm Is frmUserRegistration Then
+            Dim objRegistration As frmUserRegistration = CType(objForm, frmUserRegistration)
+            objRegistration.txtUserName.Text = "Test User"
+            objRegistration.txtUserEmail.Text = "test.user@example.org"
+            objRegistration.txtOrganization.Text = "Tests"
+            objRegistration.cmbCountry.SelectedItem = "France"
+            objRegistration.btnRegisterNow.PerformClick()
+            Return True
+        ElseIf TypeOf objForm Is EverestMain AndAlso objForm.Modal Then
+            Report("mainAfterRegistration", True)
+            objForm.Close()
+            Return True
+        End If
+        Return False
+    End Function
+
+    ''' <summary>
+    ''' Job 11, user registration: a licence not yet registered opens the registration form as
+    ''' PostConnectionProcessing does; it is sent to the stand-in server, and the licence is marked.
+    ''' </summary>
+    Private Sub Registration()
+        Start().Dispose()
+        Call New FusionCryptoLayer.FusionCryptography().EncryptLicense("<LICENSE><LINFO mode=""Trial"" userRegistration=""False""><SerialKey>TEST-0000-0000</SerialKey></LINFO></LICENSE>", Utils.LicenceFilePath)
+        ' As PostConnectionProcessing reads them from the licence before it opens the form.
+        Utils.serialKey = "TEST-0000-0000"
+        Utils.licenseMode = "Trial"
+        Dim objServer As Process = StartServer()
+        Using objDialogs As New Dialogs("OK*", AddressOf RegisterUser)
+            Everest.My.MyProject.Forms.frmUserRegistration.ShowDialog()
+            Report("registered", Utils.LoadLicenseXML(Utils.LicenceFilePath).SelectSingleNode("//LINFO").Attributes("userRegistration").Value)
+            For Each strMessage As String In objDialogs.Messages
+                Report("message", strMessage)
+            Next
+        End Using
+        StopServer(objServer)
+    End Sub
+
+    ''' <summary>Job 14: Exit asks to save the untitled interactivity, deletes the temporary files and closes the main window.</summary>
+    Private Sub ExitProgram()
+        Using objDialogs As Dialogs = NewQuiz("No*")
+            Dim strUntitled As String = GlobalVars.InteractivityInst.InteractivityFolderPath
+            Report("untitledBefore", Directory.Exists(strUntitled))
+            GlobalVars.EverestMainInst.mnuExit.PerformClick()
+            Pump(500)
+            Report("untitledAfter", Directory.Exists(strUntitled))
+            Report("mainClosed", Not GlobalVars.EverestMainInst.Visible)
             For Each strMessage As String In objDialogs.Messages
                 Report("message", strMessage)
             Next
