@@ -44,6 +44,7 @@ Friend Class Dialogs
                     objButton = objForm.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Text = strText)
                     If Not objButton Is Nothing Then Exit For
                 Next
+                If objButton Is Nothing Then objButton = objForm.Controls.OfType(Of Button)().First()
                 objForm.BeginInvoke(New Action(AddressOf objButton.PerformClick))
             ElseIf Not _step Is Nothing Then
                 objForm.Tag = "done"

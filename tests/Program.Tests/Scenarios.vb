@@ -28,6 +28,8 @@ Public Module Scenarios
                 Case "Extras" : Extras()
                 Case "Registration" : Registration()
                 Case "Exit" : ExitProgram()
+                Case "MyExample" : MyExample()
+                Case "UndoRedoSpell" : UndoRedoSpell()
             End Select
             Return 0
         Catch ex As Exception
@@ -640,6 +642,66 @@ Public Module Scenarios
             Pump(500)
             Report("untitledAfter", Directory.Exists(strUntitled))
             Report("mainClosed", Not GlobalVars.EverestMainInst.Visible)
+            For Each strMessage As String In objDialogs.Messages
+                Report("message", strMessage)
+            Next
+        End Using
+    End Sub
+
+    ''' <summary>The name of a new My Example, then OK.</summary>
+    Private Function NameExample(ByVal objForm As Form) As Boolean
+        If Not TypeOf objForm Is REngineCustomization.frmFilenameForMyExample Then Return False
+        Named(Of TextBox)(objForm, "txtFilename").Text = "MyQuiz"
+        Named(Of Button)(objForm, "cmdOk").PerformClick()
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' Job 12: the toolbar's Save as My Template keeps the open interactivity as an example of My
+    ''' Examples; New from a CIM file opens the explorer of CIM files.
+    ''' </summary>
+    Private Sub MyExample()
+        Using objDialogs As Dialogs = NewQuiz("No*", AddressOf NameExample, AddressOf ReportAndClose)
+            ToolButton(Utils.GetString("ToolstripSaveExm")).PerformClick()
+            Pump(500)
+            Dim strExamples As String = Path.Combine(Utils.AllUsersApplicationDataPath, "Raptivity", "Interactivities", "IDX")
+            Report("exampleFile", File.Exists(Path.Combine(strExamples, "MyExamples", "MyQuiz", "MyQuiz.dll")))
+            Report("exampleListed", File.ReadAllText(REngineCustomization.Utils.mstrMyExampleXMLPath).Contains("name=""MyQuiz"""))
+            GlobalVars.EverestMainInst.mnuFromCIM.PerformClick()
+            Pump(500)
+            For Each strMessage As String In objDialogs.Messages
+                Report("message", strMessage)
+            Next
+        End Using
+    End Sub
+
+    ''' <summary>An attribute of the interaction open in the editor, by its name.</summary>
+    Private Function EditorAttribute(ByVal pstrName As String) As REngineCustomization.Attribute
+        Dim objInteraction As Object = REngineCustomization.Utils.gfrmInteractivityEditor.InteractionInterfaceObject.InteractionObject
+        Dim arrParameters As REngineCustomization.InputParameter() = objInteraction.GetType().GetMethod("GetInputParameterList", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(objInteraction, Nothing)
+        Return arrParameters.SelectMany(Function(p) p.GetAttributeList()).Single(Function(a) a.AttributeName = pstrName)
+    End Function
+
+    ''' <summary>Job 13: Undo, Redo and Spell check of the toolbar work on the editor.</summary>
+    Private Sub UndoRedoSpell()
+        Using objDialogs As Dialogs = NewQuiz("No*", AddressOf ReportAndClose)
+            ' A change typed in the editor: the question's text.
+            Dim objText As REngineCustomization.Attribute = EditorAttribute("Question Text")
+            GetType(Control).GetMethod("OnEnter", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(objText.mtxtTextBox, {EventArgs.Empty})
+            objText.mtxtTextBox.Text = "Which planit has rings?"
+            GetType(Control).GetMethod("OnLeave", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(objText.mtxtTextBox, {EventArgs.Empty})
+            Dim objUndo As ToolStripItem = ToolButton(Utils.GetString("ToolstripUndo"))
+            Dim objRedo As ToolStripItem = ToolButton(Utils.GetString("ToolstripRedo"))
+            Report("undoEnabled", objUndo.Enabled)
+            objUndo.PerformClick()
+            Pump(300)
+            Report("afterUndo", objText.AttributeValue)
+            Report("redoEnabled", objRedo.Enabled)
+            objRedo.PerformClick()
+            Pump(300)
+            Report("afterRedo", objText.AttributeValue)
+            ToolButton(Utils.GetString("ToolstripSpellcheck")).PerformClick()
+            Pump(1000)
             For Each strMessage As String In objDialogs.Messages
                 Report("message", strMessage)
             Next
