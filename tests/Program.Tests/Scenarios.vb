@@ -23,6 +23,7 @@ Public Module Scenarios
                 Case "Customization" : Customization()
                 Case "Preview" : Preview()
                 Case "Publish" : Publish()
+                Case Else : If Not Scenarios2.Run(astrArgs(0)) Then Return 2
             End Select
             Return 0
         Catch ex As Exception

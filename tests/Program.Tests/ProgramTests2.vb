@@ -1,0 +1,18 @@
+Imports Xunit
+
+''' <summary>The main window's jobs 10-14 (issue 8), run as those of ProgramTests are.</summary>
+Public Class ProgramTests2
+
+    <Fact>
+    Public Sub Job14ExitAsksToSaveDeletesTheTemporaryFilesAndCloses()
+        Dim lstLines = RunFolder.Run("Exit")
+        Assert.Equal("True", RunFolder.Value(lstLines, "tempMade"))
+        Assert.Equal("Do you want to save the Untitled1 interactivity? If you choose No, it will be discarded.", RunFolder.Value(lstLines, "cancelMessage"))
+        Assert.Equal("True", RunFolder.Value(lstLines, "afterCancel"))
+        Assert.Equal("Save As", RunFolder.Value(lstLines, "fileDialog"))
+        Assert.Equal("True", RunFolder.Value(lstLines, "saved"))
+        Assert.Equal("False", RunFolder.Value(lstLines, "tempKept"))
+        Assert.Equal("False", RunFolder.Value(lstLines, "editorTempKept"))
+        Assert.Equal("True", RunFolder.Value(lstLines, "mainClosed"))
+    End Sub
+End Class
