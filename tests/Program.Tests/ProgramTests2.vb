@@ -15,4 +15,16 @@ Public Class ProgramTests2
         Assert.Equal("False", RunFolder.Value(lstLines, "editorTempKept"))
         Assert.Equal("True", RunFolder.Value(lstLines, "mainClosed"))
     End Sub
+
+    <Fact>
+    Public Sub Job13UndoRedoAndSpellCheckFromTheToolbarReachTheEditor()
+        Dim lstLines = RunFolder.Run("UndoRedoSpell")
+        Assert.Equal("True", RunFolder.Value(lstLines, "undoEnabled"))
+        Assert.Equal("True", RunFolder.Value(lstLines, "undone"))
+        Assert.Equal("True", RunFolder.Value(lstLines, "redoEnabled"))
+        Assert.Equal("Which planit has rings?", RunFolder.Value(lstLines, "redone"))
+        Assert.Equal("planit", RunFolder.Value(lstLines, "misspelt"))
+        Assert.Equal("Which " & RunFolder.Value(lstLines, "suggestion") & " has rings?", RunFolder.Value(lstLines, "spellChecked"))
+        Assert.Equal("Spell check is complete.", RunFolder.Value(lstLines, "message"))
+    End Sub
 End Class

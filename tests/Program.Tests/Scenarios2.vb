@@ -12,6 +12,7 @@ Public Module Scenarios2
     Public Function Run(ByVal strScenario As String) As Boolean
         Select Case strScenario
             Case "Exit" : ExitApp()
+            Case "UndoRedoSpell" : UndoRedoSpell()
             Case Else : Return False
         End Select
         Return True
@@ -77,6 +78,55 @@ Public Module Scenarios2
             Report("tempKept", Directory.Exists(strTemp))
             Report("editorTempKept", Directory.Exists(REngineCustomization.Utils.mstrTempFolderPath))
             Report("mainClosed", GlobalVars.EverestMainInst.IsDisposed OrElse Not GlobalVars.EverestMainInst.Visible)
+        End Using
+    End Sub
+
+    ''' <summary>An attribute of the interaction open in the editor, by name.</summary>
+    Private Function EditorAttribute(ByVal strName As String) As REngineCustomization.Attribute
+        Dim objInteraction As Object = REngineCustomization.Utils.gfrmInteractivityEditor.InteractionInterfaceObject.InteractionObject
+        Dim arrParameters() As REngineCustomization.InputParameter = objInteraction.GetType().GetMethod("GetInputParameterList", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(objInteraction, Nothing)
+        Return arrParameters.SelectMany(Function(p) p.GetAttributeList()).Single(Function(a) a.AttributeName = strName)
+    End Function
+
+    ''' <summary>Raises a control's event (Enter, Leave) as the user's action does.</summary>
+    Private Sub Raise(ByVal objControl As Control, ByVal strEvent As String)
+        GetType(Control).GetMethod("On" & strEvent, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(objControl, New Object() {EventArgs.Empty})
+    End Sub
+
+    Private Function ToolButton(ByVal strResource As String) As ToolStripItem
+        Return CType(Helper("ToolButton", Utils.GetString(strResource)), ToolStripItem)
+    End Function
+
+    ''' <summary>In the spell checker: the word it shows, then Change (to the first suggestion).</summary>
+    Private Function ChangeWord(ByVal objForm As Form) As Boolean
+        If Not TypeOf objForm Is REngineCustomization.Spell_Checker.frmSpellChecker Then Return False
+        Dim objChecker As REngineCustomization.Spell_Checker.frmSpellChecker = CType(objForm, REngineCustomization.Spell_Checker.frmSpellChecker)
+        Report("misspelt", objChecker.CurrentWord)
+        Report("suggestion", objChecker.Suggestions.FirstOrDefault())
+        objChecker.Controls.OfType(Of Button)().First(Function(b) b.Text = "Change").PerformClick()
+        Return True
+    End Function
+
+    ''' <summary>Job 13: a text typed in the editor; Undo, Redo and Spell check from the main window's toolbar.</summary>
+    Private Sub UndoRedoSpell()
+        Using objDialogs As Dialogs = NewQuiz("OK*", AddressOf ChangeWord)
+            Dim objText As REngineCustomization.Attribute = EditorAttribute("Question Text")
+            Dim strOld As String = objText.AttributeValue
+            Raise(objText.mtxtTextBox, "Enter")
+            objText.mtxtTextBox.Text = "Which planit has rings?"
+            Raise(objText.mtxtTextBox, "Leave")
+            Report("undoEnabled", ToolButton("ToolstripUndo").Enabled)
+            ToolButton("ToolstripUndo").PerformClick()
+            Pump(300)
+            Report("undone", objText.AttributeValue = strOld AndAlso objText.mtxtTextBox.Text = strOld)
+            Report("redoEnabled", ToolButton("ToolstripRedo").Enabled)
+            ToolButton("ToolstripRedo").PerformClick()
+            Pump(300)
+            Report("redone", objText.AttributeValue)
+            ToolButton("ToolstripSpellcheck").PerformClick()
+            Pump(500)
+            Report("spellChecked", objText.AttributeValue)
+            ReportMessages(objDialogs, "message")
         End Using
     End Sub
 End Module
