@@ -1943,6 +1943,10 @@ Partial Public Class ApplicationController
                         GlobalVars.InteractivityInst.InteractivityWidth = GlobalVars.InteractivitySettingViewInst.Width
                         GlobalVars.InteractivityInst.InteractivityLeft = GlobalVars.InteractivitySettingViewInst.Left
                         GlobalVars.InteractivityInst.InteractivityTop = GlobalVars.InteractivitySettingViewInst.Top
+                        ' The editor writes the size into the activity files (which a load reads back), so it
+                        ' gets the size of the settings view too.
+                        REngineCustomization.Utils.gfrmInteractivityEditor.InteractionObject.Height = CStr(GlobalVars.InteractivitySettingViewInst.Height)
+                        REngineCustomization.Utils.gfrmInteractivityEditor.InteractionObject.Width = CStr(GlobalVars.InteractivitySettingViewInst.Width)
                         REngineCustomization.Utils.gfrmInteractivityEditor.InteractionInterfaceObject.SaveXMLEventHandler(New Object, New EventArgs)
                         GlobalVars.InteractivityEditorViewInst.SelectedInteractivityForm.IsSaved = True
                         ProcessCommand_SAVEINTERACTIVITY = True
@@ -1999,6 +2003,14 @@ Partial Public Class ApplicationController
                     GlobalVars.InteractivityInst.InteractivityPath = strNewPath
                     GlobalVars.InteractivityInst.GetDetails()
                     _SelectedInteractivity = GlobalVars.InteractivityInst.InteractivityPath
+                    ' The close above left the start page's menus and cleared the settings; the saved
+                    ' interactivity stays open in the editor, so both come back as a load leaves them.
+                    GlobalVars.MenuToolbarViewInst.LoadInteractivityMenu()
+                    GlobalVars.InteractivitySettingViewInst.Height = GlobalVars.InteractivityInst.InteractivityHeight
+                    GlobalVars.InteractivitySettingViewInst.Width = GlobalVars.InteractivityInst.InteractivityWidth
+                    GlobalVars.InteractivitySettingViewInst.Left = GlobalVars.InteractivityInst.InteractivityLeft
+                    GlobalVars.InteractivitySettingViewInst.Top = GlobalVars.InteractivityInst.InteractivityTop
+                    GlobalVars.InteractivitySettingViewInst.ShowValues()
                     GlobalVars.InteractivityManagerInst.UpdateRecentInteractivitiesFile()
                     GlobalVars.InteractivityManagerInst.GetRecentInteractivities()
 

@@ -137,4 +137,26 @@ Public Class ProgramTests
         Assert.Equal("Multiple files", RunFolder.Value(lstLines, "outputType"))
         Assert.Equal({"Quiz1.html True", "Quiz1.html True"}, lstLines.Where(Function(l) l.Key = "published").Select(Function(l) l.Value).ToArray())
     End Sub
+
+    <Fact>
+    Public Sub Job9ExportToXmlAndXlsAndImportTheXmlBack()
+        Dim lstLines = RunFolder.Run("ExportImport")
+        Assert.Equal("True True", RunFolder.Value(lstLines, "exportEnabled"))
+        Assert.Equal("True", RunFolder.Value(lstLines, "xml"))
+        Assert.Equal("True", RunFolder.Value(lstLines, "xls"))
+        Assert.Equal("True", RunFolder.Value(lstLines, "exported"))
+        Assert.Equal("Quiz Question - Quiz1", RunFolder.Value(lstLines, "afterImport"))
+        Assert.Equal("True", RunFolder.Value(lstLines, "imported"))
+    End Sub
+
+    <Fact>
+    Public Sub Job10StageSizeFontAndViewSettingsAreSavedAndApplied()
+        Dim lstLines = RunFolder.Run("Settings")
+        Assert.Equal("624", RunFolder.Value(lstLines, "stageWidth"))
+        Assert.Equal("624x400", RunFolder.Value(lstLines, "stageSaved"))
+        Assert.Equal("624x400", RunFolder.Value(lstLines, "stageOpened"))
+        Assert.Equal(RunFolder.Value(lstLines, "fontPicked") & " 14", RunFolder.Value(lstLines, "font"))
+        Assert.Equal("True", RunFolder.Value(lstLines, "fontSaved"))
+        Assert.Equal("True False", RunFolder.Value(lstLines, "view"))
+    End Sub
 End Class
