@@ -2011,6 +2011,8 @@ Partial Public Class ApplicationController
                     GlobalVars.InteractivitySettingViewInst.Left = GlobalVars.InteractivityInst.InteractivityLeft
                     GlobalVars.InteractivitySettingViewInst.Top = GlobalVars.InteractivityInst.InteractivityTop
                     GlobalVars.InteractivitySettingViewInst.ShowValues()
+                    ' ShowValues marks the piece unsaved; it has just been saved.
+                    If Not GlobalVars.InteractivityEditorViewInst.SelectedInteractivityForm Is Nothing Then GlobalVars.InteractivityEditorViewInst.SelectedInteractivityForm.IsSaved = True
                     GlobalVars.InteractivityManagerInst.UpdateRecentInteractivitiesFile()
                     GlobalVars.InteractivityManagerInst.GetRecentInteractivities()
 

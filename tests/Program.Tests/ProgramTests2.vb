@@ -10,6 +10,8 @@ Public Class ProgramTests2
         Assert.Equal("Do you want to save the Untitled1 interactivity? If you choose No, it will be discarded.", RunFolder.Value(lstLines, "cancelMessage"))
         Assert.Equal("True", RunFolder.Value(lstLines, "afterCancel"))
         Assert.Equal("Save As", RunFolder.Value(lstLines, "fileDialog"))
+        ' Saved, it is not offered again when the window closes.
+        Assert.Single(lstLines, Function(l) l.Key = "exitMessage")
         Assert.Equal("True", RunFolder.Value(lstLines, "saved"))
         Assert.Equal("False", RunFolder.Value(lstLines, "tempKept"))
         Assert.Equal("False", RunFolder.Value(lstLines, "editorTempKept"))
