@@ -11,6 +11,7 @@ Public Module Scenarios
             ' The common application data folder of the program is the laid-out one.
             Utils.AllUsersApplicationDataPath = Path.Combine(RunFolder.Folder, "ProgramData")
             REngineCustomization.Utils.AllUsersApplicationDataPath = Utils.AllUsersApplicationDataPath
+            If Scenarios2.Run(astrArgs(0)) Then Return 0
             Select Case astrArgs(0)
                 Case "StartApp" : StartApp()
                 Case "RecentList" : RecentList()
