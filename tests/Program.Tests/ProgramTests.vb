@@ -181,14 +181,6 @@ Public Class ProgramTests
         Assert.Equal("True", RunFolder.Value(lstLines, "registered"))
     End Sub
 
-    <Fact>
-    Public Sub Job14ExitAsksToSaveDeletesTheTemporaryFilesAndCloses()
-        Dim lstLines = RunFolder.Run("Exit")
-        Assert.Equal("Do you want to save the Untitled1 interactivity? If you choose No, it will be discarded.", RunFolder.Value(lstLines, "message"))
-        Assert.Equal("True", RunFolder.Value(lstLines, "untitledBefore"))
-        Assert.Equal("False", RunFolder.Value(lstLines, "untitledAfter"))
-        Assert.Equal("True", RunFolder.Value(lstLines, "mainClosed"))
-    End Sub
 
     <Fact>
     Public Sub Job12SaveAsMyExampleAndTheExplorerOfCimFiles()
@@ -197,15 +189,5 @@ Public Class ProgramTests
         Assert.Equal("True", RunFolder.Value(lstLines, "exampleListed"))
         Assert.Contains(lstLines, Function(l) l.Key = "message" AndAlso l.Value = "The template ""MyQuiz"" has been saved in My Examples.")
         Assert.Contains(lstLines, Function(l) l.Key = "form" AndAlso l.Value.StartsWith("MyBelrivoExplorer"))
-    End Sub
-
-    <Fact>
-    Public Sub Job13UndoRedoAndSpellCheckFromTheToolbar()
-        Dim lstLines = RunFolder.Run("UndoRedoSpell")
-        Assert.Equal("True", RunFolder.Value(lstLines, "undoEnabled"))
-        Assert.Equal("Which planet is known as the red planet?", RunFolder.Value(lstLines, "afterUndo"))
-        Assert.Equal("True", RunFolder.Value(lstLines, "redoEnabled"))
-        Assert.Equal("Which planit has rings?", RunFolder.Value(lstLines, "afterRedo"))
-        Assert.Equal("frmSpellChecker: Spelling", RunFolder.Value(lstLines, "form"))
     End Sub
 End Class

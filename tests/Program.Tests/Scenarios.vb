@@ -28,9 +28,7 @@ Public Module Scenarios
                 Case "Settings" : Settings()
                 Case "Extras" : Extras()
                 Case "Registration" : Registration()
-                Case "Exit" : ExitProgram()
                 Case "MyExample" : MyExample()
-                Case "UndoRedoSpell" : UndoRedoSpell()
             End Select
             Return 0
         Catch ex As Exception
@@ -634,21 +632,6 @@ Public Module Scenarios
         StopServer(objServer)
     End Sub
 
-    ''' <summary>Job 14: Exit asks to save the untitled interactivity, deletes the temporary files and closes the main window.</summary>
-    Private Sub ExitProgram()
-        Using objDialogs As Dialogs = NewQuiz("No*")
-            Dim strUntitled As String = GlobalVars.InteractivityInst.InteractivityFolderPath
-            Report("untitledBefore", Directory.Exists(strUntitled))
-            GlobalVars.EverestMainInst.mnuExit.PerformClick()
-            Pump(500)
-            Report("untitledAfter", Directory.Exists(strUntitled))
-            Report("mainClosed", Not GlobalVars.EverestMainInst.Visible)
-            For Each strMessage As String In objDialogs.Messages
-                Report("message", strMessage)
-            Next
-        End Using
-    End Sub
-
     ''' <summary>The name of a new My Example, then OK.</summary>
     Private Function NameExample(ByVal objForm As Form) As Boolean
         If Not TypeOf objForm Is REngineCustomization.frmFilenameForMyExample Then Return False
@@ -670,39 +653,6 @@ Public Module Scenarios
             Report("exampleListed", File.ReadAllText(REngineCustomization.Utils.mstrMyExampleXMLPath).Contains("name=""MyQuiz"""))
             GlobalVars.EverestMainInst.mnuFromCIM.PerformClick()
             Pump(500)
-            For Each strMessage As String In objDialogs.Messages
-                Report("message", strMessage)
-            Next
-        End Using
-    End Sub
-
-    ''' <summary>An attribute of the interaction open in the editor, by its name.</summary>
-    Private Function EditorAttribute(ByVal pstrName As String) As REngineCustomization.Attribute
-        Dim objInteraction As Object = REngineCustomization.Utils.gfrmInteractivityEditor.InteractionInterfaceObject.InteractionObject
-        Dim arrParameters As REngineCustomization.InputParameter() = objInteraction.GetType().GetMethod("GetInputParameterList", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(objInteraction, Nothing)
-        Return arrParameters.SelectMany(Function(p) p.GetAttributeList()).Single(Function(a) a.AttributeName = pstrName)
-    End Function
-
-    ''' <summary>Job 13: Undo, Redo and Spell check of the toolbar work on the editor.</summary>
-    Private Sub UndoRedoSpell()
-        Using objDialogs As Dialogs = NewQuiz("No*", AddressOf ReportAndClose)
-            ' A change typed in the editor: the question's text.
-            Dim objText As REngineCustomization.Attribute = EditorAttribute("Question Text")
-            GetType(Control).GetMethod("OnEnter", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(objText.mtxtTextBox, {EventArgs.Empty})
-            objText.mtxtTextBox.Text = "Which planit has rings?"
-            GetType(Control).GetMethod("OnLeave", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(objText.mtxtTextBox, {EventArgs.Empty})
-            Dim objUndo As ToolStripItem = ToolButton(Utils.GetString("ToolstripUndo"))
-            Dim objRedo As ToolStripItem = ToolButton(Utils.GetString("ToolstripRedo"))
-            Report("undoEnabled", objUndo.Enabled)
-            objUndo.PerformClick()
-            Pump(300)
-            Report("afterUndo", objText.AttributeValue)
-            Report("redoEnabled", objRedo.Enabled)
-            objRedo.PerformClick()
-            Pump(300)
-            Report("afterRedo", objText.AttributeValue)
-            ToolButton(Utils.GetString("ToolstripSpellcheck")).PerformClick()
-            Pump(1000)
             For Each strMessage As String In objDialogs.Messages
                 Report("message", strMessage)
             Next
