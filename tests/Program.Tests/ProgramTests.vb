@@ -190,4 +190,23 @@ Public Class ProgramTests
         Assert.Contains(lstLines, Function(l) l.Key = "message" AndAlso l.Value = "The template ""MyQuiz"" has been saved in My Examples.")
         Assert.Contains(lstLines, Function(l) l.Key = "form" AndAlso l.Value.StartsWith("MyBelrivoExplorer"))
     End Sub
+
+    <Fact>
+    Public Sub NewFromAPackNotActivatedIsRefused()
+        Dim lstLines = RunFolder.Run("PackNotActivated")
+        Assert.Equal("The pack 'Essential Pack' of this interaction model is not activated. Please activate it to create interactivities from it.", RunFolder.Value(lstLines, "message"))
+        Assert.Equal("(none)", RunFolder.Value(lstLines, "editor"))
+        Assert.Equal("False", RunFolder.Value(lstLines, "untitled"))
+    End Sub
+
+    <Fact>
+    Public Sub SaveAsRefusesABlankOrInvalidNameAndAsksAgain()
+        Dim lstLines = RunFolder.Run("EmptyName")
+        Assert.Equal(3, lstLines.Where(Function(l) l.Key = "fileDialog").Count())
+        Assert.All(lstLines.Where(Function(l) l.Key = "message"), Sub(l) Assert.StartsWith("The name is not valid.", l.Value))
+        Assert.Equal(2, lstLines.Where(Function(l) l.Key = "message").Count())
+        Assert.Equal("0", RunFolder.Value(lstLines, "status"))
+        Assert.Equal("0", RunFolder.Value(lstLines, "workFolders"))
+        Assert.Equal("Quiz Question - Untitled1", RunFolder.Value(lstLines, "editor"))
+    End Sub
 End Class

@@ -29,6 +29,8 @@ Public Module Scenarios
                 Case "Extras" : Extras()
                 Case "Registration" : Registration()
                 Case "MyExample" : MyExample()
+                Case "PackNotActivated" : PackNotActivated()
+                Case "EmptyName" : EmptyName()
             End Select
             Return 0
         Catch ex As Exception
@@ -193,15 +195,21 @@ Public Module Scenarios
         Return Function(objForm) afnSteps.Any(Function(fnStep) fnStep(objForm))
     End Function
 
-    ''' <summary>In a file dialog (Mono's): types the paths given ("{ext}": the interactivity file extension), one per dialog, and presses Save or Open.</summary>
+    ''' <summary>In a file dialog (Mono's): types the paths given ("{ext}": the interactivity file extension), one per dialog, and presses Save or Open ("{cancel}": Cancel).</summary>
     Private Function FileDialog(ByVal ParamArray astrPaths() As String) As Func(Of Form, Boolean)
         Dim objPaths As New Queue(Of String)(astrPaths)
         Return Function(objForm)
                    If Not objForm.GetType().FullName = "System.Windows.Forms.CommonDialog+DialogForm" OrElse objPaths.Count = 0 Then Return False
                    Report("fileDialog", objForm.Text)
-                   objForm.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = objPaths.Dequeue().Replace("{ext}", Utils.INIManager.FileExtension)
+                   Dim strPath As String = objPaths.Dequeue()
+                   If strPath = "{cancel}" Then
+                       objForm.Controls.OfType(Of Button)().First(Function(b) b.Text = "Cancel").PerformClick()
+                       Return True
+                   End If
+                   objForm.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = strPath.Replace("{ext}", Utils.INIManager.FileExtension)
                    objForm.Controls.OfType(Of Button)().First(Function(b) b.Text = "Save" OrElse b.Text = "Open").PerformClick()
-                   Return True
+                   ' A name the dialog itself does not take (blank) leaves it open for the next path.
+                   Return Not objForm.Visible
                End Function
     End Function
 
@@ -653,6 +661,37 @@ Public Module Scenarios
             Report("exampleListed", File.ReadAllText(REngineCustomization.Utils.mstrMyExampleXMLPath).Contains("name=""MyQuiz"""))
             GlobalVars.EverestMainInst.mnuFromCIM.PerformClick()
             Pump(500)
+            For Each strMessage As String In objDialogs.Messages
+                Report("message", strMessage)
+            Next
+        End Using
+    End Sub
+
+    ''' <summary>Error path of job 1: the Essential Pack installed but not activated.</summary>
+    Private Sub PackNotActivated()
+        Using objDialogs As Dialogs = OpenMain("OK*", AddressOf PickQuizQuestion, Sub() REnginePermitManager.REnginePermitManager.License.getInstance().PackList = New List(Of REnginePermitManager.Pack) From {New REnginePermitManager.Pack("Essential Pack", "7.0", False, False, 0)})
+            GlobalVars.EverestMainInst.mnuFromMediaExplorer.PerformClick()
+            Pump(1000)
+            Report("editor", EditorTitle())
+            Report("untitled", Directory.Exists(Path.Combine(Utils.AllUsersApplicationDataPath, "Raptivity", "temp", "Untitled1")))
+            For Each strMessage As String In objDialogs.Messages
+                Report("message", strMessage)
+            Next
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Error path of job 4: in Save As a blank name is not taken (the dialog stays open) and a name
+    ''' the program refuses is asked again; then Cancel, and the interactivity stays untitled.
+    ''' </summary>
+    Private Sub EmptyName()
+        ClearWorkFolder()
+        Using objDialogs As Dialogs = NewQuiz("OK*", FileDialog(Path.Combine(WorkFolder, "   "), Path.Combine(WorkFolder, "Quiz(1)"), "{cancel}"))
+            GlobalVars.EverestMainInst.mnuSave.PerformClick()
+            Pump(500)
+            Report("status", GlobalVars.InteractivityInst.InteractivityStatus)
+            Report("workFolders", Directory.GetDirectories(WorkFolder).Length)
+            Report("editor", EditorTitle())
             For Each strMessage As String In objDialogs.Messages
                 Report("message", strMessage)
             Next
