@@ -1561,7 +1561,9 @@ Partial Public Class ApplicationController
 
             ' The help .dat is content\<CIM name>.dat, in the folder that GetFolderPath
             ' returns for the CIM file.
-            strDatfilePath = Utils.GetFolderPath(GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath) & "content\" & Utils.GetName(Utils.ParseFileName(GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath)) & ".dat"
+            strDatfilePath = Utils.GetFolderPath(GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath) & "Content\" & Utils.GetName(Utils.ParseFileName(GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath)) & ".dat"
+            ' The explorer may come before any interactivity has made the interaction manager.
+            If GlobalVars.InteractionManager Is Nothing Then GlobalVars.InteractionManager = New InteractionManager(GetSingletonINIObject())
 
             GlobalVars.MyRaptivityExplorerViewInst.Help = GlobalVars.InteractionManager.GetInteractionHelp(strDatfilePath)
 
@@ -1597,6 +1599,8 @@ Partial Public Class ApplicationController
                 GlobalVars.InteractionManager = New InteractionManager(GetSingletonINIObject())
 
             End If
+            ' As for a new interactivity: the customization library checks the packs through it.
+            GlobalVars.InteractionManager.LicenseObject = lObjLicense
             If GlobalVars.InteractivityInst Is Nothing Then
                 GlobalVars.InteractivityInst = New InteractivityModel()
             End If
@@ -1627,8 +1631,8 @@ Partial Public Class ApplicationController
                 System.IO.File.Copy(CIMPath & "Content\" & GlobalVars.MyRaptivityIntegratorInst.InteractivitySWF, _EverestPathNew & "temp\Untitled1\Activities\" & GlobalVars.MyRaptivityIntegratorInst.InteractivitySWF)
             End If
 
-            If System.IO.File.Exists(GetFolderPath(GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath) & "content\" & GetName(ParseFileName(GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath)) & ".xml") Then
-                System.IO.File.Copy(GetFolderPath(GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath) & "content\" & GetName(ParseFileName(GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath)) & ".xml", _EverestPathNew & "temp\Untitled1\Activities\Untitled1.xml")
+            If System.IO.File.Exists(GetFolderPath(GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath) & "Content\" & GetName(ParseFileName(GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath)) & ".xml") Then
+                System.IO.File.Copy(GetFolderPath(GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath) & "Content\" & GetName(ParseFileName(GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath)) & ".xml", _EverestPathNew & "temp\Untitled1\Activities\Untitled1.xml")
             End If
             resourceArray = New ArrayList()
 

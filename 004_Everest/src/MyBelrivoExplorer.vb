@@ -80,11 +80,11 @@ Public Class MyBelrivoExplorer
             If GlobalVars.MyRaptivityExplorerViewInst.SelectCIMFile() Then
                 If GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath <> "" Then
                     axInteractivity.Movie = ""
-                    cimPath = Utils.GetFolderPath(GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath) + "content\" + Utils.GetName(Utils.ParseFileName(GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath)) + ".swf"
+                    cimPath = Utils.GetFolderPath(GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath) + "Content\" + Utils.GetName(Utils.ParseFileName(GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath)) + ".swf"
                     ' The preview movie is expected in a content folder next to the CIM file. If
                     ' it is absent, the preview stays blank.
-                    If System.IO.File.Exists(Utils.GetFolderPath(GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath) + "content\" + Utils.GetName(Utils.ParseFileName(GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath)) + ".swf") Then
-                        axInteractivity.Movie = Utils.GetFolderPath(GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath) + "content\" + Utils.GetName(Utils.ParseFileName(GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath)) + ".swf"
+                    If System.IO.File.Exists(Utils.GetFolderPath(GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath) + "Content\" + Utils.GetName(Utils.ParseFileName(GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath)) + ".swf") Then
+                        axInteractivity.Movie = Utils.GetFolderPath(GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath) + "Content\" + Utils.GetName(Utils.ParseFileName(GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath)) + ".swf"
                     End If
                 End If
             End If
@@ -102,17 +102,17 @@ Public Class MyBelrivoExplorer
         Try
             Select Case e.command
                 Case "getvar"
-                    xmlPath = Utils.GetFolderPath(GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath) + "content\" + Utils.GetName(Utils.ParseFileName(GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath)) + ".xml"
+                    xmlPath = Utils.GetFolderPath(GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath) + "Content\" + Utils.GetName(Utils.ParseFileName(GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath)) + ".xml"
                     sender.SetVariable("xmlPath", xmlPath)
-                    sender.SetVariable("picPath", Utils.GetFolderPath(GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath) + "content\")
+                    sender.SetVariable("picPath", Utils.GetFolderPath(GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath) + "Content\")
                     ' Sound stays off unless Utils.IsActive is true.
                     If Not Utils.IsActive Then
                         sender.SetVariable("soundPath", "")
                     Else
-                        sender.SetVariable("soundPath", Utils.GetFolderPath(GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath) + "content\")
+                        sender.SetVariable("soundPath", Utils.GetFolderPath(GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath) + "Content\")
 
                     End If
-                    sender.SetVariable("videoPath", Utils.GetFolderPath(GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath) + "content\")
+                    sender.SetVariable("videoPath", Utils.GetFolderPath(GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath) + "Content\")
                     ' If neither tracking mode is set, outputType is never sent.
                     If GlobalVars.InteractivityInst.IsTrackInJavaScript Then
                         sender.SetVariable("outputType", Utils.GetString("Tracking_HTML"))
@@ -249,8 +249,8 @@ Public Class MyBelrivoExplorer
             GlobalVars.MyRaptivityExplorerViewInst.SelectCIMFileFromRecent()
             If GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath <> "" Then
                 axInteractivity.Movie = ""
-                If System.IO.File.Exists(Utils.GetFolderPath(GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath) + "content\" + Utils.GetName(Utils.ParseFileName(GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath)) + ".swf") Then
-                    axInteractivity.Movie = Utils.GetFolderPath(GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath) + "content\" + Utils.GetName(Utils.ParseFileName(GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath)) + ".swf"
+                If System.IO.File.Exists(Utils.GetFolderPath(GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath) + "Content\" + Utils.GetName(Utils.ParseFileName(GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath)) + ".swf") Then
+                    axInteractivity.Movie = Utils.GetFolderPath(GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath) + "Content\" + Utils.GetName(Utils.ParseFileName(GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath)) + ".swf"
                 End If
             End If
         Catch ex As Exception

@@ -174,7 +174,8 @@ Public Class MyRaptivityExplorerView
                     GlobalVars.MyRaptivityIntegratorInst = New MyRaptivityIntegrator
                 End If
 
-                _MyRaptivityExplorer.txtCIMPath.Text = objOpenFileDlg.FileName
+                ' The program splits paths at "\"; Mono's dialog gives "/".
+                _MyRaptivityExplorer.txtCIMPath.Text = objOpenFileDlg.FileName.Replace("/"c, "\"c)
                 _CIMFilePath = _MyRaptivityExplorer.txtCIMPath.Text
 
                 ' Reads the path from the global view instance. This matches _CIMFilePath only
@@ -296,8 +297,8 @@ Public Class MyRaptivityExplorerView
                     Exit Function
                 End If
 
-                ' For "C:\T\Quiz.cim" this gives "C:\T\content\Quiz.xml".
-                Dim strXMLFilePath As String = GetFolderPath(GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath) & "content\" & GetName(ParseFileName(GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath)) & ".xml"
+                ' For "C:\T\Quiz.cim" this gives "C:\T\Content\Quiz.xml" (the one Content folder that the CIM file's resources are read from).
+                Dim strXMLFilePath As String = GetFolderPath(GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath) & "Content\" & GetName(ParseFileName(GlobalVars.MyRaptivityExplorerViewInst.CIMFilePath)) & ".xml"
 
                 If Not (System.IO.File.Exists(strXMLFilePath)) Then
                     Dim strMessage As String = "MissingResources"

@@ -177,7 +177,7 @@ Public Class MyRaptivityIntegrator
                 _RecentCIMFilePathList = New ArrayList
                 For intCount = 0 To xmlNodeLst.Count - 1
                     objXmlNode = xmlNodeLst.Item(intCount)
-                    _RecentCIMFilePathList.Add(objXmlNode.Attributes.Item("path").Value)
+                    _RecentCIMFilePathList.Add(objXmlNode.Attributes("path").Value)
                 Next
                 Return True
             Else
@@ -268,7 +268,8 @@ Public Class MyRaptivityIntegrator
     End Function
 
     ''' <summary>
-    ''' Loads the descriptor at _Path. The name comes from the first CIM element. Every other value
+    ''' Attributes(name) is the collection's indexer by name (Attributes.Item is XmlNamedNodeMap.Item,
+    ''' which takes a position). Loads the descriptor at _Path. The name comes from the first CIM element. Every other value
     ''' comes from that element's first child node. A missing name, swfName or dllName returns
     ''' False, though fields read before that keep their new values.
     ''' </summary>
@@ -285,29 +286,29 @@ Public Class MyRaptivityIntegrator
                 ' The first child must have attributes; a text or comment node there throws and
                 ' the method returns False.
                 If CIMNode.ChildNodes.Item(0) IsNot Nothing Then
-                    If Not IsNothing(CIMNode.Attributes.Item("name")) Then
-                        _InteractivityName = CIMNode.Attributes.Item("name").Value
+                    If Not IsNothing(CIMNode.Attributes("name")) Then
+                        _InteractivityName = CIMNode.Attributes("name").Value
                     Else
                         _InteractivityName = ""
                         Return False
                     End If
-                    If Not IsNothing(CIMNode.ChildNodes.Item(0).Attributes.Item("swfName")) Then
-                        _SWFName = CIMNode.ChildNodes.Item(0).Attributes.Item("swfName").Value
+                    If Not IsNothing(CIMNode.ChildNodes.Item(0).Attributes("swfName")) Then
+                        _SWFName = CIMNode.ChildNodes.Item(0).Attributes("swfName").Value
                     Else
                         _SWFName = ""
                         Return False
                     End If
-                    If Not IsNothing(CIMNode.ChildNodes.Item(0).Attributes.Item("dllName")) Then
-                        _DLLName = CIMNode.ChildNodes.Item(0).Attributes.Item("dllName").Value
+                    If Not IsNothing(CIMNode.ChildNodes.Item(0).Attributes("dllName")) Then
+                        _DLLName = CIMNode.ChildNodes.Item(0).Attributes("dllName").Value
                     Else
                         _DLLName = ""
                         Return False
                     End If
-                    If Not IsNothing(CIMNode.ChildNodes.Item(0).Attributes.Item("height")) Then
-                        If StrComp(CIMNode.ChildNodes.Item(0).Attributes.Item("height").Value, "", CompareMethod.Text) <> 0 Then
+                    If Not IsNothing(CIMNode.ChildNodes.Item(0).Attributes("height")) Then
+                        If StrComp(CIMNode.ChildNodes.Item(0).Attributes("height").Value, "", CompareMethod.Text) <> 0 Then
                             ' The string is converted to Integer on assignment. Non-numeric text
                             ' throws and the method returns False, so nothing after it is read.
-                            _Height = CIMNode.ChildNodes.Item(0).Attributes.Item("height").Value
+                            _Height = CIMNode.ChildNodes.Item(0).Attributes("height").Value
                         Else
                             _Height = CONST_HEIGHT
                         End If
@@ -315,27 +316,27 @@ Public Class MyRaptivityIntegrator
                         _Height = CONST_HEIGHT
                     End If
 
-                    If Not IsNothing(CIMNode.ChildNodes.Item(0).Attributes.Item("width")) Then
-                        If StrComp(CIMNode.ChildNodes.Item(0).Attributes.Item("width").Value, "", CompareMethod.Text) <> 0 Then
-                            _Width = CIMNode.ChildNodes.Item(0).Attributes.Item("width").Value
+                    If Not IsNothing(CIMNode.ChildNodes.Item(0).Attributes("width")) Then
+                        If StrComp(CIMNode.ChildNodes.Item(0).Attributes("width").Value, "", CompareMethod.Text) <> 0 Then
+                            _Width = CIMNode.ChildNodes.Item(0).Attributes("width").Value
                         Else
                             _Width = CONST_WIDTH
                         End If
                     Else
                         _Width = CONST_WIDTH
                     End If
-                    If Not IsNothing(CIMNode.ChildNodes.Item(0).Attributes.Item("left")) Then
-                        If StrComp(CIMNode.ChildNodes.Item(0).Attributes.Item("left").Value, "", CompareMethod.Text) <> 0 Then
-                            _Left = CIMNode.ChildNodes.Item(0).Attributes.Item("left").Value
+                    If Not IsNothing(CIMNode.ChildNodes.Item(0).Attributes("left")) Then
+                        If StrComp(CIMNode.ChildNodes.Item(0).Attributes("left").Value, "", CompareMethod.Text) <> 0 Then
+                            _Left = CIMNode.ChildNodes.Item(0).Attributes("left").Value
                         Else
                             _Left = CONST_LEFT
                         End If
                     Else
                         _Left = CONST_LEFT
                     End If
-                    If Not IsNothing(CIMNode.ChildNodes.Item(0).Attributes.Item("top")) Then
-                        If StrComp(CIMNode.ChildNodes.Item(0).Attributes.Item("top").Value, "", CompareMethod.Text) <> 0 Then
-                            _Top = CIMNode.ChildNodes.Item(0).Attributes.Item("top").Value
+                    If Not IsNothing(CIMNode.ChildNodes.Item(0).Attributes("top")) Then
+                        If StrComp(CIMNode.ChildNodes.Item(0).Attributes("top").Value, "", CompareMethod.Text) <> 0 Then
+                            _Top = CIMNode.ChildNodes.Item(0).Attributes("top").Value
                         Else
                             _Top = CONST_TOP
                         End If
@@ -344,9 +345,9 @@ Public Class MyRaptivityIntegrator
                     End If
 
 
-                    If Not IsNothing(CIMNode.ChildNodes.Item(0).Attributes.Item("swfHeight")) Then
-                        If StrComp(CIMNode.ChildNodes.Item(0).Attributes.Item("swfHeight").Value, "", CompareMethod.Text) <> 0 Then
-                            _swfHeight = CIMNode.ChildNodes.Item(0).Attributes.Item("swfHeight").Value
+                    If Not IsNothing(CIMNode.ChildNodes.Item(0).Attributes("swfHeight")) Then
+                        If StrComp(CIMNode.ChildNodes.Item(0).Attributes("swfHeight").Value, "", CompareMethod.Text) <> 0 Then
+                            _swfHeight = CIMNode.ChildNodes.Item(0).Attributes("swfHeight").Value
                         Else
                             ' Same fallback as CONST_HEIGHT (500), but written as a literal, so
                             ' changing the constant does not change this.
@@ -356,9 +357,9 @@ Public Class MyRaptivityIntegrator
                         _swfHeight = 500
                     End If
 
-                    If Not IsNothing(CIMNode.ChildNodes.Item(0).Attributes.Item("swfWidth")) Then
-                        If StrComp(CIMNode.ChildNodes.Item(0).Attributes.Item("swfWidth").Value, "", CompareMethod.Text) <> 0 Then
-                            _swfWidth = CIMNode.ChildNodes.Item(0).Attributes.Item("swfWidth").Value
+                    If Not IsNothing(CIMNode.ChildNodes.Item(0).Attributes("swfWidth")) Then
+                        If StrComp(CIMNode.ChildNodes.Item(0).Attributes("swfWidth").Value, "", CompareMethod.Text) <> 0 Then
+                            _swfWidth = CIMNode.ChildNodes.Item(0).Attributes("swfWidth").Value
                         Else
                             ' Same fallback as CONST_WIDTH (780), but written as a literal.
                             _swfWidth = 780
@@ -367,8 +368,8 @@ Public Class MyRaptivityIntegrator
                         _swfWidth = 780
                     End If
 
-                    If Not IsNothing(CIMNode.ChildNodes.Item(0).Attributes.Item("outPutType")) Then
-                        _OutPutType = CIMNode.ChildNodes.Item(0).Attributes.Item("outPutType").Value
+                    If Not IsNothing(CIMNode.ChildNodes.Item(0).Attributes("outPutType")) Then
+                        _OutPutType = CIMNode.ChildNodes.Item(0).Attributes("outPutType").Value
                     Else
                         ' An absent attribute means "xml". A present but empty attribute is kept
                         ' as an empty string.

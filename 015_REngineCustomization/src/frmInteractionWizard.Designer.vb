@@ -86,6 +86,7 @@ Partial Class frmInteractionWizard
         Me.cmdFinish.Size = New System.Drawing.Size(64, 24)
         Me.cmdFinish.TabIndex = 6
         Me.cmdFinish.Text = "&Finish"
+        Me.cmdFinish.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.ToolTip1.SetToolTip(Me.cmdFinish, "Finish")
         '
         'cmdNext

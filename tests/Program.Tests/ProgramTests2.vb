@@ -29,4 +29,30 @@ Public Class ProgramTests2
         Assert.Equal("Which " & RunFolder.Value(lstLines, "suggestion") & " has rings?", RunFolder.Value(lstLines, "spellChecked"))
         Assert.Equal("Spell check is complete.", RunFolder.Value(lstLines, "message"))
     End Sub
+
+    <Fact>
+    Public Sub Job12SaveAsMyExampleListsItOnceAndReplacesItUnderTheSameName()
+        Dim lstLines = RunFolder.Run("MyExample")
+        Assert.Equal("True", RunFolder.Value(lstLines, "offered"))
+        Assert.Equal("True", RunFolder.Value(lstLines, "example"))
+        Assert.Equal("1", RunFolder.Value(lstLines, "listed"))
+        Dim astrMessages() As String = lstLines.Where(Function(l) l.Key = "message").Select(Function(l) l.Value).ToArray()
+        Assert.Equal(3, astrMessages.Length)
+        Assert.Equal("The template ""Example1"" has been saved in My Examples.", astrMessages(0))
+        Assert.StartsWith("An example with this name already exists.", astrMessages(1))
+    End Sub
+
+    <Fact>
+    Public Sub Job12NewFromACIMFileMakesUntitled1OfItsContent()
+        Dim lstLines = RunFolder.Run("NewFromCIM")
+        Assert.Equal("True", RunFolder.Value(lstLines, "offered"))
+        Assert.Equal("Quiz.cim", RunFolder.Value(lstLines, "cimPath"))
+        Assert.Equal("Express Customization - Quiz Question", RunFolder.Value(lstLines, "wizard"))
+        Assert.Equal("Untitled1 0", RunFolder.Value(lstLines, "name"))
+        Assert.Equal("True", RunFolder.Value(lstLines, "activity"))
+        Assert.Equal("QuizQuestion.swf False", RunFolder.Value(lstLines, "opened"))
+        Assert.Equal("Quiz Question - Untitled1", RunFolder.Value(lstLines, "shown"))
+        Assert.Equal("True", RunFolder.Value(lstLines, "recentCIM"))
+        Assert.DoesNotContain(lstLines, Function(l) l.Key = "message")
+    End Sub
 End Class

@@ -13,6 +13,8 @@ Public Module Scenarios2
         Select Case strScenario
             Case "Exit" : ExitApp()
             Case "UndoRedoSpell" : UndoRedoSpell()
+            Case "MyExample" : MyExample()
+            Case "NewFromCIM" : NewFromCIM()
             Case Else : Return False
         End Select
         Return True
@@ -129,4 +131,78 @@ Public Module Scenarios2
             ReportMessages(objDialogs, "message")
         End Using
     End Sub
+
+    ''' <summary>In the name dialog of Save as My Example: the name, then OK.</summary>
+    Private Function NameExample(ByVal objForm As Form) As Boolean
+        If Not TypeOf objForm Is REngineCustomization.frmFilenameForMyExample Then Return False
+        Report("nameDialog", objForm.Controls.Cast(Of Control)().SelectMany(Function(c) c.Controls.OfType(Of TextBox)()).First().Text)
+        objForm.Controls.Cast(Of Control)().SelectMany(Function(c) c.Controls.OfType(Of TextBox)()).First().Text = "Example1"
+        objForm.Controls.Cast(Of Control)().SelectMany(Function(c) c.Controls.OfType(Of Button)()).First(Function(b) b.Text = "&OK" AndAlso b.Width > 0).PerformClick()
+        Return True
+    End Function
+
+    ''' <summary>Job 12: Save as My Example from the toolbar, twice under one name (replaced): the example and its movie under IDX\MyExamples, listed once in My Examples.</summary>
+    Private Sub MyExample()
+        Using objDialogs As Dialogs = NewQuiz("Yes*", AddressOf NameExample)
+            Dim strFolder As String = Path.Combine(RaptivityObjects.Common.AllUsersIDXPath, "MyExamples", "Example1")
+            If Directory.Exists(strFolder) Then Directory.Delete(strFolder, True)
+            Report("offered", ToolButton("ToolstripSaveExm").Available)
+            For intTime As Integer = 1 To 2
+                ToolButton("ToolstripSaveExm").PerformClick()
+                Pump(500)
+            Next
+            Report("example", File.Exists(Path.Combine(strFolder, "Example1.dll")) AndAlso File.Exists(Path.Combine(strFolder, "QuizQuestion.swf")))
+            Report("listed", Text.RegularExpressions.Regex.Matches(File.ReadAllText(RaptivityObjects.Common.AllUsersMyExamplesXmlPath), "MyExamples\\Example1\\Example1\.dll").Count)
+            ReportMessages(objDialogs, "message")
+        End Using
+    End Sub
+
+    ''' <summary>A CIM file as the CIM builder leaves it (Quiz.cim, its Content folder with the activity, its help, the movie and the XML), made of the sample Quiz Question.</summary>
+    Private Function MakeCIM(ByVal strFolder As String) As String
+        Directory.CreateDirectory(Path.Combine(strFolder, "Content"))
+        File.WriteAllText(Path.Combine(strFolder, "Quiz.cim"), "<CIMs><CIM name=""Quiz""><Interaction swfName=""QuizQuestion.swf"" dllName=""Quiz.dll"" height=""400"" width=""600"" /></CIM></CIMs>")
+        Dim strPack As String = Path.Combine(RunFolder.Folder, "IM_Packs", "Essential Pack")
+        File.Copy(Path.Combine(strPack, "Blank_IDX", "QuizQuestion.dat"), Path.Combine(strFolder, "Content", "Quiz.dll"))
+        File.Copy(Path.Combine(strPack, "Flash", "QuizQuestion.swf"), Path.Combine(strFolder, "Content", "QuizQuestion.swf"))
+        File.Copy(Path.Combine(strPack, "IDX", "QuizQuestion.xml"), Path.Combine(strFolder, "Content", "Quiz.dat"))
+        File.WriteAllText(Path.Combine(strFolder, "Content", "Quiz.xml"), "<Interaction name=""Quiz Question"" RtoLflag=""False"" />")
+        Return Path.Combine(strFolder, "Quiz.cim")
+    End Function
+
+    ''' <summary>In the My Raptivity explorer: Browse (to the CIM file), then OK. In the express wizard that follows: its title, then Finish.</summary>
+    Private Function PickCIM(ByVal objForm As Form) As Boolean
+        If TypeOf objForm Is MyBelrivoExplorer Then
+            CType(objForm.Controls.Find("cmdBrowse", True)(0), Button).PerformClick()
+            Report("cimPath", Path.GetFileName(CType(objForm, MyBelrivoExplorer).txtCIMPath.Text))
+            CType(objForm.Controls.Find("cmdOk1", True)(0), Button).PerformClick()
+            Return True
+        ElseIf TypeOf objForm Is REngineCustomization.frmInteractionWizard Then
+            Report("wizard", objForm.Text)
+            CType(objForm.Controls.Find("cmdFinish", True)(0), Button).PerformClick()
+            Return True
+        End If
+        Return False
+    End Function
+
+    ''' <summary>Job 12: New from a CIM file, from the start page's link: the My Raptivity explorer, the CIM file, the untitled interactivity made of its content.</summary>
+    Private Sub NewFromCIM()
+        Dim strCIM As String = MakeCIM(Path.Combine(WorkFolder(), "CIM"))
+        Using objDialogs As Dialogs = CType(Helper("OpenMain", "OK*", Steps(FileDialog(strCIM), AddressOf PickCIM)), Dialogs)
+            Dim objLink As LinkLabel = CType(GlobalVars.StartupViewInst.StartUpFormObject.Controls.Find("lblNewMyRaptivity", True)(0), LinkLabel)
+            Report("offered", objLink.Visible)
+            GetType(LinkLabel).GetMethod("OnLinkClicked", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(objLink, New Object() {New LinkLabelLinkClickedEventArgs(Nothing)})
+            Pump(500)
+            Dim objInt As InteractivityModel = GlobalVars.InteractivityInst
+            Report("name", objInt.InteractivityName & " " & objInt.InteractivityStatus)
+            Report("activity", File.Exists(Path.Combine(objInt.InteractivityFolderPath, "Activities", objInt.InteractivityDLL)) AndAlso File.Exists(Path.Combine(objInt.InteractivityFolderPath, "Activities", objInt.InteractivitySWF)))
+            Report("opened", objInt.InteractivitySWF & " " & GlobalVars.InteractivityEditorViewInst.SelectedInteractivityForm.IsSaved)
+            Report("shown", CType(GlobalVars.EverestMainInst.pnlDCContainer.Controls(0), REngineCustomization.frmInteractionEditor).lblInteractivityName.Text.Trim())
+            Report("recentCIM", File.ReadAllText(Path.Combine(RunFolder.Folder, "Data", "RecentCIM.xml")).Contains("name=""Quiz"""))
+            ReportMessages(objDialogs, "message")
+        End Using
+    End Sub
+
+    Private Function Steps(ByVal ParamArray afnSteps() As Func(Of Form, Boolean)) As Func(Of Form, Boolean)
+        Return Function(objForm) afnSteps.Any(Function(fnStep) fnStep(objForm))
+    End Function
 End Module
