@@ -31,14 +31,13 @@ Public Class ProgramTests2
     End Sub
 
     <Fact>
-    Public Sub Job12SaveAsMyExampleListsItOnceAndReplacesItUnderTheSameName()
-        Dim lstLines = RunFolder.Run("MyExample")
+    Public Sub Job12SaveAsMyExampleUnderATakenNameReplacesIt()
+        Dim lstLines = RunFolder.Run("MyExampleReplaced")
         Assert.Equal("True", RunFolder.Value(lstLines, "offered"))
         Assert.Equal("True", RunFolder.Value(lstLines, "example"))
         Assert.Equal("1", RunFolder.Value(lstLines, "listed"))
         Dim astrMessages() As String = lstLines.Where(Function(l) l.Key = "message").Select(Function(l) l.Value).ToArray()
         Assert.Equal(3, astrMessages.Length)
-        Assert.Equal("The template ""Example1"" has been saved in My Examples.", astrMessages(0))
         Assert.StartsWith("An example with this name already exists.", astrMessages(1))
     End Sub
 

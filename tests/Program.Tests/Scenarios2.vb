@@ -13,16 +13,17 @@ Public Module Scenarios2
         Select Case strScenario
             Case "Exit" : ExitApp()
             Case "UndoRedoSpell" : UndoRedoSpell()
-            Case "MyExample" : MyExample()
+            Case "MyExampleReplaced" : MyExampleReplaced()
             Case "NewFromCIM" : NewFromCIM()
             Case Else : Return False
         End Select
         Return True
     End Function
 
-    ''' <summary>A helper of Scenarios, by name.</summary>
+    ''' <summary>A helper of Scenarios, by name (optional parameters left out take their defaults).</summary>
     Private Function Helper(ByVal strName As String, ByVal ParamArray aobjArgs() As Object) As Object
-        Return GetType(Scenarios).GetMethod(strName, BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, aobjArgs)
+        Dim objMethod As MethodInfo = GetType(Scenarios).GetMethod(strName, BindingFlags.NonPublic Or BindingFlags.Static)
+        Return objMethod.Invoke(Nothing, aobjArgs.Concat(Enumerable.Repeat(Type.Missing, objMethod.GetParameters().Length - aobjArgs.Length)).ToArray())
     End Function
 
     Private Sub Report(ByVal strKey As String, ByVal objValue As Object)
@@ -142,7 +143,7 @@ Public Module Scenarios2
     End Function
 
     ''' <summary>Job 12: Save as My Example from the toolbar, twice under one name (replaced): the example and its movie under IDX\MyExamples, listed once in My Examples.</summary>
-    Private Sub MyExample()
+    Private Sub MyExampleReplaced()
         Using objDialogs As Dialogs = NewQuiz("Yes*", AddressOf NameExample)
             Dim strFolder As String = Path.Combine(RaptivityObjects.Common.AllUsersIDXPath, "MyExamples", "Example1")
             If Directory.Exists(strFolder) Then Directory.Delete(strFolder, True)
