@@ -206,7 +206,7 @@ Public Class StartupView
                 ' logged.
                 package = CType(doc.DocumentElement.SelectSingleNode("//Interactivity"), System.Xml.XmlElement)
                 If package.HasAttribute("eVersion") = True Then
-                    sEverestVersionOfInteractivity = package.Attributes.Item("eVersion").Value
+                    sEverestVersionOfInteractivity = package.Attributes("eVersion").Value
                     ' The current editor is closed first. The file loads only when that close
                     ' ended with Yes or No; any other result keeps the current item.
                     GlobalVars.ApplicationControllerInst.InteractionEditorClose(New Object, New EventArgs)
@@ -216,7 +216,7 @@ Public Class StartupView
                 Else
                     ' For example, C:\Items\Quiz.xml with name="Quiz" gives
                     ' C:\Items\Activities\Quiz.dat.
-                    sPath = _SelectedInteractivity.Substring(0, _SelectedInteractivity.LastIndexOf("\")) + "\Activities\" + package.Attributes.Item("name").Value + ".dat"
+                    sPath = _SelectedInteractivity.Substring(0, _SelectedInteractivity.LastIndexOf("\")) + "\Activities\" + package.Attributes("name").Value + ".dat"
                     sEverestVersionOfInteractivity = ""
                     ' Read-only key under HKEY_LOCAL_MACHINE; only the exact string "True" counts
                     ' as installed. A missing key leaves InteractionsConverter as Nothing and ends

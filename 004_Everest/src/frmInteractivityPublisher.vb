@@ -149,9 +149,9 @@ Public Class frmInteractivityPublisher
                 objNode = objXmlNodes(i)
                 tabpage = New TabPage
                 tabpage.BackColor = Color.White
-                tabpage.Text = objNode.Attributes.Item("Name").Value
-                strPath(i) = strManifestPath + objNode.Attributes.Item("Filename").Value
-                strInstance(i) = objNode.Attributes.Item("Instance").Value
+                tabpage.Text = objNode.Attributes("Name").Value
+                strPath(i) = strManifestPath + objNode.Attributes("Filename").Value
+                strInstance(i) = objNode.Attributes("Instance").Value
                 tabcntrl.TabPages.Add(tabpage)
                 Dim frmAssem As Assembly
                 frmAssem = System.Reflection.Assembly.LoadFrom(strPath(i))
@@ -617,8 +617,8 @@ Public Class frmInteractivityPublisher
             xmlDoc.LoadXml(strCategoryContent)
             objCategoriesNodes = xmlDoc.DocumentElement.SelectNodes("//Option")
             Dim OptionNode As XmlNode = xmlDoc.DocumentElement.SelectSingleNode("//PublishOptions")
-            Dim SFO As String = OptionNode.Attributes.Item("SFO").Value
-            Dim MFO As String = OptionNode.Attributes.Item("MFO").Value
+            Dim SFO As String = OptionNode.Attributes("SFO").Value
+            Dim MFO As String = OptionNode.Attributes("MFO").Value
             ' The comparison is case-insensitive, and any value other than "true" counts as off.
             If SFO.ToLower = "true" Then
             Else
@@ -1700,8 +1700,8 @@ Public Class frmInteractivityPublisher
         Dim i As Integer
         For i = 0 To nodecnt - 1
             objNode = objXmlNodes(i)
-            strPath(i) = strManifestPath + objNode.Attributes.Item("Filename").Value
-            strInstance(i) = objNode.Attributes.Item("Instance").Value
+            strPath(i) = strManifestPath + objNode.Attributes("Filename").Value
+            strInstance(i) = objNode.Attributes("Instance").Value
             Dim frmAssem As Assembly
             frmAssem = System.Reflection.Assembly.LoadFrom(strPath(i))
             tempScormoptions(i) = frmAssem.CreateInstance(strInstance(i))

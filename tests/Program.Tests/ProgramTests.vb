@@ -95,7 +95,7 @@ Public Class ProgramTests
         Assert.Equal("Quiz Question - Quiz1", RunFolder.Value(lstLines, "openedFromRecent"))
         ' A file of another extension is refused; one of the extension that is no interactivity
         ' opens nothing (the error is logged).
-        Assert.Equal({"Please select an interactivity file: .ini"}, lstLines.Where(Function(l) l.Key = "refusal").Select(Function(l) l.Value).ToArray())
+        Assert.Equal({"Please select an interactivity file: .int"}, lstLines.Where(Function(l) l.Key = "refusal").Select(Function(l) l.Value).ToArray())
         Assert.Equal("(none)", RunFolder.Value(lstLines, "afterRefusals"))
     End Sub
 
