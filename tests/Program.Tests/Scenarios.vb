@@ -43,6 +43,12 @@ Public Module Scenarios
         Console.WriteLine(strKey & "=" & CStr(objValue).Replace(vbLf, " "))
     End Sub
 
+    Private Sub ReportAll(ByVal strKey As String, ByVal lstValues As IEnumerable(Of String))
+        For Each strValue As String In lstValues
+            Report(strKey, strValue)
+        Next
+    End Sub
+
     ''' <summary>As AppStarter does: the controller, then "StartApp"; the licence refusal is answered No.</summary>
     Private Function Start() As Dialogs
         Dim objDialogs As New Dialogs("No")
@@ -53,9 +59,7 @@ Public Module Scenarios
 
     Private Sub StartApp()
         Using objDialogs As Dialogs = Start()
-            For Each strMessage As String In objDialogs.Messages
-                Report("message", strMessage)
-            Next
+            ReportAll("message", objDialogs.Messages)
             Report("refused", objDialogs.Messages.Any(Function(m) m.StartsWith(REnginePermitManager.Utils.GetString("LICENCE_NOT_FOUND"))))
             Report("mainMade", Not GlobalVars.EverestMainInst Is Nothing)
             Report("mainShown", Not GlobalVars.EverestMainInst Is Nothing AndAlso GlobalVars.EverestMainInst.Visible)
@@ -104,9 +108,7 @@ Public Module Scenarios
     Private Sub Explore()
         Using objDialogs As Dialogs = OpenMain("")
             Pump(8000)
-            For Each strMessage As String In objDialogs.Messages
-                Report("message", strMessage)
-            Next
+            ReportAll("message", objDialogs.Messages)
         End Using
     End Sub
 
@@ -163,9 +165,7 @@ Public Module Scenarios
             GlobalVars.EverestMainInst.mnuFromMediaExplorer.PerformClick()
             Pump(1000)
             ReportInteractivity()
-            For Each strMessage As String In objDialogs.Messages
-                Report("message", strMessage)
-            Next
+            ReportAll("message", objDialogs.Messages)
         End Using
     End Sub
 
@@ -184,9 +184,7 @@ Public Module Scenarios
             ToolButton(RaptivityToolstrip.NewToolTip).PerformClick()
             Pump(1000)
             ReportInteractivity()
-            For Each strMessage As String In objDialogs.Messages
-                Report("message", strMessage)
-            Next
+            ReportAll("message", objDialogs.Messages)
         End Using
     End Sub
 
@@ -249,9 +247,7 @@ Public Module Scenarios
             Pump(500)
             Report("savedAs", File.Exists(Path.Combine(WorkFolder, "Quiz2", "Quiz2" & Utils.INIManager.FileExtension)))
             ReportInteractivity()
-            For Each strMessage As String In objDialogs.Messages
-                Report("message", strMessage)
-            Next
+            ReportAll("message", objDialogs.Messages)
         End Using
     End Sub
 
@@ -297,13 +293,9 @@ Public Module Scenarios
             Pump(500)
             GlobalVars.EverestMainInst.mnuOpen.PerformClick()
             Pump(500)
-            For Each strMessage As String In objDialogs.Messages.Skip(intBefore)
-                Report("refusal", strMessage)
-            Next
+            ReportAll("refusal", objDialogs.Messages.Skip(intBefore))
             Report("afterRefusals", EditorTitle())
-            For Each strMessage As String In objDialogs.Messages.Take(intBefore)
-                Report("message", strMessage)
-            Next
+            ReportAll("message", objDialogs.Messages.Take(intBefore))
         End Using
     End Sub
 
@@ -316,9 +308,7 @@ Public Module Scenarios
             Pump(500)
             Report("closedUntitled", EditorTitle())
             Report("untitledKept", Directory.Exists(strUntitled))
-            For Each strMessage As String In objDialogs.Messages
-                Report("closeMessage", strMessage)
-            Next
+            ReportAll("closeMessage", objDialogs.Messages)
             objDialogs.Messages.Clear()
             objDialogs.DefaultAnswer = "Yes"
             GlobalVars.EverestMainInst.mnuFromMediaExplorer.PerformClick()
@@ -336,9 +326,7 @@ Public Module Scenarios
             Pump(500)
             Report("deleted", Not Directory.Exists(Path.Combine(WorkFolder, "Quiz1")))
             Report("afterDelete", EditorTitle())
-            For Each strMessage As String In objDialogs.Messages
-                Report("deleteMessage", strMessage)
-            Next
+            ReportAll("deleteMessage", objDialogs.Messages)
         End Using
     End Sub
 
@@ -360,9 +348,7 @@ Public Module Scenarios
             GlobalVars.EverestMainInst.mnuDetailedCustomization.PerformClick()
             Pump(500)
             Report("detailed", EditorTitle())
-            For Each strMessage As String In objDialogs.Messages
-                Report("message", strMessage)
-            Next
+            ReportAll("message", objDialogs.Messages)
         End Using
     End Sub
 
@@ -385,9 +371,7 @@ Public Module Scenarios
             Report("page", Utils.ParseFileName(strPage))
             Report("pageWritten", File.Exists(strPage) AndAlso File.ReadAllText(strPage).Contains("Untitled1.js"))
             Report("afterPreview", EditorTitle())
-            For Each strMessage As String In objDialogs.Messages
-                Report("message", strMessage)
-            Next
+            ReportAll("message", objDialogs.Messages)
         End Using
     End Sub
 
@@ -427,9 +411,7 @@ Public Module Scenarios
             GlobalVars.EverestMainInst.mnuFlashPublish.PerformClick()
             Pump(500)
             Report("publishFolders", String.Join("|", Directory.GetDirectories(Path.Combine(WorkFolder, "Quiz1")).Select(Function(d) Path.GetFileName(d)).Where(Function(d) d.StartsWith("Publish"))))
-            For Each strMessage As String In objDialogs.Messages
-                Report("message", strMessage)
-            Next
+            ReportAll("message", objDialogs.Messages)
         End Using
     End Sub
 
@@ -456,9 +438,7 @@ Public Module Scenarios
             GlobalVars.EverestMainInst.ExportAsExcelWorkBookXLSToolStripMenuItem.PerformClick()
             Pump(500)
             Report("xls", File.Exists(Path.Combine(WorkFolder, "Quiz1Export.xls")))
-            For Each strMessage As String In objDialogs.Messages
-                Report("message", strMessage)
-            Next
+            ReportAll("message", objDialogs.Messages)
             ' Import: the exported file with the question changed, then a save.
             Dim strText As String = File.ReadAllText(strXml)
             Report("exported", strText.Contains("Which planet is known as the red planet?"))
@@ -471,9 +451,7 @@ Public Module Scenarios
             Pump(500)
             Dim objDecrypt As New FusionCryptoLayer.FusionCryptography
             Report("imported", objDecrypt.DecryptIDX(Path.Combine(WorkFolder, "Quiz1", "Activities", "Quiz1.dat")).Contains("Imported question"))
-            For Each strMessage As String In objDialogs.Messages
-                Report("importMessage", strMessage)
-            Next
+            ReportAll("importMessage", objDialogs.Messages)
         End Using
     End Sub
 
@@ -533,9 +511,7 @@ Public Module Scenarios
             ToolButton(Utils.GetString("ToolstripView")).PerformClick()
             Pump(500)
             Report("view", REngineCustomization.Utils.DefaultViewRadioButton.Checked & " " & REngineCustomization.Utils.FittoViewRadioButton.Checked)
-            For Each strMessage As String In objDialogs.Messages
-                Report("message", strMessage)
-            Next
+            ReportAll("message", objDialogs.Messages)
         End Using
     End Sub
 
@@ -577,9 +553,7 @@ Public Module Scenarios
             Pump(500)
             Dim objSearch As frmSearchForm = Application.OpenForms.OfType(Of frmSearchForm)().FirstOrDefault(Function(f) f.Visible)
             Report("search", If(objSearch Is Nothing, "(none)", objSearch.SearchString))
-            For Each strMessage As String In objDialogs.Messages
-                Report("message", strMessage)
-            Next
+            ReportAll("message", objDialogs.Messages)
         End Using
     End Sub
 
@@ -633,9 +607,7 @@ Public Module Scenarios
         Using objDialogs As New Dialogs("OK*", AddressOf RegisterUser)
             Everest.My.MyProject.Forms.frmUserRegistration.ShowDialog()
             Report("registered", Utils.LoadLicenseXML(Utils.LicenceFilePath).SelectSingleNode("//LINFO").Attributes("userRegistration").Value)
-            For Each strMessage As String In objDialogs.Messages
-                Report("message", strMessage)
-            Next
+            ReportAll("message", objDialogs.Messages)
         End Using
         StopServer(objServer)
     End Sub
@@ -661,9 +633,7 @@ Public Module Scenarios
             Report("exampleListed", File.ReadAllText(REngineCustomization.Utils.mstrMyExampleXMLPath).Contains("name=""MyQuiz"""))
             GlobalVars.EverestMainInst.mnuFromCIM.PerformClick()
             Pump(500)
-            For Each strMessage As String In objDialogs.Messages
-                Report("message", strMessage)
-            Next
+            ReportAll("message", objDialogs.Messages)
         End Using
     End Sub
 
@@ -674,9 +644,7 @@ Public Module Scenarios
             Pump(1000)
             Report("editor", EditorTitle())
             Report("untitled", Directory.Exists(Path.Combine(Utils.AllUsersApplicationDataPath, "Raptivity", "temp", "Untitled1")))
-            For Each strMessage As String In objDialogs.Messages
-                Report("message", strMessage)
-            Next
+            ReportAll("message", objDialogs.Messages)
         End Using
     End Sub
 
@@ -692,9 +660,7 @@ Public Module Scenarios
             Report("status", GlobalVars.InteractivityInst.InteractivityStatus)
             Report("workFolders", Directory.GetDirectories(WorkFolder).Length)
             Report("editor", EditorTitle())
-            For Each strMessage As String In objDialogs.Messages
-                Report("message", strMessage)
-            Next
+            ReportAll("message", objDialogs.Messages)
         End Using
     End Sub
 
