@@ -33,13 +33,15 @@ Public Module EditorData
         WorkFolder = Path.Combine(strTemp, "work")
         Directory.CreateDirectory(WorkFolder)
 
-        Dim objINI As New REnginePathManager.REnginePathManager.INIFile
-        objINI.ApplicationName = "Raptivity"
-        objINI.ApplicationInstallPath = RunFolder & "\"
-        objINI.EssentialPackName = "Essential Pack"
-        objINI.RegistryKey = "SOFTWARE\EditorTests"
+        ' The settings as the program reads them from its folder.
+        Dim objINI As New REnginePathManager.REnginePathManager.INIFile(Path.Combine(RunFolder, "resources.xml"))
+        Assert.True(objINI.parseINIFile())
+        ' What the install leaves: the program's key, where the pack installer (012) records the
+        ' pack metadata file, in a registry of this run's own (Mono's machine registry, read from
+        ' MONO_REGISTRY_PATH at its first use), as Program.Tests gives its scenarios one.
+        Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", Path.Combine(strTemp, "registry"))
         Using objKey As RegistryKey = Registry.LocalMachine.CreateSubKey(objINI.RegistryKey)
-            objKey.SetValue("IMPackMetaDataPath", RunFolder & "\IM_Packs\PackMetaData.xml")
+            objKey.SetValue("IMPackMetaDataPath", objINI.InteractivitesFolder & "\PackMetaData.xml")
         End Using
         Dim objLicense = REnginePermitManager.REnginePermitManager.License.getInstance()
         objLicense.INIManager = objINI
