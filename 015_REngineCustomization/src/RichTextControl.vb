@@ -256,15 +256,14 @@ Public Class RichTextControl
 #Region " Hyperlinks "
 
     ''' <summary>
-    ''' Asks frmHyperLink for the text and the address and puts " text&lt;address&gt;" in place of
-    ''' the selection.
+    ''' Asks frmHyperLink for the text and the address and, on OK, puts " text&lt;address&gt;" in
+    ''' place of the selection.
     ''' </summary>
     Private Sub Hyperlink_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnhyperlink.Click, HyperLinkToolStripMenuItem.Click
         Dim lfrmLink As New frmHyperLink
         Try
             lfrmLink.txtDisplayText.Text = rchTextBox.SelectedText
-            lfrmLink.ShowDialog(Me)
-            If lfrmLink.txtURL.Text.Trim <> "" And lfrmLink.txtDisplayText.Text.Trim <> "" Then
+            If lfrmLink.ShowDialog(Me) = DialogResult.OK And lfrmLink.txtURL.Text.Trim <> "" And lfrmLink.txtDisplayText.Text.Trim <> "" Then
                 rchTextBox.SelectedText = " " & lfrmLink.txtDisplayText.Text.Trim & "<" & lfrmLink.txtURL.Text.Trim & ">"
             End If
         Catch ex As Exception

@@ -4,7 +4,7 @@ Public Class frmHyperLink
         Try
             Dim URL As String = txtURL.Text.Trim
             If UrlIsValid(URL) Then
-                Close()
+                DialogResult = Windows.Forms.DialogResult.OK
 
             Else
                 MsgBox("Please enter valid URL", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, Utils.GetString(101))

@@ -133,7 +133,6 @@ Partial Public Class frmImageEditor
         Dim sourceBitmap As Bitmap
         Try
             If (cropPictureBox.Image Is Nothing) Then Exit Sub
-            cropRectangle = New Rectangle(Math.Min(cropX1, cropX2), Math.Min(cropY1, cropY2), cropWidth, cropHeight)
             ' The source is rescaled to the box size because the selection is in box pixels. The
             ' crop therefore comes from the displayed size, not from the full-resolution file.
             sourceBitmap = New Bitmap(cropPictureBox.Image, cropPictureBox.Width, cropPictureBox.Height)
@@ -148,6 +147,7 @@ Partial Public Class frmImageEditor
                 cropY2 = e.Y
                 cropWidth = (Math.Abs(cropX2 - cropX1))
                 cropHeight = (Math.Abs(cropY2 - cropY1))
+                cropRectangle = New Rectangle(Math.Min(cropX1, cropX2), Math.Min(cropY1, cropY2), cropWidth, cropHeight)
                 Me.txtSelectionWidth.Text = cropWidth
                 Me.txtSelectionHeight.Text = cropHeight
                 btnCropScale.Enabled = True
