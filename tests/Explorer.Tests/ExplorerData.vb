@@ -6,7 +6,7 @@ Imports RaptivityObjects
 ''' Lays out data/ once in a temporary run folder (encrypted as the build does), places the tile and
 ''' menu assemblies where the explorer loads them, points the settings and the pack metadata registry
 ''' value at it, hands the licence object its settings, and starts 014 as the explorer does. The
-''' all-users folder (My Favorites, My Examples, My Theories) is a temporary folder too.
+''' all-users folder (My Favorites, My Examples, My Theories) is the laid-out ProgramData's.
 ''' </summary>
 Public Module ExplorerData
     Public RunFolder As String
@@ -44,10 +44,7 @@ Public Module ExplorerData
         Common.LicObject = REnginePermitManager.Utils.LicenseObject
         Common.INIObject = objINI
         Common.SetPathVariables()
-        AllUsersIDX = Path.Combine(strTemp, "AllUsers", "Interactivities", "IDX")
-        Directory.CreateDirectory(AllUsersIDX)
-        File.Copy(Path.Combine(RunFolder, "MyFavorites.dll"), Path.Combine(AllUsersIDX, "MyFavorites.dll"))
-        File.Copy(Path.Combine(RunFolder, "MyExamples.dll"), Path.Combine(AllUsersIDX, "MyExamples.dll"))
+        AllUsersIDX = Path.Combine(RunFolder, "ProgramData", "Raptivity", "Interactivities", "IDX")
         Common.AllUsersIDXPath = AllUsersIDX
         Common.AllUsersMyFavoritesXmlPath = Path.Combine(AllUsersIDX, "MyFavorites.dll")
         Common.AllUsersMyExamplesXmlPath = Path.Combine(AllUsersIDX, "MyExamples.dll")

@@ -19,7 +19,9 @@ Public Class LicenceTests
     Private ReadOnly _license As License = License.getInstance()
     Private ReadOnly _createdAssemblyInfo As Boolean
 
-    ' Each test starts from a laid-out run folder (settings only, no licence file) and no trial.dat.
+    ' Each test starts from a laid-out run folder (settings only, no licence file) and what the
+    ' install leaves for the wizards, laid out from data/ProgramData: trial.dat (no pack activated)
+    ' and AssemblyInfo.xml.
     Public Sub New()
         Dim strRepo As String = AppDomain.CurrentDomain.BaseDirectory
         Do Until File.Exists(Path.Combine(strRepo, "Everest.slnx"))
@@ -37,11 +39,11 @@ Public Class LicenceTests
         Assert.True(_settings.parseINIFile())
         _license.INIManager = _settings
         _license.LicenseFilePath = _settings.LicenseFilePath
-        If File.Exists(TrialFile) Then File.Delete(TrialFile)
-        ' The version the wizards put in their requests (written by the installer).
+        Directory.CreateDirectory(Path.GetDirectoryName(TrialFile))
+        File.Copy(Path.Combine(_runFolder, "ProgramData", "Belrivo", "Interactivities", "trial.dat"), TrialFile, True)
         If Not File.Exists(AssemblyInfoFile) Then
             Directory.CreateDirectory(Path.GetDirectoryName(AssemblyInfoFile))
-            File.WriteAllText(AssemblyInfoFile, "<AssemblyInfo><Assembly version=""7.0.0""/></AssemblyInfo>")
+            File.Copy(Path.Combine(_runFolder, "ProgramData", "Raptivity", "AssemblyInfo.xml"), AssemblyInfoFile)
             _createdAssemblyInfo = True
         End If
     End Sub
@@ -52,12 +54,11 @@ Public Class LicenceTests
         Directory.Delete(_runFolder, True)
     End Sub
 
-    ' trial.dat as the installer leaves it (entries the wizards update, the packs), encrypted by the wizards' own FileManager.
-    Private Shared Sub WriteTrialData(ByVal ParamArray astrLines() As String)
-        Directory.CreateDirectory(Path.GetDirectoryName(TrialFile))
-        File.WriteAllText(TrialFile, "[Trial]" & vbLf & "SerialKey=NA" & vbLf & "ActivationRequest=NA" & vbLf & "DeactivationRequest=NA" & vbLf &
-                          "SessionID=NA" & vbLf & String.Join(vbLf, astrLines) & vbLf)
-        Assert.True(New SuiteActivation.FileManager().EncryptFile())
+    ' Entries of the installed trial.dat replaced as the wizards replace them ("name=value").
+    Private Shared Sub UpdateTrialData(ByVal ParamArray astrEntries() As String)
+        For Each strEntry As String In astrEntries
+            Call New SuiteActivation.FileManager().UpdateFileEntry(strEntry.Split("="c)(0), strEntry.Split("="c)(1))
+        Next
     End Sub
 
     <Fact>
@@ -74,7 +75,7 @@ Public Class LicenceTests
         Assert.Equal(Utils.GetString("LICENCE_NOT_FOUND"), strMessage)
         Assert.Single(objDialogs.Messages)
         Assert.StartsWith(strMessage, objDialogs.Messages(0))
-        Assert.Empty(_license.PackList)
+        Assert.Equal({"Essential Pack"}, _license.NonActivatedPacks)
         Assert.Equal("", _license.Mode)
         Assert.Equal("NA", _license.SerialKey)
     End Sub
@@ -85,8 +86,8 @@ Public Class LicenceTests
         Dim blnStarted As Boolean = True
         Dim objDialogs As Dialogs = Nothing
         Call New FusionCryptoLayer.FusionCryptography().EncryptLicense("<LICENSE><LINFO mode=""Trial""/></LICENSE>", _settings.LicenseFilePath)
-        WriteTrialData("Extended_Days=030", "Extended_Start_Date=" & Date.Today.AddDays(-31).ToShortDateString,
-                       "<PackInfo>", "Essential Pack=True$" & Date.Today.AddDays(-31).ToShortDateString & "$True", "Booster Pack=false", "</PackInfo>")
+        UpdateTrialData("Extended_Days=030", "Extended_Start_Date=" & Date.Today.AddDays(-31).ToShortDateString,
+                        "Essential Pack=True$" & Date.Today.AddDays(-31).ToShortDateString & "$True")
 
         Dialogs.RunOnUiThread(Sub()
                                   objDialogs = New Dialogs("No")
@@ -100,8 +101,7 @@ Public Class LicenceTests
         Assert.True(objEssential.ExtendedMode)
         Assert.Equal(-1, objEssential.ExtendedDays)
         Assert.False(objEssential.Activated)
-        Assert.Equal({"Essential Pack", "Booster Pack"}, _license.NonActivatedPacks)
-        Assert.True(_license.AnyPackExists)
+        Assert.Equal({"Essential Pack"}, _license.NonActivatedPacks)
         Assert.False(_license.IsAnnualSubscription)
     End Sub
 
@@ -126,8 +126,9 @@ Public Class LicenceTests
     End Sub
 
     ' Drives a wizard: Next on the pack list, then a serial key (online or offline) and Next, then
-    ' (offline) a response code and Next, then Exit.
-    Private _requestLength As Integer
+    ' the request key shown and the one trial.dat keeps, (offline) a response code and Next, then Exit.
+    Private _request As String
+    Private _kept As String
 
     Private Function WizardSteps(ByVal blnOnline As Boolean, ByVal strResponse As String) As Func(Of Form, Boolean)
         Dim intStep As Integer = 0
@@ -142,8 +143,9 @@ Public Class LicenceTests
                            Dialogs.Find(Of RadioButton)(objForm, If(blnOnline, "rbOnline", "rbOffline")).Checked = True
                            Dialogs.Find(Of Button)(objForm, "btnNext2").PerformClick()
                        Case 3
+                           _request = Dialogs.Find(Of TextBox)(objForm, "tbRequest").Text
+                           _kept = New SuiteActivation.FileManager().ReadFileEntry(If(TypeOf objForm Is SuiteActivation.ActivationWizard, "ActivationRequest", "DeactivationRequest"))
                            If Not blnOnline Then
-                               _requestLength = Dialogs.Find(Of TextBox)(objForm, "tbRequest").Text.Length
                                Dialogs.Find(Of TextBox)(objForm, "tbResponse").Text = strResponse
                                Dialogs.Find(Of Button)(objForm, "btnNext2").PerformClick()
                            End If
@@ -154,11 +156,16 @@ Public Class LicenceTests
                End Function
     End Function
 
+    ' The requests the stand-in server got (it writes them to the output) while the last wizard ran.
+    Private _served As New StringWriter
+
     ' Opens a wizard through License with the stand-in server running; gives the messages shown.
     Private Function RunWizard(ByVal blnActivate As Boolean, ByVal blnOnline As Boolean, Optional ByVal strResponse As String = "") As List(Of String)
         Dim objServer As New StandInServer.StandInServer(Path.Combine(_runFolder, "resources.xml"))
         Dim objDialogs As Dialogs = Nothing
         Dim blnOpened As Boolean
+        Dim objOut As TextWriter = Console.Out
+        Console.SetOut(TextWriter.Synchronized(_served))
         objServer.Start()
         Try
             Dialogs.RunOnUiThread(Sub()
@@ -168,37 +175,44 @@ Public Class LicenceTests
                                   End Sub)
         Finally
             objServer.Stop()
+            Console.SetOut(objOut)
         End Try
         Assert.True(blnOpened)
         Return objDialogs.Messages
     End Function
 
     <Fact>
-    Public Sub OnlineActivationReachesTheStandInAndShowsItsRefusal()
-        WriteTrialData("<PackInfo>", "Essential Pack=false", "</PackInfo>")
+    Public Sub OnlineActivationSendsTheRequestKeyAndShowsTheStandInsRefusal()
         Dim lstMessages As List(Of String) = RunWizard(True, True)
+        Assert.Equal(192, _request.Length)
+        Assert.Contains("request /License/Page1.aspx?ClientInfo=" & _request & vbLf, _served.ToString().Replace(vbCr, ""))
         Assert.Equal(SuiteActivation.Utils.GetString(StandInServer.StandInServer.ACTIVATION_REFUSED), lstMessages(0))
         Assert.False(New SuiteActivation.FileManager().IsFileEntryPresent("ActivationRequest"))
         Assert.Equal({"Essential Pack"}, _license.NonActivatedPacks)
     End Sub
 
     <Fact>
-    Public Sub AnOfflineResponseThatDoesNotMatchTheRequestIsRefused()
-        WriteTrialData("<PackInfo>", "Essential Pack=false", "</PackInfo>")
+    Public Sub OfflineActivationShowsTheRequestKeyKeepsItAndRefusesAMadeUpResponse()
         Dim lstMessages As List(Of String) = RunWizard(True, False, New SuiteActivation.Encrypt().EncryptResponseCode(New String("1"c, 48)))
-        Assert.Equal(192, _requestLength)
+        Assert.Equal(192, _request.Length)
+        Assert.Equal(_request, _kept)
         Assert.Equal(SuiteActivation.Utils.GetString("warningRes"), lstMessages(0))
         Assert.Equal({"Essential Pack"}, _license.NonActivatedPacks)
         Assert.False(New SuiteActivation.Validate().CheckValidResponseCodeFormat("not a response code"))
     End Sub
 
     <Fact>
-    Public Sub OnlineDeactivationReachesTheStandInAndShowsItsRefusal()
-        ' The pack the wizard offers for deactivation has run out of extended days, so no licence is in force.
-        WriteTrialData("Extended_Days=030", "Extended_Start_Date=" & Date.Today.AddDays(-60).ToShortDateString,
-                       "<PackInfo>", "Essential Pack=True$" & Date.Today.AddDays(-60).ToShortDateString & "$True", "</PackInfo>")
+    Public Sub OnlineDeactivationSendsTheRequestKeyAndShowsTheStandInsRefusal()
+        ' The pack the wizard offers for deactivation has run out of extended days, so no licence is
+        ' in force; the deactivation is reached behind the check, where License has its pack list.
+        UpdateTrialData("Extended_Days=030", "Extended_Start_Date=" & Date.Today.AddDays(-60).ToShortDateString,
+                        "Essential Pack=True$" & Date.Today.AddDays(-60).ToShortDateString & "$True")
+        _license.PackList = New List(Of Pack) From {New Pack("Essential Pack", "7.0", True, False, 0)}
         Dim lstMessages As List(Of String) = RunWizard(False, True)
+        Assert.NotEmpty(_request)
+        Assert.Contains("request /License/Page1.aspx?ClientInfo=" & _request & vbLf, _served.ToString().Replace(vbCr, ""))
         Assert.Equal(SuiteActivation.Utils.GetString(StandInServer.StandInServer.ACTIVATION_REFUSED), lstMessages(0))
+        ' Refused and the wizard left, no request waits for its response.
         Assert.False(New SuiteActivation.FileManager().IsFileEntryPresent("DeactivationRequest"))
     End Sub
 

@@ -18,12 +18,16 @@ Public Class PackRegistryManagerTests
     Private ReadOnly _savedTrial As Byte()
     Private ReadOnly _savedPath As Object
 
-    ' The program's folder with its list of packs, the setup's list beside the exe, and trial.dat as
-    ' the program's install leaves it (no pack activated), encrypted by 018's FileManager.
+    ' The program's folder with its list of packs, the setup's list beside the exe (shipped with
+    ' 013), and trial.dat as the program's install leaves it (data/ProgramData: no pack activated),
+    ' encrypted by 018's FileManager.
     Public Sub New()
+        Dim strRepo As String = AppDomain.CurrentDomain.BaseDirectory
+        Do Until File.Exists(Path.Combine(strRepo, "Everest.slnx"))
+            strRepo = Path.GetDirectoryName(strRepo.TrimEnd(Path.DirectorySeparatorChar))
+        Loop
         Directory.CreateDirectory(_runFolder)
         File.WriteAllText(Path.Combine(_runFolder, "PackInfoXml.xml"), "<PackInfo><Pack id=""1"" name=""Essential Pack"" version=""7.0""/></PackInfo>")
-        File.WriteAllText(_setupPackInfo, "<PackInfo><Pack id=""1"" name=""Essential Pack"" version=""7.0""/><Pack id=""2"" name=""Booster Pack"" version=""7.0""/></PackInfo>")
         Using objKey As RegistryKey = Registry.LocalMachine.CreateSubKey(REGISTRY_KEY)
             _savedPath = objKey.GetValue("ApplicationPath")
             objKey.SetValue("ApplicationPath", _runFolder)
@@ -31,8 +35,7 @@ Public Class PackRegistryManagerTests
         End Using
         If File.Exists(TrialFile) Then _savedTrial = File.ReadAllBytes(TrialFile)
         Directory.CreateDirectory(TrialFolder)
-        File.WriteAllText(TrialFile, "/*********Do not delete this file********/" & vbLf & "SerialKey=NA" & vbLf & "SessionID=NA" & vbLf &
-                          "<PackInfo>" & vbLf & "Essential Pack=false" & vbLf & "</PackInfo>" & vbLf)
+        File.Copy(Path.Combine(strRepo, "data", "ProgramData", "Belrivo", "Interactivities", "trial.dat"), TrialFile, True)
         Assert.True(New SuiteActivation.FileManager().EncryptFile())
     End Sub
 
@@ -41,7 +44,6 @@ Public Class PackRegistryManagerTests
             If _savedPath Is Nothing Then objKey.DeleteValue("ApplicationPath", False) Else objKey.SetValue("ApplicationPath", _savedPath)
         End Using
         If _savedTrial Is Nothing Then File.Delete(TrialFile) Else File.WriteAllBytes(TrialFile, _savedTrial)
-        File.Delete(_setupPackInfo)
         Directory.Delete(_runFolder, True)
     End Sub
 

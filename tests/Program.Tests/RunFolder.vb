@@ -2,8 +2,9 @@ Imports System.IO
 
 ''' <summary>
 ''' The test output folder, laid out once as the program's run folder (data/ encrypted where
-''' data/encrypt.lst says, the plug-ins where the program loads them), and the child process that
-''' runs a scenario there: "mono Program.Tests.exe scenario", whose lines "key=value" come back.
+''' data/encrypt.lst says, the plug-ins where the program loads them, then installed by
+''' tools/install.sh), and the child process that runs a scenario there: "mono Program.Tests.exe
+''' scenario", whose lines "key=value" come back.
 ''' </summary>
 Public Module RunFolder
     Public ReadOnly Folder As String = AppDomain.CurrentDomain.BaseDirectory
@@ -25,6 +26,15 @@ Public Module RunFolder
             Place({"REngineScoAgent.dll", "REngineScriptAgent.dll"}, "Publish")
             Place({"FenroRex.dll"}, Path.Combine("Select", "Thumbnails"))
             Place({"LeftMediaPaneBasicMenu.dll", "MiscMenu.dll", "TheoriesMenu.dll"}, Path.Combine("Select", "MenuExtensions"))
+            ' The install, as start.sh runs it: the laid-out ProgramData is the scenario's common
+            ' application data folder, and the registry values go to the scenario's registry.
+            Dim objInfo As New ProcessStartInfo("bash", """" & Path.Combine(strRepo, "tools", "install.sh") & """ """ & Folder & """ """ & Path.Combine(Folder, "ProgramData") & """")
+            objInfo.UseShellExecute = False
+            objInfo.EnvironmentVariables("MONO_REGISTRY_PATH") = Path.Combine(Folder, "registry")
+            Using objProcess As Process = Process.Start(objInfo)
+                objProcess.WaitForExit()
+                If objProcess.ExitCode <> 0 Then Throw New Exception("tools/install.sh failed")
+            End Using
         End SyncLock
     End Sub
 

@@ -12,6 +12,7 @@ Public Module Scenarios
             Utils.AllUsersApplicationDataPath = Path.Combine(RunFolder.Folder, "ProgramData")
             REngineCustomization.Utils.AllUsersApplicationDataPath = Utils.AllUsersApplicationDataPath
             If Scenarios2.Run(astrArgs(0)) Then Return 0
+            If InstallScenarios.Run(astrArgs(0)) Then Return 0
             Select Case astrArgs(0)
                 Case "StartApp" : StartApp()
                 Case "RecentList" : RecentList()
@@ -76,25 +77,18 @@ Public Module Scenarios
 
     ''' <summary>
     ''' Behind the licence check: after the refused start the licence is handed its pack list (the
-    ''' Essential Pack, activated), the packs are recorded where the installer records them, and
-    ''' the main window opens as PostConnectionProcessing opens it.
+    ''' Essential Pack, activated), and the main window opens as PostConnectionProcessing opens it
+    ''' (the install's registry values and files are in place: RunFolder.LayOut).
     ''' </summary>
     Private Function OpenMain(ByVal pstrAnswers As String, Optional ByVal pfnStep As Func(Of Form, Boolean) = Nothing, Optional ByVal pfnBeforeShow As Action = Nothing) As Dialogs
         Start().Dispose()
         REnginePermitManager.REnginePermitManager.License.getInstance().PackList = New List(Of REnginePermitManager.Pack) From {New REnginePermitManager.Pack("Essential Pack", "7.0", True, False, 0)}
-        Using objKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(Utils.INIManager.RegistryKey)
-            objKey.SetValue("ApplicationPath", Utils.INIManager.ApplicationInstallPath)
-            objKey.SetValue("IMPackMetaDataPath", Utils.INIManager.InteractivitesFolder & "\PackMetaData.xml")
-        End Using
         ' The explorer's data as the media explorer starts it, with its all-users folder (My
-        ' Favorites, My Examples, as the installer leaves them) in the laid-out one.
+        ' Favorites, My Examples, as the install leaves them) in the laid-out one.
         RaptivityObjects.Common.LicObject = REnginePermitManager.Utils.LicenseObject
         RaptivityObjects.Common.INIObject = Utils.INIManager
         RaptivityObjects.Common.SetPathVariables()
         RaptivityObjects.Common.AllUsersIDXPath = Path.Combine(Utils.AllUsersApplicationDataPath, "Raptivity", "Interactivities", "IDX")
-        For Each strFile As String In {"MyFavorites.dll", "MyExamples.dll"}
-            File.Copy(Path.Combine(RunFolder.Folder, strFile), Path.Combine(RaptivityObjects.Common.AllUsersIDXPath, strFile), True)
-        Next
         RaptivityObjects.Common.AllUsersMyFavoritesXmlPath = Path.Combine(RaptivityObjects.Common.AllUsersIDXPath, "MyFavorites.dll")
         RaptivityObjects.Common.AllUsersMyExamplesXmlPath = Path.Combine(RaptivityObjects.Common.AllUsersIDXPath, "MyExamples.dll")
         Call New RaptivityObjects.XmlDataObjectsFiller().LoadMediaExplorerXML()

@@ -21,7 +21,7 @@ Public Module Scenarios2
     End Function
 
     ''' <summary>A helper of Scenarios, by name (optional parameters left out take their defaults).</summary>
-    Private Function Helper(ByVal strName As String, ByVal ParamArray aobjArgs() As Object) As Object
+    Friend Function Helper(ByVal strName As String, ByVal ParamArray aobjArgs() As Object) As Object
         Dim objMethod As MethodInfo = GetType(Scenarios).GetMethod(strName, BindingFlags.NonPublic Or BindingFlags.Static)
         Return objMethod.Invoke(Nothing, aobjArgs.Concat(Enumerable.Repeat(Type.Missing, objMethod.GetParameters().Length - aobjArgs.Length)).ToArray())
     End Function

@@ -2,9 +2,10 @@ Imports System.IO
 
 ''' <summary>
 ''' Copies the data folder into a run folder. Each line of encrypt.lst names an encryption option
-''' (Categories, IDX or Licence) and a path relative to the data folder; such a file is kept as plain
-''' text in the repo and written encrypted. The text {RunFolder} in a file becomes the run folder's full
-''' path, with no separator at its end.
+''' (Categories, IDX or Licence: FusionCryptography's; Trial: trial.dat's, by 018's FileManager) and a
+''' path relative to the data folder; such a file is kept as plain text in the repo and written
+''' encrypted. The text {RunFolder} in a file becomes the run folder's full path, with no separator at
+''' its end.
 ''' </summary>
 Public Module Layout
     Public Function Main(ByVal args() As String) As Integer
@@ -34,6 +35,7 @@ Public Module Layout
                 Select Case strOption
                     Case "Categories" : objCrypto.EncryptCategories(strText, strTarget)
                     Case "IDX" : objCrypto.EncryptIDX(strText, strTarget)
+                    Case "Trial" : File.WriteAllText(strTarget, New SuiteActivation.FileManager().Encrypt(strText))
                     Case Else : objCrypto.EncryptLicense(strText, strTarget)
                 End Select
             ElseIf {".xml", ".dat", ".txt", ".config", ".html", ".js", ".css"}.Contains(Path.GetExtension(strFile).ToLower()) Then
