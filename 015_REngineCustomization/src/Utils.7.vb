@@ -39,8 +39,8 @@ Partial Public NotInheritable Class Utils
         Dim ipos As Integer
 
         Try
-            ' Get the last backslash
-            ipos = InStrRev(sPath, "\")
+            ' Get the last backslash, or slash (the file dialogs' paths under Mono)
+            ipos = Math.Max(InStrRev(sPath, "\"), InStrRev(sPath, "/"))
 
             ' Get the name...
             Return Right(sPath, Len(sPath) - ipos)

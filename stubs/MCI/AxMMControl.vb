@@ -21,6 +21,13 @@ Namespace Global.AxMCI
             End Set
         End Property
 
+        ''' <summary>The file to open, and the device and the modes it is opened with (Utils.ShowPreview sets them); kept.</summary>
+        Public Property FileName() As String = ""
+        Public Property DeviceType() As String = ""
+        Public Property Notify() As Boolean
+        Public Property Wait() As Boolean
+        Public Property Shareable() As Boolean
+
         ''' <summary>The saved ActiveX state from the form's resources; kept, not used.</summary>
         Public Property OcxState() As AxHost.State
 
