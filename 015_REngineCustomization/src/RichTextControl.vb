@@ -207,17 +207,23 @@ Public Class RichTextControl
     ''' The format bar follows the formatting at the caret.
     ''' </summary>
     Private Sub rchTextBox_SelectionChanged(ByVal sender As Object, ByVal e As EventArgs) Handles rchTextBox.SelectionChanged
-        mblnUpdating = True
-        btnBold.Checked = Bold
-        btnItalic.Checked = Italic
-        btnUnderline.Checked = Underline
-        btnBullet.Checked = Bullet
-        btnLeft.Checked = LeftAllignment
-        btnCenter.Checked = CenterAllignment
-        btnRight.Checked = RightAllignment
-        cboFontName.Text = FontName
-        cboFontSize.Text = FontSize
-        mblnUpdating = False
+        Try
+            mblnUpdating = True
+            btnBold.Checked = Bold
+            btnItalic.Checked = Italic
+            btnUnderline.Checked = Underline
+            btnBullet.Checked = Bullet
+            btnLeft.Checked = LeftAllignment
+            btnCenter.Checked = CenterAllignment
+            btnRight.Checked = RightAllignment
+            cboFontName.Text = FontName
+            cboFontSize.Text = FontSize
+        Catch ex As Exception
+            ' Mono's RichTextBox can throw reading the alignment while its handle is made.
+            Utils.LogException(ex, CLASSNAME & ".rchTextBox_SelectionChanged")
+        Finally
+            mblnUpdating = False
+        End Try
     End Sub
 
     Private Sub FormatButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnBold.Click, btnItalic.Click, btnUnderline.Click, btnBullet.Click, btnLeft.Click, btnCenter.Click, btnRight.Click
