@@ -18,7 +18,8 @@ Partial Public Class frmImageEditor
         Dim clrTitleColor As Color
 
         'Create path to selected image
-        strPath = mgstrPicturePath & FileName
+        ' Image.FromFile reads no backslash path under Mono, so the separators are the platform's.
+        strPath = (mgstrPicturePath & FileName).Replace("\"c, IO.Path.DirectorySeparatorChar)
 
         'get colors for the main form from resource file
         clrFormBackColor = ColorTranslator.FromHtml(My.Resources.Resource.FormBackColor)

@@ -322,7 +322,7 @@ Partial Public Class frmImageEditor
     ''' <remarks></remarks>
     Private Sub btnSizeCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSizeCancel.Click
         'get the path of the folder
-        Dim strPath = mgstrPicturePath + FileName
+        Dim strPath = (mgstrPicturePath + FileName).Replace("\"c, IO.Path.DirectorySeparatorChar)
         ' Image.FromFile keeps the file open until the image is disposed. A missing or unreadable
         ' file throws here and is logged, leaving the picture, fields and both stacks as they
         ' were.
@@ -467,7 +467,7 @@ Partial Public Class frmImageEditor
     ''' <remarks></remarks>
     Private Sub btnCropCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCropCancel.Click
         'get the path of the folder
-        Dim strPath = mgstrPicturePath + FileName
+        Dim strPath = (mgstrPicturePath + FileName).Replace("\"c, IO.Path.DirectorySeparatorChar)
         ' This resets to the file just like the size Cancel, but it disables the crop buttons
         ' instead of Scale and its Cancel.
         Try
