@@ -1,0 +1,218 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports REngineCustomization
+Imports Xunit
+
+''' <summary>
+''' The editor's jobs that the Image Hotspot model of the sample pack reaches (issue 15): a
+''' hyperlink in rich text, a sound from the media dialog, a question from the question library,
+''' and a crop in the image editor, each through the dialogs a user opens.
+''' </summary>
+<Collection("Editor")>
+Public Class EditorJobsTests
+
+    ''' <summary>Opens Image Hotspot in the detailed editor and selects the node of one of its screens.</summary>
+    Private Function OpenScreen(ByVal pstrFile As String, ByVal pstrScreen As String) As frmInteractionEditor
+        Dim frmEditor As frmInteractionEditor = OpenEditor(pstrFile)
+        frmEditor.tvwInputTree.SelectedNode = frmEditor.tvwInputTree.Nodes(0).Nodes.Cast(Of TreeNode)().Single(Function(n) n.Text = pstrScreen)
+        Application.DoEvents()
+        Return frmEditor
+    End Function
+
+    ''' <summary>In Mono's file dialog: types the path and presses Open or Save.</summary>
+    Private Sub AnswerFileDialog(ByVal objForm As Form, ByVal pstrPath As String)
+        If Not objForm.GetType().FullName = "System.Windows.Forms.CommonDialog+DialogForm" Then Exit Sub
+        objForm.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = pstrPath
+        objForm.Controls.OfType(Of Button)().First(Function(b) b.Text = "Save" OrElse b.Text = "Open").PerformClick()
+    End Sub
+
+    ''' <summary>
+    ''' The user selects a word of the spot's text, picks Hyperlink from its context menu and
+    ''' answers the hyperlink dialog (its OK checks the address, here a page of this test's own).
+    ''' </summary>
+    Private Sub LinkTheWordSun(ByVal objText As Attribute, ByVal pstrButton As String, ByVal pstrUrl As String)
+        Dim rchText As RichTextBox = objText.mrchTxtboxControl.rchTextBox
+        Raise(objText.mrchTxtboxControl, "Enter")
+        rchText.Select(rchText.Text.IndexOf("Sun"), 3)
+        rchText.ContextMenuStrip.Show(rchText, New Drawing.Point(5, 5))
+        Using New DialogAnswerer(If(pstrButton = "btnOK", DialogResult.OK, DialogResult.Cancel), Sub(f)
+                                                                                                   f.Controls.Find("txtURL", True).Single().Text = pstrUrl
+                                                                                                   Raise(f.Controls.Find(pstrButton, True).Single(), "Click")
+                                                                                               End Sub)
+            objText.mrchTxtboxControl.HyperLinkToolStripMenuItem.PerformClick()
+        End Using
+        Raise(objText.mrchTxtboxControl, "Leave")
+    End Sub
+
+    ''' <summary>A page on 127.0.0.1 that answers every request, for the hyperlink dialog's check.</summary>
+    Private Function StartPage(ByRef pstrUrl As String) As Net.HttpListener
+        Dim objFree As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        objFree.Start()
+        Dim intPort As Integer = CType(objFree.LocalEndpoint, Net.IPEndPoint).Port
+        objFree.Stop()
+        Dim objListener As New Net.HttpListener()
+        objListener.Prefixes.Add("http://127.0.0.1:" & intPort & "/")
+        objListener.Start()
+        Threading.Tasks.Task.Run(Sub()
+                                     Try
+                                         Do
+                                             objListener.GetContext().Response.Close()
+                                         Loop
+                                     Catch ex As Exception
+                                         ' stopped
+                                     End Try
+                                 End Sub)
+        pstrUrl = "http://127.0.0.1:" & intPort & "/mars.html"
+        Return objListener
+    End Function
+
+    <Fact>
+    Public Sub HyperlinkInsertedIntoRichTextIsStored()
+        Dim strUrl As String = Nothing
+        Dim strFile As String = WorkingCopy("ImageHotspot.xml")
+        Using objPage As Net.HttpListener = StartPage(strUrl)
+            Dim frmEditor As frmInteractionEditor = OpenScreen(strFile, "Spot")
+            Try
+                Dim objText As Attribute = AttributeOf(frmEditor, "Spot Text")
+                LinkTheWordSun(objText, "btnOK", strUrl)
+                Assert.Contains(" Sun<" & strUrl & ">", objText.mrchTxtboxControl.rchTextBox.Text)
+                Assert.Contains("<a href=""" & strUrl & """", objText.AttributeValue)
+                CloseEditor(frmEditor, DialogResult.Yes)
+            Finally
+                If Not frmEditor.IsDisposed Then CloseEditor(frmEditor)
+            End Try
+        End Using
+        ' Saved, and opened again: the text keeps its link.
+        Dim frmReopened As frmInteractionEditor = OpenScreen(strFile, "Spot")
+        Try
+            Assert.Contains("<a href=""" & strUrl & """", AttributeOf(frmReopened, "Spot Text").AttributeValue)
+        Finally
+            CloseEditor(frmReopened)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CancelInTheHyperlinkDialogInsertsNoLink()
+        Dim strUrl As String = Nothing
+        Using objPage As Net.HttpListener = StartPage(strUrl)
+            Dim frmEditor As frmInteractionEditor = OpenScreen(WorkingCopy("ImageHotspot.xml"), "Spot")
+            Try
+                Dim objText As Attribute = AttributeOf(frmEditor, "Spot Text")
+                Dim strBefore As String = objText.mrchTxtboxControl.rchTextBox.Text
+                LinkTheWordSun(objText, "btnCancel", strUrl)
+                Assert.Equal(strBefore, objText.mrchTxtboxControl.rchTextBox.Text)
+                Assert.DoesNotContain("<a href", objText.AttributeValue)
+            Finally
+                CloseEditor(frmEditor)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SoundAttachedFromTheMediaDialogIsPreviewedAndSet()
+        Dim frmEditor As frmInteractionEditor = OpenScreen(WorkingCopy("ImageHotspot.xml"), "Spot")
+        ' The interactivity's sound folder, as the program gives it, and a sound of the user's.
+        Utils.mgstrSoundPath = Path.Combine(WorkFolder, "Waves" & Guid.NewGuid().ToString("N")) & "/"
+        Directory.CreateDirectory(Utils.mgstrSoundPath)
+        Dim strSound As String = Path.Combine(WorkFolder, "chime.mp3")
+        File.WriteAllBytes(strSound, New Byte(99) {})
+        Dim strPreview As String = Nothing
+        Try
+            Dim objSound As Attribute = AttributeOf(frmEditor, "Spot Sound")
+            ' The sound's browse button opens the media dialog: Browse, the file, its preview, Insert.
+            Using New DialogAnswerer(DialogResult.OK, Sub(f)
+                                                          If Not f.Name = "frmObjectAttachment" Then Exit Sub
+                                                          Using objBrowse As New DialogAnswerer(DialogResult.OK, Sub(d) AnswerFileDialog(d, strSound))
+                                                              objBrowse.Seen.Add(f)
+                                                              Raise(f.Controls.Find("CmdBrowse", True).Single(), "Click")
+                                                          End Using
+                                                          CType(f.Controls.Find("lstGallery", True).Single(), ListBox).SelectedIndex = 0
+                                                          Dim objDevice As Object = f.Controls.Find("MediaPreview", True).Single()
+                                                          strPreview = objDevice.Command & " " & Path.GetFileName(objDevice.FileName)
+                                                          Raise(f.Controls.Find("CmdOk", True).Single(), "Click")
+                                                      End Sub)
+                objSound.mcmdButton.PerformClick()
+            End Using
+            Assert.Equal("Play chime.mp3", strPreview)
+            Assert.Equal("chime.mp3", objSound.AttributeValue)
+            Assert.Equal("chime.mp3", objSound.mtxtTextBox.Text)
+            Assert.True(File.Exists(Path.Combine(Utils.mgstrSoundPath, "chime.mp3")))
+        Finally
+            CloseEditor(frmEditor)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub QuestionFromTheQuestionLibraryFillsTheQuestionScreen()
+        ' The question library the install leaves in the common application data folder.
+        Dim strLibrary As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), "Raptivity", "Question Library")
+        Dim strPlanets As String = Path.Combine(strLibrary, "Planets.CSV")
+        Dim blnLeft As Boolean = File.Exists(strPlanets)
+        Directory.CreateDirectory(strLibrary)
+        File.Copy(Path.Combine(RunFolder, "ProgramData", "Raptivity", "Question Library", "Planets.CSV"), strPlanets, True)
+        Dim frmEditor As frmInteractionEditor = OpenScreen(WorkingCopy("ImageHotspot.xml"), "Question")
+        Try
+            ' Launch Question Library: the user picks a question of two choices and inserts it.
+            Using New DialogAnswerer(DialogResult.OK, Sub(f)
+                                                          If Not TypeOf f Is frmQuestionLibrary Then Exit Sub
+                                                          Dim tvwQuestions As TreeView = CType(f.Controls.Find("gblQuestionTreeView", True).Single(), TreeView)
+                                                          tvwQuestions.SelectedNode = tvwQuestions.Nodes("Planets").Nodes.Cast(Of TreeNode)().Single(Function(n) n.Text = "Which planet has the largest moon?")
+                                                          Using objConfirm As New DialogAnswerer(DialogResult.Yes)
+                                                              objConfirm.Seen.Add(f)
+                                                              Raise(f.Controls.Find("btnInsert", True).Single(), "Click")
+                                                          End Using
+                                                      End Sub)
+                Raise(AttributeOf(frmEditor, "Question Library").mdtLinkLabel, "Click")
+            End Using
+            Assert.Contains("Which planet has the largest moon?", AttributeOf(frmEditor, "Question Text").AttributeValue)
+            Assert.Equal({"2", "Jupiter", "Mars", ""}, {"Number of Choices", "Choice 1", "Choice 2", "Choice 3"}.Select(Function(n) AttributeOf(frmEditor, n).AttributeValue))
+            Assert.Equal("Mars", AttributeOf(frmEditor, "Choice 2").mtxtTextBox.Text)
+        Finally
+            CloseEditor(frmEditor)
+            If Not blnLeft Then File.Delete(strPlanets)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CropDraggedInTheImageEditorSavesTheWholeSelection()
+        Start()
+        ' 200 by 150 pixels: the left half red, the right half blue.
+        Using objBitmap As New Drawing.Bitmap(200, 150)
+            Using g As Drawing.Graphics = Drawing.Graphics.FromImage(objBitmap)
+                g.Clear(Drawing.Color.Red)
+                g.FillRectangle(Drawing.Brushes.Blue, 100, 0, 100, 150)
+            End Using
+            objBitmap.Save(Path.Combine(WorkFolder, "mars.png"), Drawing.Imaging.ImageFormat.Png)
+        End Using
+        Utils.mgstrPicturePath = WorkFolder & "\"
+        Utils.UndoStack = New Stack()
+        Utils.RedoStack = New Stack()
+        Dim strCrop As String = Path.Combine(WorkFolder, Guid.NewGuid().ToString("N") & ".png")
+        ' As the media dialog's Edit Image opens it: Crop, a drag from the corner to 140 by 120, Save.
+        Using frmEditor As New frmImageEditor With {.FileName = "mars.png"}
+            Using New DialogAnswerer(DialogResult.OK, Sub(f)
+                                                          If Not f Is frmEditor Then Exit Sub
+                                                          Dim picImage As Control = f.Controls.Find("cropPictureBox", True).Single()
+                                                          Raise(f.Controls.Find("btnCropImage", True).Single(), "Click")
+                                                          Raise(picImage, "MouseDown", New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+                                                          For Each intStep As Integer In {60, 100, 120, 140}
+                                                              Raise(picImage, "MouseMove", New MouseEventArgs(MouseButtons.Left, 0, intStep, intStep * 6 \ 7, 0))
+                                                          Next
+                                                          Using objSave As New DialogAnswerer(DialogResult.OK, Sub(d) AnswerFileDialog(d, strCrop))
+                                                              objSave.Seen.Add(f)
+                                                              Raise(f.Controls.Find("btnSave", True).Single(), "Click")
+                                                          End Using
+                                                      End Sub)
+                Assert.Equal(DialogResult.OK, frmEditor.ShowDialog())
+            End Using
+            Assert.Equal(strCrop, frmEditor.CroppedFileName)
+        End Using
+        Using objCrop As New Drawing.Bitmap(strCrop)
+            Assert.Equal(New Drawing.Size(140, 120), objCrop.Size)
+            ' The last row and column of the selection are in the picture, not left empty.
+            Assert.Equal(Drawing.Color.Blue.ToArgb(), objCrop.GetPixel(139, 119).ToArgb())
+            Assert.Equal(Drawing.Color.Red.ToArgb(), objCrop.GetPixel(10, 110).ToArgb())
+        End Using
+    End Sub
+
+End Class
