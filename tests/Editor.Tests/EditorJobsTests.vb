@@ -147,7 +147,7 @@ Public Class EditorJobsTests
         ' The question library the install leaves in the common application data folder.
         Dim strLibrary As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), "Raptivity", "Question Library")
         Dim strPlanets As String = Path.Combine(strLibrary, "Planets.CSV")
-        Dim blnLeft As Boolean = File.Exists(strPlanets)
+        Dim blnLeft As Boolean = File.Exists(strPlanets), blnMade As Boolean = Not Directory.Exists(strLibrary)
         Directory.CreateDirectory(strLibrary)
         File.Copy(Path.Combine(RunFolder, "ProgramData", "Raptivity", "Question Library", "Planets.CSV"), strPlanets, True)
         Dim frmEditor As frmInteractionEditor = OpenScreen(WorkingCopy("ImageHotspot.xml"), "Question")
@@ -169,7 +169,11 @@ Public Class EditorJobsTests
             Assert.Equal("Mars", AttributeOf(frmEditor, "Choice 2").mtxtTextBox.Text)
         Finally
             CloseEditor(frmEditor)
-            If Not blnLeft Then File.Delete(strPlanets)
+            If blnMade Then
+                Directory.Delete(strLibrary, True)
+            ElseIf Not blnLeft Then
+                File.Delete(strPlanets)
+            End If
         End Try
     End Sub
 
