@@ -247,25 +247,19 @@ Partial Public Class frmIntPublisher
 
             If publishType.ToLower().Equals(GetString("SFO_Publish").ToLower) Then
                 SFO_Publish()
-                For Indx As Integer = 0 To nodecnt - 1
-                    ' Every plugin type must expose writable OptionSelected and InteractivityPath
-                    ' properties. OptionSelected is pushed first, from the "SFO" default set just
-                    ' above.
-                    Dim property1 As Reflection.PropertyInfo = usertype(Indx).GetProperty("OptionSelected")
-                    property1.SetValue(ScormOptions(Indx), _selected, Nothing)
-                    Dim property2 As Reflection.PropertyInfo = usertype(Indx).GetProperty("InteractivityPath")
-                    property2.SetValue(ScormOptions(Indx), _InteractivityInst.InteractivityPath, Nothing)
-                Next
-            End If
-            If publishType.ToLower().Equals(GetString("HTML5Publish").ToLower) Then
+            ElseIf publishType.ToLower().Equals(GetString("MFO_Publish").ToLower) Then
+                MFO_Publish()
+            ElseIf publishType.ToLower().Equals(GetString("HTML5Publish").ToLower) Then
                 HTML_Publish()
-                For Indx As Integer = 0 To nodecnt - 1
-                    Dim property1 As Reflection.PropertyInfo = usertype(Indx).GetProperty("OptionSelected")
-                    property1.SetValue(ScormOptions(Indx), _selected, Nothing)
-                    Dim property2 As Reflection.PropertyInfo = usertype(Indx).GetProperty("InteractivityPath")
-                    property2.SetValue(ScormOptions(Indx), _InteractivityInst.InteractivityPath, Nothing)
-                Next
             End If
+            For Indx As Integer = 0 To nodecnt - 1
+                ' Every plugin type must expose writable OptionSelected and InteractivityPath
+                ' properties; both are pushed whichever output type the dialog opens with.
+                Dim property1 As Reflection.PropertyInfo = usertype(Indx).GetProperty("OptionSelected")
+                property1.SetValue(ScormOptions(Indx), _selected, Nothing)
+                Dim property2 As Reflection.PropertyInfo = usertype(Indx).GetProperty("InteractivityPath")
+                property2.SetValue(ScormOptions(Indx), _InteractivityInst.InteractivityPath, Nothing)
+            Next
 
 
             ' The handler is attached only after every tab exists, so selection changes during
@@ -294,13 +288,13 @@ Partial Public Class frmIntPublisher
                             tincanRB.Enabled = False
 
                             ' Without Tin Can, the output path is reset: HTML5 uses its own folder
-                            ' with no suffix, other types use the single-file folder plus the AS2
-                            ' suffix.
+                            ' with no suffix, other types the folder of the output type chosen
+                            ' above (SFO or MFO) plus the AS2 suffix.
                             If frmPublish.HTML5Clicked = True Then
                                 Me._PublishFolderName = GetString("HTML5PublishFolder")
                                 Me.txtSendtopathDisplay.Text = Me._InteractivityInst.InteractivityFolderPath & "\Publish\" & Me._PublishFolderName
                             Else
-                                Me._PublishFolderName = GetString("SFO_Publish_Msg") & AS2AppendString
+                                Me._PublishFolderName = GetString(_selected & "_Publish_Msg") & AS2AppendString
                                 Me.txtSendtopathDisplay.Text = Me._InteractivityInst.InteractivityFolderPath & "\Publish\" & Me._PublishFolderName
 
                             End If
