@@ -12,6 +12,7 @@ Public Module Scenarios
             Utils.AllUsersApplicationDataPath = Path.Combine(RunFolder.Folder, "ProgramData")
             REngineCustomization.Utils.AllUsersApplicationDataPath = Utils.AllUsersApplicationDataPath
             If Scenarios2.Run(astrArgs(0)) Then Return 0
+            If ScenariosPublish.Run(astrArgs(0)) Then Return 0
             Select Case astrArgs(0)
                 Case "StartApp" : StartApp()
                 Case "RecentList" : RecentList()

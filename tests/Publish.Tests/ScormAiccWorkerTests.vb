@@ -19,27 +19,6 @@ Public Class ScormAiccWorkerTests
     End Function
 
     <Fact>
-    Public Sub Scorm12SingleFileWritesAManifestLaunchingThePage()
-        Using objSample As New SampleInteraction
-            Dim objWorker = NewWorker(objSample, "SFO")
-            objWorker.rbtScorm12.Checked = True
-            Dim lstMessages = PluginHost.Publish(objWorker, Sub() objWorker.cmdPublish_Click(Nothing, EventArgs.Empty))
-
-            Dim strFolder As String = objSample.PublishFolder("SCORM1_2_AS2")
-            Dim objManifest = LoadManifest(strFolder)
-            Assert.Equal("http://www.imsproject.org/xsd/imscp_rootv1p1p2", objManifest.DocumentElement.NamespaceURI)
-            Dim objResource As XmlElement = objManifest.GetElementsByTagName("resource")(0)
-            Assert.Equal("Quiz.html", objResource.GetAttribute("href"))
-            Assert.Equal("sco", objResource.GetAttribute("scormtype", "http://www.adlnet.org/xsd/adlcp_rootv1p2"))
-            For Each strFile In {"Quiz.html", "Quiz.js", "Quiz.swf", "APIWrapper.js", "SCOFunctions.js"}
-                Assert.True(File.Exists(strFolder & "\" & strFile), strFile)
-            Next
-            Assert.True(File.Exists(strFolder & "\adlcp_rootv1p2.xsd"))
-            Assert.Contains("SCORM 1.2", String.Join("|", lstMessages))
-        End Using
-    End Sub
-
-    <Fact>
     Public Sub Scorm2004MultiFileWritesAManifestListingTheAssetsFolder()
         Using objSample As New SampleInteraction
             Dim objWorker = NewWorker(objSample, "MFO")
@@ -81,23 +60,6 @@ Public Class ScormAiccWorkerTests
             Assert.Contains("<Title>Quiz</Title>", File.ReadAllText(strFolder & "\AiccIndex.html"))
             Assert.Contains("<Title>Quiz</Title>", File.ReadAllText(strFolder & "\Index.html"))
             Assert.Contains("hidAiccScore", File.ReadAllText(strFolder & "\Quiz.js"))
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub TinCanWritesTincanXmlLaunchingThePage()
-        Using objSample As New SampleInteraction
-            Dim objWorker = NewWorker(objSample, "SFO")
-            objWorker.rbtTincan.Checked = True
-            PluginHost.Publish(objWorker, Sub() objWorker.cmdPublish_Click(Nothing, EventArgs.Empty))
-
-            Dim strFolder As String = objSample.PublishFolder("TinCan_AS2")
-            Dim objTincan As New XmlDocument
-            objTincan.Load(strFolder & "\tincan.xml")
-            Assert.Equal("Quiz.html", objTincan.GetElementsByTagName("launch")(0).InnerText)
-            Assert.True(File.Exists(strFolder & "\tincan-min.js"))
-            Assert.Contains("new TinCan", File.ReadAllText(strFolder & "\TincanFunctions.js"))
-            Assert.Contains("TincanFunctions.js", File.ReadAllText(strFolder & "\Quiz.html"))
         End Using
     End Sub
 

@@ -12,25 +12,6 @@ Public Class ScriptWorkerTests
     End Function
 
     <Fact>
-    Public Sub JavaScriptTrackingWritesTheScriptAndThePage()
-        Using objSample As New SampleInteraction
-            Dim objWorker = NewWorker(objSample, "MFO")
-            objWorker.rbtJavascript.Checked = True
-            Dim lstMessages = PluginHost.Publish(objWorker, Sub() objWorker.btnPublish_Click(Nothing, EventArgs.Empty))
-
-            Dim strFolder As String = objSample.PublishFolder("JavaScript_Tracking_AS2")
-            Dim strScript As String = File.ReadAllText(strFolder & "\Quiz.js")
-            ' The movie is told to track through the page, whose script keeps the results.
-            Assert.Contains("#@@R@@#HTML';", strScript)
-            Assert.Contains("raptivity_score = args", strScript)
-            Assert.Contains("src=""Quiz.js""", File.ReadAllText(strFolder & "\Quiz.html"))
-            Assert.True(File.Exists(strFolder & "\QuizQuestion.swf"))
-            Assert.Contains("trackingThrough=""HTML""", File.ReadAllText(objSample.FolderPath & "\Activities\Quiz.xml"))
-            Assert.Contains("published", String.Join("|", lstMessages))
-        End Using
-    End Sub
-
-    <Fact>
     Public Sub Html5WritesThePageWithTheTrackingScript()
         Using objSample As New SampleInteraction
             Dim objWorker = NewWorker(objSample, "HTML5")
