@@ -78,12 +78,12 @@ Public Module Scenarios
 
     ''' <summary>
     ''' Behind the licence check: after the refused start the licence is handed its pack list (the
-    ''' Essential Pack, activated), and the main window opens as PostConnectionProcessing opens it
+    ''' Essential Pack, activated, at the version PackInfoXml.xml gives it), and the main window opens as PostConnectionProcessing opens it
     ''' (the install's registry values and files are in place: RunFolder.LayOut).
     ''' </summary>
     Private Function OpenMain(ByVal pstrAnswers As String, Optional ByVal pfnStep As Func(Of Form, Boolean) = Nothing, Optional ByVal pfnBeforeShow As Action = Nothing) As Dialogs
         Start().Dispose()
-        REnginePermitManager.REnginePermitManager.License.getInstance().PackList = New List(Of REnginePermitManager.Pack) From {New REnginePermitManager.Pack("Essential Pack", "7.0", True, False, 0)}
+        REnginePermitManager.REnginePermitManager.License.getInstance().PackList = New List(Of REnginePermitManager.Pack) From {New REnginePermitManager.Pack("Essential Pack", "7.4", True, False, 0)}
         ' The explorer's data as the media explorer starts it, with its all-users folder (My
         ' Favorites, My Examples, as the install leaves them) in the laid-out one.
         RaptivityObjects.Common.LicObject = REnginePermitManager.Utils.LicenseObject

@@ -129,12 +129,10 @@ Public Module ScenariosPublish
     ''' Issue 15: a new Text Slide (HTML5, single-file and Tin Can enabled) saved as Slide1 and
     ''' previewed (its HTML5 files copied beside it), then published as HTML5 from the toolbar's
     ''' chooser, as a single file (the output type the Flash dialog opens with) and with Tin Can.
-    ''' The licence holds the Essential Pack at the version PackInfoXml.xml gives it.
     ''' </summary>
     Private Sub PublishTextSlide()
         Dim afnSteps() As Func(Of Form, Boolean) = {AddressOf PickTextSlide, SaveAs("Slide1"), AddressOf ChooseHtml5, PublishWith("", "", "rbtTincan")}
-        Dim fnPackList As Action = Sub() REnginePermitManager.REnginePermitManager.License.getInstance().PackList = New List(Of REnginePermitManager.Pack) From {New REnginePermitManager.Pack("Essential Pack", "7.4", True, False, 0)}
-        Using objDialogs As Dialogs = CType(Helper("OpenMain", "No*", Helper("Steps", CObj(afnSteps)), fnPackList), Dialogs)
+        Using objDialogs As Dialogs = CType(Helper("OpenMain", "No*", Helper("Steps", CObj(afnSteps))), Dialogs)
             For Each objItem As ToolStripMenuItem In {GlobalVars.EverestMainInst.mnuFromMediaExplorer, GlobalVars.EverestMainInst.mnuSave, GlobalVars.EverestMainInst.mnuPreview}
                 objItem.PerformClick()
                 Helper("Pump", 500)
