@@ -3,9 +3,10 @@
 ' A small HTTP server on 127.0.0.1 whose address comes from the program's settings
 ' (resources.xml: Online Activation Url, License Server Port); it writes each request it gets to
 ' its output ("request <path and query>"). The program's user registration, usage report and
-' online check get their answers here too. As a licence server stand-in it
-' always refuses: each licence or activation request is answered with a 4-character error id,
-' whose message the activation part (018) looks up in its strings.
+' online check get their answers here too, and the start page its update ad (UpdateAd.xml beside
+' the stand-in). As a licence server stand-in it always refuses: each licence or activation
+' request is answered with a 4-character error id, whose message the activation part (018) looks
+' up in its strings.
 Imports System.Net
 Imports System.Text
 Imports REnginePathManager.REnginePathManager
@@ -83,10 +84,13 @@ Public Class StandInServer
             Case "/register.aspx"
                 ' The user registration of the program (frmUserRegistration) takes this answer.
                 Return REGISTERED
-            Case "/location.aspx", "/updatead.xml"
-                ' The usage report of a save, and the page whose answer tells the program it is
-                ' online (Utils.IsConnectionAvailable): any answer will do.
+            Case "/location.aspx"
+                ' The usage report of a save: any answer will do.
                 Return "OK"
+            Case "/updatead.xml"
+                ' The start page's update ad (StartUp.UpdateAd), from the file beside the stand-in;
+                ' any answer also tells the program that it is online (Utils.IsConnectionAvailable).
+                Return IO.File.ReadAllText(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "UpdateAd.xml"))
             Case Else
                 Return Nothing
         End Select
