@@ -484,6 +484,8 @@ Partial Public Class ApplicationController
                             ExecuteCommand("SaveInteractivity")
                         End If
                     Case CONST_NO
+                        REngineCustomization.Utils.SavedImClose = CONST_NO
+                        REngineCustomization.Utils.SaveFlag = "no"
                         GlobalVars.InteractivityEditorViewInst.SelectedInteractivityForm.IsSaved = True
                         If GlobalVars.InteractivityInst.InteractivityStatus = 0 Then
                             ProcessCommand_DONOTSAVEUNTITELED()
@@ -1235,13 +1237,20 @@ Partial Public Class ApplicationController
             If GlobalVars.InteractivityInst Is Nothing Then
                 GlobalVars.InteractivityInst = New InteractivityModel()
             End If
+            ' As for a new interactivity (a recent file may be the first thing opened): GetDetails
+            ' reads through the interaction manager, and the editor checks the packs through it.
+            If GlobalVars.InteractionManager Is Nothing Then GlobalVars.InteractionManager = New InteractionManager(GetSingletonINIObject())
+            GlobalVars.InteractionManager.LicenseObject = lObjLicense
             GlobalVars.InteractivityInst.InteractivityPath = _SelectedInteractivity
             ' This is reset before the check, so the value of a previously opened
             ' interactivity does not carry over when CheckForXMLImportExport fails early.
             IsXMLImportExportEnabled = False
             'Check if IM at _SelectedInteractivity is HTML5 enabled only then update this variable
             CheckForXMLImportExport(_SelectedInteractivity)
-            REngineCustomization.Utils.SavedImClose = "0"
+            ' Nothing is changed yet: the editor asks to save on closing only after a change, which
+            ' sets SavedImClose to "0" (and makes the piece unsaved); until then it closes without saving.
+            REngineCustomization.Utils.SavedImClose = CONST_NO
+            REngineCustomization.Utils.SaveFlag = "no"
             REngineCustomization.Utils.FittoViewRadioButton.Checked = True
             If GlobalVars.InteractivityInst.GetDetails() = True Then
                 If GlobalVars.MenuToolbarViewInst Is Nothing Then
@@ -1953,6 +1962,9 @@ Partial Public Class ApplicationController
                         REngineCustomization.Utils.gfrmInteractivityEditor.InteractionObject.Width = CStr(GlobalVars.InteractivitySettingViewInst.Width)
                         REngineCustomization.Utils.gfrmInteractivityEditor.InteractionInterfaceObject.SaveXMLEventHandler(New Object, New EventArgs)
                         GlobalVars.InteractivityEditorViewInst.SelectedInteractivityForm.IsSaved = True
+                        ' The editor's changes are saved: closing it saves them again instead of asking.
+                        REngineCustomization.Utils.SavedImClose = CONST_YES
+                        REngineCustomization.Utils.SaveFlag = "yes"
                         ProcessCommand_SAVEINTERACTIVITY = True
                     End If
                 End If
@@ -2008,14 +2020,16 @@ Partial Public Class ApplicationController
                     GlobalVars.InteractivityInst.GetDetails()
                     _SelectedInteractivity = GlobalVars.InteractivityInst.InteractivityPath
                     ' The close above left the start page's menus and cleared the settings; the saved
-                    ' interactivity stays open in the editor, so both come back as a load leaves them.
+                    ' interactivity stays open in the editor, so both come back as a load leaves them
+                    ' (with the buttons below it).
                     GlobalVars.MenuToolbarViewInst.LoadInteractivityMenu()
+                    GlobalVars.CorePanelViewObject.BottomPanelState(True)
                     GlobalVars.InteractivitySettingViewInst.Height = GlobalVars.InteractivityInst.InteractivityHeight
                     GlobalVars.InteractivitySettingViewInst.Width = GlobalVars.InteractivityInst.InteractivityWidth
                     GlobalVars.InteractivitySettingViewInst.Left = GlobalVars.InteractivityInst.InteractivityLeft
                     GlobalVars.InteractivitySettingViewInst.Top = GlobalVars.InteractivityInst.InteractivityTop
                     GlobalVars.InteractivitySettingViewInst.ShowValues()
-                    ' ShowValues marks the piece unsaved; it has just been saved.
+                    ' It has just been saved.
                     If Not GlobalVars.InteractivityEditorViewInst.SelectedInteractivityForm Is Nothing Then GlobalVars.InteractivityEditorViewInst.SelectedInteractivityForm.IsSaved = True
                     GlobalVars.InteractivityManagerInst.UpdateRecentInteractivitiesFile()
                     GlobalVars.InteractivityManagerInst.GetRecentInteractivities()

@@ -592,7 +592,9 @@ Partial Public Class EverestMain
     Private Sub btnDetailCustomization_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDetailCustomization.Click
 
         Try
-            InteractivityEditorViewInst.DetailedCustomization()
+            ' The editor made anew takes the place of the one shown, as the menu's Detailed
+            ' customization does.
+            ApplicationControllerInst.ShowCustomizationEditor()
         Catch ex As Exception
             LogException(ex, "EverestMain.btnDetailCustomization_Click")
         End Try

@@ -125,16 +125,18 @@ Partial Public Class EverestMain
         tlbHelp.PerformClick()
     End Sub
 
+    ' The glass buttons run the handlers of the plain buttons, which stay hidden (a hidden button's
+    ' PerformClick does nothing).
     Private Sub btnDetailedCustGlass_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDetailedCustGlass.Click
-        btnDetailCustomization.PerformClick()
+        btnDetailCustomization_Click(sender, e)
     End Sub
 
     Private Sub btnWizardCustGlass_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnWizardCustGlass.Click
-        btnWizardCustomization.PerformClick()
+        btnWizardCustomization_Click(sender, e)
     End Sub
 
     Private Sub btnPreviewGlass_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPreviewGlass.Click
-        btnPreview.PerformClick()
+        btnPreview_Click(sender, e)
     End Sub
 
 #End Region

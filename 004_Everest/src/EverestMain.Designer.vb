@@ -293,7 +293,7 @@ Partial Class EverestMain
         Me.pnlDCContainer.BackColor = System.Drawing.Color.FromArgb(CType(CType(127, Byte), Integer), CType(CType(127, Byte), Integer), CType(CType(127, Byte), Integer))
         Me.pnlDCContainer.Location = New System.Drawing.Point(-1, 82)
         Me.pnlDCContainer.Name = "pnlDCContainer"
-        Me.pnlDCContainer.Size = New System.Drawing.Size(972, 550)
+        Me.pnlDCContainer.Size = New System.Drawing.Size(972, 498)
         Me.pnlDCContainer.TabIndex = 61
         Me.pnlDCContainer.Visible = False
         'pnlUpdateScreen
@@ -346,7 +346,6 @@ Partial Class EverestMain
         Me.btnDetailedCustGlass.Text = " &Detailed Customization"
         Me.btnDetailedCustGlass.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
         Me.btnDetailedCustGlass.UseVisualStyleBackColor = False
-        Me.btnDetailedCustGlass.Visible = False
         'btnPreviewGlass
         Me.btnPreviewGlass.AlternativeFocusBorderColor = System.Drawing.Color.Transparent
         Me.btnPreviewGlass.Font = New System.Drawing.Font("Verdana", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -360,7 +359,6 @@ Partial Class EverestMain
         Me.btnPreviewGlass.Text = "&Preview"
         Me.btnPreviewGlass.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
         Me.btnPreviewGlass.UseVisualStyleBackColor = False
-        Me.btnPreviewGlass.Visible = False
         'btnWizardCustGlass
         Me.btnWizardCustGlass.AlternativeFocusBorderColor = System.Drawing.Color.Transparent
         Me.btnWizardCustGlass.Font = New System.Drawing.Font("Verdana", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -375,7 +373,6 @@ Partial Class EverestMain
         Me.btnWizardCustGlass.Text = "&Wizard-based Customization"
         Me.btnWizardCustGlass.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
         Me.btnWizardCustGlass.UseVisualStyleBackColor = False
-        Me.btnWizardCustGlass.Visible = False
         'lblSep
         Me.lblSep.BackColor = System.Drawing.Color.Gray
         Me.lblSep.Font = New System.Drawing.Font("Arial", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -576,7 +573,6 @@ Partial Class EverestMain
         Me.mnuEdit.Name = "mnuEdit"
         Me.mnuEdit.Size = New System.Drawing.Size(39, 20)
         Me.mnuEdit.Text = "&Edit"
-        Me.mnuEdit.Visible = False
         'mnuDetailedCustomization
         Me.mnuDetailedCustomization.Image = My.Resources.Resources.icon_detailed
         Me.mnuDetailedCustomization.Name = "mnuDetailedCustomization"

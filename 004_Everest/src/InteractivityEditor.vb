@@ -31,7 +31,8 @@ Public Class InteractivityEditor
     Private _IsSaved As Boolean
     Public Property IsSaved() As Boolean
         Get
-            Return _IsSaved
+            ' Not saved either while the editor holds a change it has not saved (SavedImClose "0").
+            Return _IsSaved AndAlso REngineCustomization.Utils.SavedImClose <> "0"
         End Get
         Set(ByVal value As Boolean)
             _IsSaved = Value

@@ -145,9 +145,11 @@ Public Class InteractivitySettingView
             _InteractivitySetting.txtInteractivityLeft.Text = _Left
             _InteractivitySetting.txtInteractivitytop.Text = _Top
 
-            ' Reads the values straight back, so just showing values also marks an open piece
-            ' unsaved.
+            ' Reads the values straight back; showing them leaves an open piece as saved as it was.
+            Dim objForm As InteractivityEditor = GlobalVars.InteractivityEditorViewInst.SelectedInteractivityForm
+            Dim blnSaved As Boolean = objForm Is Nothing OrElse objForm.IsSaved
             UpdateSettings()
+            If Not objForm Is Nothing Then objForm.IsSaved = blnSaved
         Catch ex As Exception
             Utils.LogException(ex, CLASSNAME & ".ShowValues")
         End Try

@@ -311,7 +311,6 @@ Partial Public Class frmInteractionEditor
         Me.hlpEditor.SetShowHelp(Me.tlbMain, False)
         Me.tlbMain.Size = New System.Drawing.Size(532, 31)
         Me.tlbMain.TabIndex = 0
-        Me.tlbMain.Visible = False
         '
         'tlbUndo
         '
@@ -382,7 +381,6 @@ Partial Public Class frmInteractionEditor
         Me.tlbColorTheme.Name = "tlbColorTheme"
         Me.tlbColorTheme.Size = New System.Drawing.Size(42, 28)
         Me.tlbColorTheme.ToolTipText = "Background Themes"
-        Me.tlbColorTheme.Visible = False
         '
         'ctxtstrColorTheme
         '
@@ -572,7 +570,6 @@ Partial Public Class frmInteractionEditor
         Me.pnlToolstrip.Name = "pnlToolstrip"
         Me.pnlToolstrip.Size = New System.Drawing.Size(532, 28)
         Me.pnlToolstrip.TabIndex = 61
-        Me.pnlToolstrip.Visible = False
         '
         'SplitContainer1
         '
