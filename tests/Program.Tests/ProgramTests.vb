@@ -115,7 +115,8 @@ Public Class ProgramTests
         Dim lstLines = RunFolder.Run("Customization")
         Assert.Equal("Express Customization - Quiz Question", RunFolder.Value(lstLines, "wizard"))
         Assert.Equal("Quiz Question - Untitled1", RunFolder.Value(lstLines, "afterWizard"))
-        Assert.Equal("Quiz Question - Untitled1", RunFolder.Value(lstLines, "detailed"))
+        ' A new editor takes the place of the one shown.
+        Assert.Equal("Quiz Question - Untitled1 True", RunFolder.Value(lstLines, "detailed"))
     End Sub
 
     <Fact>

@@ -12,6 +12,7 @@ Public Module Scenarios
             Utils.AllUsersApplicationDataPath = Path.Combine(RunFolder.Folder, "ProgramData")
             REngineCustomization.Utils.AllUsersApplicationDataPath = Utils.AllUsersApplicationDataPath
             If Scenarios2.Run(astrArgs(0)) Then Return 0
+            If MainWindowScenarios.Run(astrArgs(0)) Then Return 0
             Select Case astrArgs(0)
                 Case "StartApp" : StartApp()
                 Case "RecentList" : RecentList()
@@ -322,7 +323,7 @@ Public Module Scenarios
             GlobalVars.EverestMainInst.mnuRecentFile.DropDownItems(0).PerformClick()
             Pump(500)
             objDialogs.Messages.Clear()
-            GlobalVars.EverestMainInst.mnuDelete.PerformClick()
+            MainWindowScenarios.ClickMenu(GlobalVars.EverestMainInst.mnuEdit, GlobalVars.EverestMainInst.mnuDelete)
             Pump(500)
             Report("deleted", Not Directory.Exists(Path.Combine(WorkFolder, "Quiz1")))
             Report("afterDelete", EditorTitle())
@@ -338,16 +339,17 @@ Public Module Scenarios
         Return True
     End Function
 
-    ''' <summary>Job 6: Express customization (the wizard) and Detailed customization (the editor) of the open interactivity.</summary>
+    ''' <summary>Job 6: Wizard-based customization (the wizard) and Detailed customization (the editor) of the open interactivity, from the buttons below it.</summary>
     Private Sub Customization()
         ClearWorkFolder()
         Using objDialogs As Dialogs = NewQuiz("Yes*", AddressOf CancelWizard)
-            GlobalVars.EverestMainInst.mnuExpressCustomization.PerformClick()
+            MainWindowScenarios.ClickOnScreen("&Wizard-based Customization")
             Pump(500)
             Report("afterWizard", EditorTitle())
-            GlobalVars.EverestMainInst.mnuDetailedCustomization.PerformClick()
+            Dim objEditor As Form = REngineCustomization.Utils.gfrmInteractivityEditor
+            MainWindowScenarios.ClickOnScreen(" &Detailed Customization")
             Pump(500)
-            Report("detailed", EditorTitle())
+            Report("detailed", EditorTitle() & " " & (Not REngineCustomization.Utils.gfrmInteractivityEditor Is objEditor))
             ReportAll("message", objDialogs.Messages)
         End Using
     End Sub
@@ -362,10 +364,10 @@ Public Module Scenarios
         Return True
     End Function
 
-    ''' <summary>Job 7: Preview writes the preview page and shows it in the preview window.</summary>
+    ''' <summary>Job 7: Preview (the button below the interactivity) writes the preview page and shows it in the preview window.</summary>
     Private Sub Preview()
         Using objDialogs As Dialogs = NewQuiz("Yes*", AddressOf ClosePreview)
-            GlobalVars.EverestMainInst.mnuPreview.PerformClick()
+            MainWindowScenarios.ClickOnScreen("&Preview")
             Pump(500)
             Dim strPage As String = GlobalVars.InteractivityInst.PreviewedOutput
             Report("page", Utils.ParseFileName(strPage))
