@@ -133,10 +133,11 @@ Public Module ScenariosPublish
     Private Sub PublishTextSlide()
         Dim afnSteps() As Func(Of Form, Boolean) = {AddressOf PickTextSlide, SaveAs("Slide1"), AddressOf ChooseHtml5, PublishWith("", "", "rbtTincan")}
         Using objDialogs As Dialogs = CType(Helper("OpenMain", "No*", Helper("Steps", CObj(afnSteps))), Dialogs)
-            For Each objItem As ToolStripMenuItem In {GlobalVars.EverestMainInst.mnuFromMediaExplorer, GlobalVars.EverestMainInst.mnuSave, GlobalVars.EverestMainInst.mnuPreview}
+            For Each objItem As ToolStripMenuItem In {GlobalVars.EverestMainInst.mnuFromMediaExplorer, GlobalVars.EverestMainInst.mnuSave}
                 objItem.PerformClick()
                 Helper("Pump", 500)
             Next
+            MainWindowScenarios.ClickOnScreen("&Preview")
             Dim strHtml5 As String = Path.Combine(RunFolder.Folder, "Work", "Slide1", "HTML5")
             Helper("Report", "html5Copied", If(Directory.Exists(strHtml5), String.Join("|", Directory.GetFiles(strHtml5).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f, StringComparer.Ordinal)), "(none)"))
             CType(Helper("ToolButton", Utils.GetString("ToolstripPublish")), ToolStripItem).PerformClick()
