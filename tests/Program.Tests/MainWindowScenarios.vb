@@ -22,10 +22,9 @@ Public Module MainWindowScenarios
         Return True
     End Function
 
-    ''' <summary>A helper of Scenarios, by name (optional parameters left out take their defaults).</summary>
+    ''' <summary>A helper of Scenarios, by name (Scenarios2's way).</summary>
     Private Function Helper(ByVal strName As String, ByVal ParamArray aobjArgs() As Object) As Object
-        Dim objMethod As MethodInfo = GetType(Scenarios).GetMethod(strName, BindingFlags.NonPublic Or BindingFlags.Static)
-        Return objMethod.Invoke(Nothing, aobjArgs.Concat(Enumerable.Repeat(Type.Missing, objMethod.GetParameters().Length - aobjArgs.Length)).ToArray())
+        Return Scenarios2.Helper(strName, aobjArgs)
     End Function
 
     Private Sub Report(ByVal strKey As String, ByVal objValue As Object)
