@@ -2427,8 +2427,14 @@ Partial Public Class ApplicationController
                     ' An untitled interactivity is discarded and marked saved, so the close
                     ' that follows does not prompt.
                     If GlobalVars.InteractivityInst.InteractivityStatus = 0 Then
+                        ' The editor closes as File > Close closes it after No (the start page
+                        ' comes back); its changes are dropped with the piece.
+                        REngineCustomization.Utils.SavedImClose = CONST_NO
+                        REngineCustomization.Utils.SaveFlag = "no"
+                        REngineCustomization.Utils.gfrmInteractivityEditor.CloseFromEverest(New Object(), New EventArgs)
                         ProcessCommand_DONOTSAVEUNTITELED()
                         GlobalVars.InteractivityEditorViewInst.SelectedInteractivityForm.IsSaved = True
+                        InteractionEditorClose(New Object(), New EventArgs)
 
                         ProcessCommand_CLOSEINTERACTIVITY()
                         GlobalVars.InteractivityExplorerViewInst.ShowStartup()
@@ -2440,6 +2446,10 @@ Partial Public Class ApplicationController
 
                             ' The movie is unloaded before Delete removes its files.
                             GlobalVars.InteractivityEditorViewInst.UnloadMovieForDelete()
+                            ' The editor is closed first too, as in the untitled case above.
+                            REngineCustomization.Utils.SavedImClose = CONST_NO
+                            REngineCustomization.Utils.SaveFlag = "no"
+                            InteractionEditorClose(New Object(), New EventArgs)
 
                             GlobalVars.InteractivityInst.Delete()
 

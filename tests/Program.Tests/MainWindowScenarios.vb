@@ -90,8 +90,13 @@ Public Module MainWindowScenarios
     ''' check has (its serial key is read when the window loads), written after the refused start.
     ''' </summary>
     Private Function OpenMain(ByVal pstrAnswers As String, ByVal pfnStep As Func(Of Form, Boolean)) As Dialogs
-        Return CType(Helper("OpenMain", pstrAnswers, pfnStep, New Action(Sub() Call New FusionCryptoLayer.FusionCryptography().EncryptLicense("<LICENSE><LINFO mode=""Trial"" userRegistration=""True""><SerialKey>TEST-0000-0000</SerialKey></LINFO></LICENSE>", Utils.LicenceFilePath))), Dialogs)
+        Return CType(Helper("OpenMain", pstrAnswers, pfnStep, New Action(AddressOf WriteLicence)), Dialogs)
     End Function
+
+    ''' <summary>Writes the licence file that a user behind the check has.</summary>
+    Friend Sub WriteLicence()
+        Call New FusionCryptoLayer.FusionCryptography().EncryptLicense("<LICENSE><LINFO mode=""Trial"" userRegistration=""True""><SerialKey>TEST-0000-0000</SerialKey></LINFO></LICENSE>", Utils.LicenceFilePath)
+    End Sub
 
     Private Function PickQuizQuestion(ByVal objForm As Form) As Boolean
         Return CBool(Helper("PickQuizQuestion", objForm))
@@ -104,7 +109,7 @@ Public Module MainWindowScenarios
     End Sub
 
     ''' <summary>The start page (the new updates screen) as the user sees the centre of the main window.</summary>
-    Private Function StartPageShown() As Boolean
+    Friend Function StartPageShown() As Boolean
         Return OnScreen(MainWindow.pnlUpdateScreen.Controls.OfType(Of NewUpdatesScreen)().FirstOrDefault())
     End Function
 

@@ -108,6 +108,9 @@ Public Class ProgramTests
         Assert.Equal("True", RunFolder.Value(lstLines, "saved"))
         Assert.Equal("Do you want to delete this interactivity? Its files will be removed.", RunFolder.Value(lstLines, "deleteMessage"))
         Assert.Equal("True", RunFolder.Value(lstLines, "deleted"))
+        ' No editor of the deleted piece stays; the start page shows, as after a Close.
+        Assert.Equal("(none) True", RunFolder.Value(lstLines, "afterDelete"))
+        Assert.Equal("(none) True", RunFolder.Value(lstLines, "afterDeleteUntitled"))
     End Sub
 
     <Fact>

@@ -295,10 +295,13 @@ Public Module Scenarios
         End Using
     End Sub
 
-    ''' <summary>Job 5: Close of an untitled one (its changes not saved), Delete of a saved one.</summary>
+    ''' <summary>Job 5: Close of an untitled one (its changes not saved), Delete of a saved one and of an untitled one; the start page after each.</summary>
     Private Sub CloseAndDelete()
         ClearWorkFolder()
-        Using objDialogs As Dialogs = NewQuiz("No*", FileDialog(Path.Combine(WorkFolder, "Quiz1")))
+        ' With the licence file, for the start page that Delete brings back.
+        Using objDialogs As Dialogs = OpenMain("No*", Steps(AddressOf PickQuizQuestion, FileDialog(Path.Combine(WorkFolder, "Quiz1"))), AddressOf MainWindowScenarios.WriteLicence)
+            GlobalVars.EverestMainInst.mnuFromMediaExplorer.PerformClick()
+            Pump(500)
             Dim strUntitled As String = GlobalVars.InteractivityInst.InteractivityFolderPath
             GlobalVars.EverestMainInst.mnuClose.PerformClick()
             Pump(500)
@@ -321,8 +324,13 @@ Public Module Scenarios
             MainWindowScenarios.ClickMenu(GlobalVars.EverestMainInst.mnuEdit, GlobalVars.EverestMainInst.mnuDelete)
             Pump(500)
             Report("deleted", Not Directory.Exists(Path.Combine(WorkFolder, "Quiz1")))
-            Report("afterDelete", EditorTitle())
+            Report("afterDelete", EditorTitle() & " " & MainWindowScenarios.StartPageShown())
             ReportAll("deleteMessage", objDialogs.Messages)
+            ' An untitled one: Delete discards it.
+            GlobalVars.EverestMainInst.mnuFromMediaExplorer.PerformClick()
+            Pump(500)
+            MainWindowScenarios.ClickMenu(GlobalVars.EverestMainInst.mnuEdit, GlobalVars.EverestMainInst.mnuDelete)
+            Report("afterDeleteUntitled", EditorTitle() & " " & MainWindowScenarios.StartPageShown())
         End Using
     End Sub
 
