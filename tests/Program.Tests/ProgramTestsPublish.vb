@@ -29,6 +29,7 @@ Public Class ProgramTestsPublish
         Assert.Contains(New KeyValuePair(Of String, String)("scorm12Names", "identifier=""MANIFEST_PeruQuiz"""), lstLines)
         AssertPublished(lstLines, "aicc", "/Work/PeruQuiz/Publish/AICC_AS2", {"PeruQuiz.crs", "PeruQuiz.au", "PeruQuiz.des", "PeruQuiz.cst", "PeruQuiz.html", "QuizQuestion.swf"}, strPage)
         Assert.Equal("Course_Title=PeruQuiz", RunFolder.Value(lstLines, "aiccNames"))
+        Assert.Contains("""AiccIndex.html"",""10""", IO.File.ReadAllText(RunFolder.Value(lstLines, "aiccShown") & "/PeruQuiz.au"))
         AssertPublished(lstLines, "javascript", "/Work/PeruQuiz/Publish/JavaScript_Tracking_AS2", {"PeruQuiz.html", "PeruQuiz.js", "QuizQuestion.swf"}, strPage)
     End Sub
 
