@@ -83,6 +83,7 @@ Public Module EditorData
         objInteraction.PictureFilesPath = WorkFolder
         objInteraction.SoundFilesPath = WorkFolder
         objInteraction.VideoFilesPath = WorkFolder
+        objInteraction.Path = RunFolder & "\IM_Packs\Essential Pack" ' the pack's folder (PackPath), where IDX\Graph.xml is read
         Assert.True(objInteraction.PopulateFromIDXML(True))
         Return objInteraction
     End Function
