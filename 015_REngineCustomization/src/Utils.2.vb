@@ -56,7 +56,8 @@ Partial Public NotInheritable Class Utils
                             End If
                             psForm.ImgPicPreview.Visible = True
                             psForm.ImgPicPreview.BringToFront()
-                            psForm.ImgPicPreview.Image = Image.FromFile(mgstrPicturePath & psFileName)
+                            ' Image.FromFile reads no backslash path under Mono, so the separators are the platform's.
+                            psForm.ImgPicPreview.Image = Image.FromFile((mgstrPicturePath & psFileName).Replace("\"c, IO.Path.DirectorySeparatorChar))
                             ' Progress Bar set 100% 
                             EndProgressBar(psForm)
                             psForm.PBarMain.Visible = False

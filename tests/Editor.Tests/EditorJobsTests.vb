@@ -116,13 +116,17 @@ Public Class EditorJobsTests
         Directory.CreateDirectory(Utils.mgstrSoundPath)
         Dim strSound As String = Path.Combine(WorkFolder, "chime.mp3")
         File.WriteAllBytes(strSound, New Byte(99) {})
-        Dim strPreview As String = Nothing
+        Dim strPreview As String = Nothing, strTypes As String = Nothing
         Try
             Dim objSound As Attribute = AttributeOf(frmEditor, "Spot Sound")
             ' The sound's browse button opens the media dialog: Browse, the file, its preview, Insert.
             Using New DialogAnswerer(DialogResult.OK, Sub(f)
                                                           If Not f.Name = "frmObjectAttachment" Then Exit Sub
-                                                          Using objBrowse As New DialogAnswerer(DialogResult.OK, Sub(d) AnswerFileDialog(d, strSound))
+                                                          Using objBrowse As New DialogAnswerer(DialogResult.OK, Sub(d)
+                                                                                                                     ' The files of type the file dialog offers.
+                                                                                                                     strTypes = d.Controls.OfType(Of ComboBox)().Single(Function(c) c.Text.Contains("(*.")).Text
+                                                                                                                     AnswerFileDialog(d, strSound)
+                                                                                                                 End Sub)
                                                               objBrowse.Seen.Add(f)
                                                               Raise(f.Controls.Find("CmdBrowse", True).Single(), "Click")
                                                           End Using
@@ -133,10 +137,50 @@ Public Class EditorJobsTests
                                                       End Sub)
                 objSound.mcmdButton.PerformClick()
             End Using
+            ' Only the sounds that the dialog lists (MP3, OGG) are offered.
+            Assert.Equal("Sound files (*.mp3;*.ogg)", strTypes)
             Assert.Equal("Play chime.mp3", strPreview)
             Assert.Equal("chime.mp3", objSound.AttributeValue)
             Assert.Equal("chime.mp3", objSound.mtxtTextBox.Text)
             Assert.True(File.Exists(Path.Combine(Utils.mgstrSoundPath, "chime.mp3")))
+        Finally
+            CloseEditor(frmEditor)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub PictureBrowsedInTheMediaDialogIsPreviewedAndATakenNameAsks()
+        Dim frmEditor As frmInteractionEditor = OpenScreen(WorkingCopy("ImageHotspot.xml"), "Image")
+        ' The interactivity's picture folder, as the program gives it (with a backslash), and a picture of the user's.
+        Utils.mgstrPicturePath = WorkFolder & "\Pics" & Guid.NewGuid().ToString("N") & "\"
+        Dim strPicture As String = Path.Combine(WorkFolder, "mars.png")
+        Using objBitmap As New Drawing.Bitmap(20, 10)
+            objBitmap.Save(strPicture, Drawing.Imaging.ImageFormat.Png)
+        End Using
+        Dim objShown As Drawing.Size, lstMessages As New List(Of String), intListed As Integer
+        Try
+            ' Hotspot Image's browse button opens the media dialog: Browse, the picture and its
+            ' preview; Browse, the same picture again and No to the question; then the dialog is closed.
+            Using New DialogAnswerer(DialogResult.Cancel, Sub(f)
+                                                              If Not f.Name = "frmObjectAttachment" Then Exit Sub
+                                                              For Each intTime As Integer In {1, 2}
+                                                                  Using objBrowse As New DialogAnswerer(DialogResult.No, Sub(d)
+                                                                                                                             If d.GetType().Name = "MessageBoxForm" Then lstMessages.Add(CStr(d.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(d)))
+                                                                                                                             AnswerFileDialog(d, strPicture)
+                                                                                                                         End Sub)
+                                                                      objBrowse.Seen.Add(f)
+                                                                      Raise(f.Controls.Find("CmdBrowse", True).Single(), "Click")
+                                                                  End Using
+                                                                  Dim objImage As Drawing.Image = CType(f.Controls.Find("ImgPicPreview", True).Single(), PictureBox).Image
+                                                                  If intTime = 1 AndAlso objImage IsNot Nothing Then objShown = objImage.Size
+                                                              Next
+                                                              intListed = CType(f.Controls.Find("lstGallery", True).Single(), ListBox).Items.Count
+                                                          End Sub)
+                AttributeOf(frmEditor, "Hotspot Image").mcmdButton.PerformClick()
+            End Using
+            Assert.Equal(New Drawing.Size(20, 10), objShown)
+            Assert.Equal({"A file with this name is already in the list. Do you want to replace it?"}, lstMessages)
+            Assert.Equal(1, intListed)
         Finally
             CloseEditor(frmEditor)
         End Try
