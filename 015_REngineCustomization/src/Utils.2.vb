@@ -160,6 +160,7 @@ Partial Public NotInheritable Class Utils
                         psForm.LblText.Visible = False
                         psForm.picsound.Visible = False
                         psForm.lblShowSound.visible = True
+                        psForm.lblShowSound.BringToFront()
                         ' The label shows the resource text with the file name on the line below.
                         psForm.lblShowSound.Text = My.Resources.Resource.str282
                         psForm.lblShowSound.text += vbNewLine & psFileName
