@@ -63,7 +63,7 @@ Partial Public NotInheritable Class Utils
                                         ' file safe: a rejected extension exits before this line
                                         ' and leaves the listed file untouched.
                                         objDictionary.DeleteFile(mgstrPicturePath & psForm.lstGallery.Items.Item(i), True)
-                                        objDictionary.CopyFile(mstrPathOrig, mgstrPicturePath, True)
+                                        objDictionary.CopyFile(psForm.FileName, mgstrPicturePath, True)
                                         ' The list entry matched only case-insensitively, so the
                                         ' copy lands under the source's spelling. This renames it
                                         ' to the exact text already in the list, keeping the entry
@@ -75,7 +75,7 @@ Partial Public NotInheritable Class Utils
                                             mstrPathDest = mgstrPicturePath & psForm.lstGallery.Items.Item(i)
                                             mstrPathOrig = ParseFileName(psForm.FileName)
                                             objDictionary.DeleteFile(mgstrPicturePath & psForm.lstGallery.Items.Item(i), True)
-                                            objDictionary.CopyFile(mstrPathOrig, mgstrPicturePath, True)
+                                            objDictionary.CopyFile(psForm.FileName, mgstrPicturePath, True)
                                             Rename(mgstrPicturePath & mstrPathOrig, mstrPathDest)
                                             RemoveReadOnly(mstrPathDest)
                                         End If
@@ -99,7 +99,7 @@ Partial Public NotInheritable Class Utils
                                         mstrPathDest = mgstrVideoPath & psForm.lstGallery.Items.Item(i)
                                         mstrPathOrig = ParseFileName(psForm.FileName)
                                         objDictionary.DeleteFile(mgstrVideoPath & psForm.lstGallery.Items.Item(i), True)
-                                        objDictionary.CopyFile(mstrPathOrig, mgstrVideoPath, True)
+                                        objDictionary.CopyFile(psForm.FileName, mgstrVideoPath, True)
                                         Rename(mgstrVideoPath & mstrPathOrig, mstrPathDest)
                                         RemoveReadOnly(mstrPathDest)
                                     Else
@@ -127,7 +127,7 @@ Partial Public NotInheritable Class Utils
                                         mstrPathDest = mgstrVideoPath & psForm.lstGallery.Items.Item(i)
                                         mstrPathOrig = ParseFileName(psForm.FileName)
                                         objDictionary.DeleteFile(mgstrVideoPath & psForm.lstGallery.Items.Item(i), True)
-                                        objDictionary.CopyFile(mstrPathOrig, mgstrVideoPath, True)
+                                        objDictionary.CopyFile(psForm.FileName, mgstrVideoPath, True)
                                         Rename(mgstrVideoPath & mstrPathOrig, mstrPathDest)
                                         RemoveReadOnly(mstrPathDest)
                                     Else
@@ -142,7 +142,7 @@ Partial Public NotInheritable Class Utils
                                         mstrPathDest = mgstrVideoPath & psForm.lstGallery.Items.Item(i)
                                         mstrPathOrig = ParseFileName(psForm.FileName)
                                         objDictionary.DeleteFile(mgstrVideoPath & psForm.lstGallery.Items.Item(i), True)
-                                        objDictionary.CopyFile(mstrPathOrig, mgstrVideoPath, True)
+                                        objDictionary.CopyFile(psForm.FileName, mgstrVideoPath, True)
                                         Rename(mgstrVideoPath & mstrPathOrig, mstrPathDest)
                                         RemoveReadOnly(mstrPathDest)
                                     Else

@@ -116,7 +116,7 @@ Public Class EditorJobsTests
         Directory.CreateDirectory(Utils.mgstrSoundPath)
         Dim strSound As String = Path.Combine(WorkFolder, "chime.mp3")
         File.WriteAllBytes(strSound, New Byte(99) {})
-        Dim strPreview As String = Nothing, strTypes As String = Nothing
+        Dim strPreview As String = Nothing, strTypes As String = Nothing, strShown As String = Nothing
         Try
             Dim objSound As Attribute = AttributeOf(frmEditor, "Spot Sound")
             ' The sound's browse button opens the media dialog: Browse, the file, its preview, Insert.
@@ -133,6 +133,9 @@ Public Class EditorJobsTests
                                                           CType(f.Controls.Find("lstGallery", True).Single(), ListBox).SelectedIndex = 0
                                                           Dim objDevice As Object = f.Controls.Find("MediaPreview", True).Single()
                                                           strPreview = objDevice.Command & " " & Path.GetFileName(objDevice.FileName)
+                                                          ' The label that names the sound is what shows at its place.
+                                                          Dim lblSound As Control = f.Controls.Find("lblShowSound", True).Single()
+                                                          strShown = lblSound.Parent.GetChildAtPoint(lblSound.Location + New Size(lblSound.Width \ 2, lblSound.Height \ 2)).Text
                                                           Raise(f.Controls.Find("CmdOk", True).Single(), "Click")
                                                       End Sub)
                 objSound.mcmdButton.PerformClick()
@@ -140,6 +143,7 @@ Public Class EditorJobsTests
             ' Only the sounds that the dialog lists (MP3, OGG) are offered.
             Assert.Equal("Sound files (*.mp3;*.ogg)", strTypes)
             Assert.Equal("Play chime.mp3", strPreview)
+            Assert.EndsWith(vbNewLine & "chime.mp3", strShown)
             Assert.Equal("chime.mp3", objSound.AttributeValue)
             Assert.Equal("chime.mp3", objSound.mtxtTextBox.Text)
             Assert.True(File.Exists(Path.Combine(Utils.mgstrSoundPath, "chime.mp3")))
@@ -160,11 +164,11 @@ Public Class EditorJobsTests
         Dim objShown As Drawing.Size, lstMessages As New List(Of String), intListed As Integer
         Try
             ' Hotspot Image's browse button opens the media dialog: Browse, the picture and its
-            ' preview; Browse, the same picture again and No to the question; then the dialog is closed.
+            ' preview; Browse, the same picture again and Yes to the question; then the dialog is closed.
             Using New DialogAnswerer(DialogResult.Cancel, Sub(f)
                                                               If Not f.Name = "frmObjectAttachment" Then Exit Sub
                                                               For Each intTime As Integer In {1, 2}
-                                                                  Using objBrowse As New DialogAnswerer(DialogResult.No, Sub(d)
+                                                                  Using objBrowse As New DialogAnswerer(DialogResult.Yes, Sub(d)
                                                                                                                              If d.GetType().Name = "MessageBoxForm" Then lstMessages.Add(CStr(d.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(d)))
                                                                                                                              AnswerFileDialog(d, strPicture)
                                                                                                                          End Sub)
@@ -181,6 +185,7 @@ Public Class EditorJobsTests
             Assert.Equal(New Drawing.Size(20, 10), objShown)
             Assert.Equal({"A file with this name is already in the list. Do you want to replace it?"}, lstMessages)
             Assert.Equal(1, intListed)
+            Assert.True(File.Exists(Path.Combine(Utils.mgstrPicturePath.Replace("\", "/"), "mars.png")))
         Finally
             CloseEditor(frmEditor)
         End Try
