@@ -4,7 +4,8 @@ Imports System.Windows.Forms
 ''' The rich text editor that Attribute.GetRichTextControl and frmTextToImage place: a format bar
 ''' (font name and size, bold, italic, underline, bullet, alignment, hyperlink) over the text box
 ''' rchTextBox. Its value is read through rchTextBox.Rtf. A hyperlink is written as
-''' " text&lt;address&gt;", the form Utils.GetHTMLTags turns into a link.
+''' " text&lt;address&gt;", underlined, the form Utils.GetHTMLTags turns into a link: the underline's
+''' control word in the RTF ends the run of words before it, so the link's text is its own.
 ''' </summary>
 Public Class RichTextControl
     Inherits UserControl
@@ -262,15 +263,20 @@ Public Class RichTextControl
 #Region " Hyperlinks "
 
     ''' <summary>
-    ''' Asks frmHyperLink for the text and the address and, on OK, puts " text&lt;address&gt;" in
-    ''' place of the selection.
+    ''' Asks frmHyperLink for the text and the address and, on OK, puts " text&lt;address&gt;",
+    ''' underlined, in place of the selection.
     ''' </summary>
     Private Sub Hyperlink_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnhyperlink.Click, HyperLinkToolStripMenuItem.Click
         Dim lfrmLink As New frmHyperLink
         Try
             lfrmLink.txtDisplayText.Text = rchTextBox.SelectedText
             If lfrmLink.ShowDialog(Me) = DialogResult.OK And lfrmLink.txtURL.Text.Trim <> "" And lfrmLink.txtDisplayText.Text.Trim <> "" Then
-                rchTextBox.SelectedText = " " & lfrmLink.txtDisplayText.Text.Trim & "<" & lfrmLink.txtURL.Text.Trim & ">"
+                Dim lstrLink As String = " " & lfrmLink.txtDisplayText.Text.Trim & "<" & lfrmLink.txtURL.Text.Trim & ">"
+                Dim lintStart As Integer = rchTextBox.SelectionStart
+                rchTextBox.SelectedText = lstrLink
+                rchTextBox.Select(lintStart, lstrLink.Length)
+                Underline = True
+                rchTextBox.Select(lintStart + lstrLink.Length, 0)
             End If
         Catch ex As Exception
             Utils.LogException(ex, CLASSNAME & ".Hyperlink_Click")

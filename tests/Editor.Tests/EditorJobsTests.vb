@@ -30,10 +30,10 @@ Public Class EditorJobsTests
     ''' The user selects a word of the spot's text, picks Hyperlink from its context menu and
     ''' answers the hyperlink dialog (its OK checks the address, here a page of this test's own).
     ''' </summary>
-    Private Sub LinkTheWordSun(ByVal objText As Attribute, ByVal pstrButton As String, ByVal pstrUrl As String)
+    Private Sub LinkTheWord(ByVal objText As Attribute, ByVal pstrWord As String, ByVal pstrButton As String, ByVal pstrUrl As String)
         Dim rchText As RichTextBox = objText.mrchTxtboxControl.rchTextBox
         Raise(objText.mrchTxtboxControl, "Enter")
-        rchText.Select(rchText.Text.IndexOf("Sun"), 3)
+        rchText.Select(rchText.Text.IndexOf(pstrWord), pstrWord.Length)
         rchText.ContextMenuStrip.Show(rchText, New Drawing.Point(5, 5))
         Using New DialogAnswerer(If(pstrButton = "btnOK", DialogResult.OK, DialogResult.Cancel), Sub(f)
                                                                                                    f.Controls.Find("txtURL", True).Single().Text = pstrUrl
@@ -74,9 +74,11 @@ Public Class EditorJobsTests
             Dim frmEditor As frmInteractionEditor = OpenScreen(strFile, "Spot")
             Try
                 Dim objText As Attribute = AttributeOf(frmEditor, "Spot Text")
-                LinkTheWordSun(objText, "btnOK", strUrl)
-                Assert.Contains(" Sun<" & strUrl & ">", objText.mrchTxtboxControl.rchTextBox.Text)
-                Assert.Contains("<a href=""" & strUrl & """", objText.AttributeValue)
+                ' Only words and spaces lead up to the link: it is over "red" alone.
+                objText.mrchTxtboxControl.rchTextBox.Text = "Mars is the fourth planet from the Sun and it looks red"
+                LinkTheWord(objText, "red", "btnOK", strUrl)
+                Assert.Contains(" red<" & strUrl & ">", objText.mrchTxtboxControl.rchTextBox.Text)
+                Assert.Contains("<a href=""" & strUrl & """ target=""_blank""><u>red</u></a>", objText.AttributeValue)
                 CloseEditor(frmEditor, DialogResult.Yes)
             Finally
                 If Not frmEditor.IsDisposed Then CloseEditor(frmEditor)
@@ -85,7 +87,7 @@ Public Class EditorJobsTests
         ' Saved, and opened again: the text keeps its link.
         Dim frmReopened As frmInteractionEditor = OpenScreen(strFile, "Spot")
         Try
-            Assert.Contains("<a href=""" & strUrl & """", AttributeOf(frmReopened, "Spot Text").AttributeValue)
+            Assert.Contains("<a href=""" & strUrl & """ target=""_blank""><u>red</u></a>", AttributeOf(frmReopened, "Spot Text").AttributeValue)
         Finally
             CloseEditor(frmReopened)
         End Try
@@ -99,7 +101,7 @@ Public Class EditorJobsTests
             Try
                 Dim objText As Attribute = AttributeOf(frmEditor, "Spot Text")
                 Dim strBefore As String = objText.mrchTxtboxControl.rchTextBox.Text
-                LinkTheWordSun(objText, "btnCancel", strUrl)
+                LinkTheWord(objText, "Sun", "btnCancel", strUrl)
                 Assert.Equal(strBefore, objText.mrchTxtboxControl.rchTextBox.Text)
                 Assert.DoesNotContain("<a href", objText.AttributeValue)
             Finally
