@@ -278,6 +278,8 @@ Public Class RichTextControl
                 Underline = True
                 rchTextBox.Select(lintStart + lstrLink.Length, 0)
             End If
+            ' Mono gives the focus back to no control when the dialog closes (the box took no typing).
+            rchTextBox.Focus()
         Catch ex As Exception
             Utils.LogException(ex, CLASSNAME & ".Hyperlink_Click")
         Finally

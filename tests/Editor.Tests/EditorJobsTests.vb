@@ -78,6 +78,7 @@ Public Class EditorJobsTests
                 objText.mrchTxtboxControl.rchTextBox.Text = "Mars is the fourth planet from the Sun and it looks red"
                 LinkTheWord(objText, "red", "btnOK", strUrl)
                 Assert.Contains(" red<" & strUrl & ">", objText.mrchTxtboxControl.rchTextBox.Text)
+                Assert.True(objText.mrchTxtboxControl.rchTextBox.Focused)
                 Assert.Contains("<a href=""" & strUrl & """ target=""_blank""><u>red</u></a>", objText.AttributeValue)
                 CloseEditor(frmEditor, DialogResult.Yes)
             Finally
