@@ -2668,11 +2668,13 @@ Partial Public Class ApplicationController
                 GiveInformationToIB()
                 IsActive = False
                 GlobalVars.InteractivityEditorViewInst.RefreshInteractivity()
-
+                ' The wizard reads the interactivity's file: the editor saves its copy (unsaved
+                ' changes included) there first, by its own save.
+                REngineCustomization.Utils.gfrmInteractivityEditor.InteractionInterfaceObject.SaveXMLEventHandler(New Object, New EventArgs)
 
                 GlobalVars.InteractionManager.InteractionInfoInst.TextFontName = GlobalVars.EverestMainInst.TextFontName
                 GlobalVars.InteractionManager.InteractionInfoInst.TextFontSize = GlobalVars.EverestMainInst.TextFontSize
-                GlobalVars.InteractionManager.Customize(InteractionManager.CustomizationOptions.Wizard, False)
+                Dim blnFinished As Boolean = GlobalVars.InteractionManager.Customize(InteractionManager.CustomizationOptions.Wizard, False)
 
                 GlobalVars.InteractivitySettingViewInst.Height = GlobalVars.InteractionManager.InteractionInfoInst.Height
                 GlobalVars.InteractivitySettingViewInst.Width = GlobalVars.InteractionManager.InteractionInfoInst.Width
@@ -2681,6 +2683,14 @@ Partial Public Class ApplicationController
                 GlobalVars.InteractivitySettingViewInst.ShowValues()
                 IsActive = True
                 GlobalVars.InteractivityEditorViewInst.RefreshInteractivity()
+                ' Finish saved the wizard's values: the editor shown goes (its copy is in them) and
+                ' is made anew from them, as Detailed Customization makes it; nothing is unsaved.
+                If blnFinished Then
+                    GlobalVars.EverestMainInst.pnlDCContainer.Controls(0).Dispose()
+                    REngineCustomization.Utils.SavedImClose = CONST_YES
+                    REngineCustomization.Utils.SaveFlag = "yes"
+                    ShowCustomizationEditor()
+                End If
             End If
         Catch exp As Exception
             LogException(exp, "ApplicationController.ProcessCommand_WIZARDCUSTOMIZATION")

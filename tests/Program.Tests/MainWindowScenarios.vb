@@ -181,11 +181,7 @@ Public Module MainWindowScenarios
         SaveEarlier()
         Using objDialogs As Dialogs = OpenMain("Cancel*", Nothing)
             ClickMenu(MainWindow.mnuFile, MainWindow.mnuRecentFile, MainWindow.mnuRecentFile.DropDownItems.OfType(Of ToolStripMenuItem)().First(Function(i) i.Available))
-            Dim objText As REngineCustomization.Attribute = EditorAttribute("Question Text")
-            For Each strEvent As String In {"Enter", "Leave"}
-                If strEvent = "Leave" Then objText.mtxtTextBox.Text = "Which planet has rings?"
-                GetType(Control).GetMethod("On" & strEvent, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(objText.mtxtTextBox, New Object() {EventArgs.Empty})
-            Next
+            TypeIn(EditorAttribute("Question Text").mtxtTextBox, "Which planet has rings?")
             ClickMenu(MainWindow.mnuFile, MainWindow.mnuClose)
             Helper("ReportAll", "closeMessage", objDialogs.Messages)
             objDialogs.Messages.Clear()
@@ -195,8 +191,16 @@ Public Module MainWindowScenarios
         End Using
     End Sub
 
+    ''' <summary>Types the text in the box (entered, then left, as a user does).</summary>
+    Friend Sub TypeIn(ByVal objBox As Control, ByVal strText As String)
+        For Each strEvent As String In {"Enter", "Leave"}
+            If strEvent = "Leave" Then objBox.Text = strText
+            GetType(Control).GetMethod("On" & strEvent, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(objBox, New Object() {EventArgs.Empty})
+        Next
+    End Sub
+
     ''' <summary>The attribute of the interaction open in the editor, by name.</summary>
-    Private Function EditorAttribute(ByVal strName As String) As REngineCustomization.Attribute
+    Friend Function EditorAttribute(ByVal strName As String) As REngineCustomization.Attribute
         Dim objInteraction As Object = REngineCustomization.Utils.gfrmInteractivityEditor.InteractionInterfaceObject.InteractionObject
         Dim arrParameters() As REngineCustomization.InputParameter = objInteraction.GetType().GetMethod("GetInputParameterList", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(objInteraction, Nothing)
         Return arrParameters.SelectMany(Function(p) p.GetAttributeList()).Single(Function(a) a.AttributeName = strName)

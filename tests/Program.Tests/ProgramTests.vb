@@ -114,12 +114,20 @@ Public Class ProgramTests
     End Sub
 
     <Fact>
-    Public Sub Job6ExpressOpensTheWizardAndDetailedTheEditor()
+    Public Sub Job6WizardAndEditorKeepEachOthersChangesAndCloseCloses()
         Dim lstLines = RunFolder.Run("Customization")
-        Assert.Equal("Express Customization - Quiz Question", RunFolder.Value(lstLines, "wizard"))
-        Assert.Equal("Quiz Question - Untitled1", RunFolder.Value(lstLines, "afterWizard"))
         ' A new editor takes the place of the one shown.
-        Assert.Equal("Quiz Question - Untitled1 True", RunFolder.Value(lstLines, "detailed"))
+        Assert.Equal("Quiz Question - Quiz1 True", RunFolder.Value(lstLines, "detailed"))
+        Assert.Equal("Express Customization - Quiz Question", RunFolder.Value(lstLines, "wizard"))
+        ' The wizard starts from the question typed in the editor (not saved), and after Finish the
+        ' editor shows the wizard's question.
+        Assert.Equal("Which planet has rings?", RunFolder.Value(lstLines, "wizardQuestion"))
+        Assert.Equal("Quiz Question - Quiz1 Which moon is the largest?", RunFolder.Value(lstLines, "afterWizard"))
+        ' Close then closes without asking (nothing unsaved) and shows the start page; the file keeps
+        ' the wizard's question.
+        Assert.Equal("(none) True", RunFolder.Value(lstLines, "closed"))
+        Assert.DoesNotContain(lstLines, Function(l) l.Key = "closeMessage")
+        Assert.Equal("True", RunFolder.Value(lstLines, "saved"))
     End Sub
 
     <Fact>

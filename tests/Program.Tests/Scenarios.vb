@@ -334,26 +334,44 @@ Public Module Scenarios
         End Using
     End Sub
 
-    ''' <summary>In the express wizard: its title, then Cancel.</summary>
-    Private Function CancelWizard(ByVal objForm As Form) As Boolean
+    ''' <summary>In the express wizard: its title and the question it starts from, then another question and Finish.</summary>
+    Private Function FinishWizard(ByVal objForm As Form) As Boolean
         If Not TypeOf objForm Is REngineCustomization.frmInteractionWizard Then Return False
         Report("wizard", objForm.Text)
-        Find(Of Button)(objForm, "&Cancel").PerformClick()
+        Dim objText As Control = objForm.Controls.Cast(Of Control)().SelectMany(Function(c) c.Controls.Cast(Of Control)()).First(Function(c) c.Name.EndsWith(".a:Question Text"))
+        Report("wizardQuestion", objText.Text)
+        MainWindowScenarios.TypeIn(objText, "Which moon is the largest?")
+        Find(Of Button)(objForm, "&Finish").PerformClick()
         Return True
     End Function
 
-    ''' <summary>Job 6: Wizard-based customization (the wizard) and Detailed customization (the editor) of the open interactivity, from the buttons below it.</summary>
+    ''' <summary>
+    ''' Job 6: Detailed customization (the editor) and Wizard-based customization (the wizard) of the
+    ''' saved interactivity, from the buttons below it: a question typed in the editor, the wizard,
+    ''' Finish, the editor's question, then Close.
+    ''' </summary>
     Private Sub Customization()
         ClearWorkFolder()
-        Using objDialogs As Dialogs = NewQuiz("Yes*", AddressOf CancelWizard)
-            MainWindowScenarios.ClickOnScreen("&Wizard-based Customization")
+        ' With the licence file, for the start page that Close brings back.
+        Using objDialogs As Dialogs = OpenMain("Yes*", Steps(AddressOf PickQuizQuestion, FileDialog(Path.Combine(WorkFolder, "Quiz1")), AddressOf FinishWizard), AddressOf MainWindowScenarios.WriteLicence)
+            GlobalVars.EverestMainInst.mnuFromMediaExplorer.PerformClick()
             Pump(500)
-            Report("afterWizard", EditorTitle())
+            GlobalVars.EverestMainInst.mnuSave.PerformClick()
+            Pump(500)
             Dim objEditor As Form = REngineCustomization.Utils.gfrmInteractivityEditor
             MainWindowScenarios.ClickOnScreen(" &Detailed Customization")
             Pump(500)
             Report("detailed", EditorTitle() & " " & (Not REngineCustomization.Utils.gfrmInteractivityEditor Is objEditor))
+            MainWindowScenarios.TypeIn(MainWindowScenarios.EditorAttribute("Question Text").mtxtTextBox, "Which planet has rings?")
+            MainWindowScenarios.ClickOnScreen("&Wizard-based Customization")
+            Pump(500)
+            Report("afterWizard", EditorTitle() & " " & MainWindowScenarios.EditorAttribute("Question Text").mtxtTextBox.Text)
             ReportAll("message", objDialogs.Messages)
+            objDialogs.Messages.Clear()
+            MainWindowScenarios.ClickMenu(GlobalVars.EverestMainInst.mnuFile, GlobalVars.EverestMainInst.mnuClose)
+            Report("closed", EditorTitle() & " " & MainWindowScenarios.StartPageShown())
+            ReportAll("closeMessage", objDialogs.Messages)
+            Report("saved", File.ReadAllText(Path.Combine(WorkFolder, "Quiz1", "Activities", "Quiz1.xml")).Contains("Which moon is the largest?"))
         End Using
     End Sub
 
