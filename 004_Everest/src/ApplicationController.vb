@@ -2683,8 +2683,9 @@ Partial Public Class ApplicationController
                 GlobalVars.InteractivitySettingViewInst.ShowValues()
                 IsActive = True
                 GlobalVars.InteractivityEditorViewInst.RefreshInteractivity()
-                ' Finish saved the wizard's values: the editor shown goes (its copy is in them) and
-                ' is made anew from them, as Detailed Customization makes it; nothing is unsaved.
+                ' Finish saved the wizard's values (the editor's copy among them). The editor shown
+                ' goes unclosed (a close would write its copy over them) and is made anew from them,
+                ' as Detailed Customization makes it; as after Save, closing it saves, not asks.
                 If blnFinished Then
                     GlobalVars.EverestMainInst.pnlDCContainer.Controls(0).Dispose()
                     REngineCustomization.Utils.SavedImClose = CONST_YES
