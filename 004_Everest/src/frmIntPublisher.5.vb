@@ -436,7 +436,7 @@ Partial Public Class frmIntPublisher
          If StrComp(_InteractivityInst.InteractivityFolderPath & "\Publish" & _InteractivityInst.PublishFolderName, txtSendtopathDisplay.Text, vbTextCompare) = 0 Then
             strPublishFolderPath = txtSendtopathDisplay.Text
          Else
-            strPublishFolderPath = txtSendtopathDisplay.Text & "\" & _
+            strPublishFolderPath = txtSendtopathDisplay.Text & "\Publish" & _
                                                       _InteractivityInst.PublishFolderName
          End If
          ' FileSystemObject is late-bound COM, and a Nothing result ends the method quietly.
