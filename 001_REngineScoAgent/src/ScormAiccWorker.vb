@@ -473,7 +473,7 @@ Public Class ScormAiccWorker
             End If
 
             ' GetPublishFolderName reads the format, HTML5 and AS3 flags, so it must run after
-            ' they are set. The leading backslash lets UpdateHtmlFile append the name directly
+            ' they are set. The leading backslash lets the publish append the name directly
             ' after "\Publish".
             _InteractivityInst.ChangeTypeInSmallXml()
             Me.PublishFolderName = "\" + GetPublishFolderName()
@@ -1015,11 +1015,8 @@ Public Class ScormAiccWorker
 
         Try
             If Not _InteractivityInst Is Nothing Then
-                ' The path is <folder>\Publish plus PublishFolderName, which already starts with
-                ' "\", plus \<name>.html. The file is read from there.
-                htmlFilePath = _InteractivityInst.InteractivityFolderPath & "\Publish" _
-                            & _InteractivityInst.PublishFolderName & "\" _
-                            & _InteractivityInst.InteractivityName & ".html"
+                ' The page HTMLPublish wrote, at the default or the browsed location.
+                htmlFilePath = _InteractivityInst.PublishedOutput
 
                 ' If file exists then create newHTMLFileContent
                 If (File.Exists(htmlFilePath)) Then

@@ -676,7 +676,7 @@ Public Class ScriptWorker
             _InteractivityInst.GetDetails()
             _InteractivityInst.IsPublishAsAS3 = IsPublishAsAS3
 
-            ' The leading "\" is required because UpdateHtmlFile joins "\Publish" and this name
+            ' The leading "\" is required because the publish joins "\Publish" and this name
             ' without a separator. The overwrite prompt strips it again for display. For example,
             ' "X_AS3" is stored as "\X_AS3".
             PublishFolderName = "\" & GetPublishFolderName()
@@ -1166,9 +1166,8 @@ Public Class ScriptWorker
 
         Try
             If Not _InteractivityInst Is Nothing Then
-                ' Joins "\Publish" and PublishFolderName directly, relying on the leading "\"
-                ' added in btnPublish_Click.
-                HtmlFileName = _InteractivityInst.InteractivityFolderPath & "\Publish" & _InteractivityInst.PublishFolderName & "\" & _InteractivityInst.InteractivityName & ".html"
+                ' The page HTMLPublish wrote, at the default or the browsed location.
+                HtmlFileName = _InteractivityInst.PublishedOutput
 
                 If System.IO.File.Exists(HtmlFileName) Then
                     mPCheckMyFile = New System.IO.StreamReader(HtmlFileName)
