@@ -5,8 +5,8 @@ Public Class ProgramTestsPublish
 
     ''' <summary>
     ''' Each publish wrote, in the folder the dialog showed (under the interactivity's Publish
-    ''' folder), the files named, and its page names the interactivity's script, size and movie
-    ''' (the parts of strPage, separated by |).
+    ''' folder, or in Publish under a folder picked with Browse), the files named, and its page
+    ''' names the interactivity's script, size and movie (the parts of strPage, separated by |).
     ''' </summary>
     Private Sub AssertPublished(ByVal lstLines As List(Of KeyValuePair(Of String, String)), ByVal strKey As String, ByVal strFolder As String, ByVal astrFiles() As String, ByVal strPage As String)
         Assert.EndsWith(strFolder, RunFolder.Value(lstLines, strKey & "Shown"))
@@ -45,5 +45,18 @@ Public Class ProgramTestsPublish
         Assert.Equal("True", RunFolder.Value(lstLines, "rbtTincan"))
         AssertPublished(lstLines, "tincan", "/Work/Slide1/Publish/TinCan_AS2", {"tincan.xml", "Slide1.html", "Slide1.swf", "TincanFunctions.js"}, "WIDTH=780 HEIGHT=500|movie VALUE=""Slide1.swf""")
         Assert.Equal("<launch lang=""en-us"">Slide1.html", RunFolder.Value(lstLines, "tincanNames"))
+    End Sub
+
+    ''' <summary>
+    ''' Issue 21: to a folder picked with Browse, Mobile (File, Publish as Flash) writes its page
+    ''' beside the movie, and HTML5 with SCORM 1.2 or JavaScript tracking (the toolbar's chooser)
+    ''' has the tracking scripts in its page, as at the default location.
+    ''' </summary>
+    <Fact>
+    Public Sub PublishToABrowsedFolderWritesThePageThereWithItsTracking()
+        Dim lstLines = RunFolder.Run("PublishBrowsed")
+        AssertPublished(lstLines, "mobile", "/home/pub", {"Slide1.html", "Slide1.swf"}, "WIDTH=780 HEIGHT=500|movie VALUE=""Slide1.swf""")
+        AssertPublished(lstLines, "scorm12", "/home/pub", {"imsmanifest.xml", "Slide1.html", "TextSlide_player.js", "SCOFunctions.js", "APIWrapper.js"}, "src=""TextSlide_player.js""|src=""./LMSTracking.js""|src=""./SCOFunctions.js""|src=""./APIWrapper.js""")
+        AssertPublished(lstLines, "javascript", "/home/pub", {"Slide1.html", "LMSTracking.js"}, "src=""TextSlide_player.js""|src=""./LMSTracking.js""")
     End Sub
 End Class

@@ -14,6 +14,7 @@ Public Module ScenariosPublish
         Select Case strScenario
             Case "PublishShown" : PublishShown()
             Case "PublishTextSlide" : PublishTextSlide()
+            Case "PublishBrowsed" : PublishBrowsed()
             Case Else : Return False
         End Select
         Return True
@@ -21,6 +22,8 @@ Public Module ScenariosPublish
 
     ''' <summary>The location the publish dialog showed when Publish was pressed.</summary>
     Private _strShown As String
+    ''' <summary>When set, the folder the publish dialog's Browse picks before Publish.</summary>
+    Private _strBrowseTo As String
 
     ''' <summary>A helper of Scenarios, by name (Scenarios2's way).</summary>
     Private Function Helper(ByVal strName As String, ByVal ParamArray aobjArgs() As Object) As Object
@@ -44,7 +47,8 @@ Public Module ScenariosPublish
 
     ''' <summary>
     ''' In the publish dialog, for each publish in turn: nothing for the output type it opens with,
-    ''' or With Tracking and the option's radio button (by name); then Publish.
+    ''' another output type (by its name), or With Tracking and the option's radio button (by name);
+    ''' then Browse when a folder is to be picked (BrowseTo), and Publish.
     ''' </summary>
     Private Function PublishWith(ByVal ParamArray astrOptions() As String) As Func(Of Form, Boolean)
         Dim objOptions As New Queue(Of String)(astrOptions)
@@ -53,12 +57,15 @@ Public Module ScenariosPublish
                    Dim objPublisher As frmIntPublisher = CType(objForm, frmIntPublisher)
                    Dim strOption As String = objOptions.Dequeue()
                    Helper("Report", "outputType", If(objPublisher.cmbPublishType.SelectedItem, "").ToString())
-                   If strOption <> "" Then
+                   If objPublisher.cmbPublishType.Items.Contains(strOption) Then
+                       objPublisher.cmbPublishType.SelectedItem = strOption
+                   ElseIf strOption <> "" Then
                        Helper("Click", objPublisher.chkTracking)
                        Dim objRadio As RadioButton = CType(objPublisher.Controls.Find(strOption, True)(0), RadioButton)
                        Helper("Report", strOption, objRadio.Enabled)
                        objRadio.PerformClick()
                    End If
+                   If Not _strBrowseTo Is Nothing Then Helper("Click", objPublisher.btnSelectSedtopath)
                    _strShown = objPublisher.txtSendtopathDisplay.Text.Replace("\", "/")
                    objPublisher.cmdPublish.PerformClick()
                    Return True
@@ -66,16 +73,17 @@ Public Module ScenariosPublish
     End Function
 
     ''' <summary>
-    ''' What the last publish wrote in the folder the dialog showed: the folder, its files, and what
-    ''' names the interactivity in them (the page's size, movie and scripts; the manifest's
-    ''' identifiers, the AICC course title, the Tin Can launch page).
+    ''' What the last publish wrote in the folder the dialog showed (or in strUnder there): the
+    ''' folder, its files, and what names the interactivity in them (the page's size, movie and
+    ''' scripts; the manifest's identifiers, the AICC course title, the Tin Can launch page).
     ''' </summary>
-    Private Sub ReportPublished(ByVal strKey As String, ByVal strName As String)
+    Private Sub ReportPublished(ByVal strKey As String, ByVal strName As String, Optional ByVal strUnder As String = "")
+        Dim strFolder As String = Path.Combine(_strShown, strUnder)
         Helper("Report", strKey & "Shown", _strShown)
-        Helper("Report", strKey & "Files", String.Join("|", Directory.GetFiles(_strShown, "*", SearchOption.AllDirectories).Select(Function(f) f.Substring(_strShown.Length + 1)).OrderBy(Function(f) f, StringComparer.Ordinal)))
-        Dim strPage As String = Path.Combine(_strShown, strName & ".html")
+        Helper("Report", strKey & "Files", String.Join("|", Directory.GetFiles(strFolder, "*", SearchOption.AllDirectories).Select(Function(f) f.Substring(strFolder.Length + 1)).OrderBy(Function(f) f, StringComparer.Ordinal)))
+        Dim strPage As String = Path.Combine(strFolder, strName & ".html")
         If File.Exists(strPage) Then Helper("Report", strKey & "Page", String.Join(" ", Regex.Matches(File.ReadAllText(strPage), "WIDTH=\d+ HEIGHT=\d+|movie VALUE=""[^""]*""|src=""[^""]*\.js""|xmlPath = ""[^""]*""").Cast(Of Match)().Select(Function(m) m.Value)))
-        For Each strFile As String In Directory.GetFiles(_strShown).Where(Function(f) f.EndsWith(".xml") OrElse f.EndsWith(".crs"))
+        For Each strFile As String In Directory.GetFiles(strFolder).Where(Function(f) f.EndsWith(".xml") OrElse f.EndsWith(".crs"))
             For Each objMatch As Match In Regex.Matches(File.ReadAllText(strFile), "identifier=""[^""]*""|Course_Title=[^\r\n]*|<launch[^>]*>[^<]*")
                 Helper("Report", strKey & "Names", objMatch.Value)
             Next
@@ -143,6 +151,46 @@ Public Module ScenariosPublish
             Helper("Pump", 500)
             ReportPublished("html5", "Slide1")
             PublishAsFlash("Slide1", "single", "tincan")
+            Helper("ReportAll", "message", objDialogs.Messages)
+        End Using
+    End Sub
+
+    ''' <summary>In Mono's folder dialog: Personal (the home folder) opened, the folder _strBrowseTo there selected, then OK.</summary>
+    Private Function BrowseTo(ByVal objForm As Form) As Boolean
+        Dim objTree As TreeView = objForm.Controls.OfType(Of TreeView)().FirstOrDefault()
+        If objTree Is Nothing Then Return False
+        Dim objHome As TreeNode = objTree.Nodes(0).Nodes.Cast(Of TreeNode)().First(Function(n) n.Text = "Personal")
+        objHome.Expand()
+        objTree.SelectedNode = objHome.Nodes.Cast(Of TreeNode)().First(Function(n) n.Text = Path.GetFileName(_strBrowseTo))
+        objForm.Controls.OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick()
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' Issue 21: a new Text Slide saved as Slide1, published to a folder of one's own picked with
+    ''' Browse: from File, Publish as Flash, as Mobile; from the toolbar's chooser as HTML5 with SCORM
+    ''' 1.2 (the SCORM and AICC plug-in) and with JavaScript tracking (the script plug-in). Each is
+    ''' written in Publish under that folder.
+    ''' </summary>
+    Private Sub PublishBrowsed()
+        Dim afnSteps() As Func(Of Form, Boolean) = {AddressOf PickTextSlide, SaveAs("Slide1"), AddressOf ChooseHtml5, PublishWith("Mobile", "rbtScorm12", "rbtJavascript"), AddressOf BrowseTo}
+        Using objDialogs As Dialogs = CType(Helper("OpenMain", "No*", Helper("Steps", CObj(afnSteps))), Dialogs)
+            For Each objItem As ToolStripMenuItem In {GlobalVars.EverestMainInst.mnuFromMediaExplorer, GlobalVars.EverestMainInst.mnuSave}
+                objItem.PerformClick()
+                Helper("Pump", 500)
+            Next
+            _strBrowseTo = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "pub")
+            If Directory.Exists(_strBrowseTo) Then Directory.Delete(_strBrowseTo, True)
+            Directory.CreateDirectory(_strBrowseTo)
+            GlobalVars.EverestMainInst.mnuFlashPublish.PerformClick()
+            Helper("Pump", 500)
+            ReportPublished("mobile", "Slide1", "Publish/Mobile_AS2")
+            CType(Helper("ToolButton", Utils.GetString("ToolstripPublish")), ToolStripItem).PerformClick()
+            Helper("Pump", 500)
+            ReportPublished("scorm12", "Slide1", "Publish/SCORM1_2_Html5")
+            CType(Helper("ToolButton", Utils.GetString("ToolstripPublish")), ToolStripItem).PerformClick()
+            Helper("Pump", 500)
+            ReportPublished("javascript", "Slide1", "Publish/JavaScript_Tracking_Html5")
             Helper("ReportAll", "message", objDialogs.Messages)
         End Using
     End Sub
