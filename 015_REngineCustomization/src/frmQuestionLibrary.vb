@@ -888,7 +888,7 @@ Public Class frmQuestionLibrary
                         ' Parent is read before the node is removed; after removal it is Nothing.
                         Dim lstrRootNodeText As String = gblQuestionTreeView.SelectedNode.Parent.Text
                         Dim lCurrentRootNode As TreeNode = gblQuestionTreeView.SelectedNode.Parent
-                        Me.gblQuestionTreeView.Nodes.Remove(gblQuestionTreeView.SelectedNode)
+                        gblQuestionTreeView.SelectedNode.Remove()
                         Save(lCurrentRootNode.Nodes, lstrRootNodeText)
                         gblTreeViewModieifed = True
                     End If
@@ -948,7 +948,7 @@ Public Class frmQuestionLibrary
                 ' can add or remove options and set lclQuestionModified. The panel is cleared and
                 ' refilled just below anyway.
                 Me.cmbBxOptionCount.SelectedIndex = m_questionObject.OptionCount - 2
-                Me.cmbBxOptionCount.SelectedItem = m_questionObject.OptionCount
+                Me.cmbBxOptionCount.SelectedItem = m_questionObject.OptionCount.ToString()
                 Me.Width = 818
                 'CTC-663 Start
                 'To show the menu bar
@@ -1189,7 +1189,7 @@ Public Class frmQuestionLibrary
                     Dim m_questionObject As Question = DirectCast(gblQuestionTreeView.SelectedNode.Tag, Question)
                     Me.txtBxQuestion.Text = m_questionObject.Text
                     Me.cmbBxOptionCount.SelectedIndex = m_questionObject.OptionCount - 2
-                    Me.cmbBxOptionCount.SelectedItem = m_questionObject.OptionCount
+                    Me.cmbBxOptionCount.SelectedItem = m_questionObject.OptionCount.ToString()
                     Me.Width = 818
                     'CTC-663 Start
                     'To show the menu bar

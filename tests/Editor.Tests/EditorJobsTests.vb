@@ -196,6 +196,7 @@ Public Class EditorJobsTests
 
     <Fact>
     Public Sub QuestionFromTheQuestionLibraryFillsTheQuestionScreen()
+        Start()
         ' The question library the install leaves in the common application data folder.
         Dim strLibrary As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), "Raptivity", "Question Library")
         Dim strPlanets As String = Path.Combine(strLibrary, "Planets.CSV")
@@ -204,10 +205,22 @@ Public Class EditorJobsTests
         File.Copy(Path.Combine(RunFolder, "ProgramData", "Raptivity", "Question Library", "Planets.CSV"), strPlanets, True)
         Dim frmEditor As frmInteractionEditor = OpenScreen(WorkingCopy("ImageHotspot.xml"), "Question")
         Try
-            ' Launch Question Library: the user picks a question of two choices and inserts it.
+            ' Launch Question Library: the user modifies a question of three choices and removes it
+            ' (Yes to the confirmation), then picks a question of two choices and inserts it.
+            Dim lstModified As String() = Nothing, lstRemoved As String() = Nothing
             Using New DialogAnswerer(DialogResult.OK, Sub(f)
                                                           If Not TypeOf f Is frmQuestionLibrary Then Exit Sub
                                                           Dim tvwQuestions As TreeView = CType(f.Controls.Find("gblQuestionTreeView", True).Single(), TreeView)
+                                                          Dim mnuEdit As ToolStripMenuItem = CType(CType(f.Controls.Find("menuStrip1", True).Single(), MenuStrip).Items("EditToolStripMenuItem"), ToolStripMenuItem)
+                                                          tvwQuestions.SelectedNode = tvwQuestions.Nodes("Planets").Nodes.Cast(Of TreeNode)().Single(Function(n) n.Text = "Which planet is closest to the Sun?")
+                                                          CType(mnuEdit.DropDownItems("ModifyToolStripMenuItem"), ToolStripMenuItem).DropDownItems("tsModifyQuestion").PerformClick()
+                                                          Raise(f.Controls.Find("btnUpdate", True).Single(), "Click")
+                                                          lstModified = File.ReadAllLines(strPlanets)
+                                                          Using objConfirm As New DialogAnswerer(DialogResult.Yes)
+                                                              objConfirm.Seen.Add(f)
+                                                              CType(mnuEdit.DropDownItems("DeleteToolStripMenuItem"), ToolStripMenuItem).DropDownItems("tsDeleteQuestion").PerformClick()
+                                                          End Using
+                                                          lstRemoved = File.ReadAllLines(strPlanets)
                                                           tvwQuestions.SelectedNode = tvwQuestions.Nodes("Planets").Nodes.Cast(Of TreeNode)().Single(Function(n) n.Text = "Which planet has the largest moon?")
                                                           Using objConfirm As New DialogAnswerer(DialogResult.Yes)
                                                               objConfirm.Seen.Add(f)
@@ -216,6 +229,8 @@ Public Class EditorJobsTests
                                                       End Sub)
                 Raise(AttributeOf(frmEditor, "Question Library").mdtLinkLabel, "Click")
             End Using
+            Assert.Contains("Which planet is closest to the Sun?,3,Mercury,Venus,Earth", lstModified)
+            Assert.DoesNotContain(lstRemoved, Function(l) l.StartsWith("Which planet is closest to the Sun?"))
             Assert.Contains("Which planet has the largest moon?", AttributeOf(frmEditor, "Question Text").AttributeValue)
             Assert.Equal({"2", "Jupiter", "Mars", ""}, {"Number of Choices", "Choice 1", "Choice 2", "Choice 3"}.Select(Function(n) AttributeOf(frmEditor, n).AttributeValue))
             Assert.Equal("Mars", AttributeOf(frmEditor, "Choice 2").mtxtTextBox.Text)
