@@ -514,7 +514,8 @@ Public Class TextFontSettings
                         picBGPreview.Image.Dispose()
                         picBGPreview.Image = Nothing
                     End If
-                    picBGPreview.Image = System.Drawing.Image.FromFile(strfilepath)
+                    ' Image.FromFile reads no backslash path under Mono, so the separators are the platform's.
+                    picBGPreview.Image = System.Drawing.Image.FromFile(strfilepath.Replace("\"c, IO.Path.DirectorySeparatorChar))
                 End If
                 grpBGSettings.Enabled = True
                 chkSetBG.Checked = True

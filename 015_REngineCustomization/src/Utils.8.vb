@@ -341,15 +341,16 @@ Partial Public NotInheritable Class Utils
         Try
             Dim lPicResourceImage As PictureBox
             lPicResourceImage = New PictureBox
-            ' AutoSize makes the PictureBox take the image's pixel size, so Width and Height below
-            ' are the image dimensions.
+            ' AutoSize sizes the PictureBox to the image only at layout under Mono (a box with no
+            ' parent keeps its 100 by 50), so the size below is the image's own.
             lPicResourceImage.SizeMode = PictureBoxSizeMode.AutoSize
             ' mgstrPicturePath is joined to the file name with no separator added. It must already
-            ' end with one, or the file name must start with one.
-            lPicResourceImage.Image = System.Drawing.Image.FromFile(mgstrPicturePath + pstrFilename)
+            ' end with one, or the file name must start with one. Image.FromFile reads no
+            ' backslash path under Mono, so the separators are the platform's.
+            lPicResourceImage.Image = System.Drawing.Image.FromFile((mgstrPicturePath + pstrFilename).Replace("\"c, IO.Path.DirectorySeparatorChar))
             ' For example, "logo.png" with a 640×480 image gives "logo.png*640*480". The name is
             ' echoed as passed, not as the full path.
-            Dim lstrImageInfo As String = pstrFilename & "*" & lPicResourceImage.Width & "*" & lPicResourceImage.Height
+            Dim lstrImageInfo As String = pstrFilename & "*" & lPicResourceImage.Image.Width & "*" & lPicResourceImage.Image.Height
             lPicResourceImage.Dispose()
             lPicResourceImage = Nothing
             Return lstrImageInfo

@@ -129,6 +129,11 @@ Namespace Global.Scripting
         Public Overrides Function ToString() As String
             Return mobjInfo.FullName
         End Function
+
+        ''' <summary>Its path where a string is taken (GetExtensionName(objFile)), as its default value.</summary>
+        Public Shared Widening Operator CType(ByVal pobjFile As ScriptFile) As String
+            Return pobjFile.Path
+        End Operator
     End Class
 
     Public Class TextStream

@@ -26,6 +26,12 @@ Public Class EditorJobsTests
         objForm.Controls.OfType(Of Button)().First(Function(b) b.Text = "Save" OrElse b.Text = "Open").PerformClick()
     End Sub
 
+    ''' <summary>The text of Mono's message box, or Nothing for another form.</summary>
+    Private Function MessageText(ByVal objForm As Form) As String
+        If Not objForm.GetType().Name = "MessageBoxForm" Then Return Nothing
+        Return CStr(objForm.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(objForm))
+    End Function
+
     ''' <summary>
     ''' The user selects a word of the spot's text, picks Hyperlink from its context menu and
     ''' answers the hyperlink dialog (its OK checks the address, here a page of this test's own).
@@ -156,10 +162,12 @@ Public Class EditorJobsTests
     End Sub
 
     <Fact>
-    Public Sub PictureBrowsedInTheMediaDialogIsPreviewedAndATakenNameAsks()
-        Dim frmEditor As frmInteractionEditor = OpenScreen(WorkingCopy("ImageHotspot.xml"), "Image")
+    Public Sub PictureInsertedFromTheMediaDialogIsPreviewedSavedAndListedAgain()
+        Dim strFile As String = WorkingCopy("ImageHotspot.xml")
+        Dim frmEditor As frmInteractionEditor = OpenScreen(strFile, "Image")
         ' The interactivity's picture folder, as the program gives it (with a backslash), and a picture of the user's.
-        Utils.mgstrPicturePath = WorkFolder & "\Pics" & Guid.NewGuid().ToString("N") & "\"
+        Dim strPics As String = WorkFolder & "\Pics" & Guid.NewGuid().ToString("N") & "\"
+        Utils.mgstrPicturePath = strPics
         Dim strPicture As String = Path.Combine(WorkFolder, "mars.png")
         Using objBitmap As New Drawing.Bitmap(20, 10)
             objBitmap.Save(strPicture, Drawing.Imaging.ImageFormat.Png)
@@ -167,12 +175,12 @@ Public Class EditorJobsTests
         Dim objShown As Drawing.Size, lstMessages As New List(Of String), intListed As Integer
         Try
             ' Hotspot Image's browse button opens the media dialog: Browse, the picture and its
-            ' preview; Browse, the same picture again and Yes to the question; then the dialog is closed.
-            Using New DialogAnswerer(DialogResult.Cancel, Sub(f)
+            ' preview; Browse, the same picture again and Yes to the question; then Insert.
+            Using New DialogAnswerer(DialogResult.OK, Sub(f)
                                                               If Not f.Name = "frmObjectAttachment" Then Exit Sub
                                                               For Each intTime As Integer In {1, 2}
                                                                   Using objBrowse As New DialogAnswerer(DialogResult.Yes, Sub(d)
-                                                                                                                             If d.GetType().Name = "MessageBoxForm" Then lstMessages.Add(CStr(d.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(d)))
+                                                                                                                             If MessageText(d) IsNot Nothing Then lstMessages.Add(MessageText(d))
                                                                                                                              AnswerFileDialog(d, strPicture)
                                                                                                                          End Sub)
                                                                       objBrowse.Seen.Add(f)
@@ -182,6 +190,7 @@ Public Class EditorJobsTests
                                                                   If intTime = 1 AndAlso objImage IsNot Nothing Then objShown = objImage.Size
                                                               Next
                                                               intListed = CType(f.Controls.Find("lstGallery", True).Single(), ListBox).Items.Count
+                                                              Raise(f.Controls.Find("CmdOk", True).Single(), "Click")
                                                           End Sub)
                 AttributeOf(frmEditor, "Hotspot Image").mcmdButton.PerformClick()
             End Using
@@ -189,8 +198,32 @@ Public Class EditorJobsTests
             Assert.Equal({"A file with this name is already in the list. Do you want to replace it?"}, lstMessages)
             Assert.Equal(1, intListed)
             Assert.True(File.Exists(Path.Combine(Utils.mgstrPicturePath.Replace("\", "/"), "mars.png")))
+            CloseEditor(frmEditor, DialogResult.Yes)
         Finally
-            CloseEditor(frmEditor)
+            If Not frmEditor.IsDisposed Then CloseEditor(frmEditor)
+        End Try
+        ' The saved definition holds the picture with its size, and the settings after it.
+        Dim objSaved As New Xml.XmlDocument()
+        objSaved.LoadXml(File.ReadAllText(Path.ChangeExtension(strFile, ".xml")))
+        Assert.Equal({"mars.png", "20", "10", "Arial", "1%%$%%0%%$%%0"}, {"Hotspot Image", "Hotspot ImageWidth", "Hotspot ImageHeight", "Title FontFace", "Spot Effects"}.Select(Function(n) objSaved.SelectSingleNode("//node[@id='" & n & "']")?.InnerText))
+        ' Opened again: the picture is the field's value, and the media dialog lists it, selected.
+        Dim frmReopened As frmInteractionEditor = OpenScreen(strFile, "Image")
+        Utils.mgstrPicturePath = strPics
+        Dim objListed As Object() = Nothing, objSelected As Object = Nothing
+        Try
+            Assert.Equal("mars.png*20*10", AttributeOf(frmReopened, "Hotspot Image").AttributeValue)
+            Using New DialogAnswerer(DialogResult.Cancel, Sub(f)
+                                                              If Not f.Name = "frmObjectAttachment" Then Exit Sub
+                                                              Dim lstGallery As ListBox = CType(f.Controls.Find("lstGallery", True).Single(), ListBox)
+                                                              objListed = lstGallery.Items.Cast(Of Object)().ToArray()
+                                                              objSelected = lstGallery.SelectedItem
+                                                          End Sub)
+                AttributeOf(frmReopened, "Hotspot Image").mcmdButton.PerformClick()
+            End Using
+            Assert.Equal({"mars.png"}, objListed)
+            Assert.Equal("mars.png", objSelected)
+        Finally
+            CloseEditor(frmReopened)
         End Try
     End Sub
 
