@@ -125,12 +125,18 @@ Public Class EditorJobsTests
         Directory.CreateDirectory(Utils.mgstrSoundPath)
         Dim strSound As String = Path.Combine(WorkFolder, "chime.mp3")
         File.WriteAllBytes(strSound, New Byte(99) {})
-        Dim strPreview As String = Nothing, strTypes As String = Nothing, strShown As String = Nothing
+        File.WriteAllBytes(Utils.mgstrSoundPath & "bell.ogg", New Byte(99) {})
+        Dim strPreview As String = Nothing, strTypes As String = Nothing, strShown As String = Nothing, strNoneSelected As String = Nothing
         Try
             Dim objSound As Attribute = AttributeOf(frmEditor, "Spot Sound")
-            ' The sound's browse button opens the media dialog: Browse, the file, its preview, Insert.
+            ' The sound's browse button opens the media dialog: Insert with the folder's sound
+            ' listed and none selected; Browse, the file, its preview, Insert.
             Using New DialogAnswerer(DialogResult.OK, Sub(f)
                                                           If Not f.Name = "frmObjectAttachment" Then Exit Sub
+                                                          Using objInsert As New DialogAnswerer(DialogResult.OK, Sub(d) strNoneSelected = MessageText(d))
+                                                              objInsert.Seen.Add(f)
+                                                              Raise(f.Controls.Find("CmdOk", True).Single(), "Click")
+                                                          End Using
                                                           Using objBrowse As New DialogAnswerer(DialogResult.OK, Sub(d)
                                                                                                                      ' The files of type the file dialog offers.
                                                                                                                      strTypes = d.Controls.OfType(Of ComboBox)().Single(Function(c) c.Text.Contains("(*.")).Text
@@ -139,7 +145,7 @@ Public Class EditorJobsTests
                                                               objBrowse.Seen.Add(f)
                                                               Raise(f.Controls.Find("CmdBrowse", True).Single(), "Click")
                                                           End Using
-                                                          CType(f.Controls.Find("lstGallery", True).Single(), ListBox).SelectedIndex = 0
+                                                          CType(f.Controls.Find("lstGallery", True).Single(), ListBox).SelectedItem = "chime.mp3"
                                                           Dim objDevice As Object = f.Controls.Find("MediaPreview", True).Single()
                                                           strPreview = objDevice.Command & " " & Path.GetFileName(objDevice.FileName)
                                                           ' The label that names the sound is what shows at its place.
@@ -149,6 +155,7 @@ Public Class EditorJobsTests
                                                       End Sub)
                 objSound.mcmdButton.PerformClick()
             End Using
+            Assert.Equal("Please select a file to insert.", strNoneSelected)
             ' Only the sounds that the dialog lists (MP3, OGG) are offered.
             Assert.Equal("Sound files (*.mp3;*.ogg)", strTypes)
             Assert.Equal("Play chime.mp3", strPreview)
