@@ -22,7 +22,7 @@ Partial Public NotInheritable Class Utils
                     psForm.chkPreview.Enabled = True
                 Case EnmActionType.EnmPicture
                     psForm.DlgResourceType.Filter = My.Resources.Resource.str246
-                    psForm.lblSupportedFormat.Text = "Supported formats:.jpg, .jpeg, .gif, .png"
+                    psForm.lblSupportedFormat.Text = "Supported formats:.jpg, .gif, .png"
                     psForm.TypeSelected = EnmActionType.EnmPicture
                     psForm.chkPreview.Enabled = True
                 Case EnmActionType.EnmFlashInteractivity
