@@ -31,6 +31,25 @@ Public Class EditorTests
     End Sub
 
     <Fact>
+    Public Sub MoreInfoPanelShowsTheInstalledDataOfTheModel()
+        ' The pack's interaction data, where the install leaves it in the common application data folder.
+        Start()
+        Dim strData As String = Path.Combine(Utils.AllUsersApplicationDataPath, "Raptivity", "InteractionData")
+        Directory.CreateDirectory(strData)
+        File.Copy(Path.Combine(RunFolder, "ProgramData", "Raptivity", "InteractionData", "EssentialPack.xml"), Path.Combine(strData, "EssentialPack.xml"), True)
+        Dim frmEditor As frmInteractionEditor = OpenEditor(WorkingCopy("QuizQuestion.xml"))
+        Try
+            Assert.Equal("More about Quiz Question", frmEditor.Controls.Find("lblMoreInfo", True).Single().Text)
+            Dim lstTexts As List(Of String) = AllControls(frmEditor.Controls.Find("pnlMoreInfoDesc", True).Single()).Select(Function(c) c.Text).ToList()
+            Assert.Contains("A question with feedback for each answer", lstTexts)
+            Assert.Contains(lstTexts, Function(s) s.StartsWith("The learner picks one of the choices"))
+            Assert.Equal("http://127.0.0.1:18080/moreinfo/quizquestion", frmEditor.Controls.Find("lnklbReadmore", True).Single().Tag)
+        Finally
+            CloseEditor(frmEditor)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub TextAndColourChangesUndoRedoAndSave()
         Dim strFile As String = WorkingCopy("QuizQuestion.xml")
         Dim frmEditor As frmInteractionEditor = OpenEditor(strFile)
