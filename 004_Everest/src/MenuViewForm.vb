@@ -16,7 +16,9 @@ Public Class MenuViewForm
     Friend Shadows WithEvents Right As System.Windows.Forms.RadioButton
     Friend Shadows WithEvents Left As System.Windows.Forms.RadioButton
     Friend WithEvents picClose As System.Windows.Forms.PictureBox
-    Private _isLoading As Boolean = False
+    ' True until the form has loaded: the designer's Checked settings in InitializeComponent raise
+    ' the handlers, which must not apply them to the open editor.
+    Private _isLoading As Boolean = True
 
     Public Sub New()
         InitializeComponent()

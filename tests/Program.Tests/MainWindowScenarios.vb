@@ -17,6 +17,7 @@ Public Module MainWindowScenarios
             Case "RecentFirst" : RecentFirst()
             Case "ColourTheme" : ColourTheme()
             Case "EditedAsks" : EditedAsks()
+            Case "ViewTwice" : ViewTwice()
             Case Else : Return False
         End Select
         Return True
@@ -82,6 +83,14 @@ Public Module MainWindowScenarios
             objItems = objItem.DropDownItems
         Next
         aobjPath.Last().PerformClick()
+        Pump(500)
+    End Sub
+
+    ''' <summary>Clicks the main window's toolbar button of that tooltip, shown on the toolbar on screen; it throws when there is none.</summary>
+    Private Sub ClickTool(ByVal strToolTip As String)
+        Dim objItem As ToolStripItem = CType(Helper("ToolButton", strToolTip), ToolStripItem)
+        If objItem Is Nothing OrElse Not (objItem.Available AndAlso OnScreen(objItem.Owner)) Then Throw New InvalidOperationException("No toolbar button '" & strToolTip & "' on screen")
+        objItem.PerformClick()
         Pump(500)
     End Sub
 
@@ -220,6 +229,26 @@ Public Module MainWindowScenarios
             Pump(500)
             Report("background", strBefore & " " & EditorAttribute("Background Color").AttributeValue)
             Report("feedback", EditorAttribute("Feedback Color").AttributeValue)
+        End Using
+    End Sub
+
+    ''' <summary>The toolbar's View: what it shows, with the side of the editor's panel; then Default View and Left, and close.</summary>
+    Private Function PickDefaultViewLeft(ByVal objForm As Form) As Boolean
+        If Not TypeOf objForm Is MenuViewForm Then Return False
+        Dim objView As MenuViewForm = CType(objForm, MenuViewForm)
+        Report("viewShown", objView.DefaultView.Checked & " " & objView.Left.Checked & " " & REngineCustomization.Utils.DCAlignment)
+        objView.DefaultView.PerformClick()
+        objView.Left.PerformClick()
+        objForm.Close()
+        Return True
+    End Function
+
+    ''' <summary>The toolbar's View on a new interactivity: Default View and Left; then View again.</summary>
+    Private Sub ViewTwice()
+        Using objDialogs As Dialogs = OpenMain("No*", Function(f) PickQuizQuestion(f) OrElse PickDefaultViewLeft(f))
+            NewQuiz()
+            ClickTool(Utils.GetString("ToolstripView"))
+            ClickTool(Utils.GetString("ToolstripView"))
         End Using
     End Sub
 End Module

@@ -40,4 +40,10 @@ Public Class MainWindowTests
         Assert.Equal("#FFFFFF #DCEEFB", RunFolder.Value(lstLines, "background"))
         Assert.Equal("#0B4F8A", RunFolder.Value(lstLines, "feedback"))
     End Sub
+
+    <Fact>
+    Public Sub TheViewPanelOpenedAgainShowsTheViewAndSideInForce()
+        Dim lstLines = RunFolder.Run("ViewTwice")
+        Assert.Equal({"False False Right", "True True Left"}, lstLines.Where(Function(l) l.Key = "viewShown").Select(Function(l) l.Value))
+    End Sub
 End Class
