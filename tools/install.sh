@@ -1,8 +1,9 @@
 #!/usr/bin/env bash
 # The program's install, for a laid-out run folder (start.sh's, the README's, Program.Tests'):
 # what the installer leaves in the common application data folder (the run folder's ProgramData:
-# settings file, AssemblyInfo.xml, My Favorites and My Examples, trial.dat with the Essential Pack
-# not activated, encrypted at layout) is copied there without replacing what is there already, and
+# settings file, AssemblyInfo.xml, My Favorites, My Examples and the frequently used list, trial.dat
+# with the Essential Pack not activated, encrypted at layout) is copied there without replacing what
+# is there already, and
 # ApplicationPath and IMPackMetaDataPath are recorded under the settings' registry key, as 012's
 # Installer records them. The workbook reader the program ships (stubs/Office, in place of Excel) is
 # recorded as an installed Excel is, by its ProgID and version, where the editor's graph import looks.

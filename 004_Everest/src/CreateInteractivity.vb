@@ -135,7 +135,12 @@ Partial Public Class CreateInteractivity
         Try
             mgExampleXMLDocument = New XmlDocument
             mgExampleXMLDocument.Load(latestUsedDLLPath)
-            ' A missing file, or a document without an Interactions element, throws here and ends
+            ' Everything is hidden first so that only the slots filled below become visible (none
+            ' when the file lists no model, as the install leaves it).
+            For Each contControl As Control In recentlyUsedContainer.Controls
+                contControl.Visible = False
+            Next
+            ' A missing file (above), or a document without an Interactions element, throws and ends
             ' in the Catch. An element with no children gives Nothing from ChildNodes(0).
             lxmlNode = mgExampleXMLDocument.DocumentElement().SelectSingleNode("//Interactions").ChildNodes(0)
 
@@ -148,11 +153,6 @@ Partial Public Class CreateInteractivity
             llistNameList = New ArrayList(6)
             llistPathList = New ArrayList(6)
             sortedNodes = New ArrayList(6)
-
-            ' Everything is hidden first so that only the slots filled below become visible.
-            For Each contControl As Control In recentlyUsedContainer.Controls
-                contControl.Visible = False
-            Next
 
             For Each subcategoryNode In categoryNode
                 If IsNothing(subcategoryNode) Then Exit For

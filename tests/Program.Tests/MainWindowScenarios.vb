@@ -18,6 +18,7 @@ Public Module MainWindowScenarios
             Case "ColourTheme" : ColourTheme()
             Case "EditedAsks" : EditedAsks()
             Case "ViewTwice" : ViewTwice()
+            Case "FirstNew" : FirstNew()
             Case Else : Return False
         End Select
         Return True
@@ -249,6 +250,24 @@ Public Module MainWindowScenarios
             NewQuiz()
             ClickTool(Utils.GetString("ToolstripView"))
             ClickTool(Utils.GetString("ToolstripView"))
+        End Using
+    End Sub
+
+    ''' <summary>The toolbar's New: the frequently used models it lists (the labels shown), then close.</summary>
+    Private Function ReportFrequent(ByVal objForm As Form) As Boolean
+        If Not TypeOf objForm Is CreateInteractivity Then Return False
+        Report("newShown", True)
+        For Each objLabel As LinkLabel In CType(objForm, CreateInteractivity).recentlyUsedContainer.Controls.OfType(Of LinkLabel)().Where(Function(l) l.Visible)
+            Report("frequent", objLabel.Text)
+        Next
+        objForm.Close()
+        Return True
+    End Function
+
+    ''' <summary>The toolbar's New on a first run (the install just done).</summary>
+    Private Sub FirstNew()
+        Using objDialogs As Dialogs = OpenMain("No*", AddressOf ReportFrequent)
+            ClickTool(RaptivityToolstrip.NewToolTip)
         End Using
     End Sub
 End Module

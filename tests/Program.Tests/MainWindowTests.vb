@@ -46,4 +46,11 @@ Public Class MainWindowTests
         Dim lstLines = RunFolder.Run("ViewTwice")
         Assert.Equal({"False False Right", "True True Left"}, lstLines.Where(Function(l) l.Key = "viewShown").Select(Function(l) l.Value))
     End Sub
+
+    <Fact>
+    Public Sub NewOnAFirstRunListsNoFrequentlyUsedModel()
+        Dim lstLines = RunFolder.Run("FirstNew")
+        Assert.Equal("True", RunFolder.Value(lstLines, "newShown"))
+        Assert.DoesNotContain(lstLines, Function(l) l.Key = "frequent")
+    End Sub
 End Class
