@@ -40,4 +40,17 @@ Public Class MainWindowTests
         Assert.Equal("#FFFFFF #DCEEFB", RunFolder.Value(lstLines, "background"))
         Assert.Equal("#0B4F8A", RunFolder.Value(lstLines, "feedback"))
     End Sub
+
+    <Fact>
+    Public Sub TheViewPanelOpenedAgainShowsTheViewAndSideInForce()
+        Dim lstLines = RunFolder.Run("ViewTwice")
+        Assert.Equal({"False False Right", "True True Left"}, lstLines.Where(Function(l) l.Key = "viewShown").Select(Function(l) l.Value))
+    End Sub
+
+    <Fact>
+    Public Sub NewOnAFirstRunListsNoFrequentlyUsedModel()
+        Dim lstLines = RunFolder.Run("FirstNew")
+        Assert.Equal("True", RunFolder.Value(lstLines, "newShown"))
+        Assert.DoesNotContain(lstLines, Function(l) l.Key = "frequent")
+    End Sub
 End Class
