@@ -2064,12 +2064,14 @@ Partial Public Class ApplicationController
                     blnResult = True
                 Else 'Already saved Interactivity
 
-                    ' Status and IsSaved are set before the close below, so
+                    ' Status, IsSaved and SavedImClose are set before the close below, so
                     ' ProcessCommand_CLOSEINTERACTIVITY removes the old entry without asking
-                    ' to save it.
+                    ' to save it: the old one stays as it was saved, and the editor's changes
+                    ' go into the new one (saved below).
                     GlobalVars.InteractivityInst.InteractivityStatus = 1
                     REngineCustomization.Utils.InteractivitySavedStatus = GlobalVars.InteractivityInst.InteractivityStatus
                     GlobalVars.InteractivityEditorViewInst.SelectedInteractivityForm.IsSaved = True
+                    REngineCustomization.Utils.SavedImClose = CONST_YES
                     strOldPath = GlobalVars.InteractivityInst.InteractivityPath
                     GlobalVars.InteractivityInst.SaveAs(interactivityName)
 
@@ -2086,6 +2088,11 @@ Partial Public Class ApplicationController
                     GlobalVars.InteractivityInst.InteractivityTop = GlobalVars.InteractivitySettingViewInst.Top
                     ' The new copy is saved with the current layout from the settings view.
                     GlobalVars.InteractivityInst.Save()
+                    ' The close above left the start page's menus and cleared the settings, as in
+                    ' the untitled branch; they come back with the buttons below the editor.
+                    GlobalVars.MenuToolbarViewInst.LoadInteractivityMenu()
+                    GlobalVars.CorePanelViewObject.BottomPanelState(True)
+                    GlobalVars.InteractivitySettingViewInst.ShowValues()
                     _SelectedInteractivity = GlobalVars.InteractivityInst.InteractivityPath
                     GlobalVars.InteractivityEditorViewInst.SelectedInteractivityForm.IsSaved = True
                     GlobalVars.InteractivityManagerInst.UpdateRecentInteractivitiesFile()
@@ -2100,6 +2107,8 @@ Partial Public Class ApplicationController
                 REngineCustomization.Utils.gfrmInteractivityEditor.InteractionObject.InteractionXMLSaveLocation = interactivityName & "\Activities\" & GlobalVars.InteractivityInst.InteractivityDLL
                 ' The editor reads the new copy from now on too: the untitled one is gone.
                 REngineCustomization.Utils.gfrmInteractivityEditor.InteractionObject.InteractionXMLSource = REngineCustomization.Utils.gfrmInteractivityEditor.InteractionObject.InteractionXMLSaveLocation
+                ' The new copy holds what the editor shows (a saved one was copied as it was saved).
+                Call ExecuteCommand("SaveInteractivity")
             ElseIf GlobalVars.InteractivityInst.InteractivityStatus = 0 And interactivityName = "" Then
                 REngineCustomization.Utils.SaveFlag = "cancel"
                 REngineCustomization.Utils.SavedImClose = "2"

@@ -80,6 +80,10 @@ Public Class ProgramTests
         Assert.Equal("Quiz1", RunFolder.Value(lstLines, "recent"))
         Assert.Equal("True", RunFolder.Value(lstLines, "savedAgain"))
         Assert.Equal("True", RunFolder.Value(lstLines, "savedAs"))
+        ' Save As of the saved one asks nothing: the edit goes into the new one, the old one stays
+        ' as it was saved, and the buttons below the editor stay.
+        Assert.Equal("Quiz2", RunFolder.Value(lstLines, "editIn"))
+        Assert.Equal("True", RunFolder.Value(lstLines, "previewAfterSaveAs"))
         Assert.Equal("Quiz2", RunFolder.Value(lstLines, "name"))
         Assert.Equal("Quiz Question - Quiz2", RunFolder.Value(lstLines, "editorTitle"))
         Assert.DoesNotContain(lstLines, Function(l) l.Key = "message")

@@ -239,9 +239,13 @@ Public Module Scenarios
             GlobalVars.EverestMainInst.mnuSave.PerformClick()
             Pump(500)
             Report("savedAgain", GlobalVars.InteractivityEditorViewInst.SelectedInteractivityForm.IsSaved)
+            ' An edit not saved, then Save As of the saved one.
+            MainWindowScenarios.TypeIn(MainWindowScenarios.EditorAttribute("Question Text").mtxtTextBox, "Which planet has rings?")
             GlobalVars.EverestMainInst.mnuSaveas.PerformClick()
             Pump(500)
             Report("savedAs", File.Exists(Path.Combine(WorkFolder, "Quiz2", "Quiz2" & Utils.INIManager.FileExtension)))
+            Report("editIn", String.Join(" ", {"Quiz1", "Quiz2"}.Where(Function(n) File.ReadAllText(Path.Combine(WorkFolder, n, "Activities", n & ".xml")).Contains("Which planet has rings?"))))
+            Report("previewAfterSaveAs", MainWindowScenarios.OnScreen(GlobalVars.EverestMainInst.btnPreviewGlass))
             ReportInteractivity()
             ReportAll("message", objDialogs.Messages)
         End Using
