@@ -12,7 +12,7 @@ Public Class RichTextControl
 
     Private Const CLASSNAME As String = "RichTextControl"
 
-    Public WithEvents rchTextBox As RichTextBox
+    Public WithEvents rchTextBox As RtfTextBox
     Public pnlToolStripContainer As Panel
     Public tlsFormat As ToolStrip
     Public WithEvents cboFontName As ToolStripComboBox
@@ -34,7 +34,7 @@ Public Class RichTextControl
     Private mblnUpdating As Boolean
 
     Public Sub New()
-        rchTextBox = New RichTextBox With {.Dock = DockStyle.Fill, .DetectUrls = False}
+        rchTextBox = New RtfTextBox With {.Dock = DockStyle.Fill, .DetectUrls = False}
         tlsFormat = New ToolStrip With {.GripStyle = ToolStripGripStyle.Hidden, .Dock = DockStyle.Fill}
         cboFontName = New ToolStripComboBox With {.Width = 110, .DropDownStyle = ComboBoxStyle.DropDownList}
         cboFontSize = New ToolStripComboBox With {.Width = 40}
@@ -172,7 +172,24 @@ Public Class RichTextControl
             Return CStr(CurrentFont.Size)
         End Get
         Set(ByVal value As String)
-            If Val(value) > 0 Then ApplyFont(New Font(CurrentFont.FontFamily, CSng(Val(value)), CurrentFont.Style))
+            If Val(value) <= 0 Then Exit Property
+            Dim lsngSize As Single = CSng(Val(value))
+            Dim lintStart As Integer = rchTextBox.SelectionStart, lintEnd As Integer = lintStart + rchTextBox.SelectionLength
+            If lintEnd = lintStart Then ApplyFont(New Font(CurrentFont.FontFamily, lsngSize, CurrentFont.Style))
+            ' Run by run of one font, each keeping its face and style: a selection of several fonts
+            ' has no one font to build on (Mono gives it none, or the font of its first character).
+            Dim lintRun As Integer = lintStart
+            For lintIndex As Integer = lintStart + 1 To lintEnd
+                rchTextBox.Select(lintRun, 1)
+                Dim lobjFont As Font = rchTextBox.SelectionFont
+                If lintIndex < lintEnd Then rchTextBox.Select(lintIndex, 1)
+                If lintIndex = lintEnd OrElse Not lobjFont.Equals(rchTextBox.SelectionFont) Then
+                    rchTextBox.Select(lintRun, lintIndex - lintRun)
+                    rchTextBox.SelectionFont = New Font(lobjFont.FontFamily, lsngSize, lobjFont.Style)
+                    lintRun = lintIndex
+                End If
+            Next
+            rchTextBox.Select(lintStart, lintEnd - lintStart)
         End Set
     End Property
 
@@ -301,5 +318,38 @@ Public Class RichTextControl
     End Sub
 
 #End Region
+
+    ''' <summary>
+    ''' The text box. The editor gives it its RTF before it is shown, and Mono's RichTextBox drops
+    ''' the formatting of its text when its font changes (the editor sets the control's font; a
+    ''' parent's font comes down to it) and when its handle is made: the box keeps the RTF it is
+    ''' given until its handle is made, and takes it again then. Text set meanwhile replaces it.
+    ''' </summary>
+    Public Class RtfTextBox
+        Inherits RichTextBox
+
+        Private mstrGivenRtf As String
+
+        Public Shadows Property Rtf() As String
+            Get
+                Return MyBase.Rtf
+            End Get
+            Set(ByVal value As String)
+                MyBase.Rtf = value
+                If Not IsHandleCreated Then mstrGivenRtf = value
+            End Set
+        End Property
+
+        Protected Overrides Sub OnTextChanged(ByVal e As EventArgs)
+            mstrGivenRtf = Nothing
+            MyBase.OnTextChanged(e)
+        End Sub
+
+        Protected Overrides Sub OnHandleCreated(ByVal e As EventArgs)
+            MyBase.OnHandleCreated(e)
+            If mstrGivenRtf IsNot Nothing Then MyBase.Rtf = mstrGivenRtf
+            mstrGivenRtf = Nothing
+        End Sub
+    End Class
 
 End Class

@@ -76,6 +76,9 @@ Public Class EditorJobsTests
                 Dim objText As Attribute = AttributeOf(frmEditor, "Spot Text")
                 ' Only words and spaces lead up to the link: it is over "red" alone.
                 objText.mrchTxtboxControl.rchTextBox.Text = "Mars is the fourth planet from the Sun and it looks red"
+                ' Its first word made bold with the format bar.
+                objText.mrchTxtboxControl.rchTextBox.Select(0, 4)
+                objText.mrchTxtboxControl.btnBold.PerformClick()
                 LinkTheWord(objText, "red", "btnOK", strUrl)
                 Assert.Contains(" red<" & strUrl & ">", objText.mrchTxtboxControl.rchTextBox.Text)
                 Assert.True(objText.mrchTxtboxControl.rchTextBox.Focused)
@@ -85,10 +88,17 @@ Public Class EditorJobsTests
                 If Not frmEditor.IsDisposed Then CloseEditor(frmEditor)
             End Try
         End Using
-        ' Saved, and opened again: the text keeps its link.
+        ' Saved, and opened again: the text keeps its link, and its bold word shows bold and stays so
+        ' once the box is entered and left.
         Dim frmReopened As frmInteractionEditor = OpenScreen(strFile, "Spot")
         Try
-            Assert.Contains("<a href=""" & strUrl & """ target=""_blank""><u>red</u></a>", AttributeOf(frmReopened, "Spot Text").AttributeValue)
+            Dim objReopened As Attribute = AttributeOf(frmReopened, "Spot Text")
+            Raise(objReopened.mrchTxtboxControl, "Enter")
+            Raise(objReopened.mrchTxtboxControl, "Leave")
+            objReopened.mrchTxtboxControl.rchTextBox.Select(0, 4)
+            Assert.True(objReopened.mrchTxtboxControl.rchTextBox.SelectionFont.Bold)
+            Assert.Contains("<B>Mars</B> is", objReopened.AttributeValue)
+            Assert.Contains("<a href=""" & strUrl & """ target=""_blank""><u>red</u></a>", objReopened.AttributeValue)
         Finally
             CloseEditor(frmReopened)
         End Try
