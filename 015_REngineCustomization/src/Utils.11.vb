@@ -180,9 +180,8 @@ Partial Public NotInheritable Class Utils
         Dim enc As System.Text.ASCIIEncoding = New System.Text.ASCIIEncoding()
         Dim objColor As Color = New Color()
         Try
-            ' lObjRTB is a shared control reused on every call, so it is emptied first and must be
-            ' assigned before this runs.
-            lObjRTB.rchTextBox.Rtf = Nothing
+            ' lObjRTB is a shared control reused on every call, so it is emptied first (Mono's
+            ' RichTextBox takes no Rtf of Nothing) and must be assigned before this runs.
             lObjRTB.rchTextBox.Text = ""
             Dim fontToBeApplied As Font
             ' As metioned above will remove any unicode characters from the rtf

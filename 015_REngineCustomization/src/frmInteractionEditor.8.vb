@@ -489,7 +489,7 @@ Partial Public Class frmInteractionEditor
         End Try
     End Sub
 
-    Public Function mnuApplyGlobalSettings_Click(ByVal sender As Object, ByVal e As System.EventArgs) As Boolean
+    Public Function mnuApplyGlobalSettings_Click(ByVal sender As Object, ByVal e As System.EventArgs) As Boolean Handles mnuApplyGlobalSettings.Click
         Dim strApplyGlobalSettingsMsg As String
         strApplyGlobalSettingsMsg = String.Empty
         Dim lngMsgBoxId As Integer
@@ -519,6 +519,9 @@ Partial Public Class frmInteractionEditor
                 ' Saves only after the global settings are applied, so the XML holds the new
                 ' values.
                 InteractionInterfaceObject.SaveXMLEventHandler(sender, e) 'sub
+                ' The global fonts, colours and background go into the saved interactivity, which
+                ' the editor is made anew from below.
+                Utils.SetGlobalSettings(InteractionObject.InteractionXMLSaveLocation)
 
                 Utils.ClearUnusedFiles()
 

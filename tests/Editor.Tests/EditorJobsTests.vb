@@ -105,6 +105,39 @@ Public Class EditorJobsTests
     End Sub
 
     <Fact>
+    Public Sub ApplyGlobalSettingsPutsTheGlobalFontIntoTheRichText()
+        Start()
+        ' The global font of the other texts, as Change Global Settings writes it, and the Global
+        ' Settings button, shown when the program's settings say so.
+        Dim strConfig As String = Utils.INIManager.ApplicationInstallPath & "\" & Utils.INIManager.ConfigFileName
+        Dim strKept As String = File.ReadAllText(strConfig.Replace("\", "/"))
+        Utils.SetGlobalSettingsToFile("Other", "DejaVu Serif", "16", strConfig, "font", "true", "#FF0000", "true")
+        Utils.ShowApplyGlobalSettings = True
+        Dim strFile As String = WorkingCopy("ImageHotspot.xml")
+        Dim frmEditor As frmInteractionEditor = OpenScreen(strFile, "Spot")
+        Try
+            ' Global Settings, Apply Global Settings, Yes.
+            Dim objButton As ToolStripSplitButton = CType(frmEditor.Controls.Find("tlbMain", True).Cast(Of ToolStrip)().Single().Items("tlbGlobalSettings"), ToolStripSplitButton)
+            Assert.True(objButton.Available)
+            Using New DialogAnswerer(DialogResult.Yes)
+                objButton.ShowDropDown()
+                objButton.DropDownItems("mnuApplyGlobalSettings").PerformClick()
+            End Using
+        Finally
+            Utils.ShowApplyGlobalSettings = False
+            File.WriteAllText(strConfig.Replace("\", "/"), strKept)
+            CloseEditor(frmEditor)
+        End Try
+        ' The interactivity's rich text has the global font (16 points: 21 pixels) and colour.
+        Dim frmReopened As frmInteractionEditor = OpenScreen(strFile, "Spot")
+        Try
+            Assert.Contains("<Font face=""DejaVu Serif"" size=""21"" color=""#FF0000"">", AttributeOf(frmReopened, "Spot Text").AttributeValue)
+        Finally
+            CloseEditor(frmReopened)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub CancelInTheHyperlinkDialogInsertsNoLink()
         Dim strUrl As String = Nothing
         Using objPage As Net.HttpListener = StartPage(strUrl)
