@@ -82,6 +82,9 @@ Public Class EditorJobsTests
                 Dim objText As Attribute = AttributeOf(frmEditor, "Spot Text")
                 ' Only words and spaces lead up to the link: it is over "red" alone.
                 objText.mrchTxtboxControl.rchTextBox.Text = "Mars is the fourth planet from the Sun and it looks red"
+                ' Its first word made bold with the format bar.
+                objText.mrchTxtboxControl.rchTextBox.Select(0, 4)
+                objText.mrchTxtboxControl.btnBold.PerformClick()
                 LinkTheWord(objText, "red", "btnOK", strUrl)
                 Assert.Contains(" red<" & strUrl & ">", objText.mrchTxtboxControl.rchTextBox.Text)
                 Assert.True(objText.mrchTxtboxControl.rchTextBox.Focused)
@@ -91,10 +94,50 @@ Public Class EditorJobsTests
                 If Not frmEditor.IsDisposed Then CloseEditor(frmEditor)
             End Try
         End Using
-        ' Saved, and opened again: the text keeps its link.
+        ' Saved, and opened again: the text keeps its link, and its bold word shows bold and stays so
+        ' once the box is entered and left.
         Dim frmReopened As frmInteractionEditor = OpenScreen(strFile, "Spot")
         Try
-            Assert.Contains("<a href=""" & strUrl & """ target=""_blank""><u>red</u></a>", AttributeOf(frmReopened, "Spot Text").AttributeValue)
+            Dim objReopened As Attribute = AttributeOf(frmReopened, "Spot Text")
+            Raise(objReopened.mrchTxtboxControl, "Enter")
+            Raise(objReopened.mrchTxtboxControl, "Leave")
+            objReopened.mrchTxtboxControl.rchTextBox.Select(0, 4)
+            Assert.True(objReopened.mrchTxtboxControl.rchTextBox.SelectionFont.Bold)
+            Assert.Contains("<B>Mars</B> is", objReopened.AttributeValue)
+            Assert.Contains("<a href=""" & strUrl & """ target=""_blank""><u>red</u></a>", objReopened.AttributeValue)
+        Finally
+            CloseEditor(frmReopened)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ApplyGlobalSettingsPutsTheGlobalFontIntoTheRichText()
+        Start()
+        ' The global font of the other texts, as Change Global Settings writes it, and the Global
+        ' Settings button, shown when the program's settings say so.
+        Dim strConfig As String = Utils.INIManager.ApplicationInstallPath & "\" & Utils.INIManager.ConfigFileName
+        Dim strKept As String = File.ReadAllText(strConfig.Replace("\", "/"))
+        Utils.SetGlobalSettingsToFile("Other", "DejaVu Serif", "16", strConfig, "font", "true", "#FF0000", "true")
+        Utils.ShowApplyGlobalSettings = True
+        Dim strFile As String = WorkingCopy("ImageHotspot.xml")
+        Dim frmEditor As frmInteractionEditor = OpenScreen(strFile, "Spot")
+        Try
+            ' Global Settings, Apply Global Settings, Yes.
+            Dim objButton As ToolStripSplitButton = CType(frmEditor.Controls.Find("tlbMain", True).Cast(Of ToolStrip)().Single().Items("tlbGlobalSettings"), ToolStripSplitButton)
+            Assert.True(objButton.Available)
+            Using New DialogAnswerer(DialogResult.Yes)
+                objButton.ShowDropDown()
+                objButton.DropDownItems("mnuApplyGlobalSettings").PerformClick()
+            End Using
+        Finally
+            Utils.ShowApplyGlobalSettings = False
+            File.WriteAllText(strConfig.Replace("\", "/"), strKept)
+            CloseEditor(frmEditor)
+        End Try
+        ' The interactivity's rich text has the global font (16 points: 21 pixels) and colour.
+        Dim frmReopened As frmInteractionEditor = OpenScreen(strFile, "Spot")
+        Try
+            Assert.Contains("<Font face=""DejaVu Serif"" size=""21"" color=""#FF0000"">", AttributeOf(frmReopened, "Spot Text").AttributeValue)
         Finally
             CloseEditor(frmReopened)
         End Try
