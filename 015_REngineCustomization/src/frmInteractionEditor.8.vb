@@ -501,6 +501,7 @@ Partial Public Class frmInteractionEditor
             strApplyGlobalSettingsMsg = MsgBox(Utils.GetString("GlobalSettings_DC"), lngMsgBoxId, Utils.GetString(101))
 
             If strApplyGlobalSettingsMsg = 6 Then
+                Dim lctlHost As Control = Parent
                 ' Set before the apply so BackUpDll skips its backup while global settings run. It
                 ' is cleared only on the No path, so an exception after this returns False with
                 ' the flag still set.
@@ -533,6 +534,13 @@ Partial Public Class frmInteractionEditor
 
                 If Not InteractionObject.interactionMgr Is Nothing Then
                     InteractionObject.interactionMgr.CustomizeForGlobalSettings()
+                    ' The editor made anew takes this one's place where the program shows it (the
+                    ' save above closed this one).
+                    If lctlHost IsNot Nothing AndAlso Utils.gfrmInteractivityEditor IsNot Me Then
+                        Utils.gfrmInteractivityEditor.TopLevel = False
+                        lctlHost.Controls.Add(Utils.gfrmInteractivityEditor)
+                        Utils.gfrmInteractivityEditor.Show()
+                    End If
                 End If
 
                 Return True
