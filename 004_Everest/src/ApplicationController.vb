@@ -1945,21 +1945,22 @@ Partial Public Class ApplicationController
                 Else ' exisiting file 
                     If Not GlobalVars.InteractivityEditorViewInst.SelectedInteractivityForm Is Nothing Then
 
+                        ' The size is the editor's (its Target View Size; it writes it into the
+                        ' activity files, which a load reads back): the settings view takes it.
+                        GlobalVars.InteractivitySettingViewInst.Height = CInt(REngineCustomization.Utils.gfrmInteractivityEditor.InteractionObject.Height)
+                        GlobalVars.InteractivitySettingViewInst.Width = CInt(REngineCustomization.Utils.gfrmInteractivityEditor.InteractionObject.Width)
                         ' Call update() method of Interactivity Setting view
                         ' to set position and size of this interactivity
                         Me.ProcessCommand_INTERACTIVITYSETTINGSCHANGED()
 
 
-                        ' The layout from the settings view is copied into the model before
-                        ' the editor's save handler runs.
+                        ' The layout from the settings view is copied into the model and its
+                        ' file before the editor's save handler runs.
                         GlobalVars.InteractivityInst.InteractivityHeight = GlobalVars.InteractivitySettingViewInst.Height
                         GlobalVars.InteractivityInst.InteractivityWidth = GlobalVars.InteractivitySettingViewInst.Width
                         GlobalVars.InteractivityInst.InteractivityLeft = GlobalVars.InteractivitySettingViewInst.Left
                         GlobalVars.InteractivityInst.InteractivityTop = GlobalVars.InteractivitySettingViewInst.Top
-                        ' The editor writes the size into the activity files (which a load reads back), so it
-                        ' gets the size of the settings view too.
-                        REngineCustomization.Utils.gfrmInteractivityEditor.InteractionObject.Height = CStr(GlobalVars.InteractivitySettingViewInst.Height)
-                        REngineCustomization.Utils.gfrmInteractivityEditor.InteractionObject.Width = CStr(GlobalVars.InteractivitySettingViewInst.Width)
+                        GlobalVars.InteractivityInst.Save()
                         REngineCustomization.Utils.gfrmInteractivityEditor.InteractionInterfaceObject.SaveXMLEventHandler(New Object, New EventArgs)
                         GlobalVars.InteractivityEditorViewInst.SelectedInteractivityForm.IsSaved = True
                         ' The editor's changes are saved: closing it saves them again instead of asking.

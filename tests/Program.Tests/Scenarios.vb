@@ -499,6 +499,22 @@ Public Module Scenarios
         Return True
     End Function
 
+    ''' <summary>The editor's toolbar.</summary>
+    Private Function EditorToolStrip() As ToolStrip
+        Return Named(Of ToolStrip)(REngineCustomization.Utils.gfrmInteractivityEditor, "tlbMain")
+    End Function
+
+    ''' <summary>Target View Size: a height typed and Enter, the width follows the proportions; OK.</summary>
+    Private Function EnterViewSize(ByVal objForm As Form) As Boolean
+        If Not TypeOf objForm Is REngineCustomization.frmInteractivitySettings Then Return False
+        Dim txtHeight As TextBox = Named(Of TextBox)(objForm, "txtViewHeight")
+        txtHeight.Text = "400"
+        GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(txtHeight, {New KeyPressEventArgs(ChrW(13))})
+        Report("stageWidth", Named(Of TextBox)(objForm, "txtViewWidth").Text)
+        Named(Of RaptivityButton.VistaButton)(objForm, "btnOkNew").PerformClick()
+        Return True
+    End Function
+
     ''' <summary>The view settings: the default size, then close.</summary>
     Private Function PickDefaultView(ByVal objForm As Form) As Boolean
         If Not TypeOf objForm Is MenuViewForm Then Return False
@@ -510,25 +526,25 @@ Public Module Scenarios
     ''' <summary>Job 10: the stage size, the text font settings and the view settings.</summary>
     Private Sub Settings()
         ClearWorkFolder()
-        Using objDialogs As Dialogs = NewQuiz("Yes*", FileDialog(Path.Combine(WorkFolder, "Quiz1")), AddressOf PickFont, AddressOf PickDefaultView, AddressOf ReportAndClose)
+        Using objDialogs As Dialogs = NewQuiz("Yes*", FileDialog(Path.Combine(WorkFolder, "Quiz1")), AddressOf EnterViewSize, AddressOf PickFont, AddressOf PickDefaultView, AddressOf ReportAndClose)
             GlobalVars.EverestMainInst.mnuSave.PerformClick()
             Pump(500)
-            ' The stage size: a height typed and Enter, the width follows the proportions; then a save.
-            Dim objSize As InteractivitySettings = GlobalVars.InteractivitySettingViewInst.InteractivitySettingForm
-            objSize.txtInteractivityHeight.Text = "400"
-            GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(objSize.txtInteractivityHeight, {New KeyPressEventArgs(ChrW(13))})
-            Report("stageWidth", objSize.txtInteractivityWidth.Text)
+            ' The stage size: the editor's size button (Target View Size), then a save.
+            EditorToolStrip().Items("lblViewSize").PerformClick()
+            Pump(500)
             GlobalVars.EverestMainInst.mnuSave.PerformClick()
             Pump(500)
             Dim objSmall As New Xml.XmlDocument
             objSmall.Load(Path.Combine(WorkFolder, "Quiz1", "Activities", "Quiz1.xml"))
             Report("stageSaved", objSmall.DocumentElement.Attributes("width").Value & "x" & objSmall.DocumentElement.Attributes("height").Value)
+            objSmall.Load(Path.Combine(WorkFolder, "Quiz1", "Quiz1" & Utils.INIManager.FileExtension))
+            Report("stageSavedInt", objSmall.SelectSingleNode("//Settings/@width").Value & "x" & objSmall.SelectSingleNode("//Settings/@height").Value)
             ' Opened again, the interactivity has that size.
             GlobalVars.EverestMainInst.mnuClose.PerformClick()
             Pump(500)
             GlobalVars.EverestMainInst.mnuRecentFile.DropDownItems(0).PerformClick()
             Pump(500)
-            Report("stageOpened", objSize.txtInteractivityWidth.Text & "x" & objSize.txtInteractivityHeight.Text)
+            Report("stageOpened", EditorToolStrip().Items("lblViewSize").Text)
             ' The text font settings apply to the interactivities customized from now on.
             GlobalVars.EverestMainInst.mnuFontSettings.PerformClick()
             Pump(500)
