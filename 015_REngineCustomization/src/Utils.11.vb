@@ -387,7 +387,8 @@ Partial Public NotInheritable Class Utils
                         End If
                     End If
                     If Not (attr Is Nothing) Then
-                        img = Image.FromFile(AllUsersApplicationDataPath + "\" + INIManager.ApplicationName + "\Background.jpg")
+                        ' Image.FromFile reads no backslash path under Mono, so the separators are the platform's.
+                        img = Image.FromFile((AllUsersApplicationDataPath + "\" + INIManager.ApplicationName + "\Background.jpg").Replace("\"c, IO.Path.DirectorySeparatorChar))
 
                         backgroundImage = "Background_" + Date.Now.Ticks.ToString() + ".jpg"
 
