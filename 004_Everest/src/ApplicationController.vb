@@ -1993,6 +1993,9 @@ Partial Public Class ApplicationController
 
             If interactivityName <> "" Then
                 Dim strOldPath As String
+                ' An untitled one is saved before it is copied; a saved one is copied as it was
+                ' saved, and what the editor shows goes into the copy at the end.
+                Dim blnWasSaved As Boolean = GlobalVars.InteractivityInst.InteractivityStatus <> 0
 
                 If GlobalVars.InteractivityInst.InteractivityStatus = 0 Then ' New , Untitled file
                     strOldPath = GlobalVars.InteractivityInst.InteractivityPath
@@ -2108,8 +2111,8 @@ Partial Public Class ApplicationController
                 REngineCustomization.Utils.gfrmInteractivityEditor.InteractionObject.InteractionXMLSaveLocation = interactivityName & "\Activities\" & GlobalVars.InteractivityInst.InteractivityDLL
                 ' The editor reads the new copy from now on too: the untitled one is gone.
                 REngineCustomization.Utils.gfrmInteractivityEditor.InteractionObject.InteractionXMLSource = REngineCustomization.Utils.gfrmInteractivityEditor.InteractionObject.InteractionXMLSaveLocation
-                ' The new copy holds what the editor shows (a saved one was copied as it was saved).
-                Call ExecuteCommand("SaveInteractivity")
+                ' The new copy of a saved one holds what the editor shows.
+                If blnWasSaved Then Call ExecuteCommand("SaveInteractivity")
             ElseIf GlobalVars.InteractivityInst.InteractivityStatus = 0 And interactivityName = "" Then
                 REngineCustomization.Utils.SaveFlag = "cancel"
                 REngineCustomization.Utils.SavedImClose = "2"
