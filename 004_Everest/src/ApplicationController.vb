@@ -2111,6 +2111,10 @@ Partial Public Class ApplicationController
                 REngineCustomization.Utils.gfrmInteractivityEditor.InteractionObject.InteractionXMLSaveLocation = interactivityName & "\Activities\" & GlobalVars.InteractivityInst.InteractivityDLL
                 ' The editor reads the new copy from now on too: the untitled one is gone.
                 REngineCustomization.Utils.gfrmInteractivityEditor.InteractionObject.InteractionXMLSource = REngineCustomization.Utils.gfrmInteractivityEditor.InteractionObject.InteractionXMLSaveLocation
+                ' Its pictures, sounds and videos (and the media dialog's lists) are the new copy's, as an open sets them.
+                REngineCustomization.Utils.gfrmInteractivityEditor.InteractionObject.PictureFilesPath = GlobalVars.InteractivityInst.InteractivityFolderPath & "\Pics\"
+                REngineCustomization.Utils.gfrmInteractivityEditor.InteractionObject.SoundFilesPath = GlobalVars.InteractivityInst.InteractivityFolderPath & "\Waves\"
+                REngineCustomization.Utils.gfrmInteractivityEditor.InteractionObject.VideoFilesPath = GlobalVars.InteractivityInst.InteractivityFolderPath & "\Video\"
                 ' The new copy of a saved one holds what the editor shows.
                 If blnWasSaved Then Call ExecuteCommand("SaveInteractivity")
             ElseIf GlobalVars.InteractivityInst.InteractivityStatus = 0 And interactivityName = "" Then

@@ -73,7 +73,7 @@ Public Class ProgramTests
     <Fact>
     Public Sub Job4SaveWritesTheFolderEncryptedAndSaveAsMakesACopy()
         Dim lstLines = RunFolder.Run("SaveAndSaveAs")
-        Assert.Equal("Save As", RunFolder.Value(lstLines, "fileDialog"))
+        Assert.Equal({"Save As", "Open", "Save As", "Open"}, lstLines.Where(Function(l) l.Key = "fileDialog").Select(Function(l) l.Value).ToArray())
         Assert.Equal("True", RunFolder.Value(lstLines, "savedEncrypted"))
         Assert.Equal("True", RunFolder.Value(lstLines, "latestUsed"))
         Assert.Equal("True", RunFolder.Value(lstLines, "usageFile"))
@@ -86,6 +86,8 @@ Public Class ProgramTests
         Assert.Equal("True", RunFolder.Value(lstLines, "previewAfterSaveAs"))
         Assert.Equal("Quiz2", RunFolder.Value(lstLines, "name"))
         Assert.Equal("Quiz Question - Quiz2", RunFolder.Value(lstLines, "editorTitle"))
+        ' A picture inserted after each Save As goes into the new one's Pics.
+        Assert.Equal({"venus.png:Quiz1", "jupiter.png:Quiz2"}, lstLines.Where(Function(l) l.Key = "pictureIn").Select(Function(l) l.Value).ToArray())
         Assert.DoesNotContain(lstLines, Function(l) l.Key = "message")
     End Sub
 

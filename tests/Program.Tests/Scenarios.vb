@@ -226,7 +226,7 @@ Public Module Scenarios
     Private Sub SaveAndSaveAs()
         If Directory.Exists(WorkFolder) Then Directory.Delete(WorkFolder, True)
         Directory.CreateDirectory(WorkFolder)
-        Using objDialogs As Dialogs = NewQuiz("", FileDialog(Path.Combine(WorkFolder, "Quiz1"), Path.Combine(WorkFolder, "Quiz2")))
+        Using objDialogs As Dialogs = NewQuiz("", FileDialog(Path.Combine(WorkFolder, "Quiz1"), Path.Combine(WorkFolder, "venus.png"), Path.Combine(WorkFolder, "Quiz2"), Path.Combine(WorkFolder, "jupiter.png")), AddressOf BrowseAndInsert)
             GlobalVars.EverestMainInst.mnuSave.PerformClick()
             Pump(500)
             ReportInteractivity()
@@ -236,6 +236,7 @@ Public Module Scenarios
             Report("usageFile", File.ReadAllText(Path.Combine(Utils.AllUsersApplicationDataPath, "Raptivity", "UserIMDetails.dll")).Contains("QuizQuestion.swf"))
             GlobalVars.InteractivityManagerInst.GetRecentInteractivities()
             Report("recent", String.Join("|", GlobalVars.InteractivityManagerInst.RecentInteractivityPathList.Cast(Of String)().Select(Function(p) Utils.ParseFileName(p))))
+            InsertPicture("venus.png")
             GlobalVars.EverestMainInst.mnuSave.PerformClick()
             Pump(500)
             Report("savedAgain", GlobalVars.InteractivityEditorViewInst.SelectedInteractivityForm.IsSaved)
@@ -246,9 +247,30 @@ Public Module Scenarios
             Report("savedAs", File.Exists(Path.Combine(WorkFolder, "Quiz2", "Quiz2" & Utils.INIManager.FileExtension)))
             Report("editIn", String.Join(" ", {"Quiz1", "Quiz2"}.Where(Function(n) File.ReadAllText(Path.Combine(WorkFolder, n, "Activities", n & ".xml")).Contains("Which planet has rings?"))))
             Report("previewAfterSaveAs", MainWindowScenarios.OnScreen(GlobalVars.EverestMainInst.btnPreviewGlass))
+            InsertPicture("jupiter.png")
             ReportInteractivity()
             ReportAll("message", objDialogs.Messages)
         End Using
+    End Sub
+
+    ''' <summary>The media dialog: Browse (the file dialog's next path), Insert.</summary>
+    Private Function BrowseAndInsert(ByVal objForm As Form) As Boolean
+        If Not objForm.Name = "frmObjectAttachment" Then Return False
+        CType(objForm.Controls.Find("CmdBrowse", True).Single(), Button).PerformClick()
+        CType(objForm.Controls.Find("CmdOk", True).Single(), Button).PerformClick()
+        Return True
+    End Function
+
+    ''' <summary>A picture in the work folder, inserted by the Question Image "..." of the editor's Question screen; the interactivities whose Pics then hold it.</summary>
+    Private Sub InsertPicture(ByVal strName As String)
+        Using objPicture As New Drawing.Bitmap(20, 10)
+            objPicture.Save(Path.Combine(WorkFolder, strName), Drawing.Imaging.ImageFormat.Png)
+        End Using
+        Dim tvwTree As TreeView = REngineCustomization.Utils.gfrmInteractivityEditor.tvwInputTree
+        tvwTree.SelectedNode = tvwTree.Nodes(0).Nodes.Cast(Of TreeNode)().Single(Function(n) n.Text = "Question")
+        MainWindowScenarios.EditorAttribute("Question Image").mcmdButton.PerformClick()
+        Pump(500)
+        Report("pictureIn", strName & ":" & String.Join(" ", {"Quiz1", "Quiz2"}.Where(Function(n) File.Exists(Path.Combine(WorkFolder, n, "Pics", strName)))))
     End Sub
 
     ''' <summary>A new work folder.</summary>
