@@ -175,6 +175,7 @@ Public Class ProgramTests
         Assert.Equal(RunFolder.Value(lstLines, "fontPicked") & " 14", RunFolder.Value(lstLines, "font"))
         Assert.Equal("True", RunFolder.Value(lstLines, "fontSaved"))
         Assert.Equal("True False", RunFolder.Value(lstLines, "view"))
+        Assert.Equal({"The height cannot be 0."}, lstLines.Where(Function(l) l.Key = "message" AndAlso l.Value.StartsWith("The height")).Select(Function(l) l.Value))
     End Sub
 
     <Fact>

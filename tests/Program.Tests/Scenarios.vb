@@ -504,12 +504,14 @@ Public Module Scenarios
         Return Named(Of ToolStrip)(REngineCustomization.Utils.gfrmInteractivityEditor, "tlbMain")
     End Function
 
-    ''' <summary>Target View Size: a height typed and Enter, the width follows the proportions; OK.</summary>
+    ''' <summary>Target View Size: heights typed, each with Enter (0 is refused), the width follows the proportions; OK.</summary>
     Private Function EnterViewSize(ByVal objForm As Form) As Boolean
         If Not TypeOf objForm Is REngineCustomization.frmInteractivitySettings Then Return False
         Dim txtHeight As TextBox = Named(Of TextBox)(objForm, "txtViewHeight")
-        txtHeight.Text = "400"
-        GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(txtHeight, {New KeyPressEventArgs(ChrW(13))})
+        For Each strHeight As String In {"0", "200", "400"}
+            txtHeight.Text = strHeight
+            GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(txtHeight, {New KeyPressEventArgs(ChrW(13))})
+        Next
         Report("stageWidth", Named(Of TextBox)(objForm, "txtViewWidth").Text)
         Named(Of RaptivityButton.VistaButton)(objForm, "btnOkNew").PerformClick()
         Return True
