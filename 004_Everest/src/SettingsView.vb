@@ -4,7 +4,9 @@ Public Class SettingsView
     Public Sub New()
         InitializeComponent()
         ' Click fires only on user clicks, so setting Checked in Load does not run the alignment
-        ' handler; CheckedChanged, used for global settings, also fires on code changes.
+        ' handler; CheckedChanged, used for global settings, also fires on code changes, so the
+        ' box shows the setting in force before its handler is joined.
+        chkGlobalSettings.Checked = REngineCustomization.Utils.ShowApplyGlobalSettings
         AddHandler chkAlignment.Click, AddressOf chkAlignment_CheckedChanged
         AddHandler chkGlobalSettings.CheckedChanged, AddressOf chkGlobalSettings_CheckedChanged
     End Sub

@@ -244,12 +244,23 @@ Public Module MainWindowScenarios
         Return True
     End Function
 
-    ''' <summary>The toolbar's View on a new interactivity: Default View and Left; then View again.</summary>
+    ''' <summary>The toolbar's Settings: what Apply Global Settings shows; then it is ticked, and close.</summary>
+    Private Function TickGlobalSettings(ByVal objForm As Form) As Boolean
+        If Not TypeOf objForm Is SettingsView Then Return False
+        Report("globalShown", CType(objForm, SettingsView).chkGlobalSettings.Checked)
+        CType(objForm, SettingsView).chkGlobalSettings.Checked = True
+        objForm.Close()
+        Return True
+    End Function
+
+    ''' <summary>The toolbar's View on a new interactivity: Default View and Left; then View again. Settings likewise (Apply Global Settings).</summary>
     Private Sub ViewTwice()
-        Using objDialogs As Dialogs = OpenMain("No*", Function(f) PickQuizQuestion(f) OrElse PickDefaultViewLeft(f))
+        Using objDialogs As Dialogs = OpenMain("No*", Function(f) PickQuizQuestion(f) OrElse PickDefaultViewLeft(f) OrElse TickGlobalSettings(f))
             NewQuiz()
             ClickTool(Utils.GetString("ToolstripView"))
             ClickTool(Utils.GetString("ToolstripView"))
+            ClickTool(Utils.GetString("ToolstripSetting"))
+            ClickTool(Utils.GetString("ToolstripSetting"))
         End Using
     End Sub
 

@@ -42,9 +42,10 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
-    Public Sub TheViewPanelOpenedAgainShowsTheViewAndSideInForce()
+    Public Sub TheViewAndSettingsPanelsOpenedAgainShowWhatIsInForce()
         Dim lstLines = RunFolder.Run("ViewTwice")
         Assert.Equal({"False False Right", "True True Left"}, lstLines.Where(Function(l) l.Key = "viewShown").Select(Function(l) l.Value))
+        Assert.Equal({"False", "True"}, lstLines.Where(Function(l) l.Key = "globalShown").Select(Function(l) l.Value))
     End Sub
 
     <Fact>
