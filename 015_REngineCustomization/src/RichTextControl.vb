@@ -323,7 +323,12 @@ Public Class RichTextControl
     ''' The text box. The editor gives it its RTF before it is shown, and Mono's RichTextBox drops
     ''' the formatting of its text when its font changes (the editor sets the control's font; a
     ''' parent's font comes down to it) and when its handle is made: the box keeps the RTF it is
-    ''' given until its handle is made, and takes it again then. Text set meanwhile replaces it.
+    ''' given until its handle is made, and takes it again then. The handle is made on the box
+    ''' emptied: Mono's layout, putting that font over a line of several fonts, left the line a first
+    ''' run of no length in its old font and threw on joining the line again (a box of two sizes
+    ''' shown a second time ended the program). Text set meanwhile replaces the RTF. Mono reads the
+    ''' closing \par as one more, empty paragraph: the box drops it, so RTF read back and given
+    ''' again keeps its paragraphs.
     ''' </summary>
     Public Class RtfTextBox
         Inherits RichTextBox
@@ -335,6 +340,8 @@ Public Class RichTextControl
                 Return MyBase.Rtf
             End Get
             Set(ByVal value As String)
+                Dim lintPar As Integer = value.LastIndexOf("\par")
+                If lintPar >= 0 AndAlso value.Substring(lintPar + 4).Trim() = "}" Then value = value.Remove(lintPar, 4)
                 MyBase.Rtf = value
                 If Not IsHandleCreated Then mstrGivenRtf = value
             End Set
@@ -346,8 +353,10 @@ Public Class RichTextControl
         End Sub
 
         Protected Overrides Sub OnHandleCreated(ByVal e As EventArgs)
+            Dim lstrRtf As String = mstrGivenRtf
+            If lstrRtf IsNot Nothing Then Clear()
             MyBase.OnHandleCreated(e)
-            If mstrGivenRtf IsNot Nothing Then MyBase.Rtf = mstrGivenRtf
+            If lstrRtf IsNot Nothing Then MyBase.Rtf = lstrRtf
             mstrGivenRtf = Nothing
         End Sub
     End Class

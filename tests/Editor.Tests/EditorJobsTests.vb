@@ -13,7 +13,11 @@ Public Class EditorJobsTests
 
     ''' <summary>Opens Image Hotspot in the detailed editor and selects the node of one of its screens.</summary>
     Private Function OpenScreen(ByVal pstrFile As String, ByVal pstrScreen As String) As frmInteractionEditor
-        Dim frmEditor As frmInteractionEditor = OpenEditor(pstrFile)
+        Return ShowScreen(OpenEditor(pstrFile), pstrScreen)
+    End Function
+
+    ''' <summary>Selects the node of one of the editor's screens.</summary>
+    Private Function ShowScreen(ByVal frmEditor As frmInteractionEditor, ByVal pstrScreen As String) As frmInteractionEditor
         frmEditor.tvwInputTree.SelectedNode = frmEditor.tvwInputTree.Nodes(0).Nodes.Cast(Of TreeNode)().Single(Function(n) n.Text = pstrScreen)
         Application.DoEvents()
         Return frmEditor
@@ -89,6 +93,13 @@ Public Class EditorJobsTests
                 Assert.Contains(" red<" & strUrl & ">", objText.mrchTxtboxControl.rchTextBox.Text)
                 Assert.True(objText.mrchTxtboxControl.rchTextBox.Focused)
                 Assert.Contains("<a href=""" & strUrl & """ target=""_blank""><u>red</u></a>", objText.AttributeValue)
+                ' The question's "Mars" made bold and "look" 18 points.
+                Dim objQuestion As Attribute = AttributeOf(ShowScreen(frmEditor, "Question"), "Question Text")
+                objQuestion.mrchTxtboxControl.rchTextBox.Select(11, 4)
+                objQuestion.mrchTxtboxControl.btnBold.PerformClick()
+                objQuestion.mrchTxtboxControl.rchTextBox.Select(16, 4)
+                objQuestion.mrchTxtboxControl.cboFontSize.SelectedItem = "18"
+                Raise(objQuestion.mrchTxtboxControl, "Leave")
                 CloseEditor(frmEditor, DialogResult.Yes)
             Finally
                 If Not frmEditor.IsDisposed Then CloseEditor(frmEditor)
@@ -105,6 +116,12 @@ Public Class EditorJobsTests
             Assert.True(objReopened.mrchTxtboxControl.rchTextBox.SelectionFont.Bold)
             Assert.Contains("<B>Mars</B> is", objReopened.AttributeValue)
             Assert.Contains("<a href=""" & strUrl & """ target=""_blank""><u>red</u></a>", objReopened.AttributeValue)
+            ' The question's box, of two sizes, shown again in the run (Mono's layout threw, and the
+            ' program ended), shows its bold word, in its one paragraph.
+            Dim objQuestion As Attribute = AttributeOf(ShowScreen(frmReopened, "Question"), "Question Text")
+            objQuestion.mrchTxtboxControl.rchTextBox.Select(11, 4)
+            Assert.True(objQuestion.mrchTxtboxControl.rchTextBox.SelectionFont.Bold)
+            Assert.Single(Text.RegularExpressions.Regex.Matches(objQuestion.AttributeValue, "</p>"))
         Finally
             CloseEditor(frmReopened)
         End Try
