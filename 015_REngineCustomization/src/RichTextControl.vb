@@ -354,7 +354,7 @@ Public Class RichTextControl
 
         Protected Overrides Sub OnHandleCreated(ByVal e As EventArgs)
             Dim lstrRtf As String = mstrGivenRtf
-            If lstrRtf IsNot Nothing Then Clear()
+            If lstrRtf IsNot Nothing Then MyBase.Rtf = "{\rtf1}"
             MyBase.OnHandleCreated(e)
             If lstrRtf IsNot Nothing Then MyBase.Rtf = lstrRtf
             mstrGivenRtf = Nothing
