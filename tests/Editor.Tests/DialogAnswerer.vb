@@ -28,6 +28,12 @@ Public Class DialogAnswerer
         Next
     End Sub
 
+    ''' <summary>The text of Mono's message box, or Nothing for another form.</summary>
+    Public Shared Function MessageText(ByVal objForm As Form) As String
+        If Not objForm.GetType().Name = "MessageBoxForm" Then Return Nothing
+        Return CStr(objForm.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(objForm))
+    End Function
+
     Public Sub Dispose() Implements IDisposable.Dispose
         mobjTimer.Stop()
         mobjTimer.Dispose()

@@ -47,7 +47,7 @@ Public Class EditorGraphTests
                                                       If Not TypeOf f Is frmGraph Then Exit Sub
                                                       Using objBrowse As New DialogAnswerer(DialogResult.OK, Sub(d)
                                                                                                                  If Not d.GetType().FullName = "System.Windows.Forms.CommonDialog+DialogForm" Then
-                                                                                                                     lstMessages.Add(CStr(d.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(d)))
+                                                                                                                     lstMessages.Add(DialogAnswerer.MessageText(d))
                                                                                                                      Exit Sub
                                                                                                                  End If
                                                                                                                  d.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = pstrWorkbook

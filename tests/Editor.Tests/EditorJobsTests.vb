@@ -30,12 +30,6 @@ Public Class EditorJobsTests
         objForm.Controls.OfType(Of Button)().First(Function(b) b.Text = "Save" OrElse b.Text = "Open").PerformClick()
     End Sub
 
-    ''' <summary>The text of Mono's message box, or Nothing for another form.</summary>
-    Private Function MessageText(ByVal objForm As Form) As String
-        If Not objForm.GetType().Name = "MessageBoxForm" Then Return Nothing
-        Return CStr(objForm.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(objForm))
-    End Function
-
     ''' <summary>
     ''' The user selects a word of the spot's text, picks Hyperlink from its context menu and
     ''' answers the hyperlink dialog (its OK checks the address, here a page of this test's own).
@@ -193,7 +187,7 @@ Public Class EditorJobsTests
             ' listed and none selected; Browse, the file, its preview, Insert.
             Using New DialogAnswerer(DialogResult.OK, Sub(f)
                                                           If Not f.Name = "frmObjectAttachment" Then Exit Sub
-                                                          Using objInsert As New DialogAnswerer(DialogResult.OK, Sub(d) strNoneSelected = MessageText(d))
+                                                          Using objInsert As New DialogAnswerer(DialogResult.OK, Sub(d) strNoneSelected = DialogAnswerer.MessageText(d))
                                                               objInsert.Seen.Add(f)
                                                               Raise(f.Controls.Find("CmdOk", True).Single(), "Click")
                                                           End Using
@@ -247,7 +241,7 @@ Public Class EditorJobsTests
                                                               If Not f.Name = "frmObjectAttachment" Then Exit Sub
                                                               For Each intTime As Integer In {1, 2}
                                                                   Using objBrowse As New DialogAnswerer(DialogResult.Yes, Sub(d)
-                                                                                                                             If MessageText(d) IsNot Nothing Then lstMessages.Add(MessageText(d))
+                                                                                                                             If DialogAnswerer.MessageText(d) IsNot Nothing Then lstMessages.Add(DialogAnswerer.MessageText(d))
                                                                                                                              AnswerFileDialog(d, strPicture)
                                                                                                                          End Sub)
                                                                       objBrowse.Seen.Add(f)

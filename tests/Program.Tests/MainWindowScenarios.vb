@@ -220,7 +220,7 @@ Public Module MainWindowScenarios
     Private Sub ColourTheme()
         Using objDialogs As Dialogs = OpenMain("No*", AddressOf PickQuizQuestion)
             NewQuiz()
-            Dim objStrip As ToolStrip = REngineCustomization.Utils.gfrmInteractivityEditor.Controls.Find("tlbMain", True).Cast(Of ToolStrip)().Single()
+            Dim objStrip As ToolStrip = CType(Helper("EditorToolStrip"), ToolStrip)
             Dim objThemes As ToolStripSplitButton = objStrip.Items.OfType(Of ToolStripSplitButton)().FirstOrDefault(Function(i) i.ToolTipText = "Background Themes" AndAlso i.Available)
             If objThemes Is Nothing OrElse Not OnScreen(objStrip) Then Throw New InvalidOperationException("No Background Themes on screen")
             objThemes.ShowDropDown()
