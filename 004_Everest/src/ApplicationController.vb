@@ -2115,6 +2115,11 @@ Partial Public Class ApplicationController
                 REngineCustomization.Utils.gfrmInteractivityEditor.InteractionObject.PictureFilesPath = GlobalVars.InteractivityInst.InteractivityFolderPath & "\Pics\"
                 REngineCustomization.Utils.gfrmInteractivityEditor.InteractionObject.SoundFilesPath = GlobalVars.InteractivityInst.InteractivityFolderPath & "\Waves\"
                 REngineCustomization.Utils.gfrmInteractivityEditor.InteractionObject.VideoFilesPath = GlobalVars.InteractivityInst.InteractivityFolderPath & "\Video\"
+                ' So are the definition and folders of the manager, which makes the editor anew from them (Apply Global Settings).
+                GlobalVars.InteractionManager.InteractionInfoInst.XMLSource = REngineCustomization.Utils.gfrmInteractivityEditor.InteractionObject.InteractionXMLSource
+                GlobalVars.InteractionManager.PictureFilesPath = GlobalVars.InteractivityInst.InteractivityFolderPath & "\Pics\"
+                GlobalVars.InteractionManager.SoundFilesPath = GlobalVars.InteractivityInst.InteractivityFolderPath & "\Waves\"
+                GlobalVars.InteractionManager.VideoFilesPath = GlobalVars.InteractivityInst.InteractivityFolderPath & "\Video\"
                 ' The new copy of a saved one holds what the editor shows.
                 If blnWasSaved Then Call ExecuteCommand("SaveInteractivity")
             ElseIf GlobalVars.InteractivityInst.InteractivityStatus = 0 And interactivityName = "" Then

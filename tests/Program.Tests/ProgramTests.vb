@@ -86,9 +86,11 @@ Public Class ProgramTests
         Assert.Equal("True", RunFolder.Value(lstLines, "previewAfterSaveAs"))
         Assert.Equal("Quiz2", RunFolder.Value(lstLines, "name"))
         Assert.Equal("Quiz Question - Quiz2", RunFolder.Value(lstLines, "editorTitle"))
-        ' A picture inserted after each Save As goes into the new one's Pics.
+        ' After each Save As, Apply Global Settings makes the editor anew from the new one (the edit
+        ' stays), and a picture inserted then goes into the new one's Pics.
+        Assert.Equal({"False", "True"}, lstLines.Where(Function(l) l.Key = "ringsAfterApply").Select(Function(l) l.Value).ToArray())
         Assert.Equal({"venus.png:Quiz1", "jupiter.png:Quiz2"}, lstLines.Where(Function(l) l.Key = "pictureIn").Select(Function(l) l.Value).ToArray())
-        Assert.DoesNotContain(lstLines, Function(l) l.Key = "message")
+        Assert.Equal({"Do you want to apply the global settings to this interaction?", "Do you want to apply the global settings to this interaction?"}, lstLines.Where(Function(l) l.Key = "message").Select(Function(l) l.Value).ToArray())
     End Sub
 
     <Fact>

@@ -226,7 +226,7 @@ Public Module Scenarios
     Private Sub SaveAndSaveAs()
         If Directory.Exists(WorkFolder) Then Directory.Delete(WorkFolder, True)
         Directory.CreateDirectory(WorkFolder)
-        Using objDialogs As Dialogs = NewQuiz("", FileDialog(Path.Combine(WorkFolder, "Quiz1"), Path.Combine(WorkFolder, "venus.png"), Path.Combine(WorkFolder, "Quiz2"), Path.Combine(WorkFolder, "jupiter.png")), AddressOf BrowseAndInsert)
+        Using objDialogs As Dialogs = NewQuiz("Yes*", FileDialog(Path.Combine(WorkFolder, "Quiz1"), Path.Combine(WorkFolder, "venus.png"), Path.Combine(WorkFolder, "Quiz2"), Path.Combine(WorkFolder, "jupiter.png")), AddressOf BrowseAndInsert)
             GlobalVars.EverestMainInst.mnuSave.PerformClick()
             Pump(500)
             ReportInteractivity()
@@ -236,6 +236,7 @@ Public Module Scenarios
             Report("usageFile", File.ReadAllText(Path.Combine(Utils.AllUsersApplicationDataPath, "Raptivity", "UserIMDetails.dll")).Contains("QuizQuestion.swf"))
             GlobalVars.InteractivityManagerInst.GetRecentInteractivities()
             Report("recent", String.Join("|", GlobalVars.InteractivityManagerInst.RecentInteractivityPathList.Cast(Of String)().Select(Function(p) Utils.ParseFileName(p))))
+            ApplyGlobalSettings()
             InsertPicture("venus.png")
             GlobalVars.EverestMainInst.mnuSave.PerformClick()
             Pump(500)
@@ -247,10 +248,18 @@ Public Module Scenarios
             Report("savedAs", File.Exists(Path.Combine(WorkFolder, "Quiz2", "Quiz2" & Utils.INIManager.FileExtension)))
             Report("editIn", String.Join(" ", {"Quiz1", "Quiz2"}.Where(Function(n) File.ReadAllText(Path.Combine(WorkFolder, n, "Activities", n & ".xml")).Contains("Which planet has rings?"))))
             Report("previewAfterSaveAs", MainWindowScenarios.OnScreen(GlobalVars.EverestMainInst.btnPreviewGlass))
+            ApplyGlobalSettings()
             InsertPicture("jupiter.png")
             ReportInteractivity()
             ReportAll("message", objDialogs.Messages)
         End Using
+    End Sub
+
+    ''' <summary>The editor's Global Settings, Apply Global Settings (Yes): whether the editor made anew shows the edit "Which planet has rings?".</summary>
+    Private Sub ApplyGlobalSettings()
+        CType(EditorToolStrip().Items("tlbGlobalSettings"), ToolStripSplitButton).DropDownItems("mnuApplyGlobalSettings").PerformClick()
+        Pump(500)
+        Report("ringsAfterApply", MainWindowScenarios.EditorAttribute("Question Text").AttributeValue.Contains("rings"))
     End Sub
 
     ''' <summary>The media dialog: Browse (the file dialog's next path), Insert.</summary>
