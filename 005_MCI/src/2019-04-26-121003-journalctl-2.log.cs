@@ -119,10 +119,10 @@ namespace MCI
                 // OLEDragDrop helper give count 2, so removing the drag-drop one keeps the
                 // connection. Removing the PlayClick one afterwards sees count 1 and releases the
                 // connection.
-                var count = m_aEventSinkHelpers.Count;
+                var count = m_aEventSinkHelpers?.Count ?? 0;
                 var num = 0;
-                // With an empty list count is 0 and the body never runs. Otherwise this is a scan
-                // from index 0 that ends at the break below once num reaches count.
+                // With no list or an empty list count is 0 and the body never runs. Otherwise this is
+                // a scan from index 0 that ends at the break below once num reaches count.
                 while (0 < count)
                 {
                     var dmciEvents_SinkHelper = (DmciEvents_SinkHelper) m_aEventSinkHelpers[num];
@@ -196,7 +196,7 @@ namespace MCI
             Monitor.Enter(this);
             try
             {
-                var count = m_aEventSinkHelpers.Count;
+                var count = m_aEventSinkHelpers?.Count ?? 0;
                 var num = 0;
                 while (0 < count)
                 {
@@ -256,7 +256,7 @@ namespace MCI
             Monitor.Enter(this);
             try
             {
-                var count = m_aEventSinkHelpers.Count;
+                var count = m_aEventSinkHelpers?.Count ?? 0;
                 var num = 0;
                 while (0 < count)
                 {
@@ -316,7 +316,7 @@ namespace MCI
             Monitor.Enter(this);
             try
             {
-                var count = m_aEventSinkHelpers.Count;
+                var count = m_aEventSinkHelpers?.Count ?? 0;
                 var num = 0;
                 while (0 < count)
                 {
@@ -376,7 +376,7 @@ namespace MCI
             Monitor.Enter(this);
             try
             {
-                var count = m_aEventSinkHelpers.Count;
+                var count = m_aEventSinkHelpers?.Count ?? 0;
                 var num = 0;
                 while (0 < count)
                 {
@@ -436,7 +436,7 @@ namespace MCI
             Monitor.Enter(this);
             try
             {
-                var count = m_aEventSinkHelpers.Count;
+                var count = m_aEventSinkHelpers?.Count ?? 0;
                 var num = 0;
                 while (0 < count)
                 {
@@ -496,7 +496,7 @@ namespace MCI
             Monitor.Enter(this);
             try
             {
-                var count = m_aEventSinkHelpers.Count;
+                var count = m_aEventSinkHelpers?.Count ?? 0;
                 var num = 0;
                 while (0 < count)
                 {
@@ -556,7 +556,7 @@ namespace MCI
             Monitor.Enter(this);
             try
             {
-                var count = m_aEventSinkHelpers.Count;
+                var count = m_aEventSinkHelpers?.Count ?? 0;
                 var num = 0;
                 while (0 < count)
                 {
@@ -616,7 +616,7 @@ namespace MCI
             Monitor.Enter(this);
             try
             {
-                var count = m_aEventSinkHelpers.Count;
+                var count = m_aEventSinkHelpers?.Count ?? 0;
                 var num = 0;
                 while (0 < count)
                 {
@@ -676,7 +676,7 @@ namespace MCI
             Monitor.Enter(this);
             try
             {
-                var count = m_aEventSinkHelpers.Count;
+                var count = m_aEventSinkHelpers?.Count ?? 0;
                 var num = 0;
                 while (0 < count)
                 {
@@ -736,7 +736,7 @@ namespace MCI
             Monitor.Enter(this);
             try
             {
-                var count = m_aEventSinkHelpers.Count;
+                var count = m_aEventSinkHelpers?.Count ?? 0;
                 var num = 0;
                 while (0 < count)
                 {
@@ -796,7 +796,7 @@ namespace MCI
             Monitor.Enter(this);
             try
             {
-                var count = m_aEventSinkHelpers.Count;
+                var count = m_aEventSinkHelpers?.Count ?? 0;
                 var num = 0;
                 while (0 < count)
                 {
@@ -855,7 +855,7 @@ namespace MCI
             Monitor.Enter(this);
             try
             {
-                var count = m_aEventSinkHelpers.Count;
+                var count = m_aEventSinkHelpers?.Count ?? 0;
                 var num = 0;
                 while (0 < count)
                 {
@@ -915,7 +915,7 @@ namespace MCI
             Monitor.Enter(this);
             try
             {
-                var count = m_aEventSinkHelpers.Count;
+                var count = m_aEventSinkHelpers?.Count ?? 0;
                 var num = 0;
                 while (0 < count)
                 {
@@ -975,7 +975,7 @@ namespace MCI
             Monitor.Enter(this);
             try
             {
-                var count = m_aEventSinkHelpers.Count;
+                var count = m_aEventSinkHelpers?.Count ?? 0;
                 var num = 0;
                 while (0 < count)
                 {
@@ -1035,7 +1035,7 @@ namespace MCI
             Monitor.Enter(this);
             try
             {
-                var count = m_aEventSinkHelpers.Count;
+                var count = m_aEventSinkHelpers?.Count ?? 0;
                 var num = 0;
                 while (0 < count)
                 {
@@ -1095,7 +1095,7 @@ namespace MCI
             Monitor.Enter(this);
             try
             {
-                var count = m_aEventSinkHelpers.Count;
+                var count = m_aEventSinkHelpers?.Count ?? 0;
                 var num = 0;
                 while (0 < count)
                 {
@@ -1155,7 +1155,7 @@ namespace MCI
             Monitor.Enter(this);
             try
             {
-                var count = m_aEventSinkHelpers.Count;
+                var count = m_aEventSinkHelpers?.Count ?? 0;
                 var num = 0;
                 while (0 < count)
                 {
@@ -1215,7 +1215,7 @@ namespace MCI
             Monitor.Enter(this);
             try
             {
-                var count = m_aEventSinkHelpers.Count;
+                var count = m_aEventSinkHelpers?.Count ?? 0;
                 var num = 0;
                 while (0 < count)
                 {
@@ -1274,7 +1274,7 @@ namespace MCI
             Monitor.Enter(this);
             try
             {
-                var count = m_aEventSinkHelpers.Count;
+                var count = m_aEventSinkHelpers?.Count ?? 0;
                 var num = 0;
                 while (0 < count)
                 {
@@ -1334,7 +1334,7 @@ namespace MCI
             Monitor.Enter(this);
             try
             {
-                var count = m_aEventSinkHelpers.Count;
+                var count = m_aEventSinkHelpers?.Count ?? 0;
                 var num = 0;
                 while (0 < count)
                 {
@@ -1394,7 +1394,7 @@ namespace MCI
             Monitor.Enter(this);
             try
             {
-                var count = m_aEventSinkHelpers.Count;
+                var count = m_aEventSinkHelpers?.Count ?? 0;
                 var num = 0;
                 while (0 < count)
                 {
@@ -1453,7 +1453,7 @@ namespace MCI
             Monitor.Enter(this);
             try
             {
-                var count = m_aEventSinkHelpers.Count;
+                var count = m_aEventSinkHelpers?.Count ?? 0;
                 var num = 0;
                 while (0 < count)
                 {
@@ -1513,7 +1513,7 @@ namespace MCI
             Monitor.Enter(this);
             try
             {
-                var count = m_aEventSinkHelpers.Count;
+                var count = m_aEventSinkHelpers?.Count ?? 0;
                 var num = 0;
                 while (0 < count)
                 {
@@ -1572,7 +1572,7 @@ namespace MCI
             Monitor.Enter(this);
             try
             {
-                var count = m_aEventSinkHelpers.Count;
+                var count = m_aEventSinkHelpers?.Count ?? 0;
                 var num = 0;
                 while (0 < count)
                 {
@@ -1631,7 +1631,7 @@ namespace MCI
             Monitor.Enter(this);
             try
             {
-                var count = m_aEventSinkHelpers.Count;
+                var count = m_aEventSinkHelpers?.Count ?? 0;
                 var num = 0;
                 while (0 < count)
                 {
@@ -1690,7 +1690,7 @@ namespace MCI
             Monitor.Enter(this);
             try
             {
-                var count = m_aEventSinkHelpers.Count;
+                var count = m_aEventSinkHelpers?.Count ?? 0;
                 var num = 0;
                 while (0 < count)
                 {
@@ -1750,7 +1750,7 @@ namespace MCI
             Monitor.Enter(this);
             try
             {
-                var count = m_aEventSinkHelpers.Count;
+                var count = m_aEventSinkHelpers?.Count ?? 0;
                 var num = 0;
                 while (0 < count)
                 {
@@ -1810,7 +1810,7 @@ namespace MCI
             Monitor.Enter(this);
             try
             {
-                var count = m_aEventSinkHelpers.Count;
+                var count = m_aEventSinkHelpers?.Count ?? 0;
                 var num = 0;
                 while (0 < count)
                 {
@@ -1869,7 +1869,7 @@ namespace MCI
             Monitor.Enter(this);
             try
             {
-                var count = m_aEventSinkHelpers.Count;
+                var count = m_aEventSinkHelpers?.Count ?? 0;
                 var num = 0;
                 while (0 < count)
                 {
@@ -1929,7 +1929,7 @@ namespace MCI
             Monitor.Enter(this);
             try
             {
-                var count = m_aEventSinkHelpers.Count;
+                var count = m_aEventSinkHelpers?.Count ?? 0;
                 var num = 0;
                 while (0 < count)
                 {
@@ -1988,7 +1988,7 @@ namespace MCI
             Monitor.Enter(this);
             try
             {
-                var count = m_aEventSinkHelpers.Count;
+                var count = m_aEventSinkHelpers?.Count ?? 0;
                 var num = 0;
                 while (0 < count)
                 {
@@ -2048,7 +2048,7 @@ namespace MCI
             Monitor.Enter(this);
             try
             {
-                var count = m_aEventSinkHelpers.Count;
+                var count = m_aEventSinkHelpers?.Count ?? 0;
                 var num = 0;
                 while (0 < count)
                 {
@@ -2108,7 +2108,7 @@ namespace MCI
             Monitor.Enter(this);
             try
             {
-                var count = m_aEventSinkHelpers.Count;
+                var count = m_aEventSinkHelpers?.Count ?? 0;
                 var num = 0;
                 while (0 < count)
                 {
@@ -2167,7 +2167,7 @@ namespace MCI
             Monitor.Enter(this);
             try
             {
-                var count = m_aEventSinkHelpers.Count;
+                var count = m_aEventSinkHelpers?.Count ?? 0;
                 var num = 0;
                 while (0 < count)
                 {
@@ -2227,7 +2227,7 @@ namespace MCI
             Monitor.Enter(this);
             try
             {
-                var count = m_aEventSinkHelpers.Count;
+                var count = m_aEventSinkHelpers?.Count ?? 0;
                 var num = 0;
                 while (0 < count)
                 {
@@ -2286,7 +2286,7 @@ namespace MCI
             Monitor.Enter(this);
             try
             {
-                var count = m_aEventSinkHelpers.Count;
+                var count = m_aEventSinkHelpers?.Count ?? 0;
                 var num = 0;
                 while (0 < count)
                 {
@@ -2346,7 +2346,7 @@ namespace MCI
             Monitor.Enter(this);
             try
             {
-                var count = m_aEventSinkHelpers.Count;
+                var count = m_aEventSinkHelpers?.Count ?? 0;
                 var num = 0;
                 while (0 < count)
                 {
@@ -2404,7 +2404,7 @@ namespace MCI
             Monitor.Enter(this);
             try
             {
-                var count = m_aEventSinkHelpers.Count;
+                var count = m_aEventSinkHelpers?.Count ?? 0;
                 var num = 0;
                 while (0 < count)
                 {
@@ -2464,7 +2464,7 @@ namespace MCI
             Monitor.Enter(this);
             try
             {
-                var count = m_aEventSinkHelpers.Count;
+                var count = m_aEventSinkHelpers?.Count ?? 0;
                 var num = 0;
                 while (0 < count)
                 {
@@ -2523,7 +2523,7 @@ namespace MCI
             Monitor.Enter(this);
             try
             {
-                var count = m_aEventSinkHelpers.Count;
+                var count = m_aEventSinkHelpers?.Count ?? 0;
                 var num = 0;
                 while (0 < count)
                 {
@@ -2583,7 +2583,7 @@ namespace MCI
             Monitor.Enter(this);
             try
             {
-                var count = m_aEventSinkHelpers.Count;
+                var count = m_aEventSinkHelpers?.Count ?? 0;
                 var num = 0;
                 while (0 < count)
                 {
@@ -2643,7 +2643,7 @@ namespace MCI
             Monitor.Enter(this);
             try
             {
-                var count = m_aEventSinkHelpers.Count;
+                var count = m_aEventSinkHelpers?.Count ?? 0;
                 var num = 0;
                 while (0 < count)
                 {
@@ -2702,7 +2702,7 @@ namespace MCI
             Monitor.Enter(this);
             try
             {
-                var count = m_aEventSinkHelpers.Count;
+                var count = m_aEventSinkHelpers?.Count ?? 0;
                 var num = 0;
                 while (0 < count)
                 {
