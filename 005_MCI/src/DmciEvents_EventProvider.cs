@@ -129,7 +129,7 @@ namespace MCI
                     // Helpers added for other events have a null drag-drop delegate and are
                     // skipped by this test before Equals is reached.
                     if (dmciEvents_SinkHelper.m_OLEDragDropDelegate != null &&
-                        (bool) dmciEvents_SinkHelper.m_OLEDragDropDelegate.Equals(handler))
+                        dmciEvents_SinkHelper.m_OLEDragDropDelegate.Equals(handler))
                     {
                         // The helper leaves the list before Unadvise runs. If Unadvise throws, the
                         // helper is already gone from the list and the exception leaves through
@@ -202,7 +202,7 @@ namespace MCI
                 {
                     var dmciEvents_SinkHelper = (DmciEvents_SinkHelper) m_aEventSinkHelpers[num];
                     if (dmciEvents_SinkHelper.m_OLEDragOverDelegate != null &&
-                        (bool) dmciEvents_SinkHelper.m_OLEDragOverDelegate.Equals(handler))
+                        dmciEvents_SinkHelper.m_OLEDragOverDelegate.Equals(handler))
                     {
                         m_aEventSinkHelpers.RemoveAt(num);
                         m_ConnectionPoint.Unadvise(dmciEvents_SinkHelper.m_dwCookie);
@@ -262,7 +262,7 @@ namespace MCI
                 {
                     var dmciEvents_SinkHelper = (DmciEvents_SinkHelper) m_aEventSinkHelpers[num];
                     if (dmciEvents_SinkHelper.m_OLECompleteDragDelegate != null &&
-                        (bool) dmciEvents_SinkHelper.m_OLECompleteDragDelegate.Equals(handler))
+                        dmciEvents_SinkHelper.m_OLECompleteDragDelegate.Equals(handler))
                     {
                         m_aEventSinkHelpers.RemoveAt(num);
                         m_ConnectionPoint.Unadvise(dmciEvents_SinkHelper.m_dwCookie);
@@ -322,7 +322,7 @@ namespace MCI
                 {
                     var dmciEvents_SinkHelper = (DmciEvents_SinkHelper) m_aEventSinkHelpers[num];
                     if (dmciEvents_SinkHelper.m_OLESetDataDelegate != null &&
-                        (bool) dmciEvents_SinkHelper.m_OLESetDataDelegate.Equals(handler))
+                        dmciEvents_SinkHelper.m_OLESetDataDelegate.Equals(handler))
                     {
                         m_aEventSinkHelpers.RemoveAt(num);
                         m_ConnectionPoint.Unadvise(dmciEvents_SinkHelper.m_dwCookie);
@@ -382,7 +382,7 @@ namespace MCI
                 {
                     var dmciEvents_SinkHelper = (DmciEvents_SinkHelper) m_aEventSinkHelpers[num];
                     if (dmciEvents_SinkHelper.m_OLEGiveFeedbackDelegate != null &&
-                        (bool) dmciEvents_SinkHelper.m_OLEGiveFeedbackDelegate.Equals(handler))
+                        dmciEvents_SinkHelper.m_OLEGiveFeedbackDelegate.Equals(handler))
                     {
                         m_aEventSinkHelpers.RemoveAt(num);
                         m_ConnectionPoint.Unadvise(dmciEvents_SinkHelper.m_dwCookie);
@@ -442,7 +442,7 @@ namespace MCI
                 {
                     var dmciEvents_SinkHelper = (DmciEvents_SinkHelper) m_aEventSinkHelpers[num];
                     if (dmciEvents_SinkHelper.m_OLEStartDragDelegate != null &&
-                        (bool) dmciEvents_SinkHelper.m_OLEStartDragDelegate.Equals(handler))
+                        dmciEvents_SinkHelper.m_OLEStartDragDelegate.Equals(handler))
                     {
                         m_aEventSinkHelpers.RemoveAt(num);
                         m_ConnectionPoint.Unadvise(dmciEvents_SinkHelper.m_dwCookie);
@@ -502,7 +502,7 @@ namespace MCI
                 {
                     var dmciEvents_SinkHelper = (DmciEvents_SinkHelper) m_aEventSinkHelpers[num];
                     if (dmciEvents_SinkHelper.m_PrevCompletedDelegate != null &&
-                        (bool) dmciEvents_SinkHelper.m_PrevCompletedDelegate.Equals(handler))
+                        dmciEvents_SinkHelper.m_PrevCompletedDelegate.Equals(handler))
                     {
                         m_aEventSinkHelpers.RemoveAt(num);
                         m_ConnectionPoint.Unadvise(dmciEvents_SinkHelper.m_dwCookie);
@@ -562,7 +562,7 @@ namespace MCI
                 {
                     var dmciEvents_SinkHelper = (DmciEvents_SinkHelper) m_aEventSinkHelpers[num];
                     if (dmciEvents_SinkHelper.m_EjectCompletedDelegate != null &&
-                        (bool) dmciEvents_SinkHelper.m_EjectCompletedDelegate.Equals(handler))
+                        dmciEvents_SinkHelper.m_EjectCompletedDelegate.Equals(handler))
                     {
                         m_aEventSinkHelpers.RemoveAt(num);
                         m_ConnectionPoint.Unadvise(dmciEvents_SinkHelper.m_dwCookie);
@@ -622,7 +622,7 @@ namespace MCI
                 {
                     var dmciEvents_SinkHelper = (DmciEvents_SinkHelper) m_aEventSinkHelpers[num];
                     if (dmciEvents_SinkHelper.m_RecordCompletedDelegate != null &&
-                        (bool) dmciEvents_SinkHelper.m_RecordCompletedDelegate.Equals(handler))
+                        dmciEvents_SinkHelper.m_RecordCompletedDelegate.Equals(handler))
                     {
                         m_aEventSinkHelpers.RemoveAt(num);
                         m_ConnectionPoint.Unadvise(dmciEvents_SinkHelper.m_dwCookie);
@@ -682,7 +682,7 @@ namespace MCI
                 {
                     var dmciEvents_SinkHelper = (DmciEvents_SinkHelper) m_aEventSinkHelpers[num];
                     if (dmciEvents_SinkHelper.m_StopCompletedDelegate != null &&
-                        (bool) dmciEvents_SinkHelper.m_StopCompletedDelegate.Equals(handler))
+                        dmciEvents_SinkHelper.m_StopCompletedDelegate.Equals(handler))
                     {
                         m_aEventSinkHelpers.RemoveAt(num);
                         m_ConnectionPoint.Unadvise(dmciEvents_SinkHelper.m_dwCookie);
@@ -742,7 +742,7 @@ namespace MCI
                 {
                     var dmciEvents_SinkHelper = (DmciEvents_SinkHelper) m_aEventSinkHelpers[num];
                     if (dmciEvents_SinkHelper.m_StepCompletedDelegate != null &&
-                        (bool) dmciEvents_SinkHelper.m_StepCompletedDelegate.Equals(handler))
+                        dmciEvents_SinkHelper.m_StepCompletedDelegate.Equals(handler))
                     {
                         m_aEventSinkHelpers.RemoveAt(num);
                         m_ConnectionPoint.Unadvise(dmciEvents_SinkHelper.m_dwCookie);
@@ -802,7 +802,7 @@ namespace MCI
                 {
                     var dmciEvents_SinkHelper = (DmciEvents_SinkHelper) m_aEventSinkHelpers[num];
                     if (dmciEvents_SinkHelper.m_BackCompletedDelegate != null &&
-                        (bool) dmciEvents_SinkHelper.m_BackCompletedDelegate.Equals(handler))
+                        dmciEvents_SinkHelper.m_BackCompletedDelegate.Equals(handler))
                     {
                         m_aEventSinkHelpers.RemoveAt(num);
                         m_ConnectionPoint.Unadvise(dmciEvents_SinkHelper.m_dwCookie);
@@ -861,7 +861,7 @@ namespace MCI
                 {
                     var dmciEvents_SinkHelper = (DmciEvents_SinkHelper) m_aEventSinkHelpers[num];
                     if (dmciEvents_SinkHelper.m_PauseCompletedDelegate != null &&
-                        (bool) dmciEvents_SinkHelper.m_PauseCompletedDelegate.Equals(handler))
+                        dmciEvents_SinkHelper.m_PauseCompletedDelegate.Equals(handler))
                     {
                         m_aEventSinkHelpers.RemoveAt(num);
                         m_ConnectionPoint.Unadvise(dmciEvents_SinkHelper.m_dwCookie);
@@ -921,7 +921,7 @@ namespace MCI
                 {
                     var dmciEvents_SinkHelper = (DmciEvents_SinkHelper) m_aEventSinkHelpers[num];
                     if (dmciEvents_SinkHelper.m_PlayCompletedDelegate != null &&
-                        (bool) dmciEvents_SinkHelper.m_PlayCompletedDelegate.Equals(handler))
+                        dmciEvents_SinkHelper.m_PlayCompletedDelegate.Equals(handler))
                     {
                         m_aEventSinkHelpers.RemoveAt(num);
                         m_ConnectionPoint.Unadvise(dmciEvents_SinkHelper.m_dwCookie);
@@ -981,7 +981,7 @@ namespace MCI
                 {
                     var dmciEvents_SinkHelper = (DmciEvents_SinkHelper) m_aEventSinkHelpers[num];
                     if (dmciEvents_SinkHelper.m_NextCompletedDelegate != null &&
-                        (bool) dmciEvents_SinkHelper.m_NextCompletedDelegate.Equals(handler))
+                        dmciEvents_SinkHelper.m_NextCompletedDelegate.Equals(handler))
                     {
                         m_aEventSinkHelpers.RemoveAt(num);
                         m_ConnectionPoint.Unadvise(dmciEvents_SinkHelper.m_dwCookie);
@@ -1041,7 +1041,7 @@ namespace MCI
                 {
                     var dmciEvents_SinkHelper = (DmciEvents_SinkHelper) m_aEventSinkHelpers[num];
                     if (dmciEvents_SinkHelper.m_StatusUpdateDelegate != null &&
-                        (bool) dmciEvents_SinkHelper.m_StatusUpdateDelegate.Equals(handler))
+                        dmciEvents_SinkHelper.m_StatusUpdateDelegate.Equals(handler))
                     {
                         m_aEventSinkHelpers.RemoveAt(num);
                         m_ConnectionPoint.Unadvise(dmciEvents_SinkHelper.m_dwCookie);
@@ -1101,7 +1101,7 @@ namespace MCI
                 {
                     var dmciEvents_SinkHelper = (DmciEvents_SinkHelper) m_aEventSinkHelpers[num];
                     if (dmciEvents_SinkHelper.m_EjectLostFocusDelegate != null &&
-                        (bool) dmciEvents_SinkHelper.m_EjectLostFocusDelegate.Equals(handler))
+                        dmciEvents_SinkHelper.m_EjectLostFocusDelegate.Equals(handler))
                     {
                         m_aEventSinkHelpers.RemoveAt(num);
                         m_ConnectionPoint.Unadvise(dmciEvents_SinkHelper.m_dwCookie);
@@ -1161,7 +1161,7 @@ namespace MCI
                 {
                     var dmciEvents_SinkHelper = (DmciEvents_SinkHelper) m_aEventSinkHelpers[num];
                     if (dmciEvents_SinkHelper.m_EjectGotFocusDelegate != null &&
-                        (bool) dmciEvents_SinkHelper.m_EjectGotFocusDelegate.Equals(handler))
+                        dmciEvents_SinkHelper.m_EjectGotFocusDelegate.Equals(handler))
                     {
                         m_aEventSinkHelpers.RemoveAt(num);
                         m_ConnectionPoint.Unadvise(dmciEvents_SinkHelper.m_dwCookie);
@@ -1221,7 +1221,7 @@ namespace MCI
                 {
                     var dmciEvents_SinkHelper = (DmciEvents_SinkHelper) m_aEventSinkHelpers[num];
                     if (dmciEvents_SinkHelper.m_RecordLostFocusDelegate != null &&
-                        (bool) dmciEvents_SinkHelper.m_RecordLostFocusDelegate.Equals(handler))
+                        dmciEvents_SinkHelper.m_RecordLostFocusDelegate.Equals(handler))
                     {
                         m_aEventSinkHelpers.RemoveAt(num);
                         m_ConnectionPoint.Unadvise(dmciEvents_SinkHelper.m_dwCookie);
@@ -1280,7 +1280,7 @@ namespace MCI
                 {
                     var dmciEvents_SinkHelper = (DmciEvents_SinkHelper) m_aEventSinkHelpers[num];
                     if (dmciEvents_SinkHelper.m_RecordGotFocusDelegate != null &&
-                        (bool) dmciEvents_SinkHelper.m_RecordGotFocusDelegate.Equals(handler))
+                        dmciEvents_SinkHelper.m_RecordGotFocusDelegate.Equals(handler))
                     {
                         m_aEventSinkHelpers.RemoveAt(num);
                         m_ConnectionPoint.Unadvise(dmciEvents_SinkHelper.m_dwCookie);
@@ -1340,7 +1340,7 @@ namespace MCI
                 {
                     var dmciEvents_SinkHelper = (DmciEvents_SinkHelper) m_aEventSinkHelpers[num];
                     if (dmciEvents_SinkHelper.m_StopGotFocusDelegate != null &&
-                        (bool) dmciEvents_SinkHelper.m_StopGotFocusDelegate.Equals(handler))
+                        dmciEvents_SinkHelper.m_StopGotFocusDelegate.Equals(handler))
                     {
                         m_aEventSinkHelpers.RemoveAt(num);
                         m_ConnectionPoint.Unadvise(dmciEvents_SinkHelper.m_dwCookie);
@@ -1400,7 +1400,7 @@ namespace MCI
                 {
                     var dmciEvents_SinkHelper = (DmciEvents_SinkHelper) m_aEventSinkHelpers[num];
                     if (dmciEvents_SinkHelper.m_StopLostFocusDelegate != null &&
-                        (bool) dmciEvents_SinkHelper.m_StopLostFocusDelegate.Equals(handler))
+                        dmciEvents_SinkHelper.m_StopLostFocusDelegate.Equals(handler))
                     {
                         m_aEventSinkHelpers.RemoveAt(num);
                         m_ConnectionPoint.Unadvise(dmciEvents_SinkHelper.m_dwCookie);
@@ -1459,7 +1459,7 @@ namespace MCI
                 {
                     var dmciEvents_SinkHelper = (DmciEvents_SinkHelper) m_aEventSinkHelpers[num];
                     if (dmciEvents_SinkHelper.m_StepLostFocusDelegate != null &&
-                        (bool) dmciEvents_SinkHelper.m_StepLostFocusDelegate.Equals(handler))
+                        dmciEvents_SinkHelper.m_StepLostFocusDelegate.Equals(handler))
                     {
                         m_aEventSinkHelpers.RemoveAt(num);
                         m_ConnectionPoint.Unadvise(dmciEvents_SinkHelper.m_dwCookie);
@@ -1519,7 +1519,7 @@ namespace MCI
                 {
                     var dmciEvents_SinkHelper = (DmciEvents_SinkHelper) m_aEventSinkHelpers[num];
                     if (dmciEvents_SinkHelper.m_StepGotFocusDelegate != null &&
-                        (bool) dmciEvents_SinkHelper.m_StepGotFocusDelegate.Equals(handler))
+                        dmciEvents_SinkHelper.m_StepGotFocusDelegate.Equals(handler))
                     {
                         m_aEventSinkHelpers.RemoveAt(num);
                         m_ConnectionPoint.Unadvise(dmciEvents_SinkHelper.m_dwCookie);
@@ -1578,7 +1578,7 @@ namespace MCI
                 {
                     var dmciEvents_SinkHelper = (DmciEvents_SinkHelper) m_aEventSinkHelpers[num];
                     if (dmciEvents_SinkHelper.m_BackLostFocusDelegate != null &&
-                        (bool) dmciEvents_SinkHelper.m_BackLostFocusDelegate.Equals(handler))
+                        dmciEvents_SinkHelper.m_BackLostFocusDelegate.Equals(handler))
                     {
                         m_aEventSinkHelpers.RemoveAt(num);
                         m_ConnectionPoint.Unadvise(dmciEvents_SinkHelper.m_dwCookie);
@@ -1637,7 +1637,7 @@ namespace MCI
                 {
                     var dmciEvents_SinkHelper = (DmciEvents_SinkHelper) m_aEventSinkHelpers[num];
                     if (dmciEvents_SinkHelper.m_BackGotFocusDelegate != null &&
-                        (bool) dmciEvents_SinkHelper.m_BackGotFocusDelegate.Equals(handler))
+                        dmciEvents_SinkHelper.m_BackGotFocusDelegate.Equals(handler))
                     {
                         m_aEventSinkHelpers.RemoveAt(num);
                         m_ConnectionPoint.Unadvise(dmciEvents_SinkHelper.m_dwCookie);
@@ -1696,7 +1696,7 @@ namespace MCI
                 {
                     var dmciEvents_SinkHelper = (DmciEvents_SinkHelper) m_aEventSinkHelpers[num];
                     if (dmciEvents_SinkHelper.m_PauseLostFocusDelegate != null &&
-                        (bool) dmciEvents_SinkHelper.m_PauseLostFocusDelegate.Equals(handler))
+                        dmciEvents_SinkHelper.m_PauseLostFocusDelegate.Equals(handler))
                     {
                         m_aEventSinkHelpers.RemoveAt(num);
                         m_ConnectionPoint.Unadvise(dmciEvents_SinkHelper.m_dwCookie);
@@ -1756,7 +1756,7 @@ namespace MCI
                 {
                     var dmciEvents_SinkHelper = (DmciEvents_SinkHelper) m_aEventSinkHelpers[num];
                     if (dmciEvents_SinkHelper.m_PauseGotFocusDelegate != null &&
-                        (bool) dmciEvents_SinkHelper.m_PauseGotFocusDelegate.Equals(handler))
+                        dmciEvents_SinkHelper.m_PauseGotFocusDelegate.Equals(handler))
                     {
                         m_aEventSinkHelpers.RemoveAt(num);
                         m_ConnectionPoint.Unadvise(dmciEvents_SinkHelper.m_dwCookie);
@@ -1816,7 +1816,7 @@ namespace MCI
                 {
                     var dmciEvents_SinkHelper = (DmciEvents_SinkHelper) m_aEventSinkHelpers[num];
                     if (dmciEvents_SinkHelper.m_PlayLostFocusDelegate != null &&
-                        (bool) dmciEvents_SinkHelper.m_PlayLostFocusDelegate.Equals(handler))
+                        dmciEvents_SinkHelper.m_PlayLostFocusDelegate.Equals(handler))
                     {
                         m_aEventSinkHelpers.RemoveAt(num);
                         m_ConnectionPoint.Unadvise(dmciEvents_SinkHelper.m_dwCookie);
@@ -1875,7 +1875,7 @@ namespace MCI
                 {
                     var dmciEvents_SinkHelper = (DmciEvents_SinkHelper) m_aEventSinkHelpers[num];
                     if (dmciEvents_SinkHelper.m_PlayGotFocusDelegate != null &&
-                        (bool) dmciEvents_SinkHelper.m_PlayGotFocusDelegate.Equals(handler))
+                        dmciEvents_SinkHelper.m_PlayGotFocusDelegate.Equals(handler))
                     {
                         m_aEventSinkHelpers.RemoveAt(num);
                         m_ConnectionPoint.Unadvise(dmciEvents_SinkHelper.m_dwCookie);
@@ -1935,7 +1935,7 @@ namespace MCI
                 {
                     var dmciEvents_SinkHelper = (DmciEvents_SinkHelper) m_aEventSinkHelpers[num];
                     if (dmciEvents_SinkHelper.m_NextLostFocusDelegate != null &&
-                        (bool) dmciEvents_SinkHelper.m_NextLostFocusDelegate.Equals(handler))
+                        dmciEvents_SinkHelper.m_NextLostFocusDelegate.Equals(handler))
                     {
                         m_aEventSinkHelpers.RemoveAt(num);
                         m_ConnectionPoint.Unadvise(dmciEvents_SinkHelper.m_dwCookie);
@@ -1994,7 +1994,7 @@ namespace MCI
                 {
                     var dmciEvents_SinkHelper = (DmciEvents_SinkHelper) m_aEventSinkHelpers[num];
                     if (dmciEvents_SinkHelper.m_NextGotFocusDelegate != null &&
-                        (bool) dmciEvents_SinkHelper.m_NextGotFocusDelegate.Equals(handler))
+                        dmciEvents_SinkHelper.m_NextGotFocusDelegate.Equals(handler))
                     {
                         m_aEventSinkHelpers.RemoveAt(num);
                         m_ConnectionPoint.Unadvise(dmciEvents_SinkHelper.m_dwCookie);
@@ -2054,7 +2054,7 @@ namespace MCI
                 {
                     var dmciEvents_SinkHelper = (DmciEvents_SinkHelper) m_aEventSinkHelpers[num];
                     if (dmciEvents_SinkHelper.m_PrevLostFocusDelegate != null &&
-                        (bool) dmciEvents_SinkHelper.m_PrevLostFocusDelegate.Equals(handler))
+                        dmciEvents_SinkHelper.m_PrevLostFocusDelegate.Equals(handler))
                     {
                         m_aEventSinkHelpers.RemoveAt(num);
                         m_ConnectionPoint.Unadvise(dmciEvents_SinkHelper.m_dwCookie);
@@ -2114,7 +2114,7 @@ namespace MCI
                 {
                     var dmciEvents_SinkHelper = (DmciEvents_SinkHelper) m_aEventSinkHelpers[num];
                     if (dmciEvents_SinkHelper.m_PrevGotFocusDelegate != null &&
-                        (bool) dmciEvents_SinkHelper.m_PrevGotFocusDelegate.Equals(handler))
+                        dmciEvents_SinkHelper.m_PrevGotFocusDelegate.Equals(handler))
                     {
                         m_aEventSinkHelpers.RemoveAt(num);
                         m_ConnectionPoint.Unadvise(dmciEvents_SinkHelper.m_dwCookie);
@@ -2173,7 +2173,7 @@ namespace MCI
                 {
                     var dmciEvents_SinkHelper = (DmciEvents_SinkHelper) m_aEventSinkHelpers[num];
                     if (dmciEvents_SinkHelper.m_EjectClickDelegate != null &&
-                        (bool) dmciEvents_SinkHelper.m_EjectClickDelegate.Equals(handler))
+                        dmciEvents_SinkHelper.m_EjectClickDelegate.Equals(handler))
                     {
                         m_aEventSinkHelpers.RemoveAt(num);
                         m_ConnectionPoint.Unadvise(dmciEvents_SinkHelper.m_dwCookie);
@@ -2233,7 +2233,7 @@ namespace MCI
                 {
                     var dmciEvents_SinkHelper = (DmciEvents_SinkHelper) m_aEventSinkHelpers[num];
                     if (dmciEvents_SinkHelper.m_RecordClickDelegate != null &&
-                        (bool) dmciEvents_SinkHelper.m_RecordClickDelegate.Equals(handler))
+                        dmciEvents_SinkHelper.m_RecordClickDelegate.Equals(handler))
                     {
                         m_aEventSinkHelpers.RemoveAt(num);
                         m_ConnectionPoint.Unadvise(dmciEvents_SinkHelper.m_dwCookie);
@@ -2292,7 +2292,7 @@ namespace MCI
                 {
                     var dmciEvents_SinkHelper = (DmciEvents_SinkHelper) m_aEventSinkHelpers[num];
                     if (dmciEvents_SinkHelper.m_StopClickDelegate != null &&
-                        (bool) dmciEvents_SinkHelper.m_StopClickDelegate.Equals(handler))
+                        dmciEvents_SinkHelper.m_StopClickDelegate.Equals(handler))
                     {
                         m_aEventSinkHelpers.RemoveAt(num);
                         m_ConnectionPoint.Unadvise(dmciEvents_SinkHelper.m_dwCookie);
@@ -2352,7 +2352,7 @@ namespace MCI
                 {
                     var dmciEvents_SinkHelper = (DmciEvents_SinkHelper) m_aEventSinkHelpers[num];
                     if (dmciEvents_SinkHelper.m_StepClickDelegate != null &&
-                        (bool) dmciEvents_SinkHelper.m_StepClickDelegate.Equals(handler))
+                        dmciEvents_SinkHelper.m_StepClickDelegate.Equals(handler))
                     {
                         m_aEventSinkHelpers.RemoveAt(num);
                         m_ConnectionPoint.Unadvise(dmciEvents_SinkHelper.m_dwCookie);
@@ -2410,7 +2410,7 @@ namespace MCI
                 {
                     var dmciEvents_SinkHelper = (DmciEvents_SinkHelper) m_aEventSinkHelpers[num];
                     if (dmciEvents_SinkHelper.m_PauseClickDelegate != null &&
-                        (bool) dmciEvents_SinkHelper.m_PauseClickDelegate.Equals(handler))
+                        dmciEvents_SinkHelper.m_PauseClickDelegate.Equals(handler))
                     {
                         m_aEventSinkHelpers.RemoveAt(num);
                         m_ConnectionPoint.Unadvise(dmciEvents_SinkHelper.m_dwCookie);
@@ -2470,7 +2470,7 @@ namespace MCI
                 {
                     var dmciEvents_SinkHelper = (DmciEvents_SinkHelper) m_aEventSinkHelpers[num];
                     if (dmciEvents_SinkHelper.m_PlayClickDelegate != null &&
-                        (bool) dmciEvents_SinkHelper.m_PlayClickDelegate.Equals(handler))
+                        dmciEvents_SinkHelper.m_PlayClickDelegate.Equals(handler))
                     {
                         m_aEventSinkHelpers.RemoveAt(num);
                         m_ConnectionPoint.Unadvise(dmciEvents_SinkHelper.m_dwCookie);
@@ -2529,7 +2529,7 @@ namespace MCI
                 {
                     var dmciEvents_SinkHelper = (DmciEvents_SinkHelper) m_aEventSinkHelpers[num];
                     if (dmciEvents_SinkHelper.m_NextClickDelegate != null &&
-                        (bool) dmciEvents_SinkHelper.m_NextClickDelegate.Equals(handler))
+                        dmciEvents_SinkHelper.m_NextClickDelegate.Equals(handler))
                     {
                         m_aEventSinkHelpers.RemoveAt(num);
                         m_ConnectionPoint.Unadvise(dmciEvents_SinkHelper.m_dwCookie);
@@ -2589,7 +2589,7 @@ namespace MCI
                 {
                     var dmciEvents_SinkHelper = (DmciEvents_SinkHelper) m_aEventSinkHelpers[num];
                     if (dmciEvents_SinkHelper.m_PrevClickDelegate != null &&
-                        (bool) dmciEvents_SinkHelper.m_PrevClickDelegate.Equals(handler))
+                        dmciEvents_SinkHelper.m_PrevClickDelegate.Equals(handler))
                     {
                         m_aEventSinkHelpers.RemoveAt(num);
                         m_ConnectionPoint.Unadvise(dmciEvents_SinkHelper.m_dwCookie);
@@ -2649,7 +2649,7 @@ namespace MCI
                 {
                     var dmciEvents_SinkHelper = (DmciEvents_SinkHelper) m_aEventSinkHelpers[num];
                     if (dmciEvents_SinkHelper.m_BackClickDelegate != null &&
-                        (bool) dmciEvents_SinkHelper.m_BackClickDelegate.Equals(handler))
+                        dmciEvents_SinkHelper.m_BackClickDelegate.Equals(handler))
                     {
                         m_aEventSinkHelpers.RemoveAt(num);
                         m_ConnectionPoint.Unadvise(dmciEvents_SinkHelper.m_dwCookie);
@@ -2708,7 +2708,7 @@ namespace MCI
                 {
                     var dmciEvents_SinkHelper = (DmciEvents_SinkHelper) m_aEventSinkHelpers[num];
                     if (dmciEvents_SinkHelper.m_DoneDelegate != null &&
-                        (bool) dmciEvents_SinkHelper.m_DoneDelegate.Equals(handler))
+                        dmciEvents_SinkHelper.m_DoneDelegate.Equals(handler))
                     {
                         m_aEventSinkHelpers.RemoveAt(num);
                         m_ConnectionPoint.Unadvise(dmciEvents_SinkHelper.m_dwCookie);
