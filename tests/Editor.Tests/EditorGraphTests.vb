@@ -6,7 +6,7 @@ Imports REngineCustomization
 Imports Xunit
 
 ''' <summary>
-''' The graph from a workbook (issue 15), which the Pie Chart model of the sample pack reaches:
+''' The graph from a workbook, which the Pie Chart model of the sample pack reaches:
 ''' Import from Excel on its Segments screen, the workbook picked in the import dialog, and the
 ''' segments filled from it.
 ''' </summary>

@@ -4,7 +4,7 @@ Imports REngineCustomization
 Imports Xunit
 
 ''' <summary>
-''' The editor's jobs that the Image Hotspot model of the sample pack reaches (issue 15): a
+''' The editor's jobs that the Image Hotspot model of the sample pack reaches: a
 ''' hyperlink in rich text, a sound from the media dialog, a question from the question library,
 ''' and a crop in the image editor, each through the dialogs a user opens.
 ''' </summary>

@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports Everest
 
 ''' <summary>
-''' Scenarios of the jobs that rest on what the install leaves (issue 13: My Favorites and My
+''' Scenarios of the jobs that rest on what the install leaves (My Favorites and My
 ''' Examples in the common application data folder), run as those of Scenarios are, with its helpers.
 ''' </summary>
 Public Module InstallScenarios
@@ -60,7 +60,7 @@ Public Module InstallScenarios
         Return True
     End Function
 
-    ''' <summary>Issue 13: Add to My Favorites from a tile's menu in the media explorer lists the model under My Favorites.</summary>
+    ''' <summary>Add to My Favorites from a tile's menu in the media explorer lists the model under My Favorites.</summary>
     Private Sub FavoriteFromTile()
         Using objDialogs As Dialogs = CType(Helper("OpenMain", "", New Func(Of Form, Boolean)(AddressOf AddFavorite)), Dialogs)
             GlobalVars.EverestMainInst.mnuFromMediaExplorer.PerformClick()
@@ -78,7 +78,7 @@ Public Module InstallScenarios
     End Function
 
     ''' <summary>
-    ''' Issue 13: Save as My Example from the toolbar (named MyQuiz), then New from the media
+    ''' Save as My Example from the toolbar (named MyQuiz), then New from the media
     ''' explorer (the untitled one not saved) lists the example under My Examples.
     ''' </summary>
     Private Sub ExampleListed()

@@ -1,6 +1,6 @@
 Imports Xunit
 
-''' <summary>The jobs that rest on what the install leaves (issue 13), run as those of ProgramTests are.</summary>
+''' <summary>The jobs that rest on what the install leaves, run as those of ProgramTests are.</summary>
 Public Class InstallTests
 
     <Fact>

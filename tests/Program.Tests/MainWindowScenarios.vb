@@ -3,7 +3,7 @@ Imports System.Reflection
 Imports Everest
 
 ''' <summary>
-''' Scenarios of the main window as a user meets it (issue 16): the start page, the save prompts,
+''' Scenarios of the main window as a user meets it: the start page, the save prompts,
 ''' the recent files, the colour themes; run as those of Scenarios are, with its helpers. A control
 ''' is used only when it is on screen: shown, and the topmost control of the main window at its
 ''' centre (ClickOnScreen and ClickMenu, which Scenarios uses too).

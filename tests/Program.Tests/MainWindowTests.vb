@@ -1,6 +1,6 @@
 Imports Xunit
 
-''' <summary>The main window as a user meets it (issue 16), run as the tests of ProgramTests are.</summary>
+''' <summary>The main window as a user meets it, run as the tests of ProgramTests are.</summary>
 Public Class MainWindowTests
 
     <Fact>

@@ -3,7 +3,7 @@ Imports Everest
 Imports Xunit
 
 ''' <summary>
-''' The start of the program (issue 7): the licence check ends it without a licence; the server
+''' The start of the program: the licence check ends it without a licence; the server
 ''' settings of the network edition; the recent and opened interactivities.
 ''' </summary>
 Public Class ProgramTests

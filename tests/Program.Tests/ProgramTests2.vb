@@ -1,6 +1,6 @@
 Imports Xunit
 
-''' <summary>The main window's jobs 10-14 (issue 8), run as those of ProgramTests are.</summary>
+''' <summary>The main window's jobs 10-14, run as those of ProgramTests are.</summary>
 Public Class ProgramTests2
 
     <Fact>

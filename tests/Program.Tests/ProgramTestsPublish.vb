@@ -1,6 +1,6 @@
 Imports Xunit
 
-''' <summary>Publish from the main window (issues 14 and 15), run as those of ProgramTests are.</summary>
+''' <summary>Publish from the main window, run as those of ProgramTests are.</summary>
 Public Class ProgramTestsPublish
 
     ''' <summary>
@@ -48,7 +48,7 @@ Public Class ProgramTestsPublish
     End Sub
 
     ''' <summary>
-    ''' Issue 21: to a folder picked with Browse, Mobile (File, Publish as Flash) writes its page
+    ''' To a folder picked with Browse, Mobile (File, Publish as Flash) writes its page
     ''' beside the movie, and HTML5 with SCORM 1.2 or JavaScript tracking (the toolbar's chooser)
     ''' has the tracking scripts in its page, as at the default location.
     ''' </summary>

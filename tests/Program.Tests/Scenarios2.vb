@@ -3,7 +3,7 @@ Imports System.Reflection
 Imports Everest
 
 ''' <summary>
-''' More scenarios of the main window's jobs (issue 8, jobs 10-14), run as those of Scenarios are,
+''' More scenarios of the main window's jobs (jobs 10-14), run as those of Scenarios are,
 ''' with its helpers (opening the main window behind the licence check, New from the explorer, the
 ''' file dialogs).
 ''' </summary>

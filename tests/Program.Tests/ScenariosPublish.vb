@@ -4,7 +4,7 @@ Imports System.Text.RegularExpressions
 Imports Everest
 
 ''' <summary>
-''' The publish scenarios (issues 14 and 15), run as those of Scenarios are, with its helpers: a
+''' The publish scenarios, run as those of Scenarios are, with its helpers: a
 ''' saved interactivity published from the program's own dialog, as the main window opens it, and
 ''' what was written where the dialog showed.
 ''' </summary>
@@ -91,7 +91,7 @@ Public Module ScenariosPublish
     End Sub
 
     ''' <summary>
-    ''' Issue 14: a new Quiz Question saved as PeruQuiz, published from File, Publish as Flash, as
+    ''' A new Quiz Question saved as PeruQuiz, published from File, Publish as Flash, as
     ''' Multiple files (the output type the dialog opens with) and with SCORM 1.2, AICC and
     ''' JavaScript tracking.
     ''' </summary>
@@ -133,7 +133,7 @@ Public Module ScenariosPublish
     End Function
 
     ''' <summary>
-    ''' Issue 15: a new Text Slide (HTML5, single-file and Tin Can enabled) saved as Slide1 and
+    ''' A new Text Slide (HTML5, single-file and Tin Can enabled) saved as Slide1 and
     ''' previewed (its HTML5 files copied beside it), then published as HTML5 from the toolbar's
     ''' chooser, as a single file (the output type the Flash dialog opens with) and with Tin Can.
     ''' </summary>
@@ -167,7 +167,7 @@ Public Module ScenariosPublish
     End Function
 
     ''' <summary>
-    ''' Issue 21: a new Text Slide saved as Slide1, published to a folder of one's own picked with
+    ''' A new Text Slide saved as Slide1, published to a folder of one's own picked with
     ''' Browse: from File, Publish as Flash, as Mobile; from the toolbar's chooser as HTML5 with SCORM
     ''' 1.2 (the SCORM and AICC plug-in) and with JavaScript tracking (the script plug-in). Each is
     ''' written in Publish under that folder.
