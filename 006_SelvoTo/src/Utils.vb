@@ -93,8 +93,7 @@ Public NotInheritable Class Utils
 
 	Public Shared Function GetString(ByRef pId As String) As String
 		Try
-			Dim lApp As String = _resourceManager.GetString(pId)
-			Return lApp
+			Return _resourceManager.GetString(pId)
 		Catch ex As Exception
 			LogException("Utils.GetString, " + ex.Source, ex.Message, False)
 			Return ""
