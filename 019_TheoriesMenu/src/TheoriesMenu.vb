@@ -220,7 +220,7 @@ Public Class TheoriesMenu
                 'creation of reflection method only once and calling in for each cycle
                 Dim rootPath As String = System.IO.Path.GetDirectoryName(Common.LicObject.INIManager.ApplicationInstallPath)
                 rootPath = CType(IIf(rootPath Is Nothing, Common.LicObject.INIManager.ApplicationInstallPath, rootPath), String)
-                Dim assemblyFileName As String = CType(rootPath + "/Select" + "/Thumbnails" + "/FenroRex.dll", String)
+                Dim assemblyFileName As String = rootPath + "/Select" + "/Thumbnails" + "/FenroRex.dll"
                 Dim objDll As System.Reflection.Assembly = System.Reflection.Assembly.LoadFrom(assemblyFileName)
                 ' The type must be named "<assembly name>.IntThumbNail" with a public constructor
                 ' taking one Interactivity. Without it, GetConstructor returns Nothing and Invoke
@@ -232,7 +232,7 @@ Public Class TheoriesMenu
                 Dim objParams(0) As Object
                 For Each categoryItem As Category In globalPackItem.Categories
                     For Each intr As Interactivity In categoryItem.Interactivities
-                        objParams(0) = CType(intr, Interactivity)
+                        objParams(0) = intr
                         ' This is set before each construction, so it names the category of the
                         ' interactivity being built. After the loop it holds the last category's
                         ' name.
@@ -580,7 +580,7 @@ Public Class TheoriesMenu
             'creation of reflection method only once and calling in for each cycle
             Dim rootPath As String = System.IO.Path.GetDirectoryName(Common.LicObject.INIManager.ApplicationInstallPath)
             rootPath = CType(IIf(rootPath Is Nothing, Common.LicObject.INIManager.ApplicationInstallPath, rootPath), String)
-            Dim assemblyFileName As String = CType(rootPath + "/Select" + "/Thumbnails" + "/FenroRex.dll", String)
+            Dim assemblyFileName As String = rootPath + "/Select" + "/Thumbnails" + "/FenroRex.dll"
             Dim objDll As System.Reflection.Assembly = System.Reflection.Assembly.LoadFrom(assemblyFileName)
             Dim thumbnailType As Type = objDll.GetType(objDll.GetName().Name + ".IntThumbNail")
             Dim constructorParams(0) As Type
@@ -588,7 +588,7 @@ Public Class TheoriesMenu
             Dim cInfo1 As System.Reflection.ConstructorInfo = thumbnailType.GetConstructor(constructorParams)
             Dim objParams(0) As Object
             For Each intr As Interactivity In _category.Interactivities
-                objParams(0) = CType(intr, Interactivity)
+                objParams(0) = intr
                 Dim intrThumb As ThumbnailInterface.ThumbnailBase = CType(cInfo1.Invoke(objParams), ThumbnailInterface.ThumbnailBase)
                 intrThumb.Tag = intr
                 AddHandler intrThumb.InteractivityClicked, AddressOf interactivityThumbnail_Click
