@@ -852,8 +852,8 @@ Public Class ScormAiccWorker
                 If (isSFOPublish = True) Then
                     ' Any earlier <name>.js at this path is removed before the file is written
                     ' again.
-                    Dim strDeltema As String = folderPath + "\" + AssetsFolderPath + _InteractivityInst.InteractivityName + ".js"
-                    If File.Exists(strDeltema) Then
+                    Dim strOldJSFilePath As String = folderPath + "\" + AssetsFolderPath + _InteractivityInst.InteractivityName + ".js"
+                    If File.Exists(strOldJSFilePath) Then
                         File.Delete(folderPath + "\" + AssetsFolderPath + _InteractivityInst.InteractivityName + ".js")
                     End If
                     ' This reloads _SWFName, _DLLName, the sizes and _OutPutType from the
