@@ -377,7 +377,7 @@ Public Class PanMediaExplorerView
         Try
             ' Aliases the designer control ax. StopMovie and ReCreateFlashControl act on this
             ' field, so they do nothing useful until this has run once.
-            Me.AxShockwaveFlash1 = CType(Me.ax, AxShockwaveFlashObjects.AxShockwaveFlash)
+            Me.AxShockwaveFlash1 = Me.ax
             AddHandler Me.AxShockwaveFlash1.FSCommand, New AxShockwaveFlashObjects._IShockwaveFlashEvents_FSCommandEventHandler(AddressOf Me.FSCommandHandler)
             Me.AxShockwaveFlash1.Stop()
             ' The current movie is stopped, replaced by a blank path and stopped again, so nothing
