@@ -1318,7 +1318,7 @@ Public Class ScormAiccWorker
     ''' </summary>
     Private Function GetJSFileCode(ByVal lassetsPath As String, Optional ByVal viewMode As String = "", Optional ByVal lstroutputtype As String = "") As String
         Dim JSfileCode As String
-        Dim str2 As String
+        Dim strFlashDocumentId As String
         Try
 
             ' The object id comes from the interactivity name: ".", "-" and " " each become "_"
@@ -1326,11 +1326,11 @@ Public Class ScormAiccWorker
             ' GetJSFileCodeForTincan, GetHTMLCodeForSFOAndSCORM and GetHTMLCode repeat these
             ' steps. Generated script looks up window.document.<id> and calls <id>_DoFSCommand, so
             ' all four must produce the same id. Other characters pass through unchanged.
-            str2 = _InteractivityInst.InteractivityName
+            strFlashDocumentId = _InteractivityInst.InteractivityName
 
-            str2 = str2.Replace(".", "_")
-            str2 = str2.Replace("-", "_")
-            str2 = "Id_" + str2.Replace(" ", "_")
+            strFlashDocumentId = strFlashDocumentId.Replace(".", "_")
+            strFlashDocumentId = strFlashDocumentId.Replace("-", "_")
+            strFlashDocumentId = "Id_" + strFlashDocumentId.Replace(" ", "_")
             JSfileCode = "//********************************************************" + vbCrLf
             JSfileCode = JSfileCode + "//Copyright © 2005-2010 Daldania Knowledge Products" + vbCrLf
             JSfileCode = JSfileCode + "//all rights reserved" + vbCrLf
@@ -1340,16 +1340,16 @@ Public Class ScormAiccWorker
             flashVarString = String.Empty
 
             If viewMode = "Preview" Then
-                JSfileCode = JSfileCode + "function PassVar" + str2 + "()" + vbCrLf
+                JSfileCode = JSfileCode + "function PassVar" + strFlashDocumentId + "()" + vbCrLf
                 JSfileCode = JSfileCode + "{" + vbCrLf
                 JSfileCode = JSfileCode + "var flashVarString = '';" + vbCrLf
                 JSfileCode = JSfileCode + "try{" + vbCrLf
                 lassetsPath = "../Activities/"
                 If StrComp(lstroutputtype.ToLower, "xml", CompareMethod.Text) = 0 Then
-                    JSfileCode = JSfileCode + "   window.document." + str2 + ".SetVariable(""xmlPath"",""" + lassetsPath + _InteractivityInst.InteractivityName + ".xml" + """);" + vbCrLf
+                    JSfileCode = JSfileCode + "   window.document." + strFlashDocumentId + ".SetVariable(""xmlPath"",""" + lassetsPath + _InteractivityInst.InteractivityName + ".xml" + """);" + vbCrLf
                     flashVarString = flashVarString + lassetsPath + _InteractivityInst.InteractivityName + ".xml"
                 Else
-                    JSfileCode = JSfileCode + "   window.document." + str2 + ".SetVariable(""xmlPath"",""" + lassetsPath + _DLLName + """);" + vbCrLf
+                    JSfileCode = JSfileCode + "   window.document." + strFlashDocumentId + ".SetVariable(""xmlPath"",""" + lassetsPath + _DLLName + """);" + vbCrLf
                     flashVarString = flashVarString + lassetsPath + _DLLName
                 End If
                 ' Same layout as the publish branch below. The three trailing separators leave the
@@ -1357,19 +1357,19 @@ Public Class ScormAiccWorker
                 ' folders are fixed paths relative to the preview page, not the assets folder.
                 flashVarString = flashVarString + Utils.AS3StringSeparator
                 lassetsPath = "../Pics/"
-                JSfileCode = JSfileCode + "   window.document." + str2 + ".SetVariable(""picPath"",""" + lassetsPath + """);" + vbCrLf
+                JSfileCode = JSfileCode + "   window.document." + strFlashDocumentId + ".SetVariable(""picPath"",""" + lassetsPath + """);" + vbCrLf
                 flashVarString = flashVarString + Utils.AS3StringSeparator + lassetsPath
                 lassetsPath = "../Waves/"
-                JSfileCode = JSfileCode + "   window.document." + str2 + ".SetVariable(""soundPath"",""" + lassetsPath + """);" + vbCrLf
+                JSfileCode = JSfileCode + "   window.document." + strFlashDocumentId + ".SetVariable(""soundPath"",""" + lassetsPath + """);" + vbCrLf
                 flashVarString = flashVarString + Utils.AS3StringSeparator + lassetsPath
                 lassetsPath = "../Video/"
-                JSfileCode = JSfileCode + "   window.document." + str2 + ".SetVariable(""videoPath"",""" + lassetsPath + """);" + vbCrLf
+                JSfileCode = JSfileCode + "   window.document." + strFlashDocumentId + ".SetVariable(""videoPath"",""" + lassetsPath + """);" + vbCrLf
                 flashVarString = flashVarString + Utils.AS3StringSeparator + lassetsPath
                 flashVarString = flashVarString + Utils.AS3StringSeparator
                 flashVarString = flashVarString + Utils.AS3StringSeparator
                 flashVarString = flashVarString + Utils.AS3StringSeparator
                 JSfileCode = JSfileCode + "flashVarString = '" & flashVarString & "';" + vbCrLf
-                JSfileCode = JSfileCode + "window.document." + str2 + ".getVariablesForAS3(flashVarString);" + vbCrLf
+                JSfileCode = JSfileCode + "window.document." + strFlashDocumentId + ".getVariablesForAS3(flashVarString);" + vbCrLf
                 JSfileCode = JSfileCode + "}catch(ex){}" + vbCrLf
                 JSfileCode = JSfileCode + "}" + vbCrLf
 
@@ -1390,15 +1390,15 @@ Public Class ScormAiccWorker
                 ' For SFO the SWF gets no PassVar function, so it receives no path variables from
                 ' the page.
                 If IsToPublishWithSFO = False Then
-                    JSfileCode = JSfileCode + "function PassVar" + str2 + "()" + vbCrLf
+                    JSfileCode = JSfileCode + "function PassVar" + strFlashDocumentId + "()" + vbCrLf
                     JSfileCode = JSfileCode + "{" + vbCrLf
                     JSfileCode = JSfileCode + "var flashVarString = '';" + vbCrLf
                     JSfileCode = JSfileCode + "try{" + vbCrLf
                     If StrComp(lstroutputtype.ToLower, "xml", CompareMethod.Text) = 0 Then
-                        JSfileCode = JSfileCode + "   window.document." + str2 + ".SetVariable(""xmlPath"",""" + lassetsPath + _InteractivityInst.InteractivityName + ".xml" + """);" + vbCrLf
+                        JSfileCode = JSfileCode + "   window.document." + strFlashDocumentId + ".SetVariable(""xmlPath"",""" + lassetsPath + _InteractivityInst.InteractivityName + ".xml" + """);" + vbCrLf
                         flashVarString = flashVarString + lassetsPath + _InteractivityInst.InteractivityName + ".xml"
                     Else
-                        JSfileCode = JSfileCode + "   window.document." + str2 + ".SetVariable(""xmlPath"",""" + lassetsPath + _DLLName + """);" + vbCrLf
+                        JSfileCode = JSfileCode + "   window.document." + strFlashDocumentId + ".SetVariable(""xmlPath"",""" + lassetsPath + _DLLName + """);" + vbCrLf
                         flashVarString = flashVarString + lassetsPath + _DLLName
                     End If
                     ' Fields are positional and joined by Utils.AS3StringSeparator (S below): xml
@@ -1410,17 +1410,17 @@ Public Class ScormAiccWorker
                     ' and no tracking flag, the string ends on the two separators and has no
                     ' output-type field.
                     flashVarString = flashVarString + Utils.AS3StringSeparator
-                    JSfileCode = JSfileCode + "   window.document." + str2 + ".SetVariable(""picPath"",""" + lassetsPath + """);" + vbCrLf
+                    JSfileCode = JSfileCode + "   window.document." + strFlashDocumentId + ".SetVariable(""picPath"",""" + lassetsPath + """);" + vbCrLf
                     flashVarString = flashVarString + Utils.AS3StringSeparator + lassetsPath
-                    JSfileCode = JSfileCode + "   window.document." + str2 + ".SetVariable(""soundPath"",""" + lassetsPath + """);" + vbCrLf
+                    JSfileCode = JSfileCode + "   window.document." + strFlashDocumentId + ".SetVariable(""soundPath"",""" + lassetsPath + """);" + vbCrLf
                     flashVarString = flashVarString + Utils.AS3StringSeparator + lassetsPath
                     ' When an assets folder is used, videoPath gets a "../" prefix and the other
                     ' paths do not: "media/" becomes "../media/".
                     If StrComp(lassetsPath, "", CompareMethod.Text) = 0 Then
-                        JSfileCode = JSfileCode + "   window.document." + str2 + ".SetVariable(""videoPath"",""" + lassetsPath + """);" + vbCrLf
+                        JSfileCode = JSfileCode + "   window.document." + strFlashDocumentId + ".SetVariable(""videoPath"",""" + lassetsPath + """);" + vbCrLf
                         flashVarString = flashVarString + Utils.AS3StringSeparator + lassetsPath
                     Else
-                        JSfileCode = JSfileCode + "   window.document." + str2 + ".SetVariable(""videoPath"",""../" + lassetsPath + """);" + vbCrLf
+                        JSfileCode = JSfileCode + "   window.document." + strFlashDocumentId + ".SetVariable(""videoPath"",""../" + lassetsPath + """);" + vbCrLf
                         flashVarString = flashVarString + Utils.AS3StringSeparator + "../" + lassetsPath
                     End If
                     flashVarString = flashVarString + Utils.AS3StringSeparator
@@ -1428,23 +1428,23 @@ Public Class ScormAiccWorker
                     ' SCORM and JavaScript tracking both use the HTML tracking output type.
                     ' Shared-object tracking is used only when neither applies.
                     If (IsTrackInJavaScript Or IsToPublishWithSCORM1_2 Or IsToPublishWithSCORM2004) Then
-                        JSfileCode = JSfileCode + "   window.document." + str2 + ".SetVariable(""OutPutType"",""" + Utils.GetString("Tracking_HTML") + """);" + vbCrLf
+                        JSfileCode = JSfileCode + "   window.document." + strFlashDocumentId + ".SetVariable(""OutPutType"",""" + Utils.GetString("Tracking_HTML") + """);" + vbCrLf
                         flashVarString = flashVarString + Utils.AS3StringSeparator + Utils.GetString("Tracking_HTML")
                     ElseIf (IsTrackInSharedObject) Then
-                        JSfileCode = JSfileCode + "   window.document." + str2 + ".SetVariable(""OutPutType"",""" + Utils.GetString("Tracking_Shared_Object") + """);" + vbCrLf
+                        JSfileCode = JSfileCode + "   window.document." + strFlashDocumentId + ".SetVariable(""OutPutType"",""" + Utils.GetString("Tracking_Shared_Object") + """);" + vbCrLf
                         flashVarString = flashVarString + Utils.AS3StringSeparator + Utils.GetString("Tracking_Shared_Object")
                     End If
 
                     'Passing initial variables to interaction.
                     JSfileCode = JSfileCode + "flashVarString = '" & flashVarString & "';" + vbCrLf
-                    JSfileCode = JSfileCode + "window.document." + str2 + ".getVariablesForAS3(flashVarString);" + vbCrLf
+                    JSfileCode = JSfileCode + "window.document." + strFlashDocumentId + ".getVariablesForAS3(flashVarString);" + vbCrLf
                     JSfileCode = JSfileCode + "}catch(ex){}" + vbCrLf
                     JSfileCode = JSfileCode + "}" + vbCrLf
                 End If
 
             End If
 
-            JSfileCode = JSfileCode + "function " + str2 + "_DoFSCommand(command, args) " + vbCrLf
+            JSfileCode = JSfileCode + "function " + strFlashDocumentId + "_DoFSCommand(command, args) " + vbCrLf
             JSfileCode = JSfileCode + "{" + vbCrLf
             ' The getvar branch calls PassVar<id>, which is emitted only when not SFO or in
             ' preview. This condition must match that one, or the page calls a function that does
@@ -1452,7 +1452,7 @@ Public Class ScormAiccWorker
             If IsToPublishWithSFO = False Or StrComp(UCase(viewMode), "PREVIEW", CompareMethod.Binary) = 0 Then
                 JSfileCode = JSfileCode + "if(command==""getvar"")" + vbCrLf
                 JSfileCode = JSfileCode + "{" + vbCrLf
-                JSfileCode = JSfileCode + "   PassVar" + str2 + "();" + vbCrLf
+                JSfileCode = JSfileCode + "   PassVar" + strFlashDocumentId + "();" + vbCrLf
                 JSfileCode = JSfileCode + "}" + vbCrLf
             End If
             If StrComp(UCase(viewMode), "PREVIEW", CompareMethod.Binary) <> 0 Then
@@ -1579,7 +1579,7 @@ Public Class ScormAiccWorker
             ' The ExternalInterface entry point forwards to the same handler, so FSCommand and
             ' ExternalInterface calls go through one path.
             JSfileCode = JSfileCode + "function Call_For_External_Interface(command, args) {" + vbCrLf
-            JSfileCode = JSfileCode + str2 + "_DoFSCommand(command, args); " + vbCrLf
+            JSfileCode = JSfileCode + strFlashDocumentId + "_DoFSCommand(command, args); " + vbCrLf
             JSfileCode = JSfileCode + "}" + vbCrLf
 
         Catch ex As Exception
@@ -1593,14 +1593,14 @@ Public Class ScormAiccWorker
     'Creates a separate JS format for Tincan.
     Private Function GetJSFileCodeForTincan(ByVal lassetsPath As String, Optional ByVal viewMode As String = "", Optional ByVal lstroutputtype As String = "") As String
         Dim JSfileCode As String
-        Dim str2 As String
+        Dim strFlashDocumentId As String
         Try
 
-            str2 = _InteractivityInst.InteractivityName
+            strFlashDocumentId = _InteractivityInst.InteractivityName
 
-            str2 = str2.Replace(".", "_")
-            str2 = str2.Replace("-", "_")
-            str2 = "Id_" + str2.Replace(" ", "_")
+            strFlashDocumentId = strFlashDocumentId.Replace(".", "_")
+            strFlashDocumentId = strFlashDocumentId.Replace("-", "_")
+            strFlashDocumentId = "Id_" + strFlashDocumentId.Replace(" ", "_")
             JSfileCode = "//********************************************************" + vbCrLf
             JSfileCode = JSfileCode + "//Copyright © 2005-2012 Daldania Knowledge Products" + vbCrLf
             JSfileCode = JSfileCode + "//all rights reserved" + vbCrLf
@@ -1624,55 +1624,55 @@ Public Class ScormAiccWorker
             ' The PassVar layout is the same as in GetJSFileCode, with "TINCAN" added as a third
             ' output-type choice.
             If IsToPublishWithSFO = False Then
-                JSfileCode = JSfileCode + "function PassVar" + str2 + "()" + vbCrLf
+                JSfileCode = JSfileCode + "function PassVar" + strFlashDocumentId + "()" + vbCrLf
                 JSfileCode = JSfileCode + "{" + vbCrLf
                 JSfileCode = JSfileCode + "try{" + vbCrLf
                 JSfileCode = JSfileCode + "var flashVarString = '';" + vbCrLf
                 If StrComp(lstroutputtype.ToLower, "xml", CompareMethod.Text) = 0 Then
-                    JSfileCode = JSfileCode + "   window.document." + str2 + ".SetVariable(""xmlPath"",""" + lassetsPath + _InteractivityInst.InteractivityName + ".xml" + """);" + vbCrLf
+                    JSfileCode = JSfileCode + "   window.document." + strFlashDocumentId + ".SetVariable(""xmlPath"",""" + lassetsPath + _InteractivityInst.InteractivityName + ".xml" + """);" + vbCrLf
                     flashVarString = flashVarString + lassetsPath + _InteractivityInst.InteractivityName + ".xml"
                 Else
-                    JSfileCode = JSfileCode + "   window.document." + str2 + ".SetVariable(""xmlPath"",""" + lassetsPath + _DLLName + """);" + vbCrLf
+                    JSfileCode = JSfileCode + "   window.document." + strFlashDocumentId + ".SetVariable(""xmlPath"",""" + lassetsPath + _DLLName + """);" + vbCrLf
                     flashVarString = flashVarString + lassetsPath + _DLLName
                 End If
                 flashVarString = flashVarString + Utils.AS3StringSeparator
-                JSfileCode = JSfileCode + "   window.document." + str2 + ".SetVariable(""picPath"",""" + lassetsPath + """);" + vbCrLf
+                JSfileCode = JSfileCode + "   window.document." + strFlashDocumentId + ".SetVariable(""picPath"",""" + lassetsPath + """);" + vbCrLf
                 flashVarString = flashVarString + Utils.AS3StringSeparator + lassetsPath
-                JSfileCode = JSfileCode + "   window.document." + str2 + ".SetVariable(""soundPath"",""" + lassetsPath + """);" + vbCrLf
+                JSfileCode = JSfileCode + "   window.document." + strFlashDocumentId + ".SetVariable(""soundPath"",""" + lassetsPath + """);" + vbCrLf
                 flashVarString = flashVarString + Utils.AS3StringSeparator + lassetsPath
                 If StrComp(lassetsPath, "", CompareMethod.Text) = 0 Then
-                    JSfileCode = JSfileCode + "   window.document." + str2 + ".SetVariable(""videoPath"",""" + lassetsPath + """);" + vbCrLf
+                    JSfileCode = JSfileCode + "   window.document." + strFlashDocumentId + ".SetVariable(""videoPath"",""" + lassetsPath + """);" + vbCrLf
                     flashVarString = flashVarString + Utils.AS3StringSeparator + lassetsPath
                 Else
-                    JSfileCode = JSfileCode + "   window.document." + str2 + ".SetVariable(""videoPath"",""../" + lassetsPath + """);" + vbCrLf
+                    JSfileCode = JSfileCode + "   window.document." + strFlashDocumentId + ".SetVariable(""videoPath"",""../" + lassetsPath + """);" + vbCrLf
                     flashVarString = flashVarString + Utils.AS3StringSeparator + "../" + lassetsPath
                 End If
                 flashVarString = flashVarString + Utils.AS3StringSeparator
                 flashVarString = flashVarString + Utils.AS3StringSeparator
                 If (IsTrackInJavaScript Or IsToPublishWithSCORM1_2 Or IsToPublishWithSCORM2004) Then
-                    JSfileCode = JSfileCode + "   window.document." + str2 + ".SetVariable(""OutPutType"",""" + Utils.GetString("Tracking_HTML") + """);" + vbCrLf
+                    JSfileCode = JSfileCode + "   window.document." + strFlashDocumentId + ".SetVariable(""OutPutType"",""" + Utils.GetString("Tracking_HTML") + """);" + vbCrLf
                     flashVarString = flashVarString + Utils.AS3StringSeparator + Utils.GetString("Tracking_HTML")
                 ElseIf (IsTrackInSharedObject) Then
-                    JSfileCode = JSfileCode + "   window.document." + str2 + ".SetVariable(""OutPutType"",""" + Utils.GetString("Tracking_Shared_Object") + """);" + vbCrLf
+                    JSfileCode = JSfileCode + "   window.document." + strFlashDocumentId + ".SetVariable(""OutPutType"",""" + Utils.GetString("Tracking_Shared_Object") + """);" + vbCrLf
                     flashVarString = flashVarString + Utils.AS3StringSeparator + Utils.GetString("Tracking_Shared_Object")
                 ElseIf (_isPublishWithTincan) Then
-                    JSfileCode = JSfileCode + "   window.document." + str2 + ".SetVariable(""OutPutType"",""" + "TINCAN" + """);" + vbCrLf
+                    JSfileCode = JSfileCode + "   window.document." + strFlashDocumentId + ".SetVariable(""OutPutType"",""" + "TINCAN" + """);" + vbCrLf
                     flashVarString = flashVarString + Utils.AS3StringSeparator + "TINCAN"
                 End If
                 'Passing initial variables to interaction.
                 JSfileCode = JSfileCode + "flashVarString = '" & flashVarString & "';" + vbCrLf
-                JSfileCode = JSfileCode + "window.document." + str2 + ".getVariablesForAS3(flashVarString);" + vbCrLf
+                JSfileCode = JSfileCode + "window.document." + strFlashDocumentId + ".getVariablesForAS3(flashVarString);" + vbCrLf
                 JSfileCode = JSfileCode + "}catch(ex){}" + vbCrLf
                 JSfileCode = JSfileCode + "}" + vbCrLf
 
             End If
 
-            JSfileCode = JSfileCode + "function " + str2 + "_DoFSCommand(command, args) " + vbCrLf
+            JSfileCode = JSfileCode + "function " + strFlashDocumentId + "_DoFSCommand(command, args) " + vbCrLf
             JSfileCode = JSfileCode + "{" + vbCrLf
             If IsToPublishWithSFO = False Then
                 JSfileCode = JSfileCode + "if(command==""getvar"")" + vbCrLf
                 JSfileCode = JSfileCode + "{" + vbCrLf
-                JSfileCode = JSfileCode + "   PassVar" + str2 + "();" + vbCrLf
+                JSfileCode = JSfileCode + "   PassVar" + strFlashDocumentId + "();" + vbCrLf
                 JSfileCode = JSfileCode + "}" + vbCrLf
             End If
             ' Tin Can messages are handled only outside preview.
@@ -1828,7 +1828,7 @@ Public Class ScormAiccWorker
             JSfileCode = JSfileCode + "}" + vbCrLf
             JSfileCode = JSfileCode + "" + vbCrLf
             JSfileCode = JSfileCode + "function Call_For_External_Interface(command, args) {" + vbCrLf
-            JSfileCode = JSfileCode + str2 + "_DoFSCommand(command, args); " + vbCrLf
+            JSfileCode = JSfileCode + strFlashDocumentId + "_DoFSCommand(command, args); " + vbCrLf
             JSfileCode = JSfileCode + "}" + vbCrLf
 
         Catch ex As Exception
@@ -1850,7 +1850,7 @@ Public Class ScormAiccWorker
         Dim sHTMLCode As String
         Dim intSWFWidth As Integer
         Dim intSWFHeight As Integer
-        Dim str2 As String
+        Dim strFlashDocumentId As String
         Try
             ' The published page uses the SWF's own size unless the view size is requested;
             ' preview always uses the view size.
@@ -1867,10 +1867,10 @@ Public Class ScormAiccWorker
                 intSWFHeight = _InteractivityInst.Height
             End If
 
-            str2 = _InteractivityInst.InteractivityName
-            str2 = str2.Replace(".", "_")
-            str2 = str2.Replace("-", "_")
-            str2 = "Id_" + str2.Replace(" ", "_")
+            strFlashDocumentId = _InteractivityInst.InteractivityName
+            strFlashDocumentId = strFlashDocumentId.Replace(".", "_")
+            strFlashDocumentId = strFlashDocumentId.Replace("-", "_")
+            strFlashDocumentId = "Id_" + strFlashDocumentId.Replace(" ", "_")
 
             sHTMLCode = ""
             sHTMLCode = sHTMLCode + "<HTML><HEAD>"
@@ -1930,8 +1930,8 @@ Public Class ScormAiccWorker
             ' <id>_DoFSCommand.
             sHTMLCode = sHTMLCode + "document.write('<SCRIPT LANGUAGE=VBScript\> \n');" + vbCrLf
             sHTMLCode = sHTMLCode + "document.write('on error resume next \n');" + vbCrLf
-            sHTMLCode = sHTMLCode + "document.write('Sub " + str2 + "_FSCommand(ByVal command, ByVal args)\n');" + vbCrLf
-            sHTMLCode = sHTMLCode + "document.write('  call " + str2 + "_DoFSCommand(command, args)\n');" + vbCrLf
+            sHTMLCode = sHTMLCode + "document.write('Sub " + strFlashDocumentId + "_FSCommand(ByVal command, ByVal args)\n');" + vbCrLf
+            sHTMLCode = sHTMLCode + "document.write('  call " + strFlashDocumentId + "_DoFSCommand(command, args)\n');" + vbCrLf
             sHTMLCode = sHTMLCode + "document.write('end sub\n');" + vbCrLf
             ' The backslash in "</SCRIPT\>" stops the HTML parser from treating this text as the
             ' end of the enclosing script element. JavaScript drops the backslash when it reads
@@ -1941,10 +1941,10 @@ Public Class ScormAiccWorker
             sHTMLCode = sHTMLCode + "//-->" + vbCrLf
             sHTMLCode = sHTMLCode + "</SCRIPT>" + vbCrLf
             ' OBJECT serves the ActiveX player and EMBED serves the other browsers. Both carry the
-            ' same id, str2, that the JavaScript looks up.
+            ' same id, strFlashDocumentId, that the JavaScript looks up.
             sHTMLCode = sHTMLCode + "<OBJECT classid=""clsid:D27CDB6E-AE6D-11cf-96B8-444553540000""" + vbCrLf
             sHTMLCode = sHTMLCode + "codebase = ""http://download.macromedia.com/pub/shockwave/cabs/flash/swflash.cab#version=5,0,0,0""" + vbCrLf
-            sHTMLCode = sHTMLCode + "ID=" + str2 + " style=""position:absolute;top:" & _InteractivityInst.Top & ";left:" & _InteractivityInst.Left & ";Z-Index:1;"" WIDTH=" & intSWFWidth & " HEIGHT=" & intSWFHeight & " >" + vbCrLf
+            sHTMLCode = sHTMLCode + "ID=" + strFlashDocumentId + " style=""position:absolute;top:" & _InteractivityInst.Top & ";left:" & _InteractivityInst.Left & ";Z-Index:1;"" WIDTH=" & intSWFWidth & " HEIGHT=" & intSWFHeight & " >" + vbCrLf
 
             ' Setting the compliance flag omits wmode=transparent from both OBJECT and EMBED.
             If (pbComplianceFlag = True) Then
@@ -1958,9 +1958,9 @@ Public Class ScormAiccWorker
             sHTMLCode = sHTMLCode + "<PARAM NAME=""allowScriptAccess"" value=""always"" />"
 
             If (pbComplianceFlag = True) Then
-                sHTMLCode = sHTMLCode + "<EMBED src=""" + _InteractivityInst.InteractivityName + ".swf"" swLiveConnect=true NAME=" + str2 + " TYPE=""application/x-shockwave-flash"" PLUGINSPAGE=""http://www.macromedia.com/shockwave/download/index.cgi?P1_Prod_Version=ShockwaveFlash"" height=" & intSWFHeight & " width=" & intSWFWidth & " ></EMBED>" + vbCrLf
+                sHTMLCode = sHTMLCode + "<EMBED src=""" + _InteractivityInst.InteractivityName + ".swf"" swLiveConnect=true NAME=" + strFlashDocumentId + " TYPE=""application/x-shockwave-flash"" PLUGINSPAGE=""http://www.macromedia.com/shockwave/download/index.cgi?P1_Prod_Version=ShockwaveFlash"" height=" & intSWFHeight & " width=" & intSWFWidth & " ></EMBED>" + vbCrLf
             Else
-                sHTMLCode = sHTMLCode + "<EMBED src=""" + _InteractivityInst.InteractivityName + ".swf"" swLiveConnect=true NAME=" + str2 + " TYPE=""application/x-shockwave-flash"" PLUGINSPAGE=""http://www.macromedia.com/shockwave/download/index.cgi?P1_Prod_Version=ShockwaveFlash"" height=" & intSWFHeight & " width=" & intSWFWidth & " wmode=transparent ></EMBED>" + vbCrLf
+                sHTMLCode = sHTMLCode + "<EMBED src=""" + _InteractivityInst.InteractivityName + ".swf"" swLiveConnect=true NAME=" + strFlashDocumentId + " TYPE=""application/x-shockwave-flash"" PLUGINSPAGE=""http://www.macromedia.com/shockwave/download/index.cgi?P1_Prod_Version=ShockwaveFlash"" height=" & intSWFHeight & " width=" & intSWFWidth & " wmode=transparent ></EMBED>" + vbCrLf
             End If
 
             sHTMLCode = sHTMLCode + "</OBJECT></BODY></HTML>" + vbCrLf
@@ -2286,7 +2286,7 @@ Public Class ScormAiccWorker
         Dim sHTMLCode As String
         Dim _intSWFWidth As Integer
         Dim _intSWFHeight As Integer
-        Dim str2 As String
+        Dim strFlashDocumentId As String
         Dim sFileName As String
         Dim _Margin_Left As Integer
         Dim _Margin_Top As Integer
@@ -2324,10 +2324,10 @@ Public Class ScormAiccWorker
                 _intSWFHeight = _Height
             End If
 
-            str2 = _InteractivityInst.InteractivityName
-            str2 = str2.Replace(".", "_")
-            str2 = str2.Replace("-", "_")
-            str2 = "Id_" + str2.Replace(" ", "_")
+            strFlashDocumentId = _InteractivityInst.InteractivityName
+            strFlashDocumentId = strFlashDocumentId.Replace(".", "_")
+            strFlashDocumentId = strFlashDocumentId.Replace("-", "_")
+            strFlashDocumentId = "Id_" + strFlashDocumentId.Replace(" ", "_")
             If (viewMode = "Preview") Then
                 sHTMLCode = ""
                 sHTMLCode = sHTMLCode + "<BODY style=""background-color:#c0c0c0"">"
@@ -2338,8 +2338,8 @@ Public Class ScormAiccWorker
                 sHTMLCode = sHTMLCode + "navigator.userAgent.indexOf(""Windows"") != -1 && navigator.userAgent.indexOf(""Windows 3.1"") == -1) {" + vbCrLf
                 sHTMLCode = sHTMLCode + "document.write('<SCRIPT LANGUAGE=VBScript\> \n');" + vbCrLf
                 sHTMLCode = sHTMLCode + "document.write('on error resume next \n');" + vbCrLf
-                sHTMLCode = sHTMLCode + "document.write('Sub " + str2 + "_FSCommand(ByVal command, ByVal args)\n');" + vbCrLf
-                sHTMLCode = sHTMLCode + "document.write('  call " + str2 + "_DoFSCommand(command, args)\n');" + vbCrLf
+                sHTMLCode = sHTMLCode + "document.write('Sub " + strFlashDocumentId + "_FSCommand(ByVal command, ByVal args)\n');" + vbCrLf
+                sHTMLCode = sHTMLCode + "document.write('  call " + strFlashDocumentId + "_DoFSCommand(command, args)\n');" + vbCrLf
                 sHTMLCode = sHTMLCode + "document.write('end sub\n');" + vbCrLf
                 sHTMLCode = sHTMLCode + "document.write('</SCRIPT\> \n');" + vbCrLf
                 sHTMLCode = sHTMLCode + "}" + vbCrLf
@@ -2349,7 +2349,7 @@ Public Class ScormAiccWorker
                 lassetsPath = "../Activities/"
                 sHTMLCode = sHTMLCode + "<OBJECT classid=""clsid:D27CDB6E-AE6D-11cf-96B8-444553540000""" + vbCrLf
                 sHTMLCode = sHTMLCode + "codebase = ""http://download.macromedia.com/pub/shockwave/cabs/flash/swflash.cab#version=5,0,0,0""" + vbCrLf
-                sHTMLCode = sHTMLCode + "ID=" + str2 + " style=""position:absolute;top:" & _Margin_Top & ";left:" & _Margin_Left & ";Z-Index:1;"" WIDTH=" & _intSWFWidth & " HEIGHT=" & _intSWFHeight & " >" + vbCrLf
+                sHTMLCode = sHTMLCode + "ID=" + strFlashDocumentId + " style=""position:absolute;top:" & _Margin_Top & ";left:" & _Margin_Left & ";Z-Index:1;"" WIDTH=" & _intSWFWidth & " HEIGHT=" & _intSWFHeight & " >" + vbCrLf
                 If (pbComplianceFlag = True) Then
                     sHTMLCode = sHTMLCode + "<PARAM NAME=movie VALUE=""" + lassetsPath + sFileName + """> <PARAM NAME=quality VALUE=high>" + vbCrLf
                 Else
@@ -2360,9 +2360,9 @@ Public Class ScormAiccWorker
                 sHTMLCode = sHTMLCode + "<PARAM NAME=""allowScriptAccess"" value=""always"" />"
 
                 If (pbComplianceFlag = True) Then
-                    sHTMLCode = sHTMLCode + "<EMBED src=""" + lassetsPath + sFileName + """ swLiveConnect=true NAME=" + str2 + " TYPE=""application/x-shockwave-flash"" PLUGINSPAGE=""http://www.macromedia.com/shockwave/download/index.cgi?P1_Prod_Version=ShockwaveFlash"" height=" & _intSWFHeight & " width=" & _intSWFWidth & " ></EMBED>" + vbCrLf
+                    sHTMLCode = sHTMLCode + "<EMBED src=""" + lassetsPath + sFileName + """ swLiveConnect=true NAME=" + strFlashDocumentId + " TYPE=""application/x-shockwave-flash"" PLUGINSPAGE=""http://www.macromedia.com/shockwave/download/index.cgi?P1_Prod_Version=ShockwaveFlash"" height=" & _intSWFHeight & " width=" & _intSWFWidth & " ></EMBED>" + vbCrLf
                 Else
-                    sHTMLCode = sHTMLCode + "<EMBED src=""" + lassetsPath + sFileName + """ swLiveConnect=true NAME=" + str2 + " TYPE=""application/x-shockwave-flash"" PLUGINSPAGE=""http://www.macromedia.com/shockwave/download/index.cgi?P1_Prod_Version=ShockwaveFlash"" height=" & _intSWFHeight & " width=" & _intSWFWidth & " wmode=transparent ></EMBED>" + vbCrLf
+                    sHTMLCode = sHTMLCode + "<EMBED src=""" + lassetsPath + sFileName + """ swLiveConnect=true NAME=" + strFlashDocumentId + " TYPE=""application/x-shockwave-flash"" PLUGINSPAGE=""http://www.macromedia.com/shockwave/download/index.cgi?P1_Prod_Version=ShockwaveFlash"" height=" & _intSWFHeight & " width=" & _intSWFWidth & " wmode=transparent ></EMBED>" + vbCrLf
                 End If
 
                 sHTMLCode = sHTMLCode + "</OBJECT></BODY></HTML>" + vbCrLf
@@ -2413,8 +2413,8 @@ Public Class ScormAiccWorker
                 sHTMLCode = sHTMLCode + "navigator.userAgent.indexOf(""Windows"") != -1 && navigator.userAgent.indexOf(""Windows 3.1"") == -1) {" + vbCrLf
                 sHTMLCode = sHTMLCode + "document.write('<SCRIPT LANGUAGE=VBScript\> \n');" + vbCrLf
                 sHTMLCode = sHTMLCode + "document.write('on error resume next \n');" + vbCrLf
-                sHTMLCode = sHTMLCode + "document.write('Sub " + str2 + "_FSCommand(ByVal command, ByVal args)\n');" + vbCrLf
-                sHTMLCode = sHTMLCode + "document.write('  call " + str2 + "_DoFSCommand(command, args)\n');" + vbCrLf
+                sHTMLCode = sHTMLCode + "document.write('Sub " + strFlashDocumentId + "_FSCommand(ByVal command, ByVal args)\n');" + vbCrLf
+                sHTMLCode = sHTMLCode + "document.write('  call " + strFlashDocumentId + "_DoFSCommand(command, args)\n');" + vbCrLf
                 sHTMLCode = sHTMLCode + "document.write('end sub\n');" + vbCrLf
                 sHTMLCode = sHTMLCode + "document.write('</SCRIPT\> \n');" + vbCrLf
                 sHTMLCode = sHTMLCode + "}" + vbCrLf
@@ -2422,7 +2422,7 @@ Public Class ScormAiccWorker
                 sHTMLCode = sHTMLCode + "</SCRIPT>" + vbCrLf
                 sHTMLCode = sHTMLCode + "<OBJECT classid=""clsid:D27CDB6E-AE6D-11cf-96B8-444553540000""" + vbCrLf
                 sHTMLCode = sHTMLCode + "codebase = ""http://download.macromedia.com/pub/shockwave/cabs/flash/swflash.cab#version=5,0,0,0""" + vbCrLf
-                sHTMLCode = sHTMLCode + "ID=" + str2 + " style=""position:absolute;top:" & _Margin_Top & ";left:" & _Margin_Left & ";Z-Index:1;"" WIDTH=" & _intSWFWidth & " HEIGHT=" & _intSWFHeight & " >" + vbCrLf
+                sHTMLCode = sHTMLCode + "ID=" + strFlashDocumentId + " style=""position:absolute;top:" & _Margin_Top & ";left:" & _Margin_Left & ";Z-Index:1;"" WIDTH=" & _intSWFWidth & " HEIGHT=" & _intSWFHeight & " >" + vbCrLf
 
                 If (pbComplianceFlag = True) Then
                     sHTMLCode = sHTMLCode + "<PARAM NAME=movie VALUE=""" + lassetsPath + sFileName + """> <PARAM NAME=quality VALUE=high>" + vbCrLf
@@ -2436,9 +2436,9 @@ Public Class ScormAiccWorker
                 sHTMLCode = sHTMLCode + "<PARAM NAME=""allowScriptAccess"" value=""always"" />"
 
                 If (pbComplianceFlag = True) Then
-                    sHTMLCode = sHTMLCode + "<EMBED src=""" + lassetsPath + sFileName + """ swLiveConnect=true NAME=" + str2 + " TYPE=""application/x-shockwave-flash"" PLUGINSPAGE=""http://www.macromedia.com/shockwave/download/index.cgi?P1_Prod_Version=ShockwaveFlash"" height=" & _intSWFHeight & " width=" & _intSWFWidth & " allowScriptAccess=""always"" ></EMBED>" + vbCrLf
+                    sHTMLCode = sHTMLCode + "<EMBED src=""" + lassetsPath + sFileName + """ swLiveConnect=true NAME=" + strFlashDocumentId + " TYPE=""application/x-shockwave-flash"" PLUGINSPAGE=""http://www.macromedia.com/shockwave/download/index.cgi?P1_Prod_Version=ShockwaveFlash"" height=" & _intSWFHeight & " width=" & _intSWFWidth & " allowScriptAccess=""always"" ></EMBED>" + vbCrLf
                 Else
-                    sHTMLCode = sHTMLCode + "<EMBED src=""" + lassetsPath + sFileName + """ swLiveConnect=true NAME=" + str2 + " TYPE=""application/x-shockwave-flash"" PLUGINSPAGE=""http://www.macromedia.com/shockwave/download/index.cgi?P1_Prod_Version=ShockwaveFlash"" height=" & _intSWFHeight & " width=" & _intSWFWidth & " wmode=transparent allowScriptAccess=""always""></EMBED>" + vbCrLf
+                    sHTMLCode = sHTMLCode + "<EMBED src=""" + lassetsPath + sFileName + """ swLiveConnect=true NAME=" + strFlashDocumentId + " TYPE=""application/x-shockwave-flash"" PLUGINSPAGE=""http://www.macromedia.com/shockwave/download/index.cgi?P1_Prod_Version=ShockwaveFlash"" height=" & _intSWFHeight & " width=" & _intSWFWidth & " wmode=transparent allowScriptAccess=""always""></EMBED>" + vbCrLf
                 End If
 
                 sHTMLCode = sHTMLCode + "</OBJECT></BODY></HTML>" + vbCrLf
