@@ -1224,9 +1224,9 @@ Public Class ScormAiccWorker
                 If (File.Exists(FolderPath + "\AiccIndex.html")) Then
                     File.Copy(FolderPath + "\AiccIndex.html", PublishPath + "\AiccIndex.html")
                     'replace the title with the interaction name
-                    Dim strReader As StreamWriter = New StreamWriter(PublishPath + "\AiccIndex_dup.html")
-                    Dim str As StreamReader = New StreamReader(PublishPath + "\AiccIndex.html")
-                    Dim s As String = str.ReadLine()
+                    Dim objWriter As StreamWriter = New StreamWriter(PublishPath + "\AiccIndex_dup.html")
+                    Dim objReader As StreamReader = New StreamReader(PublishPath + "\AiccIndex.html")
+                    Dim s As String = objReader.ReadLine()
                     While Not (s Is Nothing)
                         ' The whole line is replaced, so anything else on that line is lost. The
                         ' match is exact and case-sensitive: AiccIndex.html needs "<Title>Lesson
@@ -1236,11 +1236,11 @@ Public Class ScormAiccWorker
                         If s.ToString.Contains("<Title>Lesson and Assessment</Title>") Then
                             s = "<Title>" + interactionFileName + "</Title>"
                         End If
-                        strReader.WriteLine(s)
-                        s = str.ReadLine()
+                        objWriter.WriteLine(s)
+                        s = objReader.ReadLine()
                     End While
-                    str.Close()
-                    strReader.Close()
+                    objReader.Close()
+                    objWriter.Close()
                     ' Overwrite is on here because the target is the file just copied from the
                     ' template.
                     File.Copy(PublishPath + "\AiccIndex_dup.html", PublishPath + "\AiccIndex.html", True)
@@ -1249,18 +1249,18 @@ Public Class ScormAiccWorker
                 If (File.Exists(FolderPath + "\Index.html")) Then
                     File.Copy(FolderPath + "\Index.html", PublishPath + "\Index.html")
                     'replace the title with the interaction name
-                    Dim strReader As StreamWriter = New StreamWriter(PublishPath + "\Index_dup.html")
-                    Dim str As StreamReader = New StreamReader(PublishPath + "\Index.html")
-                    Dim s As String = str.ReadLine()
+                    Dim objWriter As StreamWriter = New StreamWriter(PublishPath + "\Index_dup.html")
+                    Dim objReader As StreamReader = New StreamReader(PublishPath + "\Index.html")
+                    Dim s As String = objReader.ReadLine()
                     While Not (s Is Nothing)
                         If s.ToString.Contains("<title>Test</title>") Then
                             s = "<Title>" + interactionFileName + "</Title>"
                         End If
-                        strReader.WriteLine(s)
-                        s = str.ReadLine()
+                        objWriter.WriteLine(s)
+                        s = objReader.ReadLine()
                     End While
-                    str.Close()
-                    strReader.Close()
+                    objReader.Close()
+                    objWriter.Close()
                     File.Copy(PublishPath + "\Index_dup.html", PublishPath + "\Index.html", True)
                     File.Delete(PublishPath + "\Index_dup.html")
                 End If
