@@ -1233,7 +1233,7 @@ Public Class ScormAiccWorker
                         ' and Assessment</Title>" and Index.html needs "<title>Test</title>". The
                         ' title comes from interactionFileName, which cmdPublish sets; if
                         ' cmdPublish has not set it, the title is empty.
-                        If s.ToString.Contains("<Title>Lesson and Assessment</Title>") Then
+                        If s.Contains("<Title>Lesson and Assessment</Title>") Then
                             s = "<Title>" + interactionFileName + "</Title>"
                         End If
                         objWriter.WriteLine(s)
@@ -1253,7 +1253,7 @@ Public Class ScormAiccWorker
                     Dim objReader As StreamReader = New StreamReader(PublishPath + "\Index.html")
                     Dim s As String = objReader.ReadLine()
                     While Not (s Is Nothing)
-                        If s.ToString.Contains("<title>Test</title>") Then
+                        If s.Contains("<title>Test</title>") Then
                             s = "<Title>" + interactionFileName + "</Title>"
                         End If
                         objWriter.WriteLine(s)
