@@ -661,15 +661,15 @@ Public Class MiscMenu
             installPath = IIf(installPath Is Nothing, LicObject.INIManager.ApplicationInstallPath, installPath)
             Dim ThumbPath As String = installPath & "/Select/Thumbnails/FenroRex.dll"
 
-            Dim thumbxAssem As Reflection.Assembly = Reflection.Assembly.LoadFrom(ThumbPath)
+            Dim thumbAssembly As Reflection.Assembly = Reflection.Assembly.LoadFrom(ThumbPath)
             ' The class must be named IntThumbNail inside a namespace equal to the assembly's
             ' simple name.
-            Dim thumbxClass As Type = thumbxAssem.GetType(thumbxAssem.GetName().Name + ".IntThumbNail")
+            Dim thumbType As Type = thumbAssembly.GetType(thumbAssembly.GetName().Name + ".IntThumbNail")
             Dim types(0) As Type
             types(0) = GetType(Interactivity)
             ' The class needs a public constructor taking one Interactivity. Otherwise this
             ' returns Nothing, the first Invoke throws, and an empty list is returned.
-            Dim constructor As ConstructorInfo = thumbxClass.GetConstructor(types)
+            Dim constructor As ConstructorInfo = thumbType.GetConstructor(types)
             Dim parameters(0) As [Object]
             Dim Thumbnail As ThumbnailBase
             For Each intItem As Interactivity In categoryItem.Interactivities
@@ -1270,8 +1270,8 @@ Public Class MiscMenu
             Dim listControls As ArrayList
             Dim installPath, ThumbPath As String
             Dim Thumbnail As ThumbnailBase
-            Dim thumbxAssem As Assembly
-            Dim thumbxClass As Type
+            Dim thumbAssembly As Assembly
+            Dim thumbType As Type
             Dim theCategory As Category
 
             Dim intItem As Interactivity
@@ -1290,10 +1290,10 @@ Public Class MiscMenu
                     installPath = IO.Path.GetDirectoryName(LicObject.INIManager.ApplicationInstallPath)
                     installPath = IIf(installPath Is Nothing, LicObject.INIManager.ApplicationInstallPath, installPath)
                     ThumbPath = installPath & "/Select/Thumbnails/FenroRex.dll"
-                    thumbxAssem = Reflection.Assembly.LoadFrom(ThumbPath)
-                    thumbxClass = thumbxAssem.GetType(thumbxAssem.GetName().Name + ".IntThumbNail")
+                    thumbAssembly = Reflection.Assembly.LoadFrom(ThumbPath)
+                    thumbType = thumbAssembly.GetType(thumbAssembly.GetName().Name + ".IntThumbNail")
                     types(0) = GetType(Interactivity)
-                    constructor = thumbxClass.GetConstructor(types)
+                    constructor = thumbType.GetConstructor(types)
                     parameters = New [Object](0) {}
                     For Each theCategory In globalPackItem.Categories
                         For Each intItem In theCategory.Interactivities
