@@ -228,7 +228,7 @@ Public Class TheoriesMenu
                 Dim thumbnailType As Type = objDll.GetType(objDll.GetName().Name + ".IntThumbNail")
                 Dim constructorParams(0) As Type
                 constructorParams(0) = GetType(Interactivity)
-                Dim cInfo1 As System.Reflection.ConstructorInfo = thumbnailType.GetConstructor(constructorParams)
+                Dim thumbnailConstructor As System.Reflection.ConstructorInfo = thumbnailType.GetConstructor(constructorParams)
                 Dim objParams(0) As Object
                 For Each categoryItem As Category In globalPackItem.Categories
                     For Each intr As Interactivity In categoryItem.Interactivities
@@ -237,7 +237,7 @@ Public Class TheoriesMenu
                         ' interactivity being built. After the loop it holds the last category's
                         ' name.
                         Common.CurrentCategory = categoryItem.Name
-                        Dim intrThumb As ThumbnailInterface.ThumbnailBase = CType(cInfo1.Invoke(objParams), ThumbnailInterface.ThumbnailBase)
+                        Dim intrThumb As ThumbnailInterface.ThumbnailBase = CType(thumbnailConstructor.Invoke(objParams), ThumbnailInterface.ThumbnailBase)
                         intrThumb.Tag = intr
                         intrThumb.TabStop = True
                         AddHandler intrThumb.InteractivityClicked, AddressOf interactivityThumbnail_Click
@@ -585,11 +585,11 @@ Public Class TheoriesMenu
             Dim thumbnailType As Type = objDll.GetType(objDll.GetName().Name + ".IntThumbNail")
             Dim constructorParams(0) As Type
             constructorParams(0) = GetType(Interactivity)
-            Dim cInfo1 As System.Reflection.ConstructorInfo = thumbnailType.GetConstructor(constructorParams)
+            Dim thumbnailConstructor As System.Reflection.ConstructorInfo = thumbnailType.GetConstructor(constructorParams)
             Dim objParams(0) As Object
             For Each intr As Interactivity In _category.Interactivities
                 objParams(0) = intr
-                Dim intrThumb As ThumbnailInterface.ThumbnailBase = CType(cInfo1.Invoke(objParams), ThumbnailInterface.ThumbnailBase)
+                Dim intrThumb As ThumbnailInterface.ThumbnailBase = CType(thumbnailConstructor.Invoke(objParams), ThumbnailInterface.ThumbnailBase)
                 intrThumb.Tag = intr
                 AddHandler intrThumb.InteractivityClicked, AddressOf interactivityThumbnail_Click
                 AddHandler intrThumb.IntercativityRightClicked, AddressOf interactivityThumbnail_RightClick
