@@ -316,22 +316,22 @@ Public Class PanMediaExplorerView
                 For j As Integer = 0 To xnl.Count - 1 Step 1
                     xn = xnl(j)
                     If (xn.Attributes.GetNamedItem("name").Value = obj.Name) Then
-                        Dim pth1 As String = xn.Attributes.GetNamedItem("xmlFile").Value
+                        Dim strXMLFile As String = xn.Attributes.GetNamedItem("xmlFile").Value
 
-                        Dim arr1() As String = Split(pth1, "\")
+                        Dim astrXMLFileParts() As String = Split(strXMLFile, "\")
                         ' Directory part of the xmlFile attribute, including its trailing
                         ' backslash. Example: "Ex1\Quiz.xml" gives "Ex1\", so pictures are read
                         ' from AllUsersIDXPath\Ex1\Pics\. With no backslash the part is empty and
                         ' the folders sit directly under AllUsersIDXPath.
-                        Dim pth As String = Mid(pth1, 1, InStrRev(pth1, "\"))
+                        Dim strXMLFolder As String = Mid(strXMLFile, 1, InStrRev(strXMLFile, "\"))
 
-                        strxmlPath = Common.AllUsersIDXPath & "\" & pth1
+                        strxmlPath = Common.AllUsersIDXPath & "\" & strXMLFile
 
                         mstrInteractionName = obj.Name
                         mstrXMLPath = strxmlPath
-                        mstrPics = Common.AllUsersIDXPath & "\" & pth & "Pics\"
-                        mstrWaves = Common.AllUsersIDXPath & "\" & pth & "Waves\"
-                        mstrVideo = Common.AllUsersIDXPath & "\" & pth & "Video\"
+                        mstrPics = Common.AllUsersIDXPath & "\" & strXMLFolder & "Pics\"
+                        mstrWaves = Common.AllUsersIDXPath & "\" & strXMLFolder & "Waves\"
+                        mstrVideo = Common.AllUsersIDXPath & "\" & strXMLFolder & "Video\"
                         mstrFlashFilePath = obj.FlashLocation & "\" & obj.Codebase
 
                         _Movie = mstrFlashFilePath
