@@ -360,7 +360,7 @@ Public Class ScormAiccWorker
         Dim pbComplianceFlag As Boolean
         Dim str As String
         Dim folderPath As String = String.Empty
-        Dim publishPath1 As System.IO.DirectoryInfo
+        Dim assetsFolderInfo As System.IO.DirectoryInfo
         Dim packInstalledVersion As String = String.Empty
         Dim selectedVersionType As String
         Try
@@ -559,13 +559,13 @@ Public Class ScormAiccWorker
             ' The small XML is updated before the overwrite prompt, so declining the overwrite
             ' still leaves the new output type in it.
             _InteractionManager.UpdateSmallXMLFile(odlFilename, str, _InteractivityInst.SharedObjectName)
-            Dim folderName1 As String
+            Dim strFolderName As String
             ' An existing folder needs the user's consent. Answering No clears PublishedOutput and
             ' closes the form.
             If (Directory.Exists(folderPath)) Then
-                folderName1 = _InteractivityInst.PublishFolderName.Replace("\", "")
+                strFolderName = _InteractivityInst.PublishFolderName.Replace("\", "")
                 ' The leading backslash is stripped for display only.
-                If System.Windows.Forms.MessageBox.Show(Utils.GetString("OverWrite_Message_PartI") + folderName1 + Utils.GetString("OverWrite_Message_PartII"), Utils.GetString("Everest"), MessageBoxButtons.YesNo, MessageBoxIcon.Question) = System.Windows.Forms.DialogResult.No Then
+                If System.Windows.Forms.MessageBox.Show(Utils.GetString("OverWrite_Message_PartI") + strFolderName + Utils.GetString("OverWrite_Message_PartII"), Utils.GetString("Everest"), MessageBoxButtons.YesNo, MessageBoxIcon.Question) = System.Windows.Forms.DialogResult.No Then
                     _InteractivityInst.PublishedOutput = ""
                     Me.FindForm.Close()
                     Exit Sub
@@ -601,7 +601,7 @@ Public Class ScormAiccWorker
 
                         If IsToPublishWithSCORM1_2 Or IsToPublishWithSCORM2004 Then
                             If (_AssetsFolderName <> vbNullString) Then
-                                publishPath1 = Directory.CreateDirectory(folderPath + "\" + _AssetsFolderName)
+                                assetsFolderInfo = Directory.CreateDirectory(folderPath + "\" + _AssetsFolderName)
                                 AssetsFolderPath = _AssetsFolderName + "/"
                                 Me.CopyScoFilesToPublish(folderPath)
                                 ' The XSDs go in the publish root, next to the manifest, while the
@@ -775,7 +775,7 @@ Public Class ScormAiccWorker
 
                     If IsToPublishWithSCORM1_2 Or IsToPublishWithSCORM2004 Then
                         If (_AssetsFolderName <> vbNullString) Then
-                            publishPath1 = Directory.CreateDirectory(folderPath + "\" + _AssetsFolderName)
+                            assetsFolderInfo = Directory.CreateDirectory(folderPath + "\" + _AssetsFolderName)
                             AssetsFolderPath = _AssetsFolderName + "/"
                             Me.CopyScoFilesToPublish(folderPath)
                             Me.CopyScoAiccJSFilesToPublish(folderPath + "\" + _AssetsFolderName)
@@ -919,13 +919,13 @@ Public Class ScormAiccWorker
 
                     ' CreateDirectory returns the existing folder without error. It is used here
                     ' for FullName.
-                    Dim publishPath3 As DirectoryInfo = Directory.CreateDirectory(folderPath)
+                    Dim publishFolderInfo As DirectoryInfo = Directory.CreateDirectory(folderPath)
 
                     ' This reads the control's own IsMediaAssetsInPublishFolder property, not the
                     ' value set on _InteractivityInst earlier.
                     If Not _IsMediaAssetsInPublishFolder Then
                         If IsToPublishWithSCORM1_2 Or IsToPublishWithSCORM2004 Or IsToPublishWithAICC Then
-                            Me.CopyScoFilesToPublish(publishPath3.FullName)
+                            Me.CopyScoFilesToPublish(publishFolderInfo.FullName)
                             Me.CopyScoAiccJSFilesToPublish(folderPath + "\" + _AssetsFolderName)
                             ' In this branch the AICC course files are created before the template
                             ' pages are copied; the SFO branch copies first.
@@ -940,8 +940,8 @@ Public Class ScormAiccWorker
                             End If
                         End If
                     ElseIf IsToPublishWithSCORM1_2 Or IsToPublishWithSCORM2004 Or IsToPublishWithAICC Then
-                        Me.CopyScoFilesToPublish(publishPath3.FullName)
-                        Me.CopyScoAiccJSFilesToPublish(publishPath3.FullName)
+                        Me.CopyScoFilesToPublish(publishFolderInfo.FullName)
+                        Me.CopyScoAiccJSFilesToPublish(publishFolderInfo.FullName)
                         If IsToPublishWithAICC Then
                             If Not CreateAICCFiles(folderPath) Then
                                 'Interaction object status set
@@ -955,7 +955,7 @@ Public Class ScormAiccWorker
 
                     If IsToPublishWithSCORM1_2 Or IsToPublishWithSCORM2004 Then
                         Dim objCreateScormManifestXml As New CManifestMaker
-                        Dim Result As Long = objCreateScormManifestXml.CreateManifestXML(publishPath3.FullName, _InteractivityInst.InteractivityName, IsToPublishWithSCORM2004)
+                        Dim Result As Long = objCreateScormManifestXml.CreateManifestXML(publishFolderInfo.FullName, _InteractivityInst.InteractivityName, IsToPublishWithSCORM2004)
                         If Result <> 1 Then
                             isSFOPublish = False
                         End If
