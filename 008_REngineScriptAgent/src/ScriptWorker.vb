@@ -276,7 +276,7 @@ Public Class ScriptWorker
 #Region "NFR publish changes"
     Private Function GetJSFileCode(ByVal lassetsPath As String, ByVal viewMode As String, ByVal lstroutputtype As String) As String
 
-        Dim lstrPSTR As String = String.Empty
+        Dim lstrJSFileCode As String = String.Empty
         Try
             Dim lstrCodeString, lstrflashDocumentId As String
             lstrCodeString = ""
@@ -490,14 +490,14 @@ Public Class ScriptWorker
                 End If
 
             End If
-            lstrPSTR = lstrCodeString
+            lstrJSFileCode = lstrCodeString
 
         Catch ex As Exception
             LogException(ex, "ScriptWorker.GetJSFileCode")
             Return ""
         End Try
 
-        Return lstrPSTR
+        Return lstrJSFileCode
 
     End Function
 
