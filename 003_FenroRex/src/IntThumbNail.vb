@@ -233,9 +233,7 @@ Public Class IntThumbNail : Inherits ThumbnailBase
                     Try
                         'QC #9862: IT Pack thumbnail sample jpg group[06 Jun 2012]
                         If CStr(Me.AxShockwaveFlash1.Parent.Parent.Tag.packname.ToString().ToLower()) = "it pack" Then
-                            Dim strSampleImagePath As String = String.Empty
-                            strSampleImagePath = RaptivityCorePackPath & "\SampleImages"
-                            SampleImagePath = strSampleImagePath
+                            SampleImagePath = RaptivityCorePackPath & "\SampleImages"
                         End If
                     Catch ex As Exception
 
