@@ -902,9 +902,7 @@ Public Class Interaction_Manager
     ''' </summary>
     Public Function GetXSLAsString(ByVal prmsXslFilePath As String) As XmlDocument
 
-        Dim lobjXmldoc As XmlDocument
-        lobjXmldoc = LoadXML(prmsXslFilePath)
-        Return lobjXmldoc
+        Return LoadXML(prmsXslFilePath)
 
     End Function
 
