@@ -508,9 +508,7 @@ Public Class TheoriesMenu
     ''' its form. Errors are caught there.
     ''' </summary>
     Private Sub Insert_Click(ByVal sender As Object, ByVal e As System.EventArgs)
-        Dim tmpCurrentThumbnailBase As Object
-        tmpCurrentThumbnailBase = CType(sender, ToolStripMenuItem).Owner.Tag
-        interactivityThumbnail_Click(tmpCurrentThumbnailBase, e)
+        interactivityThumbnail_Click(CType(sender, ToolStripMenuItem).Owner.Tag, e)
     End Sub
 
     ''' <summary>
