@@ -160,7 +160,7 @@ Public Class Utils
     '10.3.4.3 - Added getter
     Private Shared Function GetResourceManager() As Resources.ResourceManager
 
-        Dim RESM_InsertionArea As Reflection.Assembly
+        Dim objStringsAssembly As Reflection.Assembly
         Dim strAssemblyPath As String = Nothing
         Dim strResManagerName As String = Nothing
 
@@ -171,12 +171,12 @@ Public Class Utils
             ' itself is used instead.
             installerBinFolderPath = IIf(installerBinFolderPath Is Nothing, INIManager.ApplicationInstallPath, installerBinFolderPath)
             strAssemblyPath = installerBinFolderPath + "\REngineStringsManager.dll"
-            RESM_InsertionArea = System.Reflection.Assembly.LoadFrom(strAssemblyPath)
+            objStringsAssembly = System.Reflection.Assembly.LoadFrom(strAssemblyPath)
 
             ' This must match the embedded resource name in that assembly, otherwise lookups throw
             ' and GetString returns an empty string.
             strResManagerName = "REngineStringsManager.PublisherResource"
-            Utils._ResourceManagerObject = New Resources.ResourceManager(strResManagerName, RESM_InsertionArea)
+            Utils._ResourceManagerObject = New Resources.ResourceManager(strResManagerName, objStringsAssembly)
         End If
         Return Utils._ResourceManagerObject
     End Function
