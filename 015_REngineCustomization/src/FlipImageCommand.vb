@@ -75,28 +75,28 @@ Public Class FlipImageCommand
     End Property
     Public Property OriginalImage() As Image
         Get
-            OriginalImage = CType(mimgOrgImage, Image)
+            OriginalImage = mimgOrgImage
         End Get
         Set(ByVal Value As Image)
-            mimgOrgImage = CType(Value, Image)
+            mimgOrgImage = Value
         End Set
     End Property
 
     Public Property NewHorizontalImage() As Image
         Get
-            NewHorizontalImage = CType(mimgNewHorzImage, Image)
+            NewHorizontalImage = mimgNewHorzImage
         End Get
         Set(ByVal Value As Image)
-            mimgNewHorzImage = CType(Value, Image)
+            mimgNewHorzImage = Value
         End Set
     End Property
     Public Property NewVerticalImage() As Image
         Get
-            NewVerticalImage = CType(mimgNewVertImage, Image)
+            NewVerticalImage = mimgNewVertImage
 
         End Get
         Set(ByVal Value As Image)
-            mimgNewVertImage = CType(Value, Image)
+            mimgNewVertImage = Value
 
         End Set
     End Property
