@@ -364,9 +364,9 @@ Partial Public Class frmImageEditor
             ' Fixed at 90 degrees. With cos near 0 and sin 1, the loop below maps (X, Y) to (Y,
             ' -X). For a 400x300 image, corner (0,0) becomes (-200,-150) after centring, then
             ' (-150,200).
-            theta = CType(Single.Parse(90), Single) * Math.PI / 180.0#
-            sin_theta = CType(Math.Sin(CType(theta, Double)), Single)
-            cos_theta = CType(Math.Cos(CType(theta, Double)), Single)
+            theta = Single.Parse(90) * Math.PI / 180.0#
+            sin_theta = CType(Math.Sin(theta), Single)
+            cos_theta = CType(Math.Cos(theta), Single)
             For i = 0 To 3
                 X = corners(i).X
                 Y = corners(i).Y

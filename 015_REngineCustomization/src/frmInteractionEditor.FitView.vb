@@ -116,7 +116,7 @@ Partial Public Class frmInteractionEditor
         Try
             ' The tag is upper-cased, so matching ignores case. Tags with no match, and
             ' GBSETTINGS, do nothing.
-            Select Case UCase(CType(e.ClickedItem, ToolStripItem).Tag)
+            Select Case UCase(e.ClickedItem.Tag)
                 Case "UNDO"
                     Undo()
                 Case "REDO"

@@ -343,19 +343,19 @@ Partial Public Class frmInteractionEditor
                     btnRight_Click()
                 End If
                 SplitContainer1.Orientation = Orientation.Horizontal
-                picSetParameterValue.Width = CInt(1004)
-                InputOutputParameterPanel.Width = CInt(810)
-                InputParameterPanel.Width = CInt(810)
-                InteractionPanel.Width = CInt(810)
-                OutputParameterPanel.Width = CInt(810)
-                InputOutputParameterPanel.Height = CInt(179)
-                InputParameterPanel.Height = CInt(179)
-                InteractionPanel.Height = CInt(179)
-                OutputParameterPanel.Height = CInt(179)
-                tvwInputTree.Width = CInt(169)
-                tvwInputTree.Height = CInt(179)
-                LeftPanel.Width = CInt(169)
-                LeftPanel.Height = CInt(179)
+                picSetParameterValue.Width = 1004
+                InputOutputParameterPanel.Width = 810
+                InputParameterPanel.Width = 810
+                InteractionPanel.Width = 810
+                OutputParameterPanel.Width = 810
+                InputOutputParameterPanel.Height = 179
+                InputParameterPanel.Height = 179
+                InteractionPanel.Height = 179
+                OutputParameterPanel.Height = 179
+                tvwInputTree.Width = 169
+                tvwInputTree.Height = 179
+                LeftPanel.Width = 169
+                LeftPanel.Height = 179
                 ' The fixed sizes above are then multiplied by ScreenWidth and ScreenHeight in
                 ' ResizeBottomPanels. A factor of 1.25 turns a width of 810 into 1012, since CInt
                 ' rounds 1012.5 to the even number.

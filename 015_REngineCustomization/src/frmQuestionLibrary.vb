@@ -1307,8 +1307,8 @@ Public Class frmQuestionLibrary
         Try
             ' The cursor's offset from the form's corner is kept during the drag. A cursor at
             ' (650, 310) with the form at (600, 300) gives (50, 10).
-            _xDifference = CInt(Control.MousePosition.X - Location.X)
-            _yDifference = CInt(Control.MousePosition.Y - Location.Y)
+            _xDifference = Control.MousePosition.X - Location.X
+            _yDifference = Control.MousePosition.Y - Location.Y
             _mouseDown = True
         Catch ex As Exception
             LogException(ex, "frmQuestionLibrary.vb.frmQuestionLibrary_MouseDown")
@@ -1319,7 +1319,7 @@ Public Class frmQuestionLibrary
     Private Sub frmQuestionLibrary_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pnlTitle.MouseMove, Me.MouseMove, lblTitle.MouseMove
         Try
             If _mouseDown Then
-                Location = New Point(CInt(Control.MousePosition.X - _xDifference), CInt(Control.MousePosition.Y - _yDifference))
+                Location = New Point(Control.MousePosition.X - _xDifference, Control.MousePosition.Y - _yDifference)
             End If
         Catch ex As Exception
             LogException(ex, "frmQuestionLibrary.vb.frmQuestionLibrary_MouseMove")
