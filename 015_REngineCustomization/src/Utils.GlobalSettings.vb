@@ -222,8 +222,7 @@ Partial Public NotInheritable Class Utils
             ' not inferecing with information.
             Dim base64Encoded As String = System.Convert.ToBase64String(enc.GetBytes(lObjRTB.rchTextBox.Rtf))
             ' seperating html and rtf information using $$RAPTIVITY_RTF$$ as the seperator.
-            Dim htmlTextStr As String = (htmlText + ("$$RAPTIVITY_RTF$$" + base64Encoded))
-            Return htmlTextStr
+            Return (htmlText + ("$$RAPTIVITY_RTF$$" + base64Encoded))
         Catch objEx As Exception
             ErrLog(0, 0, objEx.ToString(), False, "SetGlobalFontSettings", Utils.CLASSNAME)
         End Try

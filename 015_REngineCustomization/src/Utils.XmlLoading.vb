@@ -105,8 +105,7 @@ Partial Public NotInheritable Class Utils
             If Not (IsNothing(objFusionLayerCrypto)) Then
                 ' Catalog files use DecryptCategories, whereas LoadXML uses DecryptIDX for
                 ' interaction files.
-                Dim strReturnXML As String = objFusionLayerCrypto.DecryptCategories(pstrEncryptedFile)
-                Return strReturnXML
+                Return objFusionLayerCrypto.DecryptCategories(pstrEncryptedFile)
             End If
         Catch exp As Exception
             LogException(exp, "Utils.DecryptXML")

@@ -445,8 +445,7 @@ Partial Public NotInheritable Class Utils
 
             ' The key is "str" followed by the number, so an id of 42 looks up "str42". A
             ' missing key yields Nothing. An exception also makes the function return Nothing.
-            Dim lstrFindandAtoUndsStr As String = myManager.GetString("str" & pId)
-            Return lstrFindandAtoUndsStr
+            Return myManager.GetString("str" & pId)
         Catch ex As Exception
             REngineCustomization.Utils.LogException(ex, "Utils.getString")
         End Try
@@ -461,8 +460,7 @@ Partial Public NotInheritable Class Utils
 
             ' The key is passed through as given. A missing key returns Nothing rather than
             ' throwing.
-            Dim lstrFindandAtoUndsStr As String = myManager.GetString(str)
-            Return lstrFindandAtoUndsStr
+            Return myManager.GetString(str)
         Catch ex As Exception
             REngineCustomization.Utils.LogException(ex, "Utils.getString")
         End Try

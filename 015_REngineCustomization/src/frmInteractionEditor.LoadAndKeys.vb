@@ -245,7 +245,6 @@ Partial Public Class frmInteractionEditor
             End If
 
             postoSt = InteractionObject.InteractionName
-            Dim unused2 As String = "False"
             Dim oXMLDocument As XmlDocument = InteractionObject.LoadXML("")
             Dim oChildNode As XmlNode = oXMLDocument.DocumentElement.SelectSingleNode("//FlexiInfo")
             Dim oMobileNode As XmlNode = oXMLDocument.DocumentElement.SelectSingleNode("//MobileInfo")
