@@ -19,7 +19,7 @@ Partial Public NotInheritable Class Utils
                 fle = obj.GetFile(sFile)
                 ' Attributes 32 is Archive alone, so this replaces every flag at once and clears
                 ' read-only, hidden and system together.
-                fle.Attributes = 32S
+                fle.Attributes = Archive
             End If
             obj = Nothing
             fle = Nothing
