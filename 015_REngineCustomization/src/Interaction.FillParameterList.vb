@@ -404,7 +404,7 @@ Partial Public Class Interaction
     ''' </summary>
     Public Function LoadXML(Optional ByVal datFile As String = "") As Xml.XmlDocument
         Dim xmlPath As String
-        Dim dekalebaba As FusionCryptoLayer.FusionCryptography
+        Dim lobjFusionCryptography As FusionCryptoLayer.FusionCryptography
         If Not String.IsNullOrEmpty(datFile) Then
             xmlPath = datFile
         Else
@@ -419,15 +419,15 @@ Partial Public Class Interaction
 
                 'decrypt the encrypted file
                 If Utils.CheckIfEncrypted(xmlPath) Then
-                    dekalebaba = New FusionCryptoLayer.FusionCryptography
-                    If IsNothing(dekalebaba) Then
+                    lobjFusionCryptography = New FusionCryptoLayer.FusionCryptography
+                    If IsNothing(lobjFusionCryptography) Then
                         Exit Function
                     End If
                     Dim ResBuffer As String
                     ' The decrypted text is parsed in memory, so no plain copy of the file is
                     ' written.
-                    ResBuffer = dekalebaba.DecryptIDX(xmlPath)
-                    dekalebaba = Nothing
+                    ResBuffer = lobjFusionCryptography.DecryptIDX(xmlPath)
+                    lobjFusionCryptography = Nothing
                     doc.LoadXml(ResBuffer)
                 Else
                     doc.Load(xmlPath)
@@ -441,8 +441,8 @@ Partial Public Class Interaction
         Catch ex As Exception
             Utils.LogException(ex, "Interaction.LoadXML")
         Finally
-            If Not IsNothing(dekalebaba) Then
-                dekalebaba = Nothing
+            If Not IsNothing(lobjFusionCryptography) Then
+                lobjFusionCryptography = Nothing
             End If
         End Try
     End Function
