@@ -83,10 +83,10 @@ Partial Public Class Attribute
                                 If UBound(strChoices_1) >= CInt(Me.mstrRelationIndex) - 1 Then
                                     strChoices_1(CInt(Me.mstrRelationIndex) - 1) = senderText
                                 End If
-                                Dim uinste As Integer
-                                uinste = UBound(strChoices_1)
+                                Dim intUpperBound As Integer
+                                intUpperBound = UBound(strChoices_1)
                                 Dim strcnew As String = ""
-                                For lngCount As Integer = 0 To uinste
+                                For lngCount As Integer = 0 To intUpperBound
                                     strcnew = strcnew + strChoices_1(lngCount) + "%%$%%"
                                 Next
                                 ' Drops the trailing 5-character delimiter: ["A","B"] builds
@@ -123,10 +123,10 @@ Partial Public Class Attribute
                                 If UBound(strChoices_1) >= CInt(Me.mstrRelationIndex) - 1 Then
                                     strChoices_1(CInt(Me.mstrRelationIndex) - 1) = senderText
                                 End If
-                                Dim uinste As Integer
-                                uinste = UBound(strChoices_1)
+                                Dim intUpperBound As Integer
+                                intUpperBound = UBound(strChoices_1)
                                 Dim strcnew As String = ""
-                                For lngCount As Integer = 0 To uinste
+                                For lngCount As Integer = 0 To intUpperBound
                                     strcnew = strcnew + strChoices_1(lngCount) + "%%$%%"
                                 Next
                                 strcnew = Left(strcnew, strcnew.Length - 5)
