@@ -31,7 +31,7 @@ Partial Public Class InteractionInterface
         Dim objFileSystemObject As Object
         Dim strAudvidTemplateIDXFile As String
         Dim pstrFilename As String
-        Dim lxarcParameter As InputParameter
+        Dim lusrParameter As InputParameter
         Dim pAttributesNode As XmlNode
         Dim pParameterNode As XmlNode
         Dim pParametersNode As XmlNode
@@ -59,8 +59,8 @@ Partial Public Class InteractionInterface
                 ' parameters are skipped.
                 If Not pParameterNode Is Nothing Then
 
-                    lxarcParameter = parrParameters(indx)
-                    With lxarcParameter
+                    lusrParameter = parrParameters(indx)
+                    With lusrParameter
 
                         lwehaveToLangClone = False
                         If .PSource.ToUpper.Equals("NONE") Then
