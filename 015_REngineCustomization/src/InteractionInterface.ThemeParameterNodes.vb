@@ -123,7 +123,7 @@ Partial Public Class InteractionInterface
         Dim objTextChangeCommand As TextChangeCommand
         Dim objFontChangeCommand As FontChangeCommand
         Dim arrstrImagePath As Array
-        Dim strOntello As String
+        Dim strFontValue As String
         Dim strFontFaceName As String
         Dim objFile As Object
         Try
@@ -237,21 +237,21 @@ Partial Public Class InteractionInterface
                                 ' Builds "{face}{part2}{part3}{part4}" from the old value. For
                                 ' example, parts 12, True and False with face Verdana give
                                 ' "{Verdana}{12}{True}{False}".
-                                strOntello = "{" & strFontFaceName & "}"
+                                strFontValue = "{" & strFontFaceName & "}"
 
                                 ' For this face the fourth part is always forced to True, whatever
                                 ' the old value held.
                                 If UCase(strFontFaceName) = "MONOTYPE CORSIVA" Then
-                                    strOntello = strOntello & "{" & GetFontPart(objInputParameter.PValue, 2) & "}{" & GetFontPart(objInputParameter.PValue, 3) & "}{True}"
+                                    strFontValue = strFontValue & "{" & GetFontPart(objInputParameter.PValue, 2) & "}{" & GetFontPart(objInputParameter.PValue, 3) & "}{True}"
                                 Else
-                                    strOntello = strOntello & "{" & GetFontPart(objInputParameter.PValue, 2) & "}{" & GetFontPart(objInputParameter.PValue, 3) & "}{" & GetFontPart(objInputParameter.PValue, 4) & "}"
+                                    strFontValue = strFontValue & "{" & GetFontPart(objInputParameter.PValue, 2) & "}{" & GetFontPart(objInputParameter.PValue, 3) & "}{" & GetFontPart(objInputParameter.PValue, 4) & "}"
                                 End If
 
                                 objFontChangeCommand = New FontChangeCommand
                                 objFontChangeCommand.TargetObject = objInputParameter
                                 objFontChangeCommand.OriginalValue = objInputParameter.PValue
-                                objInputParameter.PValue = strOntello
-                                objFontChangeCommand.NewValue = strOntello
+                                objInputParameter.PValue = strFontValue
+                                objFontChangeCommand.NewValue = strFontValue
 
                                 ' A blank previous font is stored as Nothing rather than as
                                 ' whitespace.
@@ -267,7 +267,7 @@ Partial Public Class InteractionInterface
                                     objInputParameter.mlblFont.Text = GetFontPart(objInputParameter.PValue, 1)
                                     ' CBool throws if part 3 or 4 is not Boolean text, which ends
                                     ' the pass through the Catch.
-                                    objInputParameter.mlblFont.Font = ReturnFont(strFontFaceName, 10, CBool(GetFontPart(strOntello, 3)), CBool(GetFontPart(strOntello, 4)), False)
+                                    objInputParameter.mlblFont.Font = ReturnFont(strFontFaceName, 10, CBool(GetFontPart(strFontValue, 3)), CBool(GetFontPart(strFontValue, 4)), False)
                                 End If
 
                             End If
