@@ -49,10 +49,10 @@ Partial Public Class Attribute
             ' Only a numeric entry within the inclusive bounds changes anything. AndAlso keeps a
             ' non-numeric entry from reaching the Integer conversion. A decimal entry is rounded
             ' by the conversion, and a value beyond Integer range throws and is logged below.
-            If IsNumeric(CType(Sender, Object).text) AndAlso (CType(CType(Sender, Object).text, Integer) >= mintMinValue And CType(CType(Sender, Object).text, Integer) <= mintMaxValue) Then
+            If IsNumeric(Sender.text) AndAlso (CType(Sender.text, Integer) >= mintMinValue And CType(Sender.text, Integer) <= mintMaxValue) Then
                 mfrmXmlEditor = CType(CType(Sender, Control).FindForm, frmInteractionEditor)
                 Dim newMaxValue As Integer
-                newMaxValue = CType(CType(Sender, Object).text, Integer)
+                newMaxValue = CType(Sender.text, Integer)
                 oldCollectionSize = mColCollection.Count
                 'if new max is greater than old max the add object in collection and add nodes and child panels
                 If newMaxValue > oldCollectionSize Then

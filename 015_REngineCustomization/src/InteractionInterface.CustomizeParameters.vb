@@ -238,7 +238,7 @@ Partial Public Class InteractionInterface
                                 ' When Tag holds a companion control, the width is measured from
                                 ' the companion's left edge to this control's right edge.
                                 If TypeOf (ctlNewControl.Tag) Is Control Then
-                                    intLeft += ctlNewControl.Left + ctlNewControl.Width - CType(ctlNewControl.Tag, Object).Left
+                                    intLeft += ctlNewControl.Left + ctlNewControl.Width - ctlNewControl.Tag.Left
                                 Else
                                     intLeft += ctlNewControl.Width
                                 End If
@@ -412,7 +412,7 @@ Partial Public Class InteractionInterface
                                             llngTop = llngTop + larrTmpCCounter1 + 15
 
                                             If TypeOf (ctlNewControl.Tag) Is Control Then
-                                                intLeft += ctlNewControl.Left + ctlNewControl.Width - CType(ctlNewControl.Tag, Object).Left
+                                                intLeft += ctlNewControl.Left + ctlNewControl.Width - ctlNewControl.Tag.Left
                                             Else
                                                 intLeft += ctlNewControl.Width
                                             End If
@@ -557,7 +557,7 @@ Partial Public Class InteractionInterface
                                         llngTop = llngTop + larrTmpCCounter1 + 15
 
                                         If TypeOf (ctlNewControl.Tag) Is Control Then
-                                            intLeft += ctlNewControl.Left + ctlNewControl.Width - CType(ctlNewControl.Tag, Object).Left
+                                            intLeft += ctlNewControl.Left + ctlNewControl.Width - ctlNewControl.Tag.Left
                                         Else
                                             intLeft += ctlNewControl.Width
                                         End If
