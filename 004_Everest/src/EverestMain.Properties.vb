@@ -38,8 +38,7 @@ Partial Public Class EverestMain
     ''' </summary>
     Public Property TextFontName() As String
         Get
-            Dim retVal As String = _FontName
-            Return retVal
+            Return _FontName
         End Get
         Set(ByVal Value As String)
             _FontName = Value
@@ -52,8 +51,7 @@ Partial Public Class EverestMain
     Public Property TextFontSize() As String
         Get
 
-            Dim retVal As String = _Fontsize
-            Return retVal
+            Return _Fontsize
         End Get
         Set(ByVal Value As String)
             _Fontsize = Value

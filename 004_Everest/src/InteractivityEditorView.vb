@@ -254,9 +254,7 @@ Public Class InteractivityEditorView
             ' converted to Boolean, and if anything throws, the function returns False.
             REngineCustomization.Utils.BlankTemplate = False
 
-            Dim retVal As Object
-            retVal = ApplicationControllerInst.ExecuteCommand("DetailedCustomization")
-            Return retVal
+            Return ApplicationControllerInst.ExecuteCommand("DetailedCustomization")
 
         Catch ex As Exception
             LogException(ex, "InteractivityEditorView.DetailedCustomization")

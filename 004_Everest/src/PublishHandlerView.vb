@@ -60,9 +60,7 @@ Public Class PublishHandlerView
 
     Public Property FilePath() As String
         Get
-            Dim FP As String
-            FP = _FilePath
-            Return FP
+            Return _FilePath
         End Get
         Set(ByVal Value As String)
             _FilePath = Value
