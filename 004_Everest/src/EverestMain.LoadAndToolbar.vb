@@ -129,7 +129,7 @@ Partial Public Class EverestMain
                             ' ShowDialog returns a DialogResult, and 1 is DialogResult.OK.
                             Dim returnVal As Integer = converterUI.ShowDialog()
 
-                            If returnVal = 1 Then ' OK was clicked
+                            If returnVal = DialogResult.OK Then ' OK was clicked
                                 'Backup the interactivity if gbConvertInteractivity is set
                                 If gbConvertInteractivity = True Then
                                     ' The backup is taken before the converter runs, so it holds

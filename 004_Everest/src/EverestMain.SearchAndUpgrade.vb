@@ -516,7 +516,7 @@ Partial Public Class EverestMain
 
                     result = MsgBox(Utils.GetString("UpgradeConfirmation"), MsgBoxStyle.YesNoCancel + MsgBoxStyle.Question, _
                                Utils.GetString("Everest"))
-                    If result = 6 Then
+                    If result = MsgBoxResult.Yes Then
 
                         DownloadUpgradeRelatedFiles(RaptivityUpgardeExeName)
 
