@@ -351,7 +351,7 @@ Partial Public Class EverestMain
 
                 _searchDialog.Top = ToolStripPanel1.Top + (txtSearchbox.Height)
 
-                _searchDialog.Left = CInt(ToolStripPanel1.Right) - 430
+                _searchDialog.Left = ToolStripPanel1.Right - 430
 
                 _searchDialog.AutoScaleMode = Windows.Forms.AutoScaleMode.Dpi
 
@@ -374,11 +374,11 @@ Partial Public Class EverestMain
 
         Try
 
-            txtSearchbox.Width = CInt(_searchDialog.Width) - 24
+            txtSearchbox.Width = _searchDialog.Width - 24
             SearchTextContainer.Width = _searchDialog.Width
             ''bug - 488
-            txtSearchbox.Left = CInt(ToolStripPanel1.Right) - 405
-            SearchTextContainer.Left = CInt(ToolStripPanel1.Right) - 430
+            txtSearchbox.Left = ToolStripPanel1.Right - 405
+            SearchTextContainer.Left = ToolStripPanel1.Right - 430
 
             Dim _regexToMatchSearchTerm As New System.Text.RegularExpressions.Regex("^([a-zA-Z0-9\-\s]+)$")
 
@@ -411,9 +411,9 @@ Partial Public Class EverestMain
         Try
             _searchDialog.Close()
             SearchTextContainer.Width = _searchDialog.Width
-            txtSearchbox.Left = CInt(ToolStripPanel1.Right) - 405
+            txtSearchbox.Left = ToolStripPanel1.Right - 405
             txtSearchbox.Width = SearchTextContainer.Width - 24
-            SearchTextContainer.Left = CInt(ToolStripPanel1.Right) - 430
+            SearchTextContainer.Left = ToolStripPanel1.Right - 430
         Catch ex As Exception
             Utils.LogException(ex, ":txtSearchbox_Click")
         End Try

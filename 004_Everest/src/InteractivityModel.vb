@@ -484,8 +484,8 @@ Public Class InteractivityModel
     Public Sub New()
         _Height = CInt(CONST_WIDTH)
         _Width = CInt(CONST_HEIGHT)
-        _Top = CInt(0)
-        _Left = CInt(0)
+        _Top = 0
+        _Left = 0
         _swfHeight = 500
         _swfWidth = 780
     End Sub
@@ -1961,12 +1961,12 @@ Public Class InteractivityModel
             If InteractivityWidth <= PreviewWindowWidth Then
                 left = CInt((PreviewWindowWidth / 2) - (InteractivityWidth() / 2))
             Else
-                left = CInt(0)
+                left = 0
             End If
             If InteractivityHeight <= PreviewWindowHeight Then
                 top = CInt((PreviewWindowHeight / 2) - (InteractivityHeight() / 2))
             Else
-                top = CInt(0)
+                top = 0
             End If
 
             ' Centering always uses the view size. The embedded size is the view size only in

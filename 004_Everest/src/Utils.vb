@@ -276,35 +276,35 @@ Public NotInheritable Class Utils
             ' one. For "a-b+c" this returns 4 (the "+"), not 2. Positions are 1-based, 0 means
             ' none found, and Nothing or "" gives 0.
             If (InStr(pstr, "+") > 0) Then
-                Return CInt(InStr(pstr, "+"))
+                Return InStr(pstr, "+")
             End If
 
             If (InStr(pstr, "(") > 0) Then
-                Return CInt(InStr(pstr, "("))
+                Return InStr(pstr, "(")
             End If
 
             If (InStr(pstr, ")") > 0) Then
-                Return CInt(InStr(pstr, ")"))
+                Return InStr(pstr, ")")
             End If
 
             If (InStr(pstr, "&") > 0) Then
-                Return CInt(InStr(pstr, "&"))
+                Return InStr(pstr, "&")
             End If
 
             If (InStr(pstr, "$") > 0) Then
-                Return CInt(InStr(pstr, "$"))
+                Return InStr(pstr, "$")
             End If
             If (InStr(pstr, "-") > 0) Then
-                Return CInt(InStr(pstr, "-"))
+                Return InStr(pstr, "-")
             End If
             If (InStr(pstr, ".") > 0) Then
-                Return CInt(InStr(pstr, "."))
+                Return InStr(pstr, ".")
             End If
             If (InStr(pstr, "A") > 0) Then
-                Return CInt(InStr(pstr, "A"))
+                Return InStr(pstr, "A")
             End If
             If (InStr(pstr, "B") > 0) Then
-                Return CInt(InStr(pstr, "B"))
+                Return InStr(pstr, "B")
             End If
 
             Return 0

@@ -257,20 +257,20 @@ Partial Public Class frmIntPublisher : Inherits System.Windows.Forms.Form
             ' other side keeps the original ratio. Example: a 800x600 swf on a 1920-wide screen
             ' gives MaxWidth 1920 and MaxHeight round(1920/800*600) = 1440.
             If swfWidth > swfHeight Then
-                MaxWidth = CInt(Screen.PrimaryScreen.Bounds.Width)
+                MaxWidth = Screen.PrimaryScreen.Bounds.Width
                 MaxHeight = CInt(Math.Round(MaxWidth / swfWidth * swfHeight))
 
                 ' A zero result means the ratio gave nothing usable, so the full screen height is
                 ' used instead.
                 If MaxHeight = 0 Then
-                    MaxHeight = CInt(Screen.PrimaryScreen.Bounds.Height)
+                    MaxHeight = Screen.PrimaryScreen.Bounds.Height
                 End If
             Else
-                MaxHeight = CInt(Screen.PrimaryScreen.Bounds.Height)
+                MaxHeight = Screen.PrimaryScreen.Bounds.Height
                 MaxWidth = CInt(Math.Round(MaxHeight / swfHeight * swfWidth))
 
                 If MaxWidth = 0 Then
-                    MaxWidth = CInt(Screen.PrimaryScreen.Bounds.Height)
+                    MaxWidth = Screen.PrimaryScreen.Bounds.Height
                 End If
             End If
 
