@@ -249,7 +249,7 @@ Public Class MenuToolbarView
         Dim obj As Object
         Dim [MyClass] As Type
         Dim CallingCnstr As Reflection.ConstructorInfo
-        Dim Types7() As Type
+        Dim ctorTypes() As Type
         Dim objParams(0) As Object
         Dim xmlDoc As System.Xml.XmlDocument
         Dim constrElem As System.Xml.XmlElement
@@ -417,9 +417,9 @@ Public Class MenuToolbarView
                                         ' .dat path.
                                         assembly = Reflection.Assembly.LoadFrom(Application.StartupPath & "\REngineConversionManager.exe")
                                         [MyClass] = assembly.GetType("REngineConversionManager.frmConverter")
-                                        ReDim Types7(0)
-                                        Types7(0) = GetType(String)
-                                        CallingCnstr = [MyClass].GetConstructor(Types7)
+                                        ReDim ctorTypes(0)
+                                        ctorTypes(0) = GetType(String)
+                                        CallingCnstr = [MyClass].GetConstructor(ctorTypes)
                                         objParams(0) = strActivityDirPath
                                         obj = CallingCnstr.Invoke(objParams)
                                         ' The converter is shown modally, so LoadInteractivity
