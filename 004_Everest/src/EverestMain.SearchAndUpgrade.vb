@@ -596,11 +596,11 @@ Partial Public Class EverestMain
         Dim contentsNode As XmlNode = Nothing
 
         Dim reader As StreamReader = Nothing
-        Dim Path2 As String = String.Empty
+        Dim queryString As String = String.Empty
         Try
-            Path2 = "filename=producthelp"
+            queryString = "filename=producthelp"
             Dim req As System.Net.WebRequest = WebRequest.Create(Utils.GetString("CheckVersion_Xml_Path") _
-                + "?" + Path2)
+                + "?" + queryString)
             req.Timeout = 2000
             Try
 
