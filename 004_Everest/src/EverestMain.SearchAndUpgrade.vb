@@ -74,14 +74,14 @@ Partial Public Class EverestMain
         Next
 
         lObjLicense = Utils.GetSingletonLicenseObject
-        Dim lStrLicenseKey As String
+        Dim lStrInstalledPath As String
         Dim lStrIconName As String
         Try
-            lStrLicenseKey = lObjLicense.ApplicationInstalledPath
+            lStrInstalledPath = lObjLicense.ApplicationInstalledPath
 
             lStrIconName = lObjLicense.AppName & ".ico"
 
-            Me.Icon = New Icon(IO.Path.Combine(lStrLicenseKey, lStrIconName))
+            Me.Icon = New Icon(IO.Path.Combine(lStrInstalledPath, lStrIconName))
 
             Me.Text = lObjLicense.AppName
 
