@@ -74,14 +74,14 @@ Partial Public Class EverestMain
         Next
 
         lObjLicense = Utils.GetSingletonLicenseObject
-        Dim lStrLicenseKey As String
+        Dim lStrInstalledPath As String
         Dim lStrIconName As String
         Try
-            lStrLicenseKey = lObjLicense.ApplicationInstalledPath
+            lStrInstalledPath = lObjLicense.ApplicationInstalledPath
 
             lStrIconName = lObjLicense.AppName & ".ico"
 
-            Me.Icon = New Icon(IO.Path.Combine(lStrLicenseKey, lStrIconName))
+            Me.Icon = New Icon(IO.Path.Combine(lStrInstalledPath, lStrIconName))
 
             Me.Text = lObjLicense.AppName
 
@@ -351,7 +351,7 @@ Partial Public Class EverestMain
 
                 _searchDialog.Top = ToolStripPanel1.Top + (txtSearchbox.Height)
 
-                _searchDialog.Left = CInt(ToolStripPanel1.Right) - 430
+                _searchDialog.Left = ToolStripPanel1.Right - 430
 
                 _searchDialog.AutoScaleMode = Windows.Forms.AutoScaleMode.Dpi
 
@@ -374,11 +374,11 @@ Partial Public Class EverestMain
 
         Try
 
-            txtSearchbox.Width = CInt(_searchDialog.Width) - 24
+            txtSearchbox.Width = _searchDialog.Width - 24
             SearchTextContainer.Width = _searchDialog.Width
             ''bug - 488
-            txtSearchbox.Left = CInt(ToolStripPanel1.Right) - 405
-            SearchTextContainer.Left = CInt(ToolStripPanel1.Right) - 430
+            txtSearchbox.Left = ToolStripPanel1.Right - 405
+            SearchTextContainer.Left = ToolStripPanel1.Right - 430
 
             Dim _regexToMatchSearchTerm As New System.Text.RegularExpressions.Regex("^([a-zA-Z0-9\-\s]+)$")
 
@@ -411,9 +411,9 @@ Partial Public Class EverestMain
         Try
             _searchDialog.Close()
             SearchTextContainer.Width = _searchDialog.Width
-            txtSearchbox.Left = CInt(ToolStripPanel1.Right) - 405
+            txtSearchbox.Left = ToolStripPanel1.Right - 405
             txtSearchbox.Width = SearchTextContainer.Width - 24
-            SearchTextContainer.Left = CInt(ToolStripPanel1.Right) - 430
+            SearchTextContainer.Left = ToolStripPanel1.Right - 430
         Catch ex As Exception
             Utils.LogException(ex, ":txtSearchbox_Click")
         End Try
@@ -516,7 +516,7 @@ Partial Public Class EverestMain
 
                     result = MsgBox(Utils.GetString("UpgradeConfirmation"), MsgBoxStyle.YesNoCancel + MsgBoxStyle.Question, _
                                Utils.GetString("Everest"))
-                    If result = 6 Then
+                    If result = MsgBoxResult.Yes Then
 
                         DownloadUpgradeRelatedFiles(RaptivityUpgardeExeName)
 
@@ -596,11 +596,11 @@ Partial Public Class EverestMain
         Dim contentsNode As XmlNode = Nothing
 
         Dim reader As StreamReader = Nothing
-        Dim Path2 As String = String.Empty
+        Dim queryString As String = String.Empty
         Try
-            Path2 = "filename=producthelp"
+            queryString = "filename=producthelp"
             Dim req As System.Net.WebRequest = WebRequest.Create(Utils.GetString("CheckVersion_Xml_Path") _
-                + "?" + Path2)
+                + "?" + queryString)
             req.Timeout = 2000
             Try
 
