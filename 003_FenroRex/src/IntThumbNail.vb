@@ -150,11 +150,12 @@ Public Class IntThumbNail : Inherits ThumbnailBase
     'contextmenu attached to thumbnail and its child controlls
     Public Sub AttatchContextMenu(ByVal ctxMenu As ContextMenu)
         ' AxShockwaveFlash1 exists only between StartMovie and StopMovie. Called outside that
-        ' window, the first line throws and the exception is logged, so the label and the tile get
-        ' no menu either.
+        ' window, only the label and the tile get the menu.
         _proc = "IntThumbNail.AttatchContextMenu"
         Try
-            AxShockwaveFlash1.ContextMenu = ctxMenu
+            If AxShockwaveFlash1 IsNot Nothing Then
+                AxShockwaveFlash1.ContextMenu = ctxMenu
+            End If
             lblIntName.ContextMenu = ctxMenu
             MyBase.ContextMenu = ctxMenu
         Catch ex As Exception
