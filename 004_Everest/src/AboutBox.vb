@@ -143,12 +143,13 @@ Public Class AboutBox
                 ' Architecture is inferred from processor 0's identifier: any "x86" means 32 bit,
                 ' anything else 64 bit. If the key or value is missing, the inner Catch drops the
                 ' line and the mail is still sent.
-                Dim lstrOSRegistryKey As RegistryKey = Registry.LocalMachine.OpenSubKey("Hardware\Description\System\CentralProcessor\0")
+                Using lstrOSRegistryKey As RegistryKey = Registry.LocalMachine.OpenSubKey("Hardware\Description\System\CentralProcessor\0")
                 Dim lstrEnvironementBit As String = lstrOSRegistryKey.GetValue("Identifier").ToString()
                 If lstrEnvironementBit.Contains("x86") Then
                     lstrMailBody = lstrMailBody & "%0A" & "OS Architecture: 32 bit Machine" & "%0A%0A"
                 Else : lstrMailBody = lstrMailBody & "%0A" & "OS Architecture: 64 bit Machine" & "%0A%0A"
                 End If
+                End Using
             Catch ex As Exception
             End Try
 
