@@ -401,7 +401,7 @@ Partial Public Class CreateInteractivity
 
             FillInteractivityData(lobjInteractionInfo, eachInteractionNode)
 
-            ' Pack is whatever FillInteractivityData managed to fill. When the skin file loads,
+            ' Pack is what FillInteractivityData filled. When the skin file loads,
             ' this is the skin's pack attribute or "IT Pack", not the PackName from the node.
             If CheckIfPackInstalled(lobjInteractionInfo.Pack) = True Then
                 ApplicationControllerInst.InteractionEditorClose(New Object, New EventArgs)
@@ -476,8 +476,8 @@ Partial Public Class CreateInteractivity
                             lobjInteractionInfo.Width = lxmlSkinDoc.DocumentElement.Attributes("width").Value
                         Else
                             ' GetNamedItem returns Nothing when the node lacks width. The
-                            ' resulting exception is logged, and the fields after this one stay
-                            ' unset.
+                            ' resulting exception is logged and passed on, and the caller opens
+                            ' nothing.
                             lobjInteractionInfo.Width = interactionNode.Attributes.GetNamedItem("width").Value
                         End If
                     Else
@@ -515,6 +515,7 @@ Partial Public Class CreateInteractivity
             End If
         Catch ex As Exception
             LogException(ex, "FillInteractivityData")
+            Throw
         End Try
     End Sub
     Private Sub pic_createIM_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pic_createIM.Click
@@ -527,6 +528,20 @@ Partial Public Class CreateInteractivity
             LogException(ex, "pic_createIM_Click")
         End Try
 
+    End Sub
+
+    Private Sub CreateInteractivity_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        Try
+            For Each picBox As PictureBox In New PictureBox() {PicBoxFreqUsed1, PicBoxFreqUsed2, PicBoxFreqUsed3, PicBoxFreqUsed4, PicBoxFreqUsed5, PicBoxFreqUsed6}
+                Dim lImage As Image = picBox.Image
+                If Not IsNothing(lImage) Then
+                    picBox.Image = Nothing
+                    lImage.Dispose()
+                End If
+            Next
+        Catch ex As Exception
+            LogException(ex, "CreateInteractivity_FormClosed")
+        End Try
     End Sub
 
     Private Sub pic_close_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pic_close.Click
