@@ -122,6 +122,7 @@ Partial Public Class EverestMain
                         ' and the next line throws.
                         Dim subKey As Microsoft.Win32.RegistryKey = key.OpenSubKey(GetString("RAPTIVITY_PATH"), False)
                         Dim ConverterInstalled As String = CStr(subKey.GetValue("ConverterInstalled"))
+                        subKey.Close()
                         ' This is a case-sensitive string match, so only the exact text "True"
                         ' counts as installed.
                         If ConverterInstalled = "True" Then
