@@ -50,6 +50,7 @@ Public Class FileCheckForOverWriteView
             ' The dialog's list replaces FileList, so callers read the outcome from here after
             ' Show.
             _FileList = _FileCheckForOverWriteObject.FileList
+            _FileCheckForOverWriteObject.Dispose()
 
         Catch ex As Exception
             LogException(ex, "FileCheckForOverWriteView.Show")
