@@ -201,8 +201,8 @@ Public Class InteractivityEditorView
 
     Public Function Pause()
         Try
-            ' Keeps the playing movie's name before replacing it. UnPause only clears the saved
-            ' name and does not set Movie back.
+            ' Keeps the playing movie's name before replacing it. UnPause sets Movie back from the
+            ' saved name and then clears it.
             OldSWFName = _InteractivityEditor.axInteractivity.Movie
             _InteractivityEditor.axInteractivity.Movie = " "
         Catch ex As Exception
@@ -212,6 +212,9 @@ Public Class InteractivityEditorView
 
     Public Function UnPause()
         Try
+            If OldSWFName <> "" Then
+                _InteractivityEditor.axInteractivity.Movie = OldSWFName
+            End If
             OldSWFName = ""
         Catch ex As Exception
             LogException(ex, "InteractivityEditorView.UnPause")
@@ -395,6 +398,7 @@ Public Class InteractivityEditorView
             End If
 
         Catch ex As Exception
+            LogException(ex, "InteractivityEditorView.UpdateSmallXML")
         End Try
 
     End Sub
@@ -457,6 +461,7 @@ Public Class InteractivityEditorView
             End If
 
         Catch ex As Exception
+            LogException(ex, "InteractivityEditorView.UpdateSmallHtmlXML")
         End Try
     End Sub
 
@@ -517,12 +522,12 @@ Public Class InteractivityEditorView
             End If
 
             ' The file is rewritten even when neither value changed. Failures of the encryption
-            ' step are not logged.
+            ' step are logged.
             Dim fusionCryptography As New FusionCryptoLayer.FusionCryptography
             Try
                 fusionCryptography.EncryptIDX(xmlDoc.OuterXml, strFilePath)
             Catch ex As Exception
-
+                LogException(ex, "InteractivityEditorView.SetInteractivityHeightWidthInDat")
             End Try
 
 
