@@ -89,6 +89,9 @@ Public Class InteractivityExplorer
                 ' Set before assigning SelectedNode so that the AfterSelect raised by this
                 ' assignment runs the selection processing.
                 Me._IsToCallAfterSelectNode = True
+                ' Another node is processed by the AfterSelect that the assignment raises, except a
+                ' NewInteractivity1 node, which AfterSelect leaves to this handler.
+                Dim processHere As Boolean = tvWorkspaceTree.SelectedNode Is selectedNode OrElse StrComp(CStr(selectedNode.Tag), GetString("NewInteractivity1"), CompareMethod.Text) = 0
                 tvWorkspaceTree.SelectedNode = selectedNode  'A clicked node is selected, as opposed to a key-based selection                 
                 If e.Button = Windows.Forms.MouseButtons.Right Then
                     If Not selectedNode.Tag Is Nothing Then
@@ -115,7 +118,7 @@ Public Class InteractivityExplorer
                     ' a click gets processed.
                     If Me._ExpandFlag = False Then
                         Me._ExpandFlag = False
-                        If Me._IsToCallAfterSelectNode = True Then
+                        If Me._IsToCallAfterSelectNode = True AndAlso processHere Then
                             GlobalVars.InteractivityExplorerViewInst.ProcessSelectionTreeNode()
                             Me._IsToCallAfterSelectNode = False
                             ' cancelFlag set by the processing puts the selection back on the node
@@ -279,10 +282,10 @@ Public Class InteractivityExplorer
                 Me._ExpandFlag = False
                 If Me._IsToCallAfterSelectNode = True Then
                     GlobalVars.InteractivityExplorerViewInst.ProcessSelectionTreeNode()
+                    Me._IsToCallAfterSelectNode = False
                     If cancelFlag Then
                         tvWorkspaceTree.SelectedNode = prevNode
                     End If
-                    Me._IsToCallAfterSelectNode = False
                 End If
                 Me._IsToCallAfterSelectNode = True
             End If
