@@ -304,6 +304,7 @@ Public Class InteractivityExplorerView
 
                     ElseIf _InteractivityExplorer.tvWorkspaceTree.SelectedNode.Tag = Utils.INIManager.ApplicationName Then
                         _InteractivityExplorer.IsToCallAfterSelectNode = False
+                        Utils.saveFlag = False
                         msgValue = SaveInteractivity()
                         If msgValue = 3 Then
                             Exit Sub
@@ -403,8 +404,8 @@ Public Class InteractivityExplorerView
                                 Return 1
                             Else
                                 ' A failed Save As shows the prompt again. The result of that
-                                ' inner call is not passed back.
-                                SaveInteractivity()
+                                ' inner call is passed back.
+                                Return SaveInteractivity()
                             End If
                         Else
                             GlobalVars.ApplicationControllerInst.ExecuteCommand("SaveInteractivity")
