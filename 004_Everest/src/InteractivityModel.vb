@@ -482,8 +482,8 @@ Public Class InteractivityModel
     ''' missing.
     ''' </summary>
     Public Sub New()
-        _Height = CInt(CONST_WIDTH)
-        _Width = CInt(CONST_HEIGHT)
+        _Height = CInt(CONST_HEIGHT)
+        _Width = CInt(CONST_WIDTH)
         _Top = 0
         _Left = 0
         _swfHeight = 500
@@ -1174,6 +1174,7 @@ Public Class InteractivityModel
             ' Success is judged only by whether the swf file exists after Publish returns.
             If File.Exists(SFOManager.PublishPath) = True Then
                 _PublishedOutput = SFOManager.PublishPath
+                SFOPublish = True
             Else
                 _PublishedOutput = Nothing
                 MsgBox(GetString("SFOError"), MsgBoxStyle.Critical, INIManager.ApplicationName)
@@ -1314,7 +1315,7 @@ Public Class InteractivityModel
                 counter = 1
                 'For Collecting the Parameter type Sounds
                 nodeList = Nothing
-                nodeList = domIdx.SelectNodes("//parameter[@type='Sound']")
+                nodeList = domIdx.SelectNodes("//Parameter[@type='Sound']")
                 For Each node In nodeList
                     xmlValue = node.Attributes.GetNamedItem("value").Value
                     strName = node.Attributes.GetNamedItem("name").Value
@@ -1347,7 +1348,7 @@ Public Class InteractivityModel
                 Next
                 'For Collecting the Attribute type Video
                 nodeList = Nothing
-                nodeList = domIdx.SelectNodes("//Attributes[@type ='Video']")
+                nodeList = domIdx.SelectNodes("//Attribute[@type ='Video']")
                 For Each node In nodeList
                     xmlValue = node.Attributes.GetNamedItem("value").Value
                     strName = node.Attributes.GetNamedItem("name").Value
@@ -2398,7 +2399,7 @@ Public Class InteractivityModel
 
             'Add the parameters
             'Case - InitWindowSize-1
-            HTMLCode = HTMLCode & "ID=" & lsInteractivityName & " style=""position:absolute;top:" & _Top & ";left:" & _Left & ";Z-Index:1;"" WIDTH=" & weight & " HEIGHT=" & _Height & " >" & vbCrLf
+            HTMLCode = HTMLCode & "ID=" & lsInteractivityName & " style=""position:absolute;top:" & _Top & ";left:" & _Left & ";Z-Index:1;"" WIDTH=" & weight & " HEIGHT=" & height & " >" & vbCrLf
 
             'Case - InitWindowSize-1
             If pbComplianceFlag Then
