@@ -134,7 +134,11 @@ Public Class InteractivitySettingView
                 _InteractivitySetting.MaxHeight = Screen.PrimaryScreen.Bounds.Height
                 ' Same ratio, keyed on screen height, and also used for square movies. Example: a
                 ' screen 1080 high and a movie of 600x800 give 1080 / 800 * 600 = 810.
-                _InteractivitySetting.MaxWidth = (_InteractivitySetting.MaxHeight / _SwfHeight) * _SwfWidth
+                If _SwfHeight = 0 Then
+                    _InteractivitySetting.MaxWidth = 0
+                Else
+                    _InteractivitySetting.MaxWidth = (_InteractivitySetting.MaxHeight / _SwfHeight) * _SwfWidth
+                End If
                 If _InteractivitySetting.MaxWidth = 0 Then
                     _InteractivitySetting.MaxWidth = Screen.PrimaryScreen.Bounds.Width
                 End If
