@@ -224,7 +224,10 @@ Public Class MenuToolbarView
                 End If
             End If
             ' Called with False, so only the unsaved-work prompt runs and no file dialog is shown.
-            OpenInteractivity(False)
+            cancelFlag = False
+            If Not OpenInteractivity(False) Then
+                Exit Function
+            End If
             ApplicationControllerInst.SelectedInteractivity = _SeletedInteractivity
             ApplicationControllerInst.ExecuteCommand("LoadInteractivity")
         Catch ex As Exception
@@ -336,6 +339,7 @@ Public Class MenuToolbarView
                 End If
             End If
             If Not cancelFlag Then
+                OpenInteractivity = Not prmDoOpen
                 ' When prmDoOpen is False (OpenFromRecent), only the save prompt runs. The caller
                 ' then loads the path already held in _SeletedInteractivity.
                 If prmDoOpen Then
@@ -391,6 +395,7 @@ Public Class MenuToolbarView
                                 aRegistry = Microsoft.Win32.Registry.LocalMachine
                                 aRegistry = aRegistry.OpenSubKey(GetString("RAPTIVITY_PATH"), False)
                                 path = CType(aRegistry.GetValue("ConverterInstalled"), String)
+                                aRegistry.Close()
 
                                 ' Only the exact string "True" in the ConverterInstalled value
                                 ' counts as installed. Any other text shows the install message.
@@ -441,7 +446,9 @@ Public Class MenuToolbarView
                     Else
                         ' Cancelling the file dialog clears the editor's selected interactivity
                         ' and leaves without loading anything.
-                        InteractivityEditorViewInst.SelectedInteracivity = Nothing
+                        If Not InteractivityEditorViewInst Is Nothing Then
+                            InteractivityEditorViewInst.SelectedInteracivity = Nothing
+                        End If
                         Exit Function
                     End If
                 End If
