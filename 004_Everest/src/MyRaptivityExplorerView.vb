@@ -129,7 +129,9 @@ Public Class MyRaptivityExplorerView
             ' Blocks until the dialog closes. ToOpen is read only after this returns, and
             ' OpenCIMFile's failure paths set it back to False.
             _MyRaptivityExplorer.ShowDialog()
-            GlobalVars.StartupViewInst.Show()
+            If Not (GlobalVars.StartupViewInst Is Nothing) Then
+                GlobalVars.StartupViewInst.Show()
+            End If
 
             If _MyRaptivityExplorer.ToOpen = True Then
                 GlobalVars.ApplicationControllerInst.ExecuteCommand("OpenNewUsingCIMFIle")
