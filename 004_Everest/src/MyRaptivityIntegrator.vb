@@ -212,7 +212,13 @@ Public Class MyRaptivityIntegrator
             RecentListNode = objXmlDoc.DocumentElement.SelectSingleNode("//RecentCIM")
 
             If RecentListNode IsNot Nothing Then
-                RemovedNode = RecentListNode.SelectSingleNode("CIM[@name='" & _InteractivityName & "' and @path='" & _FolderPath & "']")
+                RemovedNode = Nothing
+                For Each TempXmlnode In RecentListNode.SelectNodes("CIM")
+                    If TempXmlnode.Attributes.Item("name") IsNot Nothing AndAlso TempXmlnode.Attributes.Item("path") IsNot Nothing AndAlso TempXmlnode.Attributes.Item("name").Value = _InteractivityName AndAlso TempXmlnode.Attributes.Item("path").Value = _FolderPath Then
+                        RemovedNode = TempXmlnode
+                        Exit For
+                    End If
+                Next
 
                 If RemovedNode IsNot Nothing Then
                     RemovedXmlNode = RemovedNode
