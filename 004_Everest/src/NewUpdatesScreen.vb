@@ -1,3 +1,4 @@
+Imports System.Globalization
 Imports System.IO
 Imports System.Net
 Imports System.Text.RegularExpressions
@@ -153,6 +154,9 @@ Public Class NewUpdatesScreen
                 fileNameWithversion = fileNameWithversion.Substring(0, fileNameWithversion.IndexOf("<")).Trim()
             Catch ex As Exception
                 fileNameWithversion = "0"
+            Finally
+                If readStream IsNot Nothing Then readStream.Close()
+                If responseObject IsNot Nothing Then responseObject.Close()
             End Try
             newUpdatesServerXMLDocument = New XmlDocument()
             newUpdatesServerXMLDocument.XmlResolver = Nothing
@@ -162,7 +166,7 @@ Public Class NewUpdatesScreen
             If newUpdatesLocalXMLDocument IsNot Nothing Then
                 tempVersionNumberString = newUpdatesLocalXMLDocument.DocumentElement.SelectSingleNode("//NewUpdates").Attributes("version").Value
                 Try
-                    If (Double.Parse(fileNameWithversion) > Double.Parse(tempVersionNumberString)) Then
+                    If (Double.Parse(fileNameWithversion, CultureInfo.InvariantCulture) > Double.Parse(tempVersionNumberString, CultureInfo.InvariantCulture)) Then
                         newUpdatesServerXMLDocument.Load(SERVER_PATH & XML_FILE_PATH)
                         newUpdatesServerXMLDocument.Save(LOCAL_PATH & "\ServerAssets\Raptivity_New_Updates.xml")
                         CopyAssetsFromServer()
@@ -202,6 +206,8 @@ Public Class NewUpdatesScreen
             Dim response As HttpWebResponse = CType(request.GetResponse(), HttpWebResponse)
             Dim reader As New StreamReader(response.GetResponseStream())
             Dim html As String = reader.ReadToEnd()
+            reader.Close()
+            response.Close()
             Dim regex As New Regex("href=\""([^\""]*)", RegexOptions.IgnoreCase)
             Dim matches As MatchCollection = regex.Matches(html)
             If matches.Count > 0 Then
@@ -212,8 +218,9 @@ Public Class NewUpdatesScreen
                             savedFileExtn = Path.GetExtension(fileName)
                             Dim assetsFolder As String = Path.GetFullPath(LOCAL_PATH & "\ServerAssets\")
                             Dim targetPath As String = Path.GetFullPath(LOCAL_PATH & "\ServerAssets\" & fileName)
-                            If (fileExtn.Contains(savedFileExtn.ToLower())) AndAlso targetPath.StartsWith(assetsFolder, StringComparison.OrdinalIgnoreCase) Then
+                            If (Array.IndexOf(fileExtn.Split(","c), "*" & savedFileExtn.ToLower()) >= 0) AndAlso targetPath.StartsWith(assetsFolder, StringComparison.OrdinalIgnoreCase) Then
                                 Dim WC As New WebClient
+                                AddHandler WC.DownloadFileCompleted, Sub(s, ev) DirectCast(s, IDisposable).Dispose()
                                 WC.DownloadFileAsync(New Uri(SERVER_PATH & fileName), targetPath)
                             End If
                         Catch ex As Exception
