@@ -177,7 +177,7 @@ Public Class PublishHandler
 
     Private Sub PublishHandler_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         Try
-            If UCase(Mid(Me.FilePath, Len(Me.FilePath) - 3, 4)) = "HTML" Then
+            If e.KeyCode = Keys.F5 AndAlso UCase(Mid(Me.FilePath, Len(Me.FilePath) - 3, 4)) = "HTML" Then
                 Me.WebBrowserPreview.Navigate("")
                 Me.WebBrowserPreview.Navigate(Me.FilePath)
             ElseIf (e.KeyCode = Keys.F5) Then
