@@ -190,7 +190,7 @@ Public Class PublishSettingsView
             End If
             If (_isSFOCompliant = True) Then
             End If
-            If StrComp(Trim(GlobalVars.InteractivityInst.SharedObjectName), "") <> 0 Then
+            If GlobalVars.InteractivityInst IsNot Nothing AndAlso StrComp(Trim(GlobalVars.InteractivityInst.SharedObjectName), "") <> 0 Then
             End If
             _PubishSettings.ShowDialog()
             GlobalVars.InteractivityEditorViewInst.UnPause()
@@ -371,7 +371,11 @@ Public Class PublishSettingsView
             Dim strmZipOutputStream As New ICSharpCode.SharpZipLib.Zip.ZipOutputStream(File.Create(strInteractivityZip))
             ' The publish folder is passed as both start and root, so entry names are relative to
             ' it and the folder itself is not an entry.
-            ZipDir(strmZipOutputStream, strFolder, strFolder)
+            If Not ZipDir(strmZipOutputStream, strFolder, strFolder) Then
+                strmZipOutputStream.Close()
+                File.Delete(strInteractivityZip)
+                Return False
+            End If
             ' Finish writes the archive's central directory; without it the zip cannot be opened.
             strmZipOutputStream.Finish()
             strmZipOutputStream.Close()
@@ -448,7 +452,9 @@ Public Class PublishSettingsView
                     strmZipOutputStream.PutNextEntry(zipEnt)
                     strmZipOutputStream.CloseEntry()
                 Else
-                    ZipDir(strmZipOutputStream, strFolder, srcPath)
+                    If Not ZipDir(strmZipOutputStream, strFolder, srcPath) Then
+                        Return False
+                    End If
                 End If
 
             Next
