@@ -273,8 +273,9 @@ Public NotInheritable Class RaptivityToolstripMenu
 
                 GlobalVars.EverestMainInst.tlbOpen_Click(sender, e)
             Else
-                Dim openDlg = New frmOpenInteractivity
-                openDlg.showDialog()
+                Using openDlg As New frmOpenInteractivity
+                    openDlg.showDialog()
+                End Using
             End If
         Catch ex As Exception
             LogException(ex, "RaptivityToolstripMenuOpenInteractivityForm")
@@ -287,8 +288,9 @@ Public NotInheritable Class RaptivityToolstripMenu
     ''' <remarks>Creation 2</remarks>
     Public Shared Sub NewInteractivityClick(ByVal sender As Object, ByVal e As EventArgs)
         Try
-            Dim createInteractivityDlg = New CreateInteractivity
-            createInteractivityDlg.showDialog()
+            Using createInteractivityDlg As New CreateInteractivity
+                createInteractivityDlg.showDialog()
+            End Using
         Catch ex As Exception
             LogException(ex, "RaptivityToolstripMenuNewInteractivityClick")
         End Try
@@ -300,8 +302,9 @@ Public NotInheritable Class RaptivityToolstripMenu
     ''' <remarks>Creation 2</remarks>
     Public Shared Sub OpenViewPanel(ByVal sender As Object, ByVal e As EventArgs)
         Try
-            Dim viewDialog = New MenuViewForm
-            viewDialog.showDialog()
+            Using viewDialog As New MenuViewForm
+                viewDialog.showDialog()
+            End Using
         Catch ex As Exception
             LogException(ex, "RaptivityToolstripMenuOpenViewPanel")
         End Try
@@ -315,8 +318,9 @@ Public NotInheritable Class RaptivityToolstripMenu
     Public Shared Sub NewInteractivityMouseOver(ByVal sender As Object, ByVal e As EventArgs)
         ' Shows the same dialog as NewInteractivityClick.
         Try
-            Dim createInteractivityDlg = New CreateInteractivity
-            createInteractivityDlg.showDialog()
+            Using createInteractivityDlg As New CreateInteractivity
+                createInteractivityDlg.showDialog()
+            End Using
         Catch ex As Exception
             LogException(ex, "RaptivityToolstripMenuNewInteractivityMouseOver")
         End Try
@@ -527,8 +531,9 @@ Public NotInheritable Class RaptivityToolstripMenu
     ''' <remarks>Creation 2</remarks>
     Public Shared Sub Settings(ByVal sender As Object, ByVal e As EventArgs)
         Try
-            Dim settingsDlg = New SettingsView
-            settingsDlg.showDialog()
+            Using settingsDlg As New SettingsView
+                settingsDlg.showDialog()
+            End Using
         Catch ex As Exception
             LogException(ex, "RaptivityToolstripMenuSettings")
         End Try
