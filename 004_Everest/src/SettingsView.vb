@@ -53,8 +53,8 @@ Public Class SettingsView
 
     Public Sub btnChangeSetting_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnChangeSetting.Click
         Try
-            GlobalVars.EverestMainInst.mnuFontSettings_Click(sender, e)
             Windows.Forms.Cursor.Current = Windows.Forms.Cursors.WaitCursor
+            GlobalVars.EverestMainInst.mnuFontSettings_Click(sender, e)
         Catch ex As Exception
             Utils.LogException(ex, "SettingsViewbtnChangeSetting_Click()")
         Finally
@@ -81,7 +81,7 @@ Public Class SettingsView
                 chkAlignment.Checked = False
             End If
         Catch ex As Exception
-
+            Utils.LogException(ex, "SettingsView_Load()")
         End Try
     End Sub
     ''' <summary>
