@@ -43,7 +43,7 @@ Public Class StartUp
     End Property
     ''' <summary>
     ''' URL behind lnkTextFontSettings. It is filled from the saved news file on load and again by
-    ''' UpdateAd on the worker thread.
+    ''' UpdateAd, which hands it to the UI thread.
     ''' </summary>
     Dim linkpath As String
     Dim lObjIniReader As REnginePathManager.REnginePathManager.INIFile
@@ -153,9 +153,8 @@ Public Class StartUp
                     updatedVersion = updatedAd.Attributes("version").Value
                     savedVersion = savedAd.Attributes("version").Value
 
-                    ' Both values are strings, so this is a text comparison, not a numeric one.
-                    ' For example, "9" > "10" is True.
-                    If updatedVersion > savedVersion Then
+                    ' Both values are read as numbers, so "10" is newer than "9".
+                    If Val(updatedVersion) > Val(savedVersion) Then
                         savedAd.Attributes("version").Value = updatedVersion
                         savedAd.FirstChild.Attributes("title").Value = updatedAd.FirstChild.Attributes("title").Value
                         savedAd.FirstChild.Attributes("date").Value = updatedAd.FirstChild.Attributes("date").Value
@@ -174,14 +173,20 @@ Public Class StartUp
                     End If
                     ' Runs whether or not a newer version arrived, so the display always matches
                     ' the saved file.
-                    lnkTextFontSettings.Text = savedAd.FirstChild.Attributes("linktext").Value
-                    linkpath = savedAd.FirstChild.Attributes("linkurl").Value
-                    lblHarbingerText.Text = savedAd.FirstChild.InnerText
+                    Me.Invoke(New ShowAdDelegate(AddressOf ShowAd), savedAd.FirstChild.Attributes("linktext").Value, savedAd.FirstChild.Attributes("linkurl").Value, savedAd.FirstChild.InnerText)
                 End If
             End If
         Catch ex As Exception
             REnginePermitManager.Utils.LogException(ex, CLASSNAME & ".UpdateAd")
         End Try
+    End Sub
+
+    Private Delegate Sub ShowAdDelegate(ByVal linkText As String, ByVal linkUrl As String, ByVal adText As String)
+
+    Private Sub ShowAd(ByVal linkText As String, ByVal linkUrl As String, ByVal adText As String)
+        lnkTextFontSettings.Text = linkText
+        linkpath = linkUrl
+        lblHarbingerText.Text = adText
     End Sub
 
 #Region "UpdateAdUsingBG"
