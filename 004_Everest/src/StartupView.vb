@@ -223,10 +223,12 @@ Public Class StartupView
                     ' in the logged exception.
                     Dim InteractionsConverter As RegistryKey = Registry.LocalMachine.OpenSubKey(Utils.GetString("RAPTIVITY_PATH"), False)
                     converterInstalled = CStr(InteractionsConverter.GetValue("ConverterInstalled"))
+                    InteractionsConverter.Close()
                     If (converterInstalled = "True") Then
                         ''Open Interactivity in converter
                         Dim ConverterObject As New ConversionManager
                         Dim intValue As Integer = ConverterObject.ShowDialog()
+                        ConverterObject.Dispose()
                         ' 1 is DialogResult.OK. Any other result leaves the file unconverted and
                         ' unopened.
                         If intValue = 1 Then
