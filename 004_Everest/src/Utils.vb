@@ -617,7 +617,7 @@ Public NotInheritable Class Utils
     Public Shared Function IsHavingINTExtension(ByVal prmFileName As String, Optional ByVal prmExtension As String = "intx") As Boolean
         Try
             'Check the files extension is intx
-            If prmFileName.Substring(prmFileName.LastIndexOf(".") + 1, 3).ToLower() = prmExtension.ToLower() Then
+            If prmFileName.Substring(prmFileName.LastIndexOf(".") + 1, prmExtension.Length).ToLower() = prmExtension.ToLower() Then
                 Return True
             Else
                 Return False
@@ -702,6 +702,7 @@ Public NotInheritable Class Utils
     Public Shared Function DeleteReadOnlyFiles(ByVal prmsDirName As String)
         Try
             ' Attributes are cleared first because a recursive delete fails on read-only entries.
+            ChangeFileAttribsInDir(prmsDirName)
             ChangeDirAttribs(prmsDirName)
             Directory.Delete(prmsDirName, True)
         Catch ex As Exception
@@ -936,7 +937,7 @@ Public NotInheritable Class Utils
 
             d.Delete()
         Catch ex As Exception
-
+            LogException(ex, CLASSNAME + ".DeleteAllSubFolders")
         End Try
 
     End Function
