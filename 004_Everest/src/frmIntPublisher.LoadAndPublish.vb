@@ -160,7 +160,7 @@ Partial Public Class frmIntPublisher
             ' The pack version must parse as a number, otherwise loading stops at the outer Catch.
             ' AS3 output is offered only from pack 7.5 with interaction version 6.5; pack 7.4 or
             ' interaction 6.4 hides it.
-            If (Convert.ToDouble(packVersion) < 7.5 Or Utils.InteractionVersion < 6.5) Then
+            If (Convert.ToDouble(packVersion, System.Globalization.CultureInfo.InvariantCulture) < 7.5 Or Utils.InteractionVersion < 6.5) Then
                 Me.rbtAS3Publish.Visible = False
             Else
                 Me.rbtAS3Publish.Visible = True
@@ -168,22 +168,22 @@ Partial Public Class frmIntPublisher
 
             ' Only the single-file and multi-file types pick a folder name here; other types keep
             ' the current value.
-            If publishType.ToLower().Equals(GetString("SFO_Publish")) Then
+            If publishType.ToLower().Equals(GetString("SFO_Publish").ToLower) Then
                 _PublishFolderName = GetString("SFO_Publish_Msg")
 
-            ElseIf publishType.ToLower().Equals(GetString("MFO_Publish")) Then
+            ElseIf publishType.ToLower().Equals(GetString("MFO_Publish").ToLower) Then
 
                 _PublishFolderName = GetString("MFO_Publish_Msg")
             End If
 
             GetInteractivityPath()
-            ' The shown path is the interactivity folder, then "\Publish\", then the folder name
-            ' and the AS2 suffix.
-            txtSendtopathDisplay.Text = _InteractivityInst.InteractivityFolderPath & "\Publish\" & _PublishFolderName & AS2AppendString
             If _InteractivityInst Is Nothing Then
                 _InteractivityInst = New InteractionModel
 
             End If
+            ' The shown path is the interactivity folder, then "\Publish\", then the folder name
+            ' and the AS2 suffix.
+            txtSendtopathDisplay.Text = _InteractivityInst.InteractivityFolderPath & "\Publish\" & _PublishFolderName & AS2AppendString
 
             _InteractivityInst.GetDetails()
 
