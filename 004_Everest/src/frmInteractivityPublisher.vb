@@ -70,11 +70,11 @@ Public Class frmInteractivityPublisher
                 ' Keeps the HTML5 option on frmPublish in step with this dialog.
                 frmPublish.rbt_HTML5.Enabled = True
             End If
-            ' Index 3 is the fourth entry. With both optional entries present the list is SFO,
-            ' MFO, Mobile, HTML5, so this selects HTML5. Setting it raises
+            ' When HTML5 is enabled its entry is the last one, so this selects HTML5; otherwise
+            ' the first entry is selected. Setting it raises
             ' cmbPublishType_SelectedIndexChanged while nodecnt is still 0 and no option tabs
             ' exist.
-            cmbPublishType.SelectedIndex = 3
+            cmbPublishType.SelectedIndex = If(GlobalVars.InteractivityInst.IsHTML5Enabled = True, cmbPublishType.Items.Count - 1, 0)
             chkTracking.Enabled = True
             ' Utils.chkTracking mirrors chkTracking, and chkTracking_CheckStateChanged treats
             ' either being checked as tracking on.
@@ -96,9 +96,9 @@ Public Class frmInteractivityPublisher
     ''' </summary>
     Public Sub frmInteractivityPublisher_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
-            ' A request from frmPublish for HTML5 reselects the fourth entry.
+            ' A request from frmPublish for HTML5 reselects the HTML5 entry, the last one.
             If frmPublish.HTML5Clicked = True Then
-                cmbPublishType.SelectedIndex = 3
+                cmbPublishType.SelectedIndex = cmbPublishType.Items.Count - 1
             End If
             strManifestPath = Application.StartupPath + "\Publish\"
             hlpContent.HelpNamespace = GlobalVars.ApplicationControllerInst.HelpFile
@@ -108,9 +108,9 @@ Public Class frmInteractivityPublisher
             ChkMediaAssetSetting.Enabled = False
             lblName.Enabled = False
             txtAssetFolderName.Enabled = False
-            If ObjectName.ToLower.Equals(Utils.GetString("SFO_Publish")) Then
+            If ObjectName.ToLower.Equals(Utils.GetString("SFO_Publish").ToLower) Then
                 _PublishFolderName = Utils.GetString("SFO_Publish_Msg")
-            ElseIf ObjectName.ToLower.Equals(Utils.GetString("MFO_Publish")) Then
+            ElseIf ObjectName.ToLower.Equals(Utils.GetString("MFO_Publish").ToLower) Then
                 _PublishFolderName = Utils.GetString("MFO_Publish_Msg")
                 ChkMediaAssetSetting.Enabled = True
                 ChkMediaAssetSetting.Checked = False
@@ -590,7 +590,7 @@ Public Class frmInteractivityPublisher
             _InteractivityInst.InteractivityPath = GlobalVars.InteractivityInst.InteractivityPath
             ' An empty path throws here and is logged, leaving InteractivityFolderPath unchanged.
             strArray = strFullPath.Split("\"c)
-            strFolderPath = strFullPath.Replace(strArray(strArray.Length - 1), "")
+            strFolderPath = strFullPath.Substring(0, strFullPath.Length - strArray(strArray.Length - 1).Length)
             strFolderPath = strFolderPath.Remove(strFolderPath.Length - 1, 1)
             _InteractivityInst.InteractivityFolderPath = strFolderPath
         Catch ex As Exception
@@ -943,7 +943,7 @@ Public Class frmInteractivityPublisher
     ''' <summary>
     ''' Writes &lt;InteractivityName&gt;.html next to the mobile output. If the send-to box still
     ''' holds the default path (compared case-insensitively), the file goes there. Otherwise it goes
-    ''' into the publish folder name under the chosen folder.
+    ''' into the publish folder name under the Publish subfolder of the chosen folder.
     ''' </summary>
     Private Sub PublishHTMLFile()
 
@@ -954,7 +954,7 @@ Public Class frmInteractivityPublisher
                    "\Publish" & _InteractivityInst.PublishFolderName), txtSendtopathDisplay.Text, vbTextCompare) = 0 Then
             strPath = txtSendtopathDisplay.Text
         Else
-            strPath = txtSendtopathDisplay.Text & "\" & _InteractivityInst.PublishFolderName
+            strPath = txtSendtopathDisplay.Text & "\Publish\" & _InteractivityInst.PublishFolderName
         End If
         Dim oFso As Object
         ' There is no local handler, so a failure here reaches cmdPublish_Click's Catch, which
@@ -1622,8 +1622,10 @@ Public Class frmInteractivityPublisher
     End Sub
     Private Sub rbtHTML5Publish_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbtHTML5Publish.CheckedChanged
         Try
-            HTML_Publish()
-            ShowHideControls("html5")
+            If rbtHTML5Publish.Checked = True Then
+                HTML_Publish()
+                ShowHideControls("html5")
+            End If
         Catch ex As Exception
             Utils.LogException(ex, "frmInteractivityPublisher.rbtHTML5Publish_CheckedChanged")
         End Try
