@@ -22,6 +22,7 @@ Public Class frmPublish
             ' Declared as Object, so showDialog is late-bound and runs modally.
             frmPublisher = New frmIntPublisher
             frmPublisher.showDialog()
+            frmPublisher.Dispose()
         Catch ex As Exception
             Utils.LogException(ex, "frmPublish.rbt_HTML5_Click")
         End Try
@@ -34,6 +35,7 @@ Public Class frmPublish
             FlashClicked = True
             frmPublisher = New frmIntPublisher
             frmPublisher.showDialog()
+            frmPublisher.Dispose()
         Catch ex As Exception
             Utils.LogException(ex, "frmPublish.rbt_Flash_Click")
         End Try
