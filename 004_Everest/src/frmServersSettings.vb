@@ -140,7 +140,7 @@ Public Class frmServersSettings
 
     ''' <summary>
     ''' Without the settings object from the constructor, the first write below throws and the catch
-    ''' ends the method silently, so nothing is saved.
+    ''' reports the problem, so nothing is saved.
     ''' </summary>
     Private Sub CmdOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdOk.Click
         Dim strIPAddress As String = String.Empty
@@ -196,6 +196,7 @@ Public Class frmServersSettings
                 End If
             End If
         Catch ex As Exception
+            MsgBox(Utils.GetString("ProblemUpdateIPAddressText"), MsgBoxStyle.Exclamation, "Raptivity")
 
         End Try
 
