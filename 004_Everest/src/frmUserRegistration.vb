@@ -70,7 +70,9 @@ Public Class frmUserRegistration
             Next
             ' The combo gets the measured width of its longest name plus 50 pixels, and the three
             ' text boxes are then set to the same width.
-            cmbCountry.Width = CInt(cmbCountry.CreateGraphics.MeasureString(Me.cmbCountry.Items(LengthOfItem), Me.cmbCountry.Font).Width + 50)
+            Using g As System.Drawing.Graphics = cmbCountry.CreateGraphics()
+                cmbCountry.Width = CInt(g.MeasureString(Me.cmbCountry.Items(LengthOfItem), Me.cmbCountry.Font).Width + 50)
+            End Using
             Me.txtUserName.Width = cmbCountry.Width
             Me.txtUserEmail.Width = cmbCountry.Width
             Me.txtOrganization.Width = cmbCountry.Width
