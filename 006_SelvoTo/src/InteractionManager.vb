@@ -759,7 +759,7 @@ Public Class InteractionManager
         Dim igCount As Integer
         Dim loExplorer As InteractivityExplorer.MediaExplorer
         Try
-            igCount = 0
+            igCount = pintInteractivityCount
             strIDXFilePath = ""
             loExplorer = New InteractivityExplorer.MediaExplorer()
 
