@@ -70,7 +70,7 @@ Public NotInheritable Class Utils
 
 		Dim lobjActivityBuilderKey As RegistryKey
 		Try
-			lobjActivityBuilderKey = Registry.LocalMachine.OpenSubKey(GetString("RAPTIVITY_REGKEY"), True)
+			lobjActivityBuilderKey = Registry.LocalMachine.OpenSubKey(GetString("RAPTIVITY_REGKEY"), False)
 
 			If lobjActivityBuilderKey Is Nothing Then
 				Return False
