@@ -95,6 +95,7 @@ Public Class FusionCryptography
         Try
             SetEncryptionPassword(EncryptionPasswordsOptions.Categories, EncryptionKey, EncryptionIV)
             strEncryptedStr = FusionEncrypt(prmsDecryptedStr, EncryptionKey, EncryptionIV)
+            If strEncryptedStr = "" AndAlso prmsDecryptedStr <> "" Then Return False
             File.WriteAllText(prmsSaveFilePath, strEncryptedStr)
             EncryptCategories = True
         Catch ex As Exception
@@ -134,6 +135,7 @@ Public Class FusionCryptography
         Try
             SetEncryptionPassword(EncryptionPasswordsOptions.IDX, EncryptionKey, EncryptionIV)
             strEncryptedStr = FusionEncrypt(prmsDecryptedStr, EncryptionKey, EncryptionIV)
+            If strEncryptedStr = "" AndAlso prmsDecryptedStr <> "" Then Return False
             File.WriteAllText(prmsSaveFilePath, strEncryptedStr)
             EncryptIDX = True
         Catch ex As Exception
@@ -304,7 +306,7 @@ Public Class FusionCryptography
 
         Try
             nBytes = Len(Str_Renamed) \ 2
-            ReDim aBytes(0 To nBytes)
+            ReDim aBytes(0 To nBytes - 1)
             For i = 0 To nBytes - 1
                 aBytes(i) = CByte("&H" & Mid$(Str_Renamed, i * 2 + 1, 2))
             Next i
@@ -338,7 +340,7 @@ Public Class FusionCryptography
 
         For i As Integer = 0 To byteArray.Length - 1
 
-            sb.Append(byteArray(i).ToString("X"))
+            sb.Append(byteArray(i).ToString("X2"))
 
         Next
 
