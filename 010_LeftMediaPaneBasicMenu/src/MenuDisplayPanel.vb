@@ -26,6 +26,8 @@ Public Class MenuDisplayPanel
     Private _allSelectCategoryThumbnails As ArrayList
     Private _worker As BackgroundWorker
     Private _allCategoriesPack As Pack
+    Private ReadOnly _allCategoriesLock As New Object
+    Private _contextMenu As ContextMenuStrip
     Private globalPackItem As Pack
 
     Public Event Selected(ByVal sender As Object, ByVal cntrl As System.Windows.Forms.Control)
@@ -82,8 +84,10 @@ Public Class MenuDisplayPanel
         _proc = CLASSNAME & ".worker_DoWork"
         Try
             ' This runs on the worker thread. Until it finishes, _allCategoriesPack is Nothing,
-            ' and the All Categories menu reads this field.
-            _allCategoriesPack = CreateAllCategories(e.Argument)
+            ' and the All Categories menu builds this field itself if it is still Nothing.
+            SyncLock _allCategoriesLock
+                If _allCategoriesPack Is Nothing Then _allCategoriesPack = CreateAllCategories(e.Argument)
+            End SyncLock
         Catch ex As Exception
             Common.LogException(ex, _proc)
         End Try
@@ -286,6 +290,9 @@ Public Class MenuDisplayPanel
                     mainDescription = mainDescription.Replace("<AppName>", Common.LicObject.INIManager.ApplicationName)
                     Common.blnSearchedInteractivities = False
                 Case "AllCategories"
+                    SyncLock _allCategoriesLock
+                        If _allCategoriesPack Is Nothing Then _allCategoriesPack = CreateAllCategories(DirectCast(Common.AllPacks.Clone, PackList))
+                    End SyncLock
                     Dim thumbnailControlList As ArrayList = CreateThumbnailsForCategories(_allCategoriesPack)
                     mainDescription = Common.GetString("AllCategoriesMainDescription")
                     mainDescription = mainDescription.Replace("<AppName>", Common.LicObject.INIManager.ApplicationName)
@@ -424,8 +431,8 @@ Public Class MenuDisplayPanel
                     Next
                 Next
                 RaiseEvent Display(Me, thumbnailControlList)
-                    RaiseEvent ShowInfo(Me, New String() {Common.AllPacks.Item(0).Categories(0).Interactivities(0).Name, _
-                                                           Common.AllPacks.Item(0).Categories(0).Interactivities(0).Description})
+                    RaiseEvent ShowInfo(Me, New String() {globalPackItem.Categories(0).Interactivities(0).Name, _
+                                                           globalPackItem.Categories(0).Interactivities(0).Description})
             Else
                 Dim due As Boolean = False
                 Dim thumbnailControlList As ArrayList = CreateThumbnailsForCategories(globalPackItem)
@@ -479,10 +486,11 @@ Public Class MenuDisplayPanel
                 ' lasts only until the next repaint. Invalidating the previous thumbnail is what
                 ' erases its old border. A 100x80 client area gives the rectangle (0, 0, 99, 78),
                 ' which keeps the right and bottom edges inside the control.
-                Dim graphic As Graphics = thumb.CreateGraphics()
+                Using graphic As Graphics = thumb.CreateGraphics()
                 Dim pen As Pen = Pens.Maroon
                 graphic.DrawRectangle(pen, New Rectangle(thumb.ClientRectangle.Left, _
                 thumb.ClientRectangle.Top, thumb.ClientRectangle.Width - 1, thumb.ClientRectangle.Height - 2))
+                End Using
                 prevThumbnail = thumb
             End If
 
@@ -625,7 +633,14 @@ Public Class MenuDisplayPanel
                 pointD = e.Location
             End If
 
+            If _contextMenu IsNot Nothing Then
+                For Each menuEntry As ToolStripItem In _contextMenu.Items
+                    If menuEntry.Image IsNot Nothing Then menuEntry.Image.Dispose()
+                Next
+                _contextMenu.Dispose()
+            End If
             Dim c As New ContextMenuStrip
+            _contextMenu = c
             c.Tag = thColtrol
 
             c.Items.Add(Common.GetString("AddToMyFavoritesText"), My.Resources.mnuAddToMyFavorites, AddressOf AddToMyFavorites_Click)
