@@ -123,7 +123,9 @@ Public Class Installer
             'updates the pack meta data for the current pack
             UpdatePackMetaDataXML()
 
-            ' Returns False on every path, including success; failures are only logged.
+            retVal = True
+
+            ' Returns True once the steps complete; failures inside them are only logged.
             Return retVal
         Catch ex As Exception
             Utils.LogException(CLASSNAME & ".InstallIMPack, " & ex.Source, ex.Message)
@@ -170,6 +172,7 @@ Public Class Installer
 
             UpdatePackMetaDataXML()
 
+            retVal = True
 
             Return retVal
 
