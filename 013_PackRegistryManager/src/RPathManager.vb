@@ -477,9 +477,10 @@ Public Class RPathManager
             objHKPRegKey = (Registry.LocalMachine).OpenSubKey("SOFTWARE\RensaLio\Raptivity", False)
             If Not IsNothing(objHKPRegKey) Then
                 strVersionComponents = objHKPRegKey.GetValue("Version").Split(".")
-                dblVersion = CType(strVersionComponents.GetValue(0) & "." & strVersionComponents.GetValue(1), Double)
+                Dim nMajor As Integer = CInt(strVersionComponents.GetValue(0))
+                Dim nMinor As Integer = CInt(strVersionComponents.GetValue(1))
 
-                If dblVersion < 4.7 Then
+                If nMajor < 4 OrElse (nMajor = 4 AndAlso nMinor < 7) Then
                     File.Copy(Application.StartupPath() & "\test.dll", GetRaptivityPath() & "\Interactivities\IDX\test.dll", True)
                 End If
             End If
@@ -503,7 +504,7 @@ Public Class RPathManager
     Public Function AssignPermission(ByVal prmPath As String) As Boolean
         Try
             Dim sCacls As String
-            sCacls = """" & prmPath & """ /T /E /G ""Authenticated Users"":F"
+            sCacls = """" & prmPath & """ /T /E /G ""Authenticated Users"":C"
             Shell("CACLS " & sCacls, AppWinStyle.Hide)
             Return True
         Catch ex As Exception
@@ -1053,8 +1054,12 @@ Public Class RPathManager
 
             objHKPRootKey = (Registry.LocalMachine).OpenSubKey("SOFTWARE\RensaLio\" + prmsPackName, False)
             objHKPRegKey = (Registry.LocalMachine).OpenSubKey("SOFTWARE\RensaLio\" + prmsPackName + "\1.0", False)
-            If Not (IsNothing(objHKPRootKey)) Then
-                If Not (IsNothing(objHKPRegKey)) Then
+            Dim bRootFound As Boolean = Not (IsNothing(objHKPRootKey))
+            Dim bSubFound As Boolean = Not (IsNothing(objHKPRegKey))
+            If bRootFound Then objHKPRootKey.Close()
+            If bSubFound Then objHKPRegKey.Close()
+            If bRootFound Then
+                If bSubFound Then
                     Return True
                 End If
                 Return False
@@ -1174,6 +1179,7 @@ Public Class RPathManager
         Try
             Dim objHKPRootKey As RegistryKey
             objHKPRootKey = (Registry.LocalMachine).OpenSubKey("SOFTWARE\RensaLio\" + prmsPackName, False)
+            If Not (IsNothing(objHKPRootKey)) Then objHKPRootKey.Close()
             If IsPackOldVersion(prmsPackName) Then
                 Return False
             Else
