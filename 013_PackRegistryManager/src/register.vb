@@ -49,6 +49,7 @@ Module Register
                     CheckUserAndLicenseFile()
             End Select
         Catch ex As Exception
+            LogException("Register.main, " + ex.Source, ex.Message)
         End Try
     End Function
 #End Region
@@ -414,6 +415,7 @@ Module Register
         Dim strFilePath As String = (Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\Belrivo\Setup_ErrorLog.txt")
         Dim streamWriter As StreamWriter
         Dim DateAndTime As String = DateTime.Now.Day.ToString() + "/" + DateTime.Now.Month.ToString() + "/" + DateTime.Now.Year.ToString() + " " + DateTime.Now.ToShortTimeString()
+        Directory.CreateDirectory(Path.GetDirectoryName(strFilePath))
         If File.Exists(strFilePath) Then
             streamWriter = File.AppendText(strFilePath)
         Else
