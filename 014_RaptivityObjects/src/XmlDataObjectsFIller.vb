@@ -814,11 +814,11 @@ Public Class XmlDataObjectsFiller
                             menuItem = New MenuItem()
                             menuItem.Name = GetAttributeValue(menuItemsNode, "Name")
                             menuItem.Text = GetAttributeValue(menuItemsNode, "Text")
-                            ' CBool throws on an empty or non-boolean value, unlike
-                            ' GetBooleanValue. A menu item without IsSeparatorNeed therefore ends
-                            ' the whole manifest load in the Catch, and Common.MenuExtensions is
-                            ' not assigned.
-                            menuItem.IsSeparatorNeeded = CBool(GetAttributeValue(menuItemsNode, "IsSeparatorNeed"))
+                            ' CBool throws on a non-boolean value, unlike GetBooleanValue. A menu
+                            ' item without IsSeparatorNeed gets False. Any other non-boolean value
+                            ' ends the whole manifest load in the Catch, and Common.MenuExtensions
+                            ' is not assigned.
+                            menuItem.IsSeparatorNeeded = GetAttributeValue(menuItemsNode, "IsSeparatorNeed") <> "" AndAlso CBool(GetAttributeValue(menuItemsNode, "IsSeparatorNeed"))
                             menuItem.Path = GetAttributeValue(menuItemsNode, "Path")
                             menuItem.Space = GetIntegerValue(GetAttributeValue(menuItemsNode, "Space"))
                             ' Every item flagged IsDefault replaces the previous one, so the last
