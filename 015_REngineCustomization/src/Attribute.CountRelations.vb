@@ -174,7 +174,7 @@ Partial Public Class Attribute
                     For Each pControl In colCountRelationCollection
                         pControl.Visible = False
                         If TypeOf pControl Is System.Windows.Forms.TextBox Then
-                            If pControl.Text = "" Then
+                            If pControl.Text <> "" Then
                                 pControl.Text = ""
                             End If
                         End If
@@ -267,17 +267,19 @@ Partial Public Class Attribute
                             For Each varItem In colReferenceCollection
                                 varItem.Visible = False
 
-                                For inner = 1 To len
+                                inner = 1
+                                Do While inner <= len
                                     If colCountRelationCollection.Item(inner).Equals(varItem) Then
                                         ' Removing from the count-relation collection stops a
                                         ' later count update from showing the hidden control
                                         ' again. Removal shortens the 1-based collection, so the
                                         ' bound is refreshed and the scan restarts.
                                         colCountRelationCollection.Remove(inner)
-                                        inner = 1
+                                        inner = 0
                                         len = colCountRelationCollection.Count
                                     End If
-                                Next
+                                    inner = inner + 1
+                                Loop
                             Next
                         End If
                     Else
@@ -327,7 +329,7 @@ Partial Public Class Attribute
 
                 End If
             Else
-                pstrCompleteReferenceID = pstrReferenceID & mstrCollectionIdentifier
+                pstrCompleteReferenceID = pstrReferenceID & pstrCollectionIdentifier
                 If clsInteractionInterface.mcolReferenceControls.Contains(pstrCompleteReferenceID) = True Then
                     colReferenceCollection = CType(clsInteractionInterface.mcolReferenceControls(pstrCompleteReferenceID), Collection)
                     ' Both flags are cleared first so only the case matched below can set one.
