@@ -64,11 +64,13 @@ Partial Public Class Attribute
             If mstrType.ToLower.Equals("datepicker") Then
                 mdtDatePicker.Format = DateTimePickerFormat.Custom
                 mdtDatePicker.CustomFormat = "MM/dd/yyyy"
-                mdtDatePicker.Value = ConvertStringToDateForm(Me.mstrAttrvalue)
+                Dim ldtPickerValue As Date = ConvertStringToDateForm(Me.mstrAttrvalue)
+                If ldtPickerValue >= mdtDatePicker.MinDate Then mdtDatePicker.Value = ldtPickerValue
             ElseIf mstrType.ToLower.Equals("timeselector") Then
                 mdtDatePicker.Format = DateTimePickerFormat.Time
                 mdtDatePicker.ShowUpDown = True
-                mdtDatePicker.Value = ConvertStringToDateForm(Me.mstrAttrvalue)
+                Dim ldtPickerValue As Date = ConvertStringToDateForm(Me.mstrAttrvalue)
+                If ldtPickerValue >= mdtDatePicker.MinDate Then mdtDatePicker.Value = ldtPickerValue
             End If
             AddHandler mdtDatePicker.ValueChanged, AddressOf DatePicker_ValueChanged
             Return mdtDatePicker
@@ -276,6 +278,7 @@ Partial Public Class Attribute
                                 lintCorrectAnswerId = lObjSelectedQuestionNode.CorrectOptionID
                                 ' In this layout every TextBox reloads the count and option list
                                 ' first. Because of that, control order does not matter here.
+                                If lobjAttribute.AttributeName.ToUpper.StartsWith("NUMBER OF CHOICE") Then mtxtTextBox.Text = CStr(lObjSelectedQuestionNode.OptionCount)
                                 lobjAttribute.AttributeValue = mtxtTextBox.Text
                                 RearrangePanelControls(mtxtTextBox.Parent)
 
@@ -331,6 +334,7 @@ Partial Public Class Attribute
                                             lintNBOptionCount = lObjSelectedQuestionNode.OptionCount
                                             lstrChoiceOptions = lObjSelectedQuestionNode.OptionList
                                             lintCorrectAnswerId = lObjSelectedQuestionNode.CorrectOptionID
+                                            If lobjAttribute.AttributeName.ToUpper.StartsWith("NUMBER OF CHOICE") Then mtxtTextBox.Text = CStr(lObjSelectedQuestionNode.OptionCount)
                                             lobjAttribute.AttributeValue = mtxtTextBox.Text
                                             RearrangePanelControls(mtxtTextBox.Parent)
                                             If lobjAttribute.AttributeName.ToUpper.StartsWith("NUMBER OF CHOICE") Then
