@@ -82,7 +82,7 @@ Partial Public Class Attribute
                                 lclNodeControl.Select()
                             End If
                         ElseIf TypeOf lclNodeControl Is System.Windows.Forms.GroupBox Then
-                            For Each lclControlSub As System.Windows.Forms.Control In lclpanel.Controls(0).Controls
+                            For Each lclControlSub As System.Windows.Forms.Control In lclNodeControl.Controls
                                 If TypeOf lclControlSub Is System.Windows.Forms.TextBox Then
 
                                     If lclControlSub.Name.Contains("X-axis") Then
