@@ -130,7 +130,8 @@ Partial Public Class Attribute
                 'Set value of Variable SavedImClose when an image saved or closed
                 SavedImClose = "0"
             Catch ex As Exception
-
+                SavedImClose = "0"
+                LogException(ex, "Arrtibute.GraphControl_Clicked")
             End Try
         Catch ex As Exception
             LogException(ex, "Arrtibute.GraphControl_Clicked")
