@@ -182,7 +182,7 @@ Partial Public Class Attribute
                                     ' "%i" in the display text is replaced by the number;
                                     ' otherwise the number is appended after a space. Without a
                                     ' parent the text is "Object n". Renumbering after a delete
-                                    ' rebuilds names from the text before the last space.
+                                    ' follows the same rule.
                                     If InStr(obs.PDisplayText, "%i") <> 0 Then
                                         objnum = m
                                         ochildNode = Me.CreateTreeNode(Replace(obs.PDisplayText, "%i", objnum))
@@ -370,7 +370,7 @@ Partial Public Class Attribute
             End If
             'Remove the last flashcard
 
-            currentChildName = oCustomizedNode.Text.ToString.Substring(0, oCustomizedNode.Text.ToString.LastIndexOf(" "))
+            currentChildName = If(oCustomizedNode.Text.ToString.LastIndexOf(" ") >= 0, oCustomizedNode.Text.ToString.Substring(0, oCustomizedNode.Text.ToString.LastIndexOf(" ")), oCustomizedNode.Text.ToString)
             ' This is the count after removing the selected node. Below mintMinValue the delete is
             ' refused with a message.
             CollectionCount = oSelectedNode.Nodes.Count - 1
@@ -487,7 +487,11 @@ Partial Public Class Attribute
 
                     ' Update nodes name for correct displayed collection index
                     For m As Integer = 0 To oSelectedNode.GetNodeCount(False) - 1
-                        oSelectedNode.Nodes.Item(m).Text = currentChildName & " " & m + 1
+                        If Not Me.Pparent Is Nothing AndAlso InStr(Me.Pparent.PDisplayText, "%i") <> 0 Then
+                            oSelectedNode.Nodes.Item(m).Text = Replace(Me.Pparent.PDisplayText, "%i", (m + 1).ToString)
+                        Else
+                            oSelectedNode.Nodes.Item(m).Text = currentChildName & " " & m + 1
+                        End If
                     Next
 
                     CType(CType(oSelectedNode.Tag, Control).FindForm(), frmInteractionEditor).tvwInputTree.SelectedNode = oSelectedNode
