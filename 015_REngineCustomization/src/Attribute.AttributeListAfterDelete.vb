@@ -49,7 +49,7 @@ Partial Public Class Attribute
             If _tempAttribute.AttributeRelation <> "" Then
                 ' CDbl used as a condition is true for any non-zero number, so identifier 0 leaves
                 ' the relation unchanged.
-                If CDbl(_tempAttribute.AttributeCollectionIdentifer) Then
+                If Not _tempAttribute.AttributeCollectionIdentifer.Contains("$") AndAlso CDbl(_tempAttribute.AttributeCollectionIdentifer) Then
                     lstrNewRelation = String.Empty
                     lstrCurrentRelationIndex = _tempAttribute.AttributeRelation
                     ' The current identifier is read from the second space-separated token of the
