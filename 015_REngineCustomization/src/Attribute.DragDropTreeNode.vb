@@ -60,7 +60,7 @@ Partial Public Class Attribute
             If Not sourceNodeData.Parent Is Nothing Then
                 ' Reordering is allowed only among siblings, and never under Additional Media or
                 ' directly under Input Parameters. Parents are compared by handle.
-                If (Not sourceNodeData.Parent Is Nothing) AndAlso sourceNodeData.Parent.Handle = targetNode.Parent.Handle And Not sourceNodeData.Parent.Text.ToLower = "additional media" And Not sourceNodeData.Parent.Text.ToLower = INPUT_PARAMETERS.ToLower Then
+                If (Not sourceNodeData.Parent Is Nothing) AndAlso (Not targetNode Is Nothing) AndAlso (Not targetNode.Parent Is Nothing) AndAlso sourceNodeData.Parent.Handle = targetNode.Parent.Handle And Not sourceNodeData.Parent.Text.ToLower = "additional media" And Not sourceNodeData.Parent.Text.ToLower = INPUT_PARAMETERS.ToLower Then
 
                     If Not targetNode Is Nothing Then
                         ' The names are crossed. targetindex holds the dragged node's position and
@@ -192,7 +192,11 @@ ValidationSkip:
                             ' (sourceIndex 1) removes position 4, then adds before position 2,
                             ' giving 1,4,2,3.
                             mColCollection.Remove(targetindex + 1)
-                            mColCollection.Add(_targetInputparameterList, , sourceIndex + 1)
+                            If sourceIndex + 1 > mColCollection.Count Then
+                                mColCollection.Add(_targetInputparameterList)
+                            Else
+                                mColCollection.Add(_targetInputparameterList, , sourceIndex + 1)
+                            End If
 
                         Else
 
@@ -209,7 +213,11 @@ ValidationSkip:
                                             _targetSubinputParametreList = _targetInputparameterList
                                             Dim subChild As InputParameter() = objAttr.mColCollection(targetindex + 1)
                                             objAttr.mColCollection.Remove(targetindex + 1)
-                                            objAttr.mColCollection.Add(subChild, , sourceIndex + 1)
+                                            If sourceIndex + 1 > objAttr.mColCollection.Count Then
+                                                objAttr.mColCollection.Add(subChild)
+                                            Else
+                                                objAttr.mColCollection.Add(subChild, , sourceIndex + 1)
+                                            End If
                                         End If
                                     Next
                                 End If
