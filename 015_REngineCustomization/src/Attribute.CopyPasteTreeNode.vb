@@ -448,9 +448,9 @@ Partial Public Class Attribute
                                         Next
                                         larrChoicesArray(lintEndIndex) = "This option is not available"
                                         ' The previous selection is found again by its text. If it
-                                        ' is gone, lSelectedIndex keeps the value it last had,
-                                        ' which starts at 0 and is not reset between groups.
+                                        ' is gone, the first entry is selected.
                                         Dim lSelectedText As Object = CType(lobjObjects, Attribute).mcboComboBox.SelectedItem
+                                        lSelectedIndex = 0
                                         For counter As Integer = 0 To lintEndIndex
                                             If larrChoicesArray(counter) = lSelectedText Then
                                                 lSelectedIndex = counter
