@@ -18,9 +18,9 @@ Partial Public Class Attribute
 
             If UCase(mstrType) = "INTEGER" Or UCase(mstrType) = "NEGATIVEINTEGER" Or UCase(mstrType) = "TIME" Or UCase(mstrType) = "COLLECTIONSIZE" Then
 
-                ' A selection of any length clears the whole box before the key lands, so typing
-                ' over part of the text replaces all of it.
-                If mtxtTextBox.SelectionLength >= 1 Then
+                ' A selection of any length clears the whole box before an accepted key lands, so
+                ' typing over part of the text replaces all of it.
+                If mtxtTextBox.SelectionLength >= 1 And ((intKeyAscii >= 48 And intKeyAscii <= 57) Or intKeyAscii = 45 Or intKeyAscii = 8 Or (intKeyAscii = 46 And UCase(mstrType) <> "INTEGER")) Then
                     mtxtTextBox.Text = ""
                 End If
 
@@ -52,7 +52,7 @@ Partial Public Class Attribute
                         mtxtTextBox.Focus()
                         Exit Sub
 
-                    ElseIf mtxtTextBox.Text = "" Then
+                    ElseIf mtxtTextBox.Text = "" OrElse ((mintMaxValue <> Nothing Or mintMinValue <> Nothing) AndAlso Not IsNumeric(mtxtTextBox.Text)) Then
                         MessageBox.Show(GetString(135), GetString(101), MessageBoxButtons.OK, MessageBoxIcon.Information)
 
                         mtxtTextBox.Text = mintMinValue
@@ -163,14 +163,15 @@ Partial Public Class Attribute
                         ' The scroll is moved to the origin while related parameters update, so
                         ' controls they place get unscrolled coordinates. The saved position is
                         ' put back afterwards.
-                        Dim scrollposition As Drawing.Point = CType(Sender.parent, Panel).AutoScrollPosition
+                        Dim pnlContainingPanel As Panel = If(TypeOf Sender.parent Is Panel, CType(Sender.parent, Panel), CType(Sender.parent.parent, Panel))
+                        Dim scrollposition As Drawing.Point = pnlContainingPanel.AutoScrollPosition
 
-                        CType(Sender.parent, Panel).AutoScrollPosition = New Point(0, 0)
+                        pnlContainingPanel.AutoScrollPosition = New Point(0, 0)
 
                         UpdateCountRelatedParameter()
                         UpdateMultipleCountRelatedParameter()
 
-                        CType(Sender.parent, Panel).AutoScrollPosition = scrollposition
+                        pnlContainingPanel.AutoScrollPosition = scrollposition
 
                     End If
 
@@ -270,7 +271,7 @@ Partial Public Class Attribute
             CheckFrm = CType(CType(Sender, System.Windows.Forms.Control).FindForm(), frmInteractionEditor)
 
             If UCase(mstrType) = "INTEGER" Or UCase(mstrType) = "NEGATIVEINTEGER" Or UCase(mstrType) = "TIME" Or UCase(mstrType) = "COLLECTIONSIZE" Then
-                If mtxtTextBox.Text = "" Then
+                If mtxtTextBox.Text = "" OrElse ((mintMaxValue <> Nothing Or mintMinValue <> Nothing) AndAlso Not IsNumeric(mtxtTextBox.Text)) Then
                     MessageBox.Show(GetString(135), GetString(101), MessageBoxButtons.OK, MessageBoxIcon.Information)
                     mtxtTextBox.Text = mintMinValue
                     mtxtTextBox = Sender
@@ -342,32 +343,30 @@ Partial Public Class Attribute
                 End If
 
                 mtxtTextBox = Sender
-                mstrAttrvalue = mtxtTextBox.Text
-                CheckFrm.mblnValidateFlag = False
 
-                ' These format checks run after the value is stored and the flag cleared. Exiting
+                ' These format checks run before the value is stored and the flag cleared. Exiting
                 ' here skips undo recording, related-parameter updates and the preview.
                 If UCase(mstrType) = "NEGATIVEINTEGER" Then
 
-                    If mstrAttrvalue.Contains("-") = True And mstrAttrvalue.IndexOf("-") <> 0 Then
+                    If mtxtTextBox.Text.Contains("-") = True And mtxtTextBox.Text.IndexOf("-") <> 0 Then
 
                         MessageBox.Show(GetString("NegativeValue"), GetString(101), MessageBoxButtons.OK, MessageBoxIcon.Information)
                         mtxtTextBox.Focus()
                         Exit Sub
 
-                    ElseIf mstrAttrvalue.Contains("-") = True And mstrAttrvalue.Length = 1 Then
+                    ElseIf mtxtTextBox.Text.Contains("-") = True And mtxtTextBox.Text.Length = 1 Then
 
                         MessageBox.Show(GetString("NegativeValue"), GetString(101), MessageBoxButtons.OK, MessageBoxIcon.Information)
                         mtxtTextBox.Focus()
                         Exit Sub
 
-                    ElseIf mstrAttrvalue.Contains(".") = True And mstrAttrvalue.EndsWith(".") = True Then
+                    ElseIf mtxtTextBox.Text.Contains(".") = True And mtxtTextBox.Text.EndsWith(".") = True Then
 
                         MessageBox.Show(GetString("NegativeValue"), GetString(101), MessageBoxButtons.OK, MessageBoxIcon.Information)
                         mtxtTextBox.Focus()
                         Exit Sub
 
-                    ElseIf mstrAttrvalue.Contains(".") = True And mstrAttrvalue.Length = 1 Then
+                    ElseIf mtxtTextBox.Text.Contains(".") = True And mtxtTextBox.Text.Length = 1 Then
 
                         MessageBox.Show(GetString("NegativeValue"), GetString(101), MessageBoxButtons.OK, MessageBoxIcon.Information)
                         mtxtTextBox.Focus()
@@ -376,6 +375,9 @@ Partial Public Class Attribute
                     End If
 
                 End If
+
+                mstrAttrvalue = mtxtTextBox.Text
+                CheckFrm.mblnValidateFlag = False
 
                 If Not String.IsNullOrEmpty(oldValue) Then
 
@@ -440,9 +442,9 @@ Partial Public Class Attribute
 
                 mtxtTextBox = Sender
 
-                ' mstrAttrvalue still holds the previous value here. When it was empty, the path
-                ' gets the default size "*100*100" without the image being read.
-                If mstrAttrvalue <> "" Then
+                ' mstrAttrvalue still holds the previous value here. When the box is empty, the
+                ' value gets the default size "*100*100" without an image being read.
+                If mtxtTextBox.Text <> "" Then
                     If UCase(GetExtension(mtxtTextBox.Text)) = "JPG" Or UCase(GetExtension(mtxtTextBox.Text)) = "GIF" Or UCase(GetExtension(mtxtTextBox.Text)) = "PNG" Then
                         mstrAttrvalue = GetImageWidthHeight(mtxtTextBox.Text)
                     Else
