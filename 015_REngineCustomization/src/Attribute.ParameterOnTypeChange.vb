@@ -50,10 +50,13 @@ Partial Public Class Attribute
                             If CType(attributeObj, Attribute).AttributeType = "VariableChoice" Then
 
                                 Dim selIndex1 As Object = CType(attributeObj, Attribute).mcboComboBox.SelectedIndex
-                                ' When the list is shorter than the index the text is appended,
-                                ' which lands at the index only if exactly one entry was missing;
+                                ' When the list is shorter than the index it is padded with empty
+                                ' entries and the text is appended at the index;
                                 ' otherwise the entry at index - 1 is overwritten.
                                 If CType(attributeObj, Attribute).mcboComboBox.Items.Count < Me.mstrRelationIndex Then
+                                    Do While CType(attributeObj, Attribute).mcboComboBox.Items.Count < CInt(Me.mstrRelationIndex) - 1
+                                        CType(attributeObj, Attribute).mcboComboBox.Items.Add("")
+                                    Loop
                                     CType(attributeObj, Attribute).mcboComboBox.Items.Add(senderText)
                                 Else
                                     CType(attributeObj, Attribute).mcboComboBox.Items(CInt(Me.mstrRelationIndex) - 1) = senderText
@@ -102,6 +105,9 @@ Partial Public Class Attribute
                             If CType(attributeObj, InputParameter).PType = "VariableChoice" Then
 
                                 If CType(attributeObj, InputParameter).mcboComboBox.Items.Count < Me.mstrRelationIndex Then
+                                    Do While CType(attributeObj, InputParameter).mcboComboBox.Items.Count < CInt(Me.mstrRelationIndex) - 1
+                                        CType(attributeObj, InputParameter).mcboComboBox.Items.Add("")
+                                    Loop
                                     CType(attributeObj, InputParameter).mcboComboBox.Items.Add(senderText)
                                 Else
                                     CType(attributeObj, InputParameter).mcboComboBox.Items(CInt(Me.mstrRelationIndex) - 1) = senderText
