@@ -22,17 +22,17 @@ Partial Public Class Attribute
             End If
 
             If InStr(pstr, "(") > 0 Then
-                CheckCharacter = InStr(pstr, "+")
+                CheckCharacter = InStr(pstr, "(")
                 Exit Function
             End If
 
             If InStr(pstr, ")") > 0 Then
-                CheckCharacter = InStr(pstr, "+")
+                CheckCharacter = InStr(pstr, ")")
                 Exit Function
             End If
 
             If InStr(pstr, "&") > 0 Then
-                CheckCharacter = InStr(pstr, "+")
+                CheckCharacter = InStr(pstr, "&")
                 Exit Function
             End If
 
