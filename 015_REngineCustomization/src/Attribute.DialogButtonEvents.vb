@@ -193,10 +193,11 @@ Partial Public Class Attribute
     ''' unlisted type leaves the dialog's default selection.
     ''' </summary>
     Private Sub FileDialogBoxButton_Click(ByVal Sender As Object, ByVal e As EventArgs)
+        Dim dlgFileOpen As frmObjectAttachment = Nothing
         Try
             mcmdButton = CType(Sender, Button)
             mtxtTextBox = CType(mcmdButton.Tag, TextBox)
-            Dim dlgFileOpen As New frmObjectAttachment
+            dlgFileOpen = New frmObjectAttachment
             dlgFileOpen.FileName = mtxtTextBox.Text
 
             If UCase(mstrType) = "IMAGE" Then
@@ -252,9 +253,12 @@ Partial Public Class Attribute
                 Call clsInteractionInterface.ShowPreviewForDetailMode(Sender, e)
                 SavedImClose = "0"
             End If
-            dlgFileOpen.Dispose()
         Catch exp As Exception
             LogException(exp, "Arrtibute.FileDialogBoxButton_Click")
+        Finally
+            If Not IsNothing(dlgFileOpen) Then
+                dlgFileOpen.Dispose()
+            End If
         End Try
     End Sub
 
@@ -287,7 +291,9 @@ Partial Public Class Attribute
 
                     'Relations are added through reference ID and Index.
                     mblnMultipleReferences = IsMultiple
-                    lintCounterRelationIndx = CInt(mstrCountRelationIndex)
+                    If mstrCountRelationIndex <> "" Then
+                        lintCounterRelationIndx = CInt(mstrCountRelationIndex)
+                    End If
 
                 Case "ColorDialogBox"
                     GetControl = GetColorDialog(pObjContainer)
