@@ -487,9 +487,11 @@ Partial Public Class Attribute
             objLabel.Text = pstrText
             ' Width is the measured text width plus 20, so 80 becomes 100. Height is measured with
             ' wrapping at that width, plus 10.
-            objLabel.Width = objLabel.CreateGraphics().MeasureString(objLabel.Text, objLabel.Font).Width + 20
-            objLabel.BackColor = System.Drawing.Color.White
-            objLabel.Height = objLabel.CreateGraphics().MeasureString(objLabel.Text, objLabel.Font, objLabel.Width).Height + 10
+            Using objGraphics As System.Drawing.Graphics = objLabel.CreateGraphics()
+                objLabel.Width = objGraphics.MeasureString(objLabel.Text, objLabel.Font).Width + 20
+                objLabel.BackColor = System.Drawing.Color.White
+                objLabel.Height = objGraphics.MeasureString(objLabel.Text, objLabel.Font, objLabel.Width).Height + 10
+            End Using
 
             objLabel.Name = pstrControlIndex & " " & pstrName
             objLabel.Tag = pstrTag
