@@ -181,7 +181,9 @@ Partial Public Class Attribute
                 Next
                 ' The box is sized to the measured width of the longest item plus 35 pixels. This
                 ' replaces the width of 300 set for VariableChoice.
-                mcboComboBox.Width = CInt(mcboComboBox.CreateGraphics().MeasureString(CStr(mcboComboBox.Items(iLngString)), mcboComboBox.Font).Width + 35)
+                Using grpMeasure As System.Drawing.Graphics = mcboComboBox.CreateGraphics()
+                    mcboComboBox.Width = CInt(grpMeasure.MeasureString(CStr(mcboComboBox.Items(iLngString)), mcboComboBox.Font).Width + 35)
+                End Using
             End If
 
             ' With DropDownList, setting Text selects the item whose text matches. The handler is
@@ -381,7 +383,13 @@ Partial Public Class Attribute
                         Exit Sub
                     End If
                     ' CInt rounds text with a decimal point to even, so "2.5" compares as 2 and
-                    ' "3.5" as 4. Text with two points throws, and that is only logged.
+                    ' "3.5" as 4. Text that is no number is refused first, as on Leave.
+                    If (Not mintMaxValue = Nothing Or Not mintMinValue = Nothing) AndAlso Not IsNumeric(mtxtTextBox.Text) Then
+                        MessageBox.Show("Please enter a valid number for this parameter.", Utils.GetString(101), MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
+                        mtxtTextBox.Text = mstrAttrvalue
+                        mtxtTextBox.Focus()
+                        Exit Sub
+                    End If
                     If Not mintMaxValue = Nothing AndAlso CInt(mtxtTextBox.Text) > mintMaxValue Then
                         MessageBox.Show(Utils.GetString(136) & mintMaxValue & ".", Utils.GetString(101), MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
                         mtxtTextBox.Text = mintMaxValue
@@ -462,6 +470,12 @@ Partial Public Class Attribute
                     mtxtTextBox.Text = mintMinValue
                     mtxtTextBox = CType(Sender, TextBox)
                     mstrAttrvalue = mtxtTextBox.Text
+                    mtxtTextBox.Focus()
+                    Exit Sub
+                End If
+                If (Not mintMaxValue = Nothing Or Not mintMinValue = Nothing) AndAlso Not IsNumeric(mtxtTextBox.Text) Then
+                    MessageBox.Show("Please enter a valid number for this parameter.", Utils.GetString(101), MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
+                    mtxtTextBox.Text = mstrAttrvalue
                     mtxtTextBox.Focus()
                     Exit Sub
                 End If
