@@ -182,6 +182,7 @@ Partial Public Class Attribute
             ElseIf UCase(mstrType) = "VIDEO" Then
                 frmAttachment.TypeSelected = Utils.EnmActionType.EnmVideo
             End If
+            Try
             If frmAttachment.ShowDialog = DialogResult.OK Then
                 If UCase(mstrType) = "IMAGE" Then
                     mtxtTextBox.Text = frmAttachment.FileName
@@ -202,7 +203,9 @@ Partial Public Class Attribute
                 clsInteractionInterface.ShowPreviewOnWizardForm()
 
             End If
-            frmAttachment.Dispose()
+            Finally
+                frmAttachment.Dispose()
+            End Try
         Catch ex As Exception
             LogException(ex, "Arrtibute.WizardFileDialogBoxButton_Click")
         End Try
@@ -299,7 +302,7 @@ Partial Public Class Attribute
                             ' Each item takes intAttributeCount controls in a row. With 3 controls
                             ' per item and location 10, item 4 starts at 10 + 3*3 = 19 and is
                             ' titled with the parent's display text plus " 4".
-                            CustomizeWizard(objNewArrtibutes, intCurrentLocation + intAttributeCount * (intIndexCount - 1), Me.Pparent.PDisplayText & " " & intIndexCount)
+                            CustomizeWizard(objNewArrtibutes, intCurrentLocation + intAttributeCount * (intIndexCount - 1), If(Me.Pparent Is Nothing, AttributeName, Me.Pparent.PDisplayText) & " " & intIndexCount)
                         Next
 
                     ElseIf intNewArrtibute < intNewCollectionCount Then
@@ -406,7 +409,9 @@ Partial Public Class Attribute
                 .Width = 132
                 ' The height is measured for wrapping at width 132, so a long caption gets as many
                 ' lines as it needs.
-                .Height = CInt(((pObjLable.CreateGraphics().MeasureString(pObjLable.Text, pObjLable.Font, pObjLable.Width)).Height))
+                Using objGraphics As Graphics = pObjLable.CreateGraphics()
+                    .Height = CInt(((objGraphics.MeasureString(pObjLable.Text, pObjLable.Font, pObjLable.Width)).Height))
+                End Using
                 .Name = pstrName
                 .Tag = pstrTag
                 .Visible = True
