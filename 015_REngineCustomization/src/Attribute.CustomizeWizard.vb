@@ -56,14 +56,18 @@ Partial Public Class Attribute
                                 objControlGrp = AddGroupBoxForWizard()
                                 mfrmInteractionWizard.Controls.Add(objControlGrp)
                                 objControlGrp.Text = pstrObjectName
-                                objControlGrp.Tag = pintIndexToAdd + 1
                                 ' Collection.Add's fourth argument is the 1-based position to
                                 ' insert after, so each panel lands right after the previous one
                                 ' and its Tag records its new position. With pintIndexToAdd = 3
                                 ' the panel becomes item 4, Tag is 4, and the cursor moves to 4
                                 ' for the next panel or recursive call.
-                                mfrmInteractionWizard.mcolCollection.Add(objControlGrp, , , pintIndexToAdd)
-                                pintIndexToAdd = objControlGrp.Tag
+                                If Not pintIndexToAdd = 0 Then
+                                    objControlGrp.Tag = pintIndexToAdd + 1
+                                    mfrmInteractionWizard.mcolCollection.Add(objControlGrp, , , pintIndexToAdd)
+                                    pintIndexToAdd = objControlGrp.Tag
+                                Else
+                                    mfrmInteractionWizard.mcolCollection.Add(objControlGrp)
+                                End If
 
                                 objControl_L = AddLabelForWizard(16, 24, parrParemeters(intControlCounter_L).PName, parrParemeters(intControlCounter_L).PName, parrParemeters(intControlCounter_L).PHelp)
                                 objControlGrp.Controls.Add(objControl_L)
