@@ -470,13 +470,13 @@ Partial Public Class Attribute
                 ' in step. Nothing changes only when the new HTML is blank and the stored HTML
                 ' part is empty.
                 If Not (lstrHtml.Trim().Equals("") And larrValues(0) = "") Then
-                    mstrAttrvalue = mstrAttrvalue.Replace(larrValues(0), lstrHtml)
+                    mstrAttrvalue = lstrHtml & mstrAttrvalue.Substring(larrValues(0).Length)
                 End If
             Else
                 ' Same regeneration as the right-to-left branch, without the alignment change.
                 lstrHtml = Utils.GetHTMLTags(mrchTxtboxControl, mblnHyperlinkEnabled)
                 If Not (lstrHtml.Trim().Equals("") And larrValues(0) = "") Then
-                    mstrAttrvalue = mstrAttrvalue.Replace(larrValues(0), lstrHtml)
+                    mstrAttrvalue = lstrHtml & mstrAttrvalue.Substring(larrValues(0).Length)
                 End If
             End If
             mrchTxtboxControl.rchTextBox.DetectUrls = mblnHyperlinkEnabled
@@ -610,7 +610,11 @@ Partial Public Class Attribute
             ' The measured text plus 35 pixels leaves room for the drop-down arrow. An entry
             ' measuring 120 pixels gives a width of 155. This replaces the width set above, and
             ' the cap below brings it back to 300 at most.
-            mcboComboBox.Width = mcboComboBox.CreateGraphics().MeasureString(CStr(mcboComboBox.Items(lintLongest)), mcboComboBox.Font).Width + 35
+            If mcboComboBox.Items.Count > 0 Then
+                Using lobjGraphics As Graphics = mcboComboBox.CreateGraphics()
+                    mcboComboBox.Width = lobjGraphics.MeasureString(CStr(mcboComboBox.Items(lintLongest)), mcboComboBox.Font).Width + 35
+                End Using
+            End If
             If mcboComboBox.Width > 300 Then
                 mcboComboBox.Width = 300
             End If
