@@ -317,12 +317,12 @@ Public Class DatePickerChangeCommand
             'Setting the  flag to true for redo the changes done
             gblnUndoRedoFlag = True
             If TypeOf mObjTarget Is Attribute Then
-                CType(mObjTarget, Attribute).AttributeValue = mstrnNewValue
                 ' The model keeps the stored text, and the picker gets the parsed date. If the
                 ' text cannot be parsed, the picker is handed 1 January 0001, which is below the
                 ' earliest date a DateTimePicker accepts. The exception is then caught below, and
-                ' the tree selection, preview and focus steps are skipped.
+                ' the model write, tree selection, preview and focus steps are skipped.
                 CType(mObjTarget, Attribute).mdtDatePicker.Value = ConvertStringToDateForm(mstrnNewValue)
+                CType(mObjTarget, Attribute).AttributeValue = mstrnNewValue
                 'Showing the selected node
                 gfrmInteractivityEditor.tvwInputTree.SelectedNode = CType(mObjTarget, Attribute).mdtDatePicker.Parent.Tag
                 'Setting the flag as user has changed the value
@@ -331,8 +331,8 @@ Public Class DatePickerChangeCommand
                 CType(mObjTarget, Attribute).mdtDatePicker.Focus()
             ElseIf TypeOf mObjTarget Is InputParameter Then
                 'Setting the value 
-                CType(mObjTarget, InputParameter).PValue = mstrnNewValue
                 CType(mObjTarget, InputParameter).mdtDatePicker.Value = ConvertStringToDateForm(mstrnNewValue)
+                CType(mObjTarget, InputParameter).PValue = mstrnNewValue
                 'Showing the selected node
                 gfrmInteractivityEditor.tvwInputTree.SelectedNode = CType(mObjTarget, InputParameter).mdtDatePicker.Parent.Tag
                 'Setting the flag as user has changed the value
@@ -358,8 +358,8 @@ Public Class DatePickerChangeCommand
             'Setting the  flag to true for undo the changes done
             gblnUndoRedoFlag = True
             If TypeOf mObjTarget Is Attribute Then
-                CType(mObjTarget, Attribute).AttributeValue = mstrOrgValue
                 CType(mObjTarget, Attribute).mdtDatePicker.Value = ConvertStringToDateForm(mstrOrgValue)
+                CType(mObjTarget, Attribute).AttributeValue = mstrOrgValue
                 'Showing the selected node
                 gfrmInteractivityEditor.tvwInputTree.SelectedNode = CType(mObjTarget, Attribute).mdtDatePicker.Parent.Tag
                 'Setting the flag as user has changed the value
@@ -367,8 +367,8 @@ Public Class DatePickerChangeCommand
                 CType(mObjTarget, Attribute).clsInteractionInterface.ShowPreviewForDetailMode(CType(mObjTarget, Attribute).mdtDatePicker, New EventArgs)
                 CType(mObjTarget, Attribute).mdtDatePicker.Focus()
             ElseIf TypeOf mObjTarget Is InputParameter Then
-                CType(mObjTarget, InputParameter).PValue = mstrOrgValue
                 CType(mObjTarget, InputParameter).mdtDatePicker.Value = ConvertStringToDateForm(mstrOrgValue)
+                CType(mObjTarget, InputParameter).PValue = mstrOrgValue
                 'Showing the selected node
                 gfrmInteractivityEditor.tvwInputTree.SelectedNode = CType(mObjTarget, InputParameter).mdtDatePicker.Parent.Tag
                 'Setting the flag as user has changed the value
@@ -398,6 +398,7 @@ Public Class DatePickerChangeCommand
         Catch excep As Exception
             ' Fewer than three parts, a non-numeric part, or a month or day out of range all end
             ' here. Nothing as a Date is 1 January 0001 at midnight.
+            LogException(excep, "DatePickerChangeCommand.ConvertStringToDateForm")
             Return Nothing
         End Try
     End Function
