@@ -195,10 +195,6 @@ Friend Class FileChangeCommand
                     CType(mObjTarget, InputParameter).clsInteractionInterface.ShowPreviewForDetailMode(CType(mObjTarget, InputParameter).mcmdButton, New System.EventArgs())
                     CType(mObjTarget, InputParameter).mcmdButton.Focus()
                 End If
-                gfrmInteractivityEditor.tvwInputTree.SelectedNode = CType(CType(mObjTarget, InputParameter).mtxtTextBox.Parent.Tag, TreeNode)
-                mblnChangedFlag = True
-                CType(mObjTarget, InputParameter).clsInteractionInterface.ShowPreviewForDetailMode(CType(mObjTarget, InputParameter).mcmdButton, New System.EventArgs())
-                CType(mObjTarget, InputParameter).mcmdButton.Focus()
                 If UCase(CType(mObjTarget, InputParameter).PName) = "BACKGROUND IMAGE" Then
                     gfrmInteractivityEditor.InteractionInterfaceObject.ApplyCheckMarkToSelectedTheme("")
                 End If
