@@ -57,20 +57,19 @@ Public Class GraphMaker
         Dim cCount As Integer
         Dim NoOfRows, NoOfColumns As Integer
 
-        '---Open Workbook --> 0: No Update---'
-        xlBook = xlApp.Workbooks.Open(ExcelFileName, 0, True, 5, String.Empty, _
-        String.Empty, True, excel.XlPlatform.xlWindows, "\t", False, False, 0, True, 1, 0)
-
-        '---Activate WorkSheet---'
-        xlSheet = xlBook.ActiveSheet
         NoOfColumns = 0
         cCount = 1
         Rows = 1
-        xlSheet = xlBook.ActiveSheet
 
         Dim GraphDetails As GraphItem = Nothing
         Dim GraphObject As Dictionary(Of Int16, GraphItem) = Nothing
         Try
+            '---Open Workbook --> 0: No Update---'
+            xlBook = xlApp.Workbooks.Open(ExcelFileName, 0, True, 5, String.Empty, _
+            String.Empty, True, excel.XlPlatform.xlWindows, "\t", False, False, 0, True, 1, 0)
+
+            '---Activate WorkSheet---'
+            xlSheet = xlBook.ActiveSheet
             GraphObject = New Dictionary(Of Int16, GraphItem)()
             Dim strAxis As String = CType(xlSheet.Cells(Rows, 1), excel.Range).Text.ToString()
             NoOfRows = Convert.ToInt32(CType(xlSheet.Cells(Rows, 2), excel.Range).Text.ToString())
