@@ -73,15 +73,17 @@ Public Class HTMLtoRTF
         Dim saveChange As Object = Word.WdSaveOptions.wdSaveChanges
         Dim pathString As String
         Dim templates As Object
+        Dim docClosed As Boolean = False
 
         Try
             pathString = System.IO.Path.Combine(appDataPath, _srcFileName)
             ' Writes UTF-16 with a byte-order mark and overwrites any existing file.
-            Dim objWriter As New System.IO.StreamWriter(pathString, False, System.Text.Encoding.Unicode)
-            objWriter.Write(htmlString)
-            objWriter.Close()
+            Using objWriter As New System.IO.StreamWriter(pathString, False, System.Text.Encoding.Unicode)
+                objWriter.Write(htmlString)
+            End Using
         Catch ex As Exception
             Utils.LogException(ex, "HTMLtoTRF.ConvertHTMLtoRTF")
+            Return Nothing
         End Try
 
         Try
@@ -94,6 +96,7 @@ Public Class HTMLtoRTF
             templates = pathString
             doc.SaveAs(templates, format, missing, missing, missing, missing, missing, missing, missing, missing, missing, missing, missing, missing, missing, missing)
             doc.Close(saveChange, missing, missing)
+            docClosed = True
 
             pathString = System.IO.Path.Combine(appDataPath, _srcFileName)
             System.IO.File.Delete(pathString)
@@ -106,6 +109,14 @@ Public Class HTMLtoRTF
 
         Catch ex As Exception
             Utils.LogException(ex, "HTMLtoTRF.ConvertHTMLtoRTF")
+            If (doc IsNot Nothing AndAlso Not docClosed) Then
+                Try
+                    Dim noSave As Object = Word.WdSaveOptions.wdDoNotSaveChanges
+                    doc.Close(noSave, missing, missing)
+                Catch closeEx As Exception
+                    Utils.LogException(closeEx, "HTMLtoTRF.ConvertHTMLtoRTF")
+                End Try
+            End If
             ' Callers must handle Nothing on failure.
             Return Nothing
         Finally
