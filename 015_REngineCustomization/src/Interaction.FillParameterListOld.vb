@@ -26,9 +26,9 @@ Partial Public Class Interaction
     '********************************************************************************
 
     Public Function FillParameterList_old(ByVal parametersNode As XmlNode, Optional ByRef pParameter As InputParameter = Nothing, Optional ByVal pintCollectionCounter As Integer = 0, Optional ByVal pCollectionParameter As InputParameter = Nothing) As InputParameter()
-        ' Any exception, including a missing help or mandatory attribute, is logged and the
-        ' function returns Nothing instead of a partial array. A recursive call that fails passes
-        ' that Nothing into PCollection or SetParameterList.
+        ' Any exception, including a missing help or mandatory attribute, is logged and passed on
+        ' to the caller instead of returning a partial array. A recursive call that fails ends
+        ' the outer call as well.
         Try
             Dim intLoop As Short
             Dim intNumParameters As Short
@@ -350,6 +350,7 @@ Partial Public Class Interaction
             Return Parameters
         Catch ex As Exception
             Utils.LogException(ex, "Interaction.FillParameterList_Old")
+            Throw
 
         End Try
     End Function
