@@ -143,7 +143,7 @@ Partial Public Class Interaction
                 End If
                 mobjhastable.AttributeHelp = mobjattributesNode.Attributes("help").Value
                 mobjhastable.AttributeMandatory = mobjattributesNode.Attributes("mandatory").Value
-                mobjhastable.InteractionXMLPath = Left(mstrXmldestination, InStrRev(mstrXmldestination, "\") + 1)
+                mobjhastable.InteractionXMLPath = Left(mstrXmldestination, InStrRev(mstrXmldestination, "\"))
 
                 ' Text, string, date, time and rich text parameters take the element's inner text,
                 ' replacing the value attribute read earlier.
