@@ -42,7 +42,7 @@ Partial Public Class Interaction
                 End If
                 pobjAttribute.AttributeHelp = pobjNode.Attributes("help").Value
                 pobjAttribute.AttributeMandatory = pobjNode.Attributes("mandatory").Value
-                pobjAttribute.InteractionXMLPath = Left(mstrXmldestination, InStrRev(mstrXmldestination, "\") + 1)
+                pobjAttribute.InteractionXMLPath = Left(mstrXmldestination, InStrRev(mstrXmldestination, "\"))
                 ' For these types the element's inner text replaces the value attribute. The
                 ' comparison ignores case.
                 If (UCase(pobjAttribute.AttributeType) = "TEXT") Or (UCase(pobjAttribute.AttributeType) = "STRING") Then
