@@ -246,7 +246,6 @@ Partial Public Class Interaction
             UpdateDatFile = True
             Log("=============================")
             Log("")
-            CloseLog()
         Catch ex As Exception
             LogException(ex, "Interaction.UpdateDatFile")
             UpdateDatFile = False
@@ -254,6 +253,7 @@ Partial Public Class Interaction
             lobjXMLDoc = Nothing
             ' The HTML-to-RTF helper is released even when the import fails.
             HTMLtoRTF.DestroyWordObject()
+            CloseLog()
         End Try
     End Function
 
@@ -540,6 +540,7 @@ Partial Public Class Interaction
                         lobjCDataSection = prmXMLNode.OwnerDocument.CreateCDataSection(lstrCDataString)
                         prmXMLNode.RemoveChild(prmXMLNode.FirstChild)
                         prmXMLNode.InsertBefore(lobjCDataSection, prmXMLNode.FirstChild)
+                        rtfHTMLConverter.Dispose()
                         rtfHTMLConverter = Nothing
                         Log(lstrName & prmiCollectionCount & " : " & "Imported.")
                         Return True
@@ -567,6 +568,10 @@ Partial Public Class Interaction
                 Log(lstrName & prmiCollectionCount & " : " & "NOT Imported.")
             End If
             Return False
+        Finally
+            If Not rtfHTMLConverter Is Nothing Then
+                rtfHTMLConverter.Dispose()
+            End If
         End Try
     End Function
 
@@ -579,9 +584,10 @@ Partial Public Class Interaction
             fontSize = fontSize + 5
             ' The size is raised by 5 before the HTML goes to the RTF converter, and UpdateNode
             ' later takes 5 off when it re-applies sizes word by word. For example, size="3"
-            ' becomes size="8" here, and 8 - 5 = 3 is applied again afterwards. The replacement
-            ' text matches only the double-quoted form.
+            ' becomes size="8" here, and 8 - 5 = 3 is applied again afterwards. Both the
+            ' double-quoted and the single-quoted forms are replaced.
             matchedvalue = matchedvalue.Replace("size=""" + fontSizeStr + """", "size=""" + fontSize.ToString + """")
+            matchedvalue = matchedvalue.Replace("size='" + fontSizeStr + "'", "size='" + fontSize.ToString + "'")
         End If
         Return matchedvalue
     End Function
