@@ -181,8 +181,12 @@ Partial Public Class Interaction
             ' completion message.
             _xlsExportResult = result
             _xlsExportFileName = xlsFileName
-            CloseExportForm()
+            If Not (_frmExport Is Nothing) Then
+                _frmExport.Invoke(New MethodInvoker(AddressOf CloseExportForm))
+            End If
         Else
+            _xlsExportResult = False
+            _xlsExportFileName = xlsFileName
             MessageBox.Show(GetString("WRITE_XML_XLS_ERROR"), GetString(101), MessageBoxButtons.OK, MessageBoxIcon.Error)
         End If
         If File.Exists(intermediateXMLFilename) Then
