@@ -578,13 +578,12 @@ Partial Public Class Interaction
                     ' An empty source path makes FileInfo throw, and the load then fails through
                     ' the catch block.
                     Dim f1 As System.IO.FileInfo = New System.IO.FileInfo(InteractionXMLSource)
-                    Dim swfFilePath As String = InteractionXMLSource
+                    Dim swfFilePath As String = f1.DirectoryName + "\" + mstrCodebase
                     Dim swfInbuiltFilePath As String = f1.DirectoryName + "\" + mstrCodebase
 
                     If (mstrPath <> "") Then
-                        ' The interaction fails only when all three locations are missing: the
-                        ' pack's Flash folder, the definition file's own folder, and the source
-                        ' path itself.
+                        ' The interaction fails only when the Flash file is missing from both
+                        ' the pack's Flash folder and the definition file's own folder.
                         If (File.Exists(mstrPath & "\Flash\" & mstrCodebase) = False) Then
                             'if the swf file is not available
                             If (File.Exists(swfInbuiltFilePath) = False) Then
@@ -699,12 +698,11 @@ Partial Public Class Interaction
 
 
     ''' <summary>
-    ''' Returns this same instance, not a copy, so changes made through the result also change the
-    ''' original.
+    ''' Returns a shallow copy, so changes to its own fields do not change the original.
     ''' </summary>
     Friend Function Clone() As Object
         Try
-            Clone = Me
+            Clone = Me.MemberwiseClone()
         Catch excep As Exception
             Utils.LogException(excep, CLASSNAME & ".Clone")
         End Try
@@ -799,11 +797,12 @@ Partial Public Class Interaction
 
             With lusrInteractionInterface
                 .InteractionObject = Me
-                ' With global settings, the late-bound manager call leaves the result unset, so
-                ' the caller sees False. A Nothing manager throws, which also gives False.
+                ' With global settings, the late-bound manager call is made and the result is
+                ' True. A Nothing manager throws, which gives False.
                 If .CreateWizard Then
                     If Utils.ApplyGlobalSettings Then
                         interactionMgr.CustomizeForGlobalSettings()
+                        CustomizeWizard = True
                     Else
                         ' The wizard form is released before the customization dialog opens.
                         .mfrmInteractionWizard = Nothing
