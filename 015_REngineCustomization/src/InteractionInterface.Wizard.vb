@@ -179,6 +179,7 @@ Partial Public Class InteractionInterface
         Catch exp As Exception
             lobjTempFolderFileSystem = Nothing
             lobjFileSystem = Nothing
+            If Not mfrmInteractionWizard Is Nothing Then mfrmInteractionWizard.Dispose()
             LogException(exp, "InteractionInterface.CreateWizard")
             Return (False)
         End Try
@@ -300,6 +301,7 @@ Partial Public Class InteractionInterface
 
                 End If
                 'end of conditional checking loop
+                If lclsParam Is Nothing Then Continue For
 
                 larrAttributes = lclsParam.GetAttributeList()
                 If Not larrAttributes Is Nothing Then
