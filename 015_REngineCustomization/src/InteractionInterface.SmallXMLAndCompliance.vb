@@ -184,7 +184,9 @@ Partial Public Class InteractionInterface
         Dim lxmlNode As XmlNode
         Dim lintCount As Integer
         Dim lintXMLCounter As Integer
+        Dim lstrParentPrefix As String
         Try
+            lstrParentPrefix = pstrParentName
             lintUBound = parrParameters.Length()
             For lintLoopCounter1 = 0 To lintUBound - 1
                 ' Children are paired with parameters by position. The template's child nodes must
@@ -192,10 +194,12 @@ Partial Public Class InteractionInterface
                 ' are Short, which caps the list at 32767 entries.
                 lxmlParameterNode = pxmlParametersNode.ChildNodes(lintLoopCounter1)
                 lobjInputParameter = parrParameters(lintLoopCounter1)
-                ' Only the top-level run clears the prefix for each parameter, so top-level
-                ' siblings never inherit each other's names.
+                ' The top-level run clears the prefix for each parameter and nested runs restore
+                ' the prefix they were given, so siblings never inherit each other's names.
                 If pbIsFirstRun Then
                     pstrParentName = ""
+                Else
+                    pstrParentName = lstrParentPrefix
                 End If
                 With lobjInputParameter
                     If pstrParentName.Trim() <> "" Then
@@ -253,6 +257,7 @@ Partial Public Class InteractionInterface
 
                         lxmlNodeList = lxmlParameterNode.SelectNodes("./Parameters")
                         lintXMLCounter = 0
+                        lintCount = 0
 
                         For Each lobjParameter In .PCollection
                             ' FixedCollection keeps the existing Parameters nodes. Item n fills
@@ -288,6 +293,7 @@ Partial Public Class InteractionInterface
                         Next
 
                         'Now clone for each collection and Append into Child Node
+                        lintCount = 0
                         For Each lobjParameter In .PCollection
                             ' Each item gets its own clone, appended after the node's other
                             ' children. It is numbered by the running lintCount, which suffixes
