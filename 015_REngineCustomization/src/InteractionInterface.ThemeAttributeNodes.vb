@@ -104,16 +104,16 @@ Partial Public Class InteractionInterface
                                 If Not IsNothing(pObjColorChangeCommand) Then
                                     ' A compound value such as "#FFFFFF*…*…" is never stored as
                                     ' NewValue; only a plain colour string is, so a compound value
-                                    ' leaves NewValue unset on this command.
+                                    ' leaves NewValue unset at this point.
                                     If Not pObjDefaultParameterAttrib.AttributeValue.Contains("*") Then
                                         pObjColorChangeCommand.NewValue = pObjDefaultParameterAttrib.AttributeValue
                                     End If
                                 End If
                                 'Setting the Backcolor
                                 If UCase(pObjDefaultParameterAttrib.AttributeType) = "COLOR" Then
-                                    ' FromHtml accepts "#RRGGBB" or a named colour. Any other text
-                                    ' throws and ends the loop through the outer Catch.
-                                    pObjDefaultParameterAttrib.mPicBoxColor.BackColor = ColorTranslator.FromHtml(pObjDefaultParameterAttrib.AttributeValue)
+                                    ' FromHtml accepts "#RRGGBB" or a named colour. Only the part
+                                    ' before any "*" is passed to it.
+                                    pObjDefaultParameterAttrib.mPicBoxColor.BackColor = ColorTranslator.FromHtml(Split(pObjDefaultParameterAttrib.AttributeValue, "*")(0))
                                 End If
 
                                 'if the value of attribute is an image(type) then split it by * and show only image name in the textbox
@@ -174,6 +174,9 @@ Partial Public Class InteractionInterface
 
                                     'Default value in pObjDefaultParameterAttrib should be in format 'HTML$$RAPTIVITY_RTF$$RTFBASE64String
                                     pObjDefaultParameterAttrib.AttributeValue = pstrRTFHTMLString & "$$RAPTIVITY_RTF$$" & pstrRTFString
+                                    If Not IsNothing(pObjColorChangeCommand) Then
+                                        pObjColorChangeCommand.NewValue = pObjDefaultParameterAttrib.AttributeValue
+                                    End If
 
                                     'Finally, Setting RTFTEXT AND updated FONT value
                                     If Not pObjDefaultParameterAttrib.mrchTxtboxControl Is Nothing Then
@@ -267,10 +270,13 @@ Partial Public Class InteractionInterface
                     'check the version of idx
 
                     pObjRegistryKey = Registry.LocalMachine.OpenSubKey("Software\Harbinger Knowledge Products\Raptivity", False)
-                    ' A missing registry key leaves the key Nothing. The call then throws and is
-                    ' only logged. A missing Version value yields "0".
-                    strVersion = pObjRegistryKey.GetValue("Version", 0.0).ToString
-                    pObjRegistryKey.Close()
+                    ' A missing registry key or Version value yields "0".
+                    If pObjRegistryKey IsNot Nothing Then
+                        strVersion = pObjRegistryKey.GetValue("Version", 0.0).ToString
+                        pObjRegistryKey.Close()
+                    Else
+                        strVersion = (0.0).ToString
+                    End If
                     ' The IDX name is resolved before either path below is built from it.
                     strInteractionName = GetIDXName(strInteractionPath, strInteractionCategory, strInteractionName)
                     ' The saved XML location is used only when the interaction version is not
