@@ -228,7 +228,7 @@ ContinueLoop:
                                 End If
                             End If
 
-                            If IsNothing(lobjColorChangeCommand) = False Then
+                            If IsNothing(lobjColorChangeCommand) = False AndAlso UCase(lobjAttribute.AttributeType) = "COLOR" Then
 
                                 ' A colour value containing "*" leaves NewValue unset on the
                                 ' queued command.
