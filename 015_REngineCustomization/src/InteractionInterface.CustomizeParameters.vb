@@ -736,7 +736,7 @@ Partial Public Class InteractionInterface
                             End If
 
                             pintMaxRight = larrPCounter(0)
-                            llngTop = larrPCounter(1)
+                            llngTop = llngTop + larrPCounter(1)
 
                         End If
                         ' objGB is the box created for this parameter earlier in this iteration.
