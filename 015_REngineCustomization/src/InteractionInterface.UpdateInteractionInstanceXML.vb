@@ -29,11 +29,15 @@ Partial Public Class InteractionInterface
                     Dim lstrComments As String
                     Dim regyearcount As Microsoft.Win32.RegistryKey
                     Dim lstrVersion As String
-                    regyearcount = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Daldania Knowledge Products\Raptivity", True)
-                    ' If the value is absent, the default 0.0 is used, so the header shows "0" as
+                    regyearcount = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Daldania Knowledge Products\Raptivity", False)
+                    ' If the key or value is absent, the default 0.0 is used, so the header shows "0" as
                     ' the version.
-                    lstrVersion = regyearcount.GetValue("Version", 0.0).ToString
-                    regyearcount.Close()
+                    If regyearcount IsNot Nothing Then
+                        lstrVersion = regyearcount.GetValue("Version", 0.0).ToString
+                        regyearcount.Close()
+                    Else
+                        lstrVersion = (0.0).ToString
+                    End If
                     Dim lstrCommentsPath As String
 
                     Try
@@ -78,7 +82,7 @@ Partial Public Class InteractionInterface
                 If RightLeftAlign = True And musrInteraction.RtoLflag = False Then
                     musrInteraction.RtoLflag = True
                 ElseIf RightLeftAlign = False And musrInteraction.RtoLflag = True Then
-                    musrInteraction.RtoLflag = True
+                    musrInteraction.RtoLflag = False
                 End If
 
                 ' This can only switch the flag on; a False ShowProperty never clears it.
