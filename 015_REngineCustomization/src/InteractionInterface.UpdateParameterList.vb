@@ -150,7 +150,7 @@ Partial Public Class InteractionInterface
                                                 ' height.
                                                 strImageValueInfo = Split(.PValue, "*")
 
-                                                If Utils.IsVarArrayFilled(strImageValueInfo) Then
+                                                If Utils.IsVarArrayFilled(strImageValueInfo) AndAlso UBound(strImageValueInfo) >= 2 Then
                                                     strImageValue = strImageValueInfo(0)
                                                     strImageWidth = strImageValueInfo(1)
                                                     strImageHeight = strImageValueInfo(2)
@@ -412,9 +412,9 @@ Partial Public Class InteractionInterface
 
                             ' Collection rebuilds its items: the first <Parameters> child is
                             ' deep-cloned as a pattern, every <Parameters> child is removed, and
-                            ' one clone per PCollection item is appended and filled. At least one
-                            ' <Parameters> child must exist, or Clone on Nothing throws and the
-                            ' Catch ends this list. An empty PCollection leaves no <Parameters>
+                            ' one clone per PCollection item is appended and filled. When no
+                            ' <Parameters> child exists, no items are appended and the rest of the
+                            ' list is still written. An empty PCollection leaves no <Parameters>
                             ' child at all, so later saves have no pattern left to clone.
                             ElseIf .PType = "Collection" Then
 
@@ -429,7 +429,8 @@ Partial Public Class InteractionInterface
                                 End If
 
                                 'erase all current parameters in the collection from file and class
-                                pParamForCollectionNode = pParameterNode.SelectSingleNode("./Parameters").Clone
+                                pParamForCollectionNode = pParameterNode.SelectSingleNode("./Parameters")
+                                If Not pParamForCollectionNode Is Nothing Then pParamForCollectionNode = pParamForCollectionNode.Clone
                                 pParametersNodes = pParameterNode.SelectNodes("./Parameters")
                                 For Each pParametersNode In pParametersNodes
 
