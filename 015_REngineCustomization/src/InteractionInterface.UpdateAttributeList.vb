@@ -116,19 +116,19 @@ Private Function UpdateAttributeList(ByVal pxmlAttributesNode As XmlNode, ByVal 
                                     ' "logo.png*120*80" writes "logo.png", "120" and "80" under
                                     ' the name, "Width" and "Height" keys.
                                     varImagePath = Split(objAttribute.AttributeValue, "*")
-                                    If Utils.IsVarArrayFilled(varImagePath) Then
+                                    If Utils.IsVarArrayFilled(varImagePath) AndAlso UBound(varImagePath) >= 2 Then
                                         strImage = varImagePath(0)
                                         strWidth = varImagePath(1)
                                         varHlpCont = varImagePath(2)
                                     Else
                                         strImage = objAttribute.AttributeValue
                                         strWidth = ""
-                                        strWidth = ""
+                                        varHlpCont = ""
                                     End If
                                 Else
                                     strImage = objAttribute.AttributeValue
                                     strWidth = ""
-                                    strWidth = ""
+                                    varHlpCont = ""
                                 End If
 
                                 sPathName = objAttribute.AttributeName & objAttribute.AttributeCollectionIdentifer
