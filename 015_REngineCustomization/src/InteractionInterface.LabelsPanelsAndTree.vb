@@ -116,12 +116,14 @@ Partial Public Class InteractionInterface
             Label.Left = pintLeft
             Label.Top = pintTop
             Label.Text = pstrText
-            Label.Width = CInt(Label.CreateGraphics.MeasureString(Label.Text, Label.Font).Width + 20)
-            Label.BackColor = Color.White
-            ' Height is measured with wrapping at the width set just above, so the width must be
-            ' assigned first; e.g. text 80 px wide gives width 100, and height is then measured
-            ' within 100 px.
-            Label.Height = CInt(Label.CreateGraphics.MeasureString(Label.Text, Label.Font, Label.Width).Height + 10)
+            Using objGraphics As Graphics = Label.CreateGraphics
+                Label.Width = CInt(objGraphics.MeasureString(Label.Text, Label.Font).Width + 20)
+                Label.BackColor = Color.White
+                ' Height is measured with wrapping at the width set just above, so the width must be
+                ' assigned first; e.g. text 80 px wide gives width 100, and height is then measured
+                ' within 100 px.
+                Label.Height = CInt(objGraphics.MeasureString(Label.Text, Label.Font, Label.Width).Height + 10)
+            End Using
             Label.Name = pstrControlIndex + " " + pstrName
             Label.Tag = pstrTag
             Label.Visible = True
@@ -221,7 +223,7 @@ Partial Public Class InteractionInterface
                 End If
 
             End If
-            If pintTop <> Nothing Then
+            If pintLeft <> Nothing Then
                 If pObjContainer IsNot Nothing Then
                     pctrlControl.Left = pintLeft
                 Else
