@@ -99,6 +99,7 @@ Partial Public Class InteractionInterface
             mfrmPreviewHandler.musrInteraction = musrInteraction
             mfrmPreviewHandler.StartPosition = FormStartPosition.CenterScreen
             mfrmPreviewHandler.ShowDialog()
+            mfrmPreviewHandler.Dispose()
 
         Catch ex As Exception
             LogException(ex, "InteractionInterface.cmdPreview_Click")
@@ -387,7 +388,7 @@ Partial Public Class InteractionInterface
                 End If
             End If
         Catch ex As Exception
-
+            LogException(ex, "InteractionInterface.UpdateReferenceCollection")
         End Try
     End Sub
 
