@@ -247,8 +247,8 @@ jump:
     ''' </summary>
     Private Function FillAttributeList(ByVal pusrAttributes() As Attribute, Optional ByRef pParameter As InputParameter = Nothing, Optional ByVal pintCollectionCounter As Integer = 0, Optional ByVal pCollectionParameter As InputParameter = Nothing, Optional ByVal addcontrol As String = Nothing) As Attribute()
         ' Attribute counterpart of FillParameterList, with the same rules for empty input, Int16
-        ' counters and exceptions. Each value is chosen from the attribute's type and name, from
-        ' paramList or from addcontrol.
+        ' counters and exceptions, except that the exception is logged. Each value is chosen from
+        ' the attribute's type and name, from paramList or from addcontrol.
         Try
 
             Dim pintCount As Int16
@@ -486,6 +486,7 @@ jump:
             FillAttributeList = pusrSelectedAttributeList
             Exit Function
         Catch ex As Exception
+            LogException(ex, "InteractionInterface.FillAttributeList")
         End Try
 
     End Function
