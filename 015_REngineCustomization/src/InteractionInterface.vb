@@ -355,8 +355,10 @@ Partial Public Class InteractionInterface
                     mfrmInteractionXMLEditor.lblisCompliant.Left = leftPosition
                     ' Height is measured wrapped at the label's current width, plus 10, before the
                     ' next line resets the width to the unwrapped text width plus 20.
-                    mfrmInteractionXMLEditor.lblisCompliant.Height = mfrmInteractionXMLEditor.lblisCompliant.CreateGraphics.MeasureString(mfrmInteractionXMLEditor.lblisCompliant.Text, mfrmInteractionXMLEditor.lblisCompliant.Font, mfrmInteractionXMLEditor.lblisCompliant.Width).Height + 10
-                    mfrmInteractionXMLEditor.lblisCompliant.Width = mfrmInteractionXMLEditor.lblisCompliant.CreateGraphics.MeasureString(mfrmInteractionXMLEditor.lblisCompliant.Text, mfrmInteractionXMLEditor.lblisCompliant.Font).Width + 20
+                    Using lobjGraphics As Graphics = mfrmInteractionXMLEditor.lblisCompliant.CreateGraphics()
+                        mfrmInteractionXMLEditor.lblisCompliant.Height = lobjGraphics.MeasureString(mfrmInteractionXMLEditor.lblisCompliant.Text, mfrmInteractionXMLEditor.lblisCompliant.Font, mfrmInteractionXMLEditor.lblisCompliant.Width).Height + 10
+                        mfrmInteractionXMLEditor.lblisCompliant.Width = lobjGraphics.MeasureString(mfrmInteractionXMLEditor.lblisCompliant.Text, mfrmInteractionXMLEditor.lblisCompliant.Font).Width + 20
+                    End Using
                     mfrmInteractionXMLEditor.lblisCompliant.Name = CStr(lintIndx) & " 508Compliant"
 
                     lpnlInputParam.Controls.Add(mfrmInteractionXMLEditor.lblisCompliant)
