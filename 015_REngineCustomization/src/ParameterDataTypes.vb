@@ -29,9 +29,9 @@ Class ChoiceOfValueDataType
             ' The node name must match the XML file exactly, or the list stays empty.
             xmlValues = pxmlNode.SelectNodes("./Vlaues")
             ivalueCount = xmlValues.Count
-            ReDim marrValueList(iValueCount)
+            ReDim marrValueList(iValueCount - 1)
             For i = 0 To iValueCount - 1
-                marrValueList(i) = xmlValues(i).Value
+                marrValueList(i) = xmlValues(i).InnerText
             Next
 
             ' The base call reads name, type, help and displayControl after the values are read.
@@ -65,7 +65,7 @@ Class ComplexDataType
             Dim element As Element
             xmlElements = pxmlNode.SelectNodes("./elements/element")
             ielementcount = xmlElements.Count
-            ReDim marrElements(ielementcount)
+            ReDim marrElements(ielementcount - 1)
             For i = 0 To ielementcount - 1
                 attribCollection = xmlElements(i).Attributes
                 element = New Element
