@@ -22,6 +22,6 @@ Public Class TestRenderer
     End Sub
     Protected Overrides Sub OnRenderToolStripBackground(ByVal e As System.Windows.Forms.ToolStripRenderEventArgs)
         ' always render the back background as transparent
-        e.Graphics.FillRectangle(New SolidBrush(Color.Transparent), e.AffectedBounds)
+        e.Graphics.FillRectangle(Brushes.Transparent, e.AffectedBounds)
     End Sub
 End Class
