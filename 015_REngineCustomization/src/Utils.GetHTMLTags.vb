@@ -127,6 +127,7 @@ Partial Public NotInheritable Class Utils
                 strHtmlText = p.StandardOutput.ReadToEnd()
 
                 p.WaitForExit()
+                p.Dispose()
 
                 strHTMLTags = strHtmlText
                 Return strHTMLTags
@@ -468,7 +469,7 @@ Partial Public NotInheritable Class Utils
                 ' starts a new Font element for the current character.
                 If objRichEditControl.SelectionColor <> selectionColor Or _
                     objRichEditControl.SelectionFont.FontFamily.Name <> selectionFont Or _
-                    objRichEditControl.SelectionFont.Size <> selectionFontSize Then
+                    CShort(objRichEditControl.SelectionFont.Size) <> selectionFontSize Then
 
                     If blnIsItalic Then
                         ' Tag unwinding: close every tag above the target from the top of
@@ -856,7 +857,7 @@ Partial Public NotInheritable Class Utils
                     If chrChar.Equals("#"c) Then
                         Try
                             'Checking for hyperlink and handling text after the end of hyperlink.
-                            If objRichEditControl.Text.Length >= intCount + 10 Then
+                            If objRichEditControl.Text.Length >= intCount + 11 Then
                                 ' The check reads a 12-character HyperlinkIdentifier. The text up
                                 ' to the next identifier is kept in hyperText, and 24 in the jump
                                 ' is two identifiers of 12 characters each. chrChar is then
@@ -1041,6 +1042,7 @@ Partial Public NotInheritable Class Utils
             LogException(ex, "Utils.GetHTMLTags")
 
         Finally
+            objRichEditControl.Dispose()
             objRichEditControl = Nothing
         End Try
 
