@@ -104,9 +104,10 @@ Partial Public NotInheritable Class Utils
                     lintIndex = 0
                     For Each lMatchedString In lMatchedStringCollection
 
+                        Dim lstrMatchValue As String = lMatchedString.ToString
                         If lMatchedString.ToString.Contains(My.Resources.Resource.HyperlinkIdentifier) Then
                             lintGetStartIndex = lMatchedString.ToString.LastIndexOf(My.Resources.Resource.HyperlinkIdentifier)
-                            lMatchedString.ToString().Remove(lintGetStartIndex)
+                            lstrMatchValue = lMatchedString.ToString().Remove(lintGetStartIndex)
                         End If
 
                         ' Only matches containing one of these prefixes, compared in lowercase,
@@ -119,9 +120,10 @@ Partial Public NotInheritable Class Utils
                         If bln = True Then
                             lcontentPath = lMatchedString.Result("${text}").Trim("."c).Trim(" "c)
                             ' An empty text group means the match is a bare address. In that case
-                            ' the whole match is both the key text and the source of the link.
+                            ' the match, up to any hyperlink identifier, is both the key text and
+                            ' the source of the link.
                             If String.IsNullOrEmpty(lcontentPath) Then
-                                lcontentPath = lMatchedString.Value
+                                lcontentPath = lstrMatchValue
                                 llinkPath = GetLink(lcontentPath.Trim.Trim(""""c))
                             Else
                                 llinkPath = lMatchedString.Result("${link}")
@@ -154,6 +156,7 @@ Partial Public NotInheritable Class Utils
         Catch ex As Exception
             LogException(ex, "Utils.RemoveHyperlinkTags")
         Finally
+            objRichTextBox.Dispose()
             objRichTextBox = Nothing
         End Try
     End Function
@@ -303,7 +306,9 @@ Partial Public NotInheritable Class Utils
                 lPnlToolTip.Width = (300 * frmInteractionEditor.ScreenWidth)
                 ' The height is measured for the text wrapped at the scaled width, plus 20 for
                 ' padding. The outer panel then adds a 10 margin on the right and bottom.
-                lPnlToolTip.Height = lPnlToolTip.CreateGraphics().MeasureString(lPnlToolTip.Text, lPnlToolTip.Font, lPnlToolTip.Width).Height + 20
+                Using lgrpMeasure As Graphics = lPnlToolTip.CreateGraphics()
+                    lPnlToolTip.Height = lgrpMeasure.MeasureString(lPnlToolTip.Text, lPnlToolTip.Font, lPnlToolTip.Width).Height + 20
+                End Using
                 .Width = lPnlToolTip.Left + lPnlToolTip.Width + 10
                 .Height = lPnlToolTip.Top + lPnlToolTip.Height + 10
 
@@ -405,10 +410,10 @@ Partial Public NotInheritable Class Utils
             Dim filesArray() As FileInfo = rootSourceDirectoryInfo.GetFiles()
             Dim dirArray() As DirectoryInfo = rootSourceDirectoryInfo.GetDirectories()
 
-            ' Only the first subdirectory of ServerAssets is moved. With no subdirectory this
-            ' throws before any file is touched, and the error is only logged.
-            Dim folderSourceDirectoryInfo As New DirectoryInfo(sourceDirectoryPath & assetsFolderName & dirArray(0).ToString())
-            Dim fileInfoArray() As FileInfo = folderSourceDirectoryInfo.GetFiles()
+            ' Only the first subdirectory of ServerAssets is moved. With no subdirectory only
+            ' the root files are moved.
+            Dim folderSourceDirectoryInfo As DirectoryInfo = If(dirArray.Length > 0, New DirectoryInfo(sourceDirectoryPath & assetsFolderName & dirArray(0).ToString()), Nothing)
+            Dim fileInfoArray() As FileInfo = If(folderSourceDirectoryInfo IsNot Nothing, folderSourceDirectoryInfo.GetFiles(), New FileInfo() {})
 
             ' The destination must exist before CopyTo runs.
             If Not System.IO.Directory.Exists(destinationDirectoryPath) Then
