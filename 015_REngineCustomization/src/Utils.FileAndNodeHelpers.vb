@@ -97,7 +97,7 @@ Partial Public NotInheritable Class Utils
         Try
             ' UBound raises for Nothing or a non-array, which yields False.
             lTest = UBound(lAry, 1)
-            Return True
+            Return lTest >= LBound(lAry, 1)
 
         Catch e As Exception
             Return False
