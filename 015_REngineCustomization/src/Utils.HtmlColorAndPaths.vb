@@ -351,6 +351,7 @@ Partial Public NotInheritable Class Utils
             ' For example, "logo.png" with a 640×480 image gives "logo.png*640*480". The name is
             ' echoed as passed, not as the full path.
             Dim lstrImageInfo As String = pstrFilename & "*" & lPicResourceImage.Image.Width & "*" & lPicResourceImage.Image.Height
+            lPicResourceImage.Image.Dispose()
             lPicResourceImage.Dispose()
             lPicResourceImage = Nothing
             Return lstrImageInfo
