@@ -176,6 +176,7 @@ Partial Public NotInheritable Class Utils
             Dim regKey As RegistryKey = Registry.LocalMachine.OpenSubKey(GetString(294) & prmsPackName & "\1.0", False)
 
             If (Not IsNothing(regKey)) Then
+                regKey.Close()
                 Return True
             Else
                 Return False
