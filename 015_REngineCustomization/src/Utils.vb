@@ -345,7 +345,7 @@ Partial Public NotInheritable Class Utils
     Public Shared Sub OpenLog()
         Try
             'Param 6245 start
-            fs = New FileStream(_importLogFile, FileMode.OpenOrCreate, FileAccess.ReadWrite, FileShare.ReadWrite)
+            fs = New FileStream(_importLogFile, FileMode.Create, FileAccess.ReadWrite, FileShare.ReadWrite)
             sw = New StreamWriter(fs)
         Catch ex As Exception
             LogException(ex, "Utils.Log")
