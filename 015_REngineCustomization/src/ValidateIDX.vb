@@ -136,6 +136,10 @@ Public Class ValidateIDX
             lxmlDocumentToValidate = Nothing
             Return True
         Catch ex As Exception
+            If Not mxmlValidateReader Is Nothing Then mxmlValidateReader.Close()
+            If Not mxmlReader Is Nothing Then mxmlReader.Close()
+            mxmlValidateReader = Nothing
+            mxmlReader = Nothing
             Utils.LogException(ex, CLASSNAME & ".ValidateIDXAgainstXSD")
             Return False
         End Try
@@ -179,7 +183,7 @@ Public Class ValidateIDX
                     Case UCase("type")
                         If lxmlAttribute.Value = "" Then
                             Return False
-                        ElseIf lxmlAttribute.Value = UCase("Flash") Or lxmlAttribute.Value = UCase("Applet") Then
+                        ElseIf UCase(lxmlAttribute.Value) = UCase("Flash") Or UCase(lxmlAttribute.Value) = UCase("Applet") Then
                             Return False
                         Else
                             llngNonNodeAttributes += 1
@@ -197,10 +201,10 @@ Public Class ValidateIDX
                         Else
 
                             larrstrCodebase = Split(lxmlAttribute.Value, ".")
-                            ' Index 1 is the text after the first dot; "movie.swf" splits into
+                            ' The last element is the text after the last dot; "movie.swf" splits into
                             ' {"movie", "swf"}. A codebase with no dot throws here, and the catch
                             ' returns False.
-                            If UCase(larrstrCodebase(1)) <> "SWF" Then
+                            If UCase(larrstrCodebase(Math.Max(1, UBound(larrstrCodebase)))) <> "SWF" Then
                                 Return False
                             Else
                                 llngNonNodeAttributes += 1
