@@ -251,11 +251,11 @@ Partial Public Class frmFilenameForMyExample
                             ' Overwriting removes the template's dll and media folders before its
                             ' catalogue entry. It then rebuilds the same empty layout as a new
                             ' template, so callers see one result either way.
-                            objfso.DeleteFile(strUserPath & "\MyExamples\" & pstrFileName & "\" & pstrFileName & ".dll")
+                            If objfso.FileExists(strUserPath & "\MyExamples\" & pstrFileName & "\" & pstrFileName & ".dll") Then objfso.DeleteFile(strUserPath & "\MyExamples\" & pstrFileName & "\" & pstrFileName & ".dll")
 
-                            objfso.DeleteFolder(strUserPath & "\MyExamples\" & pstrFileName & "\Pics")
-                            objfso.DeleteFolder(strUserPath & "\MyExamples\" & pstrFileName & "\Waves")
-                            objfso.DeleteFolder(strUserPath & "\MyExamples\" & pstrFileName & "\Video")
+                            If objfso.FolderExists(strUserPath & "\MyExamples\" & pstrFileName & "\Pics") Then objfso.DeleteFolder(strUserPath & "\MyExamples\" & pstrFileName & "\Pics")
+                            If objfso.FolderExists(strUserPath & "\MyExamples\" & pstrFileName & "\Waves") Then objfso.DeleteFolder(strUserPath & "\MyExamples\" & pstrFileName & "\Waves")
+                            If objfso.FolderExists(strUserPath & "\MyExamples\" & pstrFileName & "\Video") Then objfso.DeleteFolder(strUserPath & "\MyExamples\" & pstrFileName & "\Video")
                             objfso.DeleteFolder(strUserPath & "\MyExamples\" & pstrFileName)
 
 
