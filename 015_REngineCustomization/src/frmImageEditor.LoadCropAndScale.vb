@@ -153,11 +153,13 @@ Partial Public Class frmImageEditor
                 Me.txtSelectionHeight.Text = cropHeight
                 btnCropScale.Enabled = True
                 btnCropCancel.Enabled = True
-                cropPictureBox.CreateGraphics().DrawRectangle(cropPen, Math.Min(cropX1, cropX2), Math.Min(cropY1, cropY2), cropWidth, cropHeight)
+                Using boxGraphics As Graphics = cropPictureBox.CreateGraphics()
+                    boxGraphics.DrawRectangle(cropPen, Math.Min(cropX1, cropX2), Math.Min(cropY1, cropY2), cropWidth, cropHeight)
+                End Using
 
-                ' A zero width would make the Bitmap constructor throw, so a drag that has not
-                ' moved horizontally stops here.
-                If (cropWidth < 1) Then Exit Sub
+                ' A zero width or height would make the Bitmap constructor throw, so a drag that
+                ' has not moved both horizontally and vertically stops here.
+                If (cropWidth < 1 Or cropHeight < 1) Then Exit Sub
                 cropBitmap = New Bitmap(cropWidth, cropHeight)
                 Dim g1 As Graphics
                 g1 = Graphics.FromImage(cropBitmap)
@@ -168,10 +170,15 @@ Partial Public Class frmImageEditor
                 ' Copies the selected region of the scaled source to the origin of the crop
                 ' preview bitmap.
                 g1.DrawImage(sourceBitmap, 0, 0, cropRectangle, GraphicsUnit.Pixel)
+                g1.Dispose()
+                Dim previousPreview As Image = CroppedImagePicBox.Image
                 CroppedImagePicBox.Image = cropBitmap
+                If previousPreview IsNot Nothing Then previousPreview.Dispose()
             End If
         Catch ex As Exception
             LogException(ex, "frmImageEditor.cropPictureBox_MouseMove")
+        Finally
+            If sourceBitmap IsNot Nothing Then sourceBitmap.Dispose()
         End Try
 
 
@@ -209,6 +216,8 @@ Partial Public Class frmImageEditor
             ' The destination extends one pixel past the bitmap on the right and bottom, so the
             ' last row and column are filled rather than blended with the empty background.
             objgraph.DrawImage(objImage1, 0, 0, objbmp1.Width + 1, objbmp1.Height + 1)
+            objgraph.Dispose()
+            objImage1.Dispose()
             cropPictureBox.Image = objbmp1
             mintOriginalHeight = CInt(Me.txtHeight.Text)
             mintOriginalWidth = CInt(Me.txtWidth.Text)
@@ -310,14 +319,14 @@ Partial Public Class frmImageEditor
 
             ' Initially define the rectangle to be the
             ' same size as the original image.
-            Dim corners(3) As Point
-            ' Corners are Points, so each Single assignment below is rounded to an Integer. For an
-            ' odd size, for example width 401, the half-pixel centre 200.5 rounds to even and both
-            ' edges land on -200 and 200.
-            corners(0) = New Point(0, 0)
-            corners(1) = New Point(originalWidth, 0)
-            corners(2) = New Point(0, originalHeight)
-            corners(3) = New Point(originalWidth, originalHeight)
+            Dim corners(3) As PointF
+            ' Corners are PointF values, so Single assignments below are kept unrounded. For an
+            ' odd size, for example width 401, the half-pixel centre 200.5 is kept and both
+            ' edges land on -200.5 and 200.5.
+            corners(0) = New PointF(0, 0)
+            corners(1) = New PointF(originalWidth, 0)
+            corners(2) = New PointF(0, originalHeight)
+            corners(3) = New PointF(originalWidth, originalHeight)
 
             ' Translate the object to center the rotation at (0, 0). 
             Dim centerX As Single = originalWidth / 2
@@ -370,8 +379,8 @@ Partial Public Class frmImageEditor
             For i = 0 To 3
                 X = corners(i).X
                 Y = corners(i).Y
-                corners(i).X = CType(X * cos_theta + Y * sin_theta, Integer)
-                corners(i).Y = CType(-X * sin_theta + Y * cos_theta, Integer)
+                corners(i).X = CType(X * cos_theta + Y * sin_theta, Single)
+                corners(i).Y = CType(-X * sin_theta + Y * cos_theta, Single)
             Next i
 
             ' Translate so X >= 0 and Y >= 0 for all corners.
@@ -402,6 +411,8 @@ Partial Public Class frmImageEditor
             ' with lower-right last.
             ReDim Preserve corners(2)
             gr.DrawImage(originalImage, corners)
+            gr.Dispose()
+            originalImage.Dispose()
 
             cropPictureBox.Image = bm
 
