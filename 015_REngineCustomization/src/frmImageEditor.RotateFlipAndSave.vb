@@ -6,7 +6,7 @@ Partial Public Class frmImageEditor
 
     Private Sub btnRotateClockwise_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRotateClockwise.Click
         Dim originalBM, rotatedBM As Bitmap
-        Dim pts() As Point
+        Dim pts() As PointF
         Dim cx, cy, theta, X, Y, Dx, Dy As Single
         Dim gr_dest As Graphics
         Dim i As Long
@@ -17,7 +17,7 @@ Partial Public Class frmImageEditor
             height = originalBM.Height - 0
             ' The corner order is top-left, top-right, bottom-left, bottom-right. The first three
             ' must stay in this order because they are the only ones passed to DrawImage.
-            pts = New Point(3) {New Point(0, 0), New Point(width, 0), New Point(0, height), New Point(width, height)}
+            pts = New PointF(3) {New PointF(0, 0), New PointF(width, 0), New PointF(0, height), New PointF(width, height)}
             cx = width / 2
             cy = height / 2
             ' The clicked tool shows its active icon and every other button is reset to its normal
@@ -48,8 +48,7 @@ Partial Public Class frmImageEditor
 
             ' Translate by -cx, -cy.
             For i = 0 To 3
-                ' Point holds integers, so for an odd width or height the half-pixel centre offset
-                ' is rounded when it is stored.
+                ' PointF keeps the half-pixel centre offset of an odd width or height.
                 pts(i).X = pts(i).X - cx
                 pts(i).Y = pts(i).Y - cy
             Next i
@@ -64,10 +63,10 @@ Partial Public Class frmImageEditor
             For i = 0 To 3
                 X = pts(i).X
                 Y = pts(i).Y
-                ' CInt rounds away the tiny cosine left over from the single-precision 270-degree
-                ' angle, so the corners stay on whole pixels.
-                pts(i).X = CInt(X * Dx + Y * Dy)
-                pts(i).Y = CInt(-X * Dy + Y * Dx)
+                ' The tiny cosine left over from the single-precision 270-degree angle is rounded
+                ' away where the bitmap is sized.
+                pts(i).X = X * Dx + Y * Dy
+                pts(i).Y = -X * Dy + Y * Dx
             Next i
 
             ' Translate so X >= 0 and Y >= 0 for all corners.
@@ -99,6 +98,8 @@ Partial Public Class frmImageEditor
             ' from those three, so it is dropped here.
             ReDim Preserve pts(2)
             gr_dest.DrawImage(originalBM, pts)
+            gr_dest.Dispose()
+            originalBM.Dispose()
             cropPictureBox.Image = rotatedBM
             gObjRotateObject.NewImage = cropPictureBox.Image
             ' Only the exact 480x310 and 310x480 boxes are swapped, and both layouts are recorded
@@ -324,10 +325,13 @@ Partial Public Class frmImageEditor
                     width = txtSelectionWidth.Text
                     height = txtSelectionHeight.Text
                 End If
-                SavePhoto(img, CroppedFileName, width, height)
                 ' Setting DialogResult on a form shown with ShowDialog closes it. None keeps it
-                ' open after a cancelled file dialog.
-                Me.DialogResult = Windows.Forms.DialogResult.OK
+                ' open after a cancelled file dialog or a failed save.
+                If SavePhoto(img, CroppedFileName, width, height) Then
+                    Me.DialogResult = Windows.Forms.DialogResult.OK
+                Else
+                    Me.DialogResult = Windows.Forms.DialogResult.None
+                End If
             Else
                 Me.DialogResult = Windows.Forms.DialogResult.None
             End If
@@ -346,21 +350,22 @@ Partial Public Class frmImageEditor
             Dim source As Image = src
             ' A width or height of zero makes this constructor throw. The Catch below logs it and
             ' no file is written.
-            Dim b As New Bitmap(width, height, PixelFormat.Format32bppPArgb)
-            Dim rec As System.Drawing.Rectangle = New Rectangle(0, 0, width, b.Height)
-            Dim g As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(b)
-            g.SmoothingMode = SmoothingMode.HighQuality
-            g.CompositingQuality = CompositingQuality.HighQuality
-            g.InterpolationMode = InterpolationMode.High
-            ' Any area not covered by the drawn image stays transparent in the PNG.
-            g.Clear(Color.Transparent)
-            ' The whole source is scaled into the width x height rectangle. A crop is stretched to
-            ' the typed size rather than clipped.
-            g.DrawImage(source, rec, 0, 0, source.Width, source.Height, GraphicsUnit.Pixel)
-            g.Dispose()
-            b.Save(dest, ImageFormat.Png)
-            b.Dispose()
+            Using b As New Bitmap(width, height, PixelFormat.Format32bppPArgb)
+                Dim rec As System.Drawing.Rectangle = New Rectangle(0, 0, width, b.Height)
+                Using g As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(b)
+                    g.SmoothingMode = SmoothingMode.HighQuality
+                    g.CompositingQuality = CompositingQuality.HighQuality
+                    g.InterpolationMode = InterpolationMode.High
+                    ' Any area not covered by the drawn image stays transparent in the PNG.
+                    g.Clear(Color.Transparent)
+                    ' The whole source is scaled into the width x height rectangle. A crop is stretched to
+                    ' the typed size rather than clipped.
+                    g.DrawImage(source, rec, 0, 0, source.Width, source.Height, GraphicsUnit.Pixel)
+                End Using
+                b.Save(dest, ImageFormat.Png)
+            End Using
             source.Dispose()
+            Return True
 
         Catch ex As Exception
 
