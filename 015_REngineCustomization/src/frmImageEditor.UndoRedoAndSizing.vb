@@ -328,7 +328,10 @@ Partial Public Class frmImageEditor
         ' were.
         Try
             ''get the image from the path of the folder
-            cropPictureBox.Image = Image.FromFile(strPath)
+            Dim oldImage As Image = cropPictureBox.Image : Dim oldBitmap As Bitmap = originalBitmap
+            Using fileImage As Image = Image.FromFile(strPath)
+                cropPictureBox.Image = New Bitmap(fileImage)
+            End Using
             'Set the original bitmap.
             originalBitmap = New Bitmap(cropPictureBox.Image)
             'Check if image size is less then the cropPictureBox size.
@@ -369,6 +372,8 @@ Partial Public Class frmImageEditor
             'Delete both stacks.
             UndoStack.DeleteStack()
             RedoStack.DeleteStack()
+            If oldImage IsNot Nothing Then oldImage.Dispose()
+            If oldBitmap IsNot Nothing Then oldBitmap.Dispose()
 
         Catch ex As Exception
             'Log any exception.
@@ -406,6 +411,7 @@ Partial Public Class frmImageEditor
             Dim g As Graphics = Graphics.FromImage(bmpCropped)
             'Draw new image.
             g.DrawImage(bmpImage, 0, 0, bmpCropped.Width + 1, bmpCropped.Height + 1)
+            g.Dispose() : bmpImage.Dispose()
             ' Right after this, mintOriginalHeight and mintOriginalWidth take the selection size,
             ' so the Leave handlers measure later edits against the scaled image.
             cropPictureBox.Image = bmpCropped
@@ -436,7 +442,7 @@ Partial Public Class frmImageEditor
                 cropPictureBox.Location = New Point(((523 - bmpCropped.Width) / 2), ((416 - bmpCropped.Height) / 2))
             End If
             'Get the new image with new size.
-            gObjScaleObject.NewImage = CroppedImagePicBox.Image
+            gObjScaleObject.NewImage = bmpCropped
             ' Redo reads NewImageWidth and NewImageHeight back into txtWidth and txtHeight and
             ' sizes the box from them.
             gObjScaleObject.NewImageWidth = CInt(txtSelectionWidth.Text)
@@ -472,7 +478,10 @@ Partial Public Class frmImageEditor
         ' instead of Scale and its Cancel.
         Try
             ''get the image from the path of the folder
-            cropPictureBox.Image = Image.FromFile(strPath)
+            Dim oldImage As Image = cropPictureBox.Image : Dim oldBitmap As Bitmap = originalBitmap
+            Using fileImage As Image = Image.FromFile(strPath)
+                cropPictureBox.Image = New Bitmap(fileImage)
+            End Using
             'Set the original bitmap.
             originalBitmap = New Bitmap(cropPictureBox.Image)
             'Check if image size is less then the cropPictureBox size.
@@ -511,6 +520,8 @@ Partial Public Class frmImageEditor
             'Disable the crop buttons.
             btnCropScale.Enabled = False
             btnCropCancel.Enabled = False
+            If oldImage IsNot Nothing Then oldImage.Dispose()
+            If oldBitmap IsNot Nothing Then oldBitmap.Dispose()
         Catch ex As Exception
             'Log any exception.
             LogException(ex, "frmImageEditor.btnCropCancel.Click")
