@@ -42,7 +42,7 @@ Partial Public Class frmImageEditor
     End Sub
     ''' <summary>
     ''' Paints a fixed "Apply" caption with the button's current ForeColor and Font, centred on the
-    ''' area being repainted.
+    ''' whole button.
     ''' </summary>
     Private Sub btnCropScale_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles btnCropScale.Paint
         Try
@@ -55,7 +55,7 @@ Partial Public Class frmImageEditor
             ' Text is emptied so the button's own caption never shows under the painted one. The
             ' visible caption comes only from the literal below, not from Text.
             btnCropScale.Text = String.Empty
-            e.Graphics.DrawString("Apply", b.Font, br, e.ClipRectangle, sf)
+            e.Graphics.DrawString("Apply", b.Font, br, New RectangleF(0, 0, b.Width, b.Height), sf)
             br.Dispose()
             sf.Dispose()
         Catch ex As Exception
@@ -93,7 +93,7 @@ Partial Public Class frmImageEditor
             sf.Alignment = StringAlignment.Center
             sf.LineAlignment = StringAlignment.Center
             btnCropCancel.Text = String.Empty
-            e.Graphics.DrawString("Cancel", b.Font, br, e.ClipRectangle, sf)
+            e.Graphics.DrawString("Cancel", b.Font, br, New RectangleF(0, 0, b.Width, b.Height), sf)
             br.Dispose()
             sf.Dispose()
         Catch ex As Exception
@@ -130,7 +130,7 @@ Partial Public Class frmImageEditor
             sf.Alignment = StringAlignment.Center
             sf.LineAlignment = StringAlignment.Center
             btnScale.Text = String.Empty
-            e.Graphics.DrawString("Apply", b.Font, br, e.ClipRectangle, sf)
+            e.Graphics.DrawString("Apply", b.Font, br, New RectangleF(0, 0, b.Width, b.Height), sf)
             br.Dispose()
             sf.Dispose()
         Catch ex As Exception
@@ -167,7 +167,7 @@ Partial Public Class frmImageEditor
             sf.Alignment = StringAlignment.Center
             sf.LineAlignment = StringAlignment.Center
             btnSizeCancel.Text = String.Empty
-            e.Graphics.DrawString("Cancel", b.Font, br, e.ClipRectangle, sf)
+            e.Graphics.DrawString("Cancel", b.Font, br, New RectangleF(0, 0, b.Width, b.Height), sf)
             br.Dispose()
             sf.Dispose()
         Catch ex As Exception
