@@ -173,6 +173,7 @@ Partial Public Class frmInteractionEditor
             ' Keeps only the major browser version, e.g. "11.0.9600.0" becomes "11". The value is
             ' late-bound, so Split runs on the string at run time.
             Version = objBrowser.Version.ToString()
+            objBrowser.Dispose()
             Installedversion = Version.split(".")
             Version = Installedversion(0)
 
@@ -273,8 +274,8 @@ Partial Public Class frmInteractionEditor
             End If
 
         Catch ex As Exception
-            ' On failure this only switches the dialog to its message panel. ShowDialog is not
-            ' called here.
+            ' On failure this switches the dialog to its message panel, shows it and restores
+            ' the tab images.
             If Not DialogObject Is Nothing Then
                 DialogObject.lblTitle.Text = "HTML5 Preview"
                 DialogObject.web_HTML5Preview.Visible = False
@@ -283,6 +284,26 @@ Partial Public Class frmInteractionEditor
                 DialogObject.lblIEmsg.Visible = True
             End If
             LogException(ex, "frmInteractionEditor.vb.tabHTML5_Preview_Click")
+            Try
+                If Not DialogObject Is Nothing AndAlso Not DialogObject.Visible Then
+                    DialogObject.ShowDialog()
+                End If
+            Catch ex2 As Exception
+                LogException(ex2, "frmInteractionEditor.vb.tabHTML5_Preview_Click")
+            End Try
+            tabHTML5_Preview_dis.Visible = False
+            tabHTML5_Preview.Visible = True
+            If (mblnInteractivityPreviewMode = True) Then
+                tabQuickview.Visible = True
+                tabQuickview_dis.Visible = False
+            Else
+                tabEditor.Visible = True
+                tabEditor_dis.Visible = False
+            End If
+        Finally
+            If Not DialogObject Is Nothing Then
+                DialogObject.Dispose()
+            End If
         End Try
 
     End Sub
