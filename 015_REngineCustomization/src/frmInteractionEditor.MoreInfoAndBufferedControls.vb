@@ -90,6 +90,7 @@ Partial Public Class frmInteractionEditor
             Catch ex As Exception
 
             End Try
+            RemoveHandler lnklbReadmore.Click, AddressOf ClickHandler
             AddHandler lnklbReadmore.Click, AddressOf ClickHandler
 
 
@@ -197,6 +198,7 @@ Partial Public Class frmInteractionEditor
             Catch ex As Exception
 
             End Try
+            RemoveHandler lnklbReadmore.Click, AddressOf ClickHandler
             AddHandler lnklbReadmore.Click, AddressOf ClickHandler
         Catch ex As Exception
             LogException(ex, "frmInteractionEditor.vb.SetDataforTextOnly")
@@ -223,18 +225,20 @@ Partial Public Class frmInteractionEditor
             Dim request As WebRequest = WebRequest.Create(My.Resources.Resource.CheckVersion_Xml_Path & "?" & query)
             request.Timeout = 2000
             Try
-                Dim response As WebResponse = request.GetResponse()
-                XmlStream = response.GetResponseStream()
-                serversr = New StreamReader(XmlStream)
-                ' The reply is read as plain text: the version is whatever comes before the first
-                ' "<" in its first 256 characters, trimmed. A reply with no "<" makes Substring
-                ' throw. Any failure here, including the 2000 ms timeout, leaves "0", which is not
-                ' greater than a non-negative local version, so nothing is downloaded.
-                Dim buffer(256) As Char
-                Dim bytesRead As Integer = serversr.Read(buffer, 0, 256)
+                Using response As WebResponse = request.GetResponse()
+                    XmlStream = response.GetResponseStream()
+                    serversr = New StreamReader(XmlStream)
+                    ' The reply is read as plain text: the version is whatever comes before the first
+                    ' "<" in its first 256 characters, trimmed. A reply with no "<" makes Substring
+                    ' throw. Any failure here, including the 2000 ms timeout, leaves "0", which is not
+                    ' greater than a non-negative local version, so nothing is downloaded.
+                    Dim buffer(256) As Char
+                    Dim bytesRead As Integer = serversr.Read(buffer, 0, 256)
+                    serversr.Close()
 
-                serverVersion = New String(buffer, 0, bytesRead)
-                serverVersion = serverVersion.Substring(0, serverVersion.IndexOf("<")).Trim
+                    serverVersion = New String(buffer, 0, bytesRead)
+                    serverVersion = serverVersion.Substring(0, serverVersion.IndexOf("<")).Trim
+                End Using
             Catch ex As Exception
                 serverVersion = "0"
             End Try
@@ -249,8 +253,8 @@ Partial Public Class frmInteractionEditor
                 ' outer handler.
                 localVersion = localxmlDoc.DocumentElement.SelectSingleNode("//InteractionData").Attributes("version").Value
                 Try
-                    ' An unparseable version on either side is swallowed here, so the update is
-                    ' skipped without a log entry.
+                    ' An unparseable version on either side is logged here, and the update is
+                    ' skipped.
                     If (Double.Parse(serverVersion) > Double.Parse(localVersion)) Then
                         ' Order matters. The server XML is saved under ServerAssets before
                         ' CountImagesToDownload reads both files from disk. CopyAssetsFromServer
@@ -262,6 +266,7 @@ Partial Public Class frmInteractionEditor
                         CopyAssetsFromServer()
                     End If
                 Catch ex As Exception
+                    LogException(ex, "frmInteractionEditor.vb:UpdateLocalXml()")
                 End Try
             End If
 
@@ -278,9 +283,12 @@ Partial Public Class frmInteractionEditor
         Try
             Dim httpRequest As HttpWebRequest = DirectCast(WebRequest.Create(SERVER_PATH & "/IM_Images/"), HttpWebRequest)
             httpRequest.Timeout = 5000
-            Dim httpResponse As HttpWebResponse = DirectCast(httpRequest.GetResponse, HttpWebResponse)
-            Dim httpStreamReader As New StreamReader(httpResponse.GetResponseStream)
-            Dim httpResponseString As String = httpStreamReader.ReadToEnd
+            Dim httpResponseString As String
+            Using httpResponse As HttpWebResponse = DirectCast(httpRequest.GetResponse, HttpWebResponse)
+                Using httpStreamReader As New StreamReader(httpResponse.GetResponseStream)
+                    httpResponseString = httpStreamReader.ReadToEnd
+                End Using
+            End Using
 
             ' The listing page is scraped for href values, and each match still starts with the
             ' href=" prefix. The Replace below is case-sensitive and strips only an upper-case
