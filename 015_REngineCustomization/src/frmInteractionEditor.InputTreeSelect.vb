@@ -178,7 +178,7 @@ Partial Public Class frmInteractionEditor
                             objTreeNode = objTreeNode.Parent
                             If objTreeNode.Parent Is Nothing Then Exit While
                         End While
-                        strOutputBuilder = Strings.Left(strOutputBuilder, strOutputBuilder.Length - 1)
+                        If strOutputBuilder.Length > 0 Then strOutputBuilder = Strings.Left(strOutputBuilder, strOutputBuilder.Length - 1)
                         Dim strArray As Array = strOutputBuilder.Split("$")
                         strOutputBuilder = ""
                         ' The indexes were collected leaf first, so they are reversed to put the
@@ -430,10 +430,10 @@ Partial Public Class frmInteractionEditor
         Try
             If mblnValidateFlag = True Then
                 e.Cancel = True
+                mblnValidateFlag = False
                 If Not (mCtrlPreviousSelectedTreeNode Is Nothing) And Not (tvwInputTree Is Nothing) Then
                     tvwInputTree.SelectedNode = mCtrlPreviousSelectedTreeNode
                 End If
-                mblnValidateFlag = False
             End If
         Catch ex As Exception
             LogException(ex, "frmInteractionEditor.vb.tvwInputTree_BeforeSelect")
