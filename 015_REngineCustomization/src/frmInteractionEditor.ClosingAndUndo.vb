@@ -357,7 +357,7 @@ Partial Public Class frmInteractionEditor
 
             Select Case UCase(lstrArguments(0))
                 Case "DELETE"
-                    If CType(lstrArguments(1), Integer) < 1 Then
+                    If CType(lstrArguments(1), Integer) > 1 Then
                         MsgBox(GetString(140) & " " & lstrArguments(1) & " objects required.", MsgBoxStyle.Information, GetString(101))
                     Else
                         MsgBox(GetString(140) & " " & lstrArguments(1) & " object required.", MsgBoxStyle.Information, GetString(101))
