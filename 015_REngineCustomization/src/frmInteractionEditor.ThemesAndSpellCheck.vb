@@ -469,12 +469,14 @@ Partial Public Class frmInteractionEditor
 
             'To unlink the changeAllList from spell checker so that next iteration of spell checker not affected
 
-            ChangeAllList = spellChecker.getChangeAllList()
-            ' Both lists are read back before Dispose so Ignore All and Change All choices carry
-            ' into the next run, where they are handed to the new dialog.
-            IgnoreAllList = spellChecker.getIgnoreAllList()
-            spellChecker.Dispose()
-            spellChecker = Nothing
+            If spellChecker IsNot Nothing Then
+                ChangeAllList = spellChecker.getChangeAllList()
+                ' Both lists are read back before Dispose so Ignore All and Change All choices carry
+                ' into the next run, where they are handed to the new dialog.
+                IgnoreAllList = spellChecker.getIgnoreAllList()
+                spellChecker.Dispose()
+                spellChecker = Nothing
+            End If
             Cursor.Current = oldCursor
 
 
@@ -484,11 +486,13 @@ Partial Public Class frmInteractionEditor
 
             'To initialize the tree view
             tvwInputTree.SelectedNode = lOldTreeNode
-            'To reinitialize the tree view
-            tvwInputTree.SelectedNode = lInitiallySelectedNode
-            ' Makes visible again the panel that PopulateSpellChecker hid on the first checked
-            ' field.
-            lInitiallySelectedNode.Tag.Visible = True
+            If lInitiallySelectedNode IsNot Nothing Then
+                'To reinitialize the tree view
+                tvwInputTree.SelectedNode = lInitiallySelectedNode
+                ' Makes visible again the panel that PopulateSpellChecker hid on the first checked
+                ' field.
+                lInitiallySelectedNode.Tag.Visible = True
+            End If
 
             MsgBox(My.Resources.Resource.str290, MsgBoxStyle.Information, INIManager.ApplicationName)
         Catch ex As Exception
@@ -510,8 +514,10 @@ Partial Public Class frmInteractionEditor
             'To initialize the tree view
             tvwInputTree.SelectedNode = lOldTreeNode
             'To reinitialize the tree view
-            tvwInputTree.SelectedNode = lInitiallySelectedNode
-            lInitiallySelectedNode.Tag.Visible = True
+            If lInitiallySelectedNode IsNot Nothing Then
+                tvwInputTree.SelectedNode = lInitiallySelectedNode
+                lInitiallySelectedNode.Tag.Visible = True
+            End If
         End Try
     End Function
 
