@@ -262,7 +262,7 @@ Partial Public Class frmInteractionEditor
                 axFlshInteraction.Dock = DockStyle.None
             Else
                 axFlshInteraction.CtlScale = "noScale"
-                axFlshInteraction.ScaleMode = 0
+                axFlshInteraction.ScaleMode = 3
 
                 MainPanel.Dock = DockStyle.None
                 axFlshInteraction.Dock = DockStyle.None
