@@ -136,7 +136,9 @@ Partial Public Class frmInteractionEditor
                 End If
 
                 ' Draw the background and node text.
-                e.Graphics.FillRectangle(New SolidBrush(ColorTranslator.FromHtml(strSelectedNodeBackColor)), e.Bounds.X, e.Bounds.Y, tvwInputTree.Bounds.Width, e.Bounds.Height)
+                Using objBrush As New SolidBrush(ColorTranslator.FromHtml(strSelectedNodeBackColor))
+                    e.Graphics.FillRectangle(objBrush, e.Bounds.X, e.Bounds.Y, tvwInputTree.Bounds.Width, e.Bounds.Height)
+                End Using
                 e.Graphics.DrawString(e.Node.Text, nodeFont, Brushes.White, e.Bounds.Left + 2, e.Bounds.Top + 5)
 
             Else
@@ -144,7 +146,9 @@ Partial Public Class frmInteractionEditor
                 ' A node that is being edited is not painted here, so the label editor is not
                 ' drawn over.
                 If Not e.Node.IsEditing Then
-                    e.Graphics.FillRectangle(New SolidBrush(ColorTranslator.FromHtml(My.Resources.Resource.CustomizeTreeDefaultTree)), e.Bounds.X, e.Bounds.Y, tvwInputTree.Bounds.Width, e.Bounds.Height)
+                    Using objBrush As New SolidBrush(ColorTranslator.FromHtml(My.Resources.Resource.CustomizeTreeDefaultTree))
+                        e.Graphics.FillRectangle(objBrush, e.Bounds.X, e.Bounds.Y, tvwInputTree.Bounds.Width, e.Bounds.Height)
+                    End Using
                     ' Unselected nodes always use the TreeView's font. Only the selected branch
                     ' honours NodeFont.
                     e.Graphics.DrawString(e.Node.Text, tvwInputTree.Font, Brushes.Black, e.Bounds.Left + 2, e.Bounds.Top + 5)
@@ -173,7 +177,9 @@ Partial Public Class frmInteractionEditor
 
                     ' The text is measured in Arial 9 plus 6 pixels of padding, not in the node's
                     ' own font.
-                    nodesize = CInt(objGraphics.MeasureString(node.Text.ToString(), New System.Drawing.Font("Arial", 9, FontStyle.Regular)).Width) + 6
+                    Using objFont As New System.Drawing.Font("Arial", 9, FontStyle.Regular)
+                        nodesize = CInt(objGraphics.MeasureString(node.Text.ToString(), objFont).Width) + 6
+                    End Using
 
                     ' Offsetting by half and then inflating by half on both sides keeps the left
                     ' edge and widens the node by nodesize. For example, X 10 and width 50 with
