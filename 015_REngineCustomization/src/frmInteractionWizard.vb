@@ -341,6 +341,7 @@ Public Class frmInteractionWizard
             ' F7 follows the button's enabled state, so it does nothing on pages without text
             ' fields.
             If e.KeyValue = Keys.F7 AndAlso btnSpellChecker.Enabled = True Then
+                oldCursor = Me.Cursor
 
                 SpellCheck()
             End If
@@ -580,6 +581,9 @@ Public Class frmInteractionWizard
                     ' Only the first field of the first run constructs the checker. Every later
                     ' field and later run reuses it through restartSpellChecker.
                     If lFirstTime Then
+                        If Not spellChecker Is Nothing Then
+                            spellChecker.Dispose()
+                        End If
                         If TypeOf mcolCollection(mintCollectionIndex).controls(i) Is RichTextControl Then
                             spellChecker = New Spell_Checker.frmSpellChecker(misSpeltSentence, hlpWizard.HelpNamespace, New Utils, Nothing, Nothing, misSpeltSentenceRTF)
                         Else
@@ -708,7 +712,7 @@ Public Class frmInteractionWizard
                 FunDaTurboPack = False
             End If
             If FunDaTurboPack = True OrElse InteractionObject.InteractionPack.ToLower().Equals(Utils.GetString("powerpackname").ToLower()) Then
-                myKey = Registry.LocalMachine.OpenSubKey("Software\RensaLio\Raptivity", True)
+                myKey = Registry.LocalMachine.OpenSubKey("Software\RensaLio\Raptivity", False)
                 myReader = myKey.GetValue("Version", 0).ToString()
                 myKey.Close()
                 If (InteractionObject.InteractionPack = "IT Pack" Or InteractionObject.InteractionPack = "Raptivity Booster Pack 1" Or InteractionObject.InteractionPack = "Raptivity Simulations TurboPack" Or InteractionObject.InteractionPack = "Raptivity WordPlay TurboPack" Or InteractionObject.InteractionPack = "Raptivity MindPlay TurboPack" Or InteractionObject.InteractionPack = "Raptivity Games TurboPack" Or InteractionObject.InteractionPack = "Raptivity 3D TurboPack" Or InteractionObject.InteractionPack = "Raptivity Standard Pack 1") And InteractionObject.InteractionVersion <> InteractionObject.PackVersion Then
