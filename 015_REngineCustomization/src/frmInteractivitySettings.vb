@@ -155,7 +155,7 @@ Public Class frmInteractivitySettings
                 MaxHeight = System.Windows.Forms.Screen.PrimaryScreen.Bounds.Height
                 MaxWidth = CInt(Math.Round(MaxHeight / swfHeight * swfWidth))
                 If MaxWidth = 0 Then
-                    MaxWidth = System.Windows.Forms.Screen.PrimaryScreen.Bounds.Height
+                    MaxWidth = System.Windows.Forms.Screen.PrimaryScreen.Bounds.Width
                 End If
             End If
 
