@@ -124,8 +124,7 @@ Friend Class frmObjectAttachment
 
     Private Sub CmdBrowse_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles CmdBrowse.Click
 
-        ' Any runtime error jumps to errhandle. No branch there logs it, so the handler simply
-        ' ends.
+        ' Any runtime error jumps to errhandle, which logs it unless the dialog was cancelled.
         On Error GoTo errhandle
 
         ' For pictures, preview is forced on so that a newly added file is previewed.
@@ -167,6 +166,7 @@ errhandle:
             Case 32755 'cancel was pressed
                 Exit Sub
             Case Else
+                Utils.LogException(Err.GetException(), "frmObjectAttachment.CmdBrowse_Click")
         End Select
 
     End Sub
@@ -441,6 +441,8 @@ errhandle:
             End If
         Catch excep As Exception
             Utils.LogException(excep, "frmObjectAttachment.btnImageEditor_Click")
+        Finally
+            objImgEditor.Dispose()
         End Try
     End Sub
 
@@ -500,14 +502,19 @@ errhandle:
             ' The loop's upper bound is fixed when the loop starts, and item 0 is removed on each
             ' pass, so all N entries are removed and _fileNames ends empty. As a side effect,
             ' FileName is left holding the last path removed.
-            If Not frmsoundrecordertypehandler._fileNames Is Nothing Then
-                If frmsoundrecordertypehandler._fileNames.Count <> 0 Then
-                    For i As Integer = 0 To frmsoundrecordertypehandler._fileNames.Count - 1
-                        FileName = frmsoundrecordertypehandler._fileNames(0)
-                        frmsoundrecordertypehandler._fileNames.Remove(FileName)
-                    Next
+            Try
+                If Not frmsoundrecordertypehandler._fileNames Is Nothing Then
+                    If frmsoundrecordertypehandler._fileNames.Count <> 0 Then
+                        For i As Integer = 0 To frmsoundrecordertypehandler._fileNames.Count - 1
+                            FileName = frmsoundrecordertypehandler._fileNames(0)
+                            frmsoundrecordertypehandler._fileNames.Remove(FileName)
+                        Next
+                    End If
                 End If
-            End If
+            Catch excep As Exception
+                Utils.LogException(excep, "frmObjectAttachment.btnSoundRecorder_Click")
+            End Try
+            If TypeOf frmsoundrecorder Is IDisposable Then DirectCast(frmsoundrecorder, IDisposable).Dispose()
             frmsoundrecorder = Nothing
             frmsoundrecordertypehandler = Nothing
         End Try
