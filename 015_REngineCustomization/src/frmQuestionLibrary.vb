@@ -251,12 +251,15 @@ Public Class frmQuestionLibrary
                             ' Geography.csv names the folder Geography.
                             Dim lStrRootNodeName As String = GetRootNodeName(prmCSVFilePath)
                             ' On import, a name already used by a top-level node becomes "Copy (n)
-                            ' of name", where n counts top-level nodes keyed exactly that name.
+                            ' of name", where n is the lowest number from 1 not already used that way.
                             ' With one Geography folder present the new one is "Copy (1) of
                             ' Geography". On load, names are taken as they stand.
                             If Not prmInvokedFromLoad Then
                                 If (gblQuestionTreeView.Nodes.ContainsKey(lStrRootNodeName)) Then
-                                    lIntNodeCount = gblQuestionTreeView.Nodes.Find(lStrRootNodeName, False).Length
+                                    lIntNodeCount = 1
+                                    Do While gblQuestionTreeView.Nodes.ContainsKey("Copy (" & lIntNodeCount & ") of " & lStrRootNodeName)
+                                        lIntNodeCount = lIntNodeCount + 1
+                                    Loop
                                 End If
                                 If lIntNodeCount <> -1 Then
                                     lChildNodeName = "Copy (" & lIntNodeCount & ") of " & lStrRootNodeName
@@ -416,6 +419,8 @@ Public Class frmQuestionLibrary
             If (result = DialogResult.Yes) Then
                 'Persist the existing data.
                 Me.btnUpdate.PerformClick()
+                gblSelectedNode = e.Node
+            Else
                 gblSelectedNode = e.Node
             End If
         Else
@@ -1069,7 +1074,7 @@ Public Class frmQuestionLibrary
             End If
         End If
 
-        If e.KeyCode = Keys.Apps Then
+        If e.KeyCode = Keys.Apps AndAlso gblQuestionTreeView.SelectedNode IsNot Nothing Then
             gblQuestionTreeView.Tag = gblQuestionTreeView.SelectedNode
 
             If (gblQuestionTreeView.SelectedNode.Level = 0) Then
@@ -1111,11 +1116,14 @@ Public Class frmQuestionLibrary
                 If (myStream IsNot Nothing) Then
                     Dim lstrLibryFilePath As String = GetLibrayPath(gblQuestionTreeView.SelectedNode.Text)
                     Dim sw As New IO.StreamWriter(myStream)
-                    ' Copies the library file as last saved, not the tree.
-                    sw.Write(IO.File.ReadAllText(lstrLibryFilePath))
-                    sw.Flush()
-                    sw.Close()
-                    myStream.Close()
+                    Try
+                        ' Copies the library file as last saved, not the tree.
+                        sw.Write(IO.File.ReadAllText(lstrLibryFilePath))
+                        sw.Flush()
+                    Finally
+                        sw.Close()
+                        myStream.Close()
+                    End Try
                 End If
 
             End If
@@ -1180,7 +1188,7 @@ Public Class frmQuestionLibrary
     End Sub
 
     Private Sub gblQuestionTreeView_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles gblQuestionTreeView.DoubleClick
-        If gblQuestionTreeView.SelectedNode.Level = 1 Then
+        If gblQuestionTreeView.SelectedNode IsNot Nothing AndAlso gblQuestionTreeView.SelectedNode.Level = 1 Then
             Try
                 If gblQuestionTreeView.SelectedNode.Level = 1 Then
 
@@ -1280,7 +1288,9 @@ Public Class frmQuestionLibrary
                 If font Is Nothing Then
                     font = CType(sender, TreeView).Font
                 End If
-                e.Graphics.FillRectangle(New SolidBrush(ColorTranslator.FromHtml(selectedNodeColor)), e.Bounds.X, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height)
+                Using selectedBrush As New SolidBrush(ColorTranslator.FromHtml(selectedNodeColor))
+                    e.Graphics.FillRectangle(selectedBrush, e.Bounds.X, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height)
+                End Using
                 e.Graphics.DrawString(e.Node.Text, font, Brushes.White, (e.Bounds.Left + 2), (e.Bounds.Top + 2))
 
             Else
