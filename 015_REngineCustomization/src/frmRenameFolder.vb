@@ -57,6 +57,7 @@ Public Class frmRenameFolder
             Me.btnOK.FlatAppearance.MouseDownBackColor = formButtonMouseOverColor
             Me.btnOK.FlatAppearance.MouseOverBackColor = formButtonMouseOverColor
         Catch ex As Exception
+            Utils.LogException(ex, CLASSNAME & ".New")
         End Try
     End Sub
 
