@@ -156,11 +156,14 @@ Public Class frmTextToImage
                 ' trimmed size; otherwise SnapMessage is shown and the form stays open.
                 If lnLeft > 0 And lnTop > 0 And sz.Width > 0 And sz.Height > 0 Then
                     Dim bmpImg As Bitmap = CaptureImage(RichTextBox1.rchTextBox)
-                    FileName = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\" & INIManager.ApplicationName & "\SC" & Date.Today.Day & Date.Today.Month & Date.Today.Year & Date.Today.TimeOfDay.Hours & Now.Minute & Now.Second & Now.Millisecond & ".png"
+                    FileName = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\" & INIManager.ApplicationName & "\SC" & Date.Today.Day & Date.Today.Month & Date.Today.Year & Now.Hour & Now.Minute & Now.Second & Now.Millisecond & ".png"
                     ' Save without a format writes PNG for an in-memory bitmap; a missing folder
                     ' throws and is logged below, leaving the form open.
-                    bmpImg.Save(FileName)
-                    bmpImg.Dispose()
+                    Try
+                        bmpImg.Save(FileName)
+                    Finally
+                        bmpImg.Dispose()
+                    End Try
                     ' OK tells the caller that FileName and RTF now hold the result.
                     Me.DialogResult = Windows.Forms.DialogResult.OK
                     Me.Close()
@@ -202,7 +205,9 @@ Public Class frmTextToImage
                 rtb.Select(i, 1)
                 If rtb.SelectionType = RichTextBoxSelectionTypes.Text Then
                     ' Drawing one character at a time keeps each character's own font and colour.
-                    grRTBImage.DrawString(rtb.SelectedText, rtb.SelectionFont, New SolidBrush(rtb.SelectionColor), rtb.GetPositionFromCharIndex(i))
+                    Using brush As New SolidBrush(rtb.SelectionColor)
+                        grRTBImage.DrawString(rtb.SelectedText, rtb.SelectionFont, brush, rtb.GetPositionFromCharIndex(i))
+                    End Using
                 End If
             Next i
 
