@@ -15,7 +15,7 @@ Public Class Transparency
 
         'Palette with 256 entries
         Dim pal As Imaging.ColorPalette = nbmp.Palette
-        Dim palindex As Byte = 0
+        Dim palindex As Integer = 0
         Dim index As Integer
 
         Dim i As Integer
@@ -42,10 +42,15 @@ Public Class Transparency
                 ' For the first pixel palindex - 1 is -1 in Integer arithmetic, so InPalette
                 ' searches nothing and a new entry is added.
                 If index = -1 Then
-                    pal.Entries(palindex) = oldbmp.GetPixel(i, j)
-                    'Move to next palette entry
-                    index = palindex
-                    palindex += 1
+                    If palindex < pal.Entries.Length Then
+                        pal.Entries(palindex) = oldbmp.GetPixel(i, j)
+                        'Move to next palette entry
+                        index = palindex
+                        palindex += 1
+                    Else
+                        'Palette is full, so use the closest existing entry
+                        index = NearestInPalette(pal, palindex - 1, oldbmp.GetPixel(i, j))
+                    End If
                 End If
                 'Set the pixel in the bitmap
                 System.Runtime.InteropServices.Marshal.WriteByte(data.Scan0, _
@@ -115,5 +120,30 @@ Public Class Transparency
 
         Return -1
     End Function 'InPalette
+
+    '''<summary>
+    '''Returns the palette index of the color closest to the specified color.
+    '''</summary>
+    Private Shared Function NearestInPalette(ByVal palette As Imaging.ColorPalette, _
+            ByVal maxindex As Integer, ByVal colortofind As Color) As Integer
+
+        Dim best As Integer = 0
+        Dim bestdist As Long = Long.MaxValue
+        Dim i As Integer
+        For i = 0 To maxindex
+            Dim c As Color = palette.Entries(i)
+            Dim da As Long = CLng(c.A) - colortofind.A
+            Dim dr As Long = CLng(c.R) - colortofind.R
+            Dim dg As Long = CLng(c.G) - colortofind.G
+            Dim db As Long = CLng(c.B) - colortofind.B
+            Dim dist As Long = da * da + dr * dr + dg * dg + db * db
+            If dist < bestdist Then
+                bestdist = dist
+                best = i
+            End If
+        Next
+
+        Return best
+    End Function 'NearestInPalette
 
 End Class 'Transparency
