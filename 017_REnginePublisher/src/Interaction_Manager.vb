@@ -926,7 +926,7 @@ Public Class Interaction_Manager
                 If lobjXmlDoc.DocumentElement.Attributes("pack") IsNot Nothing Then
                     lstrPackName = lobjXmlDoc.DocumentElement.Attributes("pack").Value
                 Else
-                    lstrPackName = False
+                    lstrPackName = String.Empty
                 End If
             End If
 
