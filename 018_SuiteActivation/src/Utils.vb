@@ -299,6 +299,7 @@ Public Shared Function GetBelrivoPath() As String
         If Not IsNothing(regKeyApp) Then
             'Application Path
             strDefAppPath = regKeyApp.GetValue("ApplicationPath")
+            regKeyApp.Close()
         End If
         '---------------------------------------------------------
         If Not strDefAppPath Is Nothing And Not strDefAppPath = "" Then
