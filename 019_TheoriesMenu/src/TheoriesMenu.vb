@@ -22,6 +22,7 @@ Public Class TheoriesMenu
     Private globalPackItem As Pack
     Private previewCheck As Boolean = False
     Private interactionName As String
+    Private _contextMenu As ContextMenuStrip
 
     Public Event Selected(ByVal sender As Object, ByVal cntrl As Control)
     Public Event Display(ByVal sender As Object, ByVal controlList As ArrayList)
@@ -102,6 +103,7 @@ Public Class TheoriesMenu
             RaiseEvent DisplayChkbox(Me, CreateCheckbox(CType(sender, Control)))
             Common.blnSearchedInteractivities = False
         Catch ex As Exception
+            Common.LogException(ex, _proc)
 
         End Try
 
@@ -252,7 +254,7 @@ Public Class TheoriesMenu
                 Next
                 RaiseEvent Display(Me, _ThumbnailList)
                 'quick fix for theme based search
-                RaiseEvent ShowInfo(Me, New String() {Common.AllPacks.Item(0).Categories(0).Interactivities(0).Name, Common.AllPacks.Item(0).Categories(0).Interactivities(0).Description})
+                RaiseEvent ShowInfo(Me, New String() {globalPackItem.Categories(0).Interactivities(0).Name, globalPackItem.Categories(0).Interactivities(0).Description})
 
             Else
                 Dim flag As Boolean = False
@@ -352,7 +354,11 @@ Public Class TheoriesMenu
                 previewCheck = True
                 interactionName = CType(thumbnail.Tag.Name, String)
             End If
+            If _contextMenu IsNot Nothing Then
+                _contextMenu.Dispose()
+            End If
             Dim cms As ContextMenuStrip = New ContextMenuStrip()
+            _contextMenu = cms
             ' Menu handlers recover the thumbnail through ToolStripItem.Owner.Tag, and the
             ' Interactivity through the thumbnail's Tag.
             cms.Tag = thumbnail
@@ -625,7 +631,7 @@ Public Class TheoriesMenu
             ' Category buttons only update the info. Interactivity thumbnails also rebuild the
             ' trail as theory, then current page, then pack.
             If Not sender.Tag.GetType.Name.Equals("Category") Then
-                If Not _linkCollection.Contains(CreateLink(_menuItemInfo(0), CType(sender, Control))) Then
+                If Not _linkCollection.Exists(Function(l As LinkLabel) l.Tag Is sender) Then
                     _linkCollection = New Generic.List(Of LinkLabel)
                     _linkCollection.Add(_checkLink)
                     _linkCollection.Add(CreateLink(Common.CurrentPage, CType(sender, Control)))
@@ -656,13 +662,14 @@ Public Class TheoriesMenu
 
                 ' The outline is drawn directly, so any repaint of the thumbnail removes it.
                 ' Pens.Maroon is a shared pen and must not be disposed.
-                Dim g As Graphics = chkCnt.CreateGraphics
+                Using g As Graphics = chkCnt.CreateGraphics
                 Dim p As Pen = Pens.Maroon
 
 
                 ' Width - 1 keeps the right edge inside the control, because DrawRectangle covers
                 ' width + 1 pixels. For example, a 120x90 client draws at 0,0,119,88.
                 g.DrawRectangle(p, New Rectangle(chkCnt.ClientRectangle.Left, chkCnt.ClientRectangle.Top, chkCnt.ClientRectangle.Width - 1, chkCnt.ClientRectangle.Height - 2))
+                End Using
                 prevThumbnail = CType(chkCnt, ThumbnailInterface.ThumbnailBase)
 
             End If
