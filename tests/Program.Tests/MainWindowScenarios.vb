@@ -17,6 +17,7 @@ Public Module MainWindowScenarios
             Case "RecentFirst" : RecentFirst()
             Case "ColourTheme" : ColourTheme()
             Case "EditedAsks" : EditedAsks()
+            Case "RecentCancelled" : RecentCancelled()
             Case "ViewTwice" : ViewTwice()
             Case "FirstNew" : FirstNew()
             Case Else : Return False
@@ -198,6 +199,19 @@ Public Module MainWindowScenarios
             ClickMenu(MainWindow.mnuFile, MainWindow.mnuExit)
             Helper("ReportAll", "exitMessage", objDialogs.Messages)
             Report("stillOpen", Helper("EditorTitle"))
+        End Using
+    End Sub
+
+    ''' <summary>A new Quiz Question changed, then Quiz1 of an earlier session from the recent files: Cancel at the save prompt.</summary>
+    Private Sub RecentCancelled()
+        SaveEarlier()
+        Using objDialogs As Dialogs = OpenMain("Cancel*", AddressOf PickQuizQuestion)
+            NewQuiz()
+            TypeIn(EditorAttribute("Question Text").mtxtTextBox, "Which planet has rings?")
+            ClickMenu(MainWindow.mnuFile, MainWindow.mnuRecentFile, MainWindow.mnuRecentFile.DropDownItems.OfType(Of ToolStripMenuItem)().First(Function(i) i.Available))
+            Helper("ReportAll", "openMessage", objDialogs.Messages)
+            Report("stillOpen", Helper("EditorTitle"))
+            Report("question", EditorAttribute("Question Text").mtxtTextBox.Text)
         End Using
     End Sub
 

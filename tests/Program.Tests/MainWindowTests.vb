@@ -34,6 +34,14 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub CancelAtTheSavePromptOfARecentFileKeepsTheChangedOneOpen()
+        Dim lstLines = RunFolder.Run("RecentCancelled")
+        Assert.Equal("Do you want to save the Untitled1 interactivity? If you choose No, it will be discarded.", RunFolder.Value(lstLines, "openMessage"))
+        Assert.Equal("Quiz Question - Untitled1", RunFolder.Value(lstLines, "stillOpen"))
+        Assert.Equal("Which planet has rings?", RunFolder.Value(lstLines, "question"))
+    End Sub
+
+    <Fact>
     Public Sub AColourThemeFromTheEditorsToolbarSetsItsColours()
         Dim lstLines = RunFolder.Run("ColourTheme")
         Assert.Equal("Default|Ocean", RunFolder.Value(lstLines, "themes"))
