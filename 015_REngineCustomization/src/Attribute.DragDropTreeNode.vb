@@ -75,9 +75,8 @@ Partial Public Class Attribute
                     sourceParentNode = SelectedTreeNode.Parent
                     sourceCurrentNode = SelectedTreeNode
                     ' This drops the trailing " N" from the text, e.g. "Item 3" gives "Item",
-                    ' which is reused to renumber the siblings. Text with no space makes Substring
-                    ' throw, and the drop is only logged.
-                    sourceStringName = (sourceCurrentNode.Text.ToString.Substring(0, sourceCurrentNode.Text.ToString.LastIndexOf(" ")))
+                    ' which is reused to renumber the siblings. Text with no space is kept whole.
+                    sourceStringName = If(sourceCurrentNode.Text.ToString.LastIndexOf(" ") >= 0, sourceCurrentNode.Text.ToString.Substring(0, sourceCurrentNode.Text.ToString.LastIndexOf(" ")), sourceCurrentNode.Text.ToString)
                     ' For these interaction and collection-name pairs the shared slmColCollection
                     ' is reordered instead of this instance's collection; all other cases keep
                     ' mColCollection. The names must match the tree text exactly, case included.
