@@ -299,10 +299,12 @@ Partial Public Class Attribute
                                 Dim lvarSelectedIndex As Object = CType(lobjObjects, Attribute).mcboComboBox.SelectedIndex
 
                                 ' The relation index is 1-based and combo items are 0-based. When
-                                ' the combo has fewer items than the index, the text is appended,
-                                ' which lands in the right slot only if exactly one item is
-                                ' missing.
+                                ' the combo has fewer items than the index, it is padded with empty
+                                ' entries and the text is appended at the index.
                                 If CType(lobjObjects, Attribute).mcboComboBox.Items.Count < mstrRelationIndex Then
+                                    Do While CType(lobjObjects, Attribute).mcboComboBox.Items.Count < CInt(mstrRelationIndex) - 1
+                                        CType(lobjObjects, Attribute).mcboComboBox.Items.Add("")
+                                    Loop
                                     CType(lobjObjects, Attribute).mcboComboBox.Items.Add(senderText)
                                 Else
                                     CType(lobjObjects, Attribute).mcboComboBox.Items(CInt(mstrRelationIndex) - 1) = senderText
@@ -344,6 +346,9 @@ Partial Public Class Attribute
                             If CType(lobjObjects, InputParameter).PType = "VariableChoice" Then
 
                                 If CType(lobjObjects, InputParameter).mcboComboBox.Items.Count < mstrRelationIndex Then
+                                    Do While CType(lobjObjects, InputParameter).mcboComboBox.Items.Count < CInt(mstrRelationIndex) - 1
+                                        CType(lobjObjects, InputParameter).mcboComboBox.Items.Add("")
+                                    Loop
                                     CType(lobjObjects, InputParameter).mcboComboBox.Items.Add(senderText)
                                 Else
                                     CType(lobjObjects, InputParameter).mcboComboBox.Items(CInt(mstrRelationIndex) - 1) = senderText
