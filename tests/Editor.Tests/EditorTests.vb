@@ -234,4 +234,23 @@ Public Class EditorTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub EnterInANumberWhoseTextIsSelectedKeepsTheNumber()
+        Dim frmEditor As frmInteractionEditor = OpenEditor(WorkingCopy("QuizQuestion.xml"))
+        Try
+            ' The user tabs into Points, which selects its text, and presses Enter.
+            Dim objPoints As Attribute = AttributeOf(frmEditor, "Points")
+            Raise(objPoints.mtxtTextBox, "Enter")
+            objPoints.mtxtTextBox.SelectAll()
+            Using objAnswerer As New DialogAnswerer(DialogResult.OK)
+                Raise(objPoints.mtxtTextBox, "KeyPress", New KeyPressEventArgs(ChrW(13)))
+                Assert.Empty(objAnswerer.Seen)
+            End Using
+            Assert.Equal("10", objPoints.AttributeValue)
+            Assert.Equal("10", objPoints.mtxtTextBox.Text)
+        Finally
+            CloseEditor(frmEditor)
+        End Try
+    End Sub
+
 End Class
