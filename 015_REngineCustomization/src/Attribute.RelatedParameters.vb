@@ -77,9 +77,12 @@ Partial Public Class Attribute
                         If CType(objNextItem, Attribute).AttributeType = "VariableChoice" Then
                             ' Comparing Items.Count with the String index relies on implicit
                             ' numeric conversion. A non-numeric index throws and ends the whole
-                            ' update. Add appends at the end, so the item lands in slot index only
-                            ' when the list already holds index-1 items.
+                            ' update. A shorter list is padded with empty entries, so the item
+                            ' lands in slot index.
                             If CType(objNextItem, Attribute).mcboComboBox.Items.Count < mstrRelationIndex Then
+                                Do While CType(objNextItem, Attribute).mcboComboBox.Items.Count < CInt(mstrRelationIndex) - 1
+                                    CType(objNextItem, Attribute).mcboComboBox.Items.Add("")
+                                Loop
                                 CType(objNextItem, Attribute).mcboComboBox.Items.Add(mstrAttrvalue)
                             Else
                                 CType(objNextItem, Attribute).mcboComboBox.Items(CInt(mstrRelationIndex) - 1) = mstrAttrvalue
@@ -98,6 +101,9 @@ Partial Public Class Attribute
                             End If
                         ElseIf CType(objNextItem, Attribute).AttributeType = "VariableMultipleChoice" Then
                             If CType(objNextItem, Attribute).mlstListBox.Items.Count < mstrRelationIndex Then
+                                Do While CType(objNextItem, Attribute).mlstListBox.Items.Count < CInt(mstrRelationIndex) - 1
+                                    CType(objNextItem, Attribute).mlstListBox.Items.Add("")
+                                Loop
                                 CType(objNextItem, Attribute).mlstListBox.Items.Add(mstrAttrvalue)
                             Else
                                 CType(objNextItem, Attribute).mlstListBox.Items(CInt(mstrRelationIndex) - 1) = mstrAttrvalue
@@ -159,6 +165,9 @@ Partial Public Class Attribute
 
 
                             If CType(objNextItem, InputParameter).mcboComboBox.Items.Count < mstrRelationIndex Then
+                                Do While CType(objNextItem, InputParameter).mcboComboBox.Items.Count < CInt(mstrRelationIndex) - 1
+                                    CType(objNextItem, InputParameter).mcboComboBox.Items.Add("")
+                                Loop
                                 CType(objNextItem, InputParameter).mcboComboBox.Items.Add(mstrAttrvalue)
                             Else
                                 CType(objNextItem, InputParameter).mcboComboBox.Items(CInt(mstrRelationIndex) - 1) = mstrAttrvalue
@@ -172,6 +181,9 @@ Partial Public Class Attribute
 
                         ElseIf CType(objNextItem, InputParameter).PType = "VariableMultipleChoice" Then
                             If CType(objNextItem, InputParameter).mlstListBox.Items.Count < mstrRelationIndex Then
+                                Do While CType(objNextItem, InputParameter).mlstListBox.Items.Count < CInt(mstrRelationIndex) - 1
+                                    CType(objNextItem, InputParameter).mlstListBox.Items.Add("")
+                                Loop
                                 CType(objNextItem, InputParameter).mlstListBox.Items.Add(mstrAttrvalue)
                             Else
                                 CType(objNextItem, InputParameter).mlstListBox.Items(CInt(mstrRelationIndex) - 1) = mstrAttrvalue
@@ -250,6 +262,9 @@ Partial Public Class Attribute
                         If TypeOf objNextItem Is Attribute Then
                             If CType(objNextItem, Attribute).AttributeType = "VariableChoice" Then
                                 If CType(objNextItem, Attribute).mcboComboBox.Items.Count < mstrRelationIndex Then
+                                    Do While CType(objNextItem, Attribute).mcboComboBox.Items.Count < CInt(mstrRelationIndex) - 1
+                                        CType(objNextItem, Attribute).mcboComboBox.Items.Add("")
+                                    Loop
                                     CType(objNextItem, Attribute).mcboComboBox.Items.Add(mstrAttrvalue)
                                 Else
                                     CType(objNextItem, Attribute).mcboComboBox.Items(CInt(mstrRelationIndex) - 1) = mstrAttrvalue
@@ -262,6 +277,9 @@ Partial Public Class Attribute
                                 End If
                             ElseIf CType(objNextItem, Attribute).AttributeType = "VariableMultipleChoice" Then
                                 If CType(objNextItem, Attribute).mlstListBox.Items.Count < mstrRelationIndex Then
+                                    Do While CType(objNextItem, Attribute).mlstListBox.Items.Count < CInt(mstrRelationIndex) - 1
+                                        CType(objNextItem, Attribute).mlstListBox.Items.Add("")
+                                    Loop
                                     CType(objNextItem, Attribute).mlstListBox.Items.Add(mstrAttrvalue)
                                 Else
                                     CType(objNextItem, Attribute).mlstListBox.Items(CInt(mstrRelationIndex) - 1) = mstrAttrvalue
@@ -309,6 +327,9 @@ Partial Public Class Attribute
 
 
                                 If CType(objNextItem, InputParameter).mcboComboBox.Items.Count < mstrRelationIndex Then
+                                    Do While CType(objNextItem, InputParameter).mcboComboBox.Items.Count < CInt(mstrRelationIndex) - 1
+                                        CType(objNextItem, InputParameter).mcboComboBox.Items.Add("")
+                                    Loop
                                     CType(objNextItem, InputParameter).mcboComboBox.Items.Add(mstrAttrvalue)
                                 Else
                                     CType(objNextItem, InputParameter).mcboComboBox.Items(CInt(mstrRelationIndex) - 1) = mstrAttrvalue
@@ -322,6 +343,9 @@ Partial Public Class Attribute
 
                             ElseIf CType(objNextItem, InputParameter).PType = "VariableMultipleChoice" Then
                                 If CType(objNextItem, InputParameter).mlstListBox.Items.Count < mstrRelationIndex Then
+                                    Do While CType(objNextItem, InputParameter).mlstListBox.Items.Count < CInt(mstrRelationIndex) - 1
+                                        CType(objNextItem, InputParameter).mlstListBox.Items.Add("")
+                                    Loop
                                     CType(objNextItem, InputParameter).mlstListBox.Items.Add(mstrAttrvalue)
                                 Else
                                     CType(objNextItem, InputParameter).mlstListBox.Items(CInt(mstrRelationIndex) - 1) = mstrAttrvalue
