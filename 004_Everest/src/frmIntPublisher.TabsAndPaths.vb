@@ -164,7 +164,7 @@ Partial Public Class frmIntPublisher
          strFileName = strSelectedInteractivity.Split("\"c)
          ' Drops the last path segment and then the trailing backslash. For example,
          ' "C:\Work\Quiz\quiz.int" becomes "C:\Work\Quiz\" and then "C:\Work\Quiz".
-         strSelectedInteractivityWorksapce = strSelectedInteractivity.Replace(strFileName(strFileName.Length - 1), "")
+         strSelectedInteractivityWorksapce = strSelectedInteractivity.Substring(0, strSelectedInteractivity.Length - strFileName(strFileName.Length - 1).Length)
          'Bug Id: #5179
          'Issue: Extra '\' is appeneded after publishing interaction
          'Date: 09 April 2009
