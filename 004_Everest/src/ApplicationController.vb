@@ -2221,6 +2221,7 @@ Partial Public Class ApplicationController
                         frmPublish.FlashClicked = True
                         Dim pubFR As Object = New frmIntPublisher()
                         pubFR.showDialog()
+                        pubFR.Dispose()
                         ' Any error while closing the publish form is ignored.
                         If Not (GlobalVars.frmPublishInst Is Nothing) Then
                             Try
@@ -2234,6 +2235,7 @@ Partial Public Class ApplicationController
                         frmPublish.FlashClicked = False
                         Dim pubFR As Object = New frmIntPublisher()
                         pubFR.showDialog()
+                        pubFR.Dispose()
 
                         If Not (GlobalVars.frmPublishInst Is Nothing) Then
                             Try
