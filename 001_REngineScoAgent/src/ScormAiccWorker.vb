@@ -427,7 +427,7 @@ Public Class ScormAiccWorker
                         End If
                     Next
 
-                    If (Convert.ToDouble(selectedVersionType) < 7.4) Then
+                    If (Convert.ToDouble(selectedVersionType, System.Globalization.CultureInfo.InvariantCulture) < 7.4) Then
                         MsgBox(Utils.GetString("TincanPublishVersionChk1") + Utils.GetString("Everest") + Utils.GetString("TincanPublishVersionChk2"), MsgBoxStyle.Critical, Utils.GetString("Everest"))
                         Return
                     End If
