@@ -129,6 +129,7 @@ Partial Public Class EverestMain
                             Dim converterUI As New ConversionManager()
                             ' ShowDialog returns a DialogResult, and 1 is DialogResult.OK.
                             Dim returnVal As Integer = converterUI.ShowDialog()
+                            converterUI.Dispose()
 
                             If returnVal = DialogResult.OK Then ' OK was clicked
                                 'Backup the interactivity if gbConvertInteractivity is set

@@ -404,6 +404,7 @@ Public Class MenuToolbarView
                                     Dim frmCL As New ConversionManager
                                     Dim strResult As Integer
                                     strResult = frmCL.ShowDialog()
+                                    frmCL.Dispose()
                                     ' A result of 1 is DialogResult.OK. Any other result leaves
                                     ' the file unconverted and unstamped.
                                     If strResult = 1 Then
