@@ -530,6 +530,7 @@ Partial Public Class frmInteractionEditor
                 If Not spellCheckerRunning Then
                     spellCheckerRunning = True
                     Utils.Delay(1)
+                    oldCursor = Me.Cursor
                     Cursor.Current = Cursors.WaitCursor
                     ActivateSpellChecker()
                 End If
