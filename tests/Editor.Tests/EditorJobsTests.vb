@@ -339,6 +339,51 @@ Public Class EditorJobsTests
     End Sub
 
     <Fact>
+    Public Sub UpdateAfterNoToSavingAnotherQuestionChangesTheQuestionShown()
+        Start()
+        Dim strLibrary As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), "Raptivity", "Question Library")
+        Dim strPlanets As String = Path.Combine(strLibrary, "Planets.CSV")
+        Dim blnLeft As Boolean = File.Exists(strPlanets), blnMade As Boolean = Not Directory.Exists(strLibrary)
+        Directory.CreateDirectory(strLibrary)
+        File.Copy(Path.Combine(RunFolder, "ProgramData", "Raptivity", "Question Library", "Planets.CSV"), strPlanets, True)
+        Dim frmEditor As frmInteractionEditor = OpenScreen(WorkingCopy("ImageHotspot.xml"), "Question")
+        Try
+            ' The user starts to change one question, picks another and answers No to saving the
+            ' first, then changes the second and presses Update.
+            Dim lstUpdated As String() = Nothing
+            Using New DialogAnswerer(DialogResult.Cancel, Sub(f)
+                                                              If Not TypeOf f Is frmQuestionLibrary Then Exit Sub
+                                                              Dim tvwQuestions As TreeView = CType(f.Controls.Find("gblQuestionTreeView", True).Single(), TreeView)
+                                                              Dim mnuModify As ToolStripMenuItem = CType(CType(CType(f.Controls.Find("menuStrip1", True).Single(), MenuStrip).Items("EditToolStripMenuItem"), ToolStripMenuItem).DropDownItems("ModifyToolStripMenuItem"), ToolStripMenuItem)
+                                                              Dim txtQuestion As Control = f.Controls.Find("txtBxQuestion", True).Single()
+                                                              tvwQuestions.SelectedNode = tvwQuestions.Nodes("Planets").Nodes(0)
+                                                              mnuModify.DropDownItems("tsModifyQuestion").PerformClick()
+                                                              txtQuestion.Text = "Which planet is the hottest?"
+                                                              Raise(txtQuestion, "KeyDown", New KeyEventArgs(Keys.T))
+                                                              Using objNo As New DialogAnswerer(DialogResult.No)
+                                                                  objNo.Seen.Add(f)
+                                                                  tvwQuestions.SelectedNode = tvwQuestions.Nodes("Planets").Nodes(1)
+                                                              End Using
+                                                              mnuModify.DropDownItems("tsModifyQuestion").PerformClick()
+                                                              txtQuestion.Text = "Which planet has the most moons?"
+                                                              Raise(f.Controls.Find("btnUpdate", True).Single(), "Click")
+                                                              lstUpdated = File.ReadAllLines(strPlanets)
+                                                          End Sub)
+                Raise(AttributeOf(frmEditor, "Question Library").mdtLinkLabel, "Click")
+            End Using
+            Assert.Contains("Which planet is closest to the Sun?,3,Mercury,Venus,Earth", lstUpdated)
+            Assert.Contains("Which planet has the most moons?,2,Jupiter,Mars", lstUpdated)
+        Finally
+            CloseEditor(frmEditor)
+            If blnMade Then
+                Directory.Delete(strLibrary, True)
+            ElseIf Not blnLeft Then
+                File.Delete(strPlanets)
+            End If
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub CropDraggedInTheImageEditorSavesTheWholeSelection()
         Start()
         ' 200 by 150 pixels: the left half red, the right half blue.
