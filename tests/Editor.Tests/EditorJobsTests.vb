@@ -384,6 +384,47 @@ Public Class EditorJobsTests
     End Sub
 
     <Fact>
+    Public Sub ImportingATakenFolderTwiceGivesEachCopyItsOwnName()
+        Start()
+        Dim strLibrary As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), "Raptivity", "Question Library")
+        Dim strPlanets As String = Path.Combine(RunFolder, "ProgramData", "Raptivity", "Question Library", "Planets.CSV")
+        Dim blnLeft As Boolean = File.Exists(Path.Combine(strLibrary, "Planets.CSV")), blnMade As Boolean = Not Directory.Exists(strLibrary)
+        Directory.CreateDirectory(strLibrary)
+        File.Copy(strPlanets, Path.Combine(strLibrary, "Planets.CSV"), True)
+        Dim frmEditor As frmInteractionEditor = OpenScreen(WorkingCopy("ImageHotspot.xml"), "Question")
+        Dim lstFolders As List(Of String) = Nothing
+        Try
+            ' Import from CSV of Planets.csv, twice, with the folder Planets in the library.
+            Using New DialogAnswerer(DialogResult.Cancel, Sub(f)
+                                                              If Not TypeOf f Is frmQuestionLibrary Then Exit Sub
+                                                              Dim mnuOptions As ToolStripMenuItem = CType(CType(f.Controls.Find("menuStrip1", True).Single(), MenuStrip).Items("OptionsToolStripMenuItem"), ToolStripMenuItem)
+                                                              For Each intTime As Integer In {1, 2}
+                                                                  Using objOpen As New DialogAnswerer(DialogResult.OK, Sub(d) AnswerFileDialog(d, strPlanets))
+                                                                      objOpen.Seen.Add(f)
+                                                                      mnuOptions.DropDownItems("ImportToolStripMenuItem").PerformClick()
+                                                                  End Using
+                                                              Next
+                                                              lstFolders = CType(f.Controls.Find("gblQuestionTreeView", True).Single(), TreeView).Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text).ToList()
+                                                          End Sub)
+                Raise(AttributeOf(frmEditor, "Question Library").mdtLinkLabel, "Click")
+            End Using
+            Assert.Single(lstFolders, "Copy (1) of Planets")
+            Assert.Contains("Copy (2) of Planets", lstFolders)
+            Assert.True(File.Exists(Path.Combine(strLibrary, "Copy (2) of Planets.CSV")))
+        Finally
+            CloseEditor(frmEditor)
+            For Each strCopy As String In Directory.GetFiles(strLibrary, "Copy (*) of Planets.CSV")
+                File.Delete(strCopy)
+            Next
+            If blnMade Then
+                Directory.Delete(strLibrary, True)
+            ElseIf Not blnLeft Then
+                File.Delete(Path.Combine(strLibrary, "Planets.CSV"))
+            End If
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub CropDraggedInTheImageEditorSavesTheWholeSelection()
         Start()
         ' 200 by 150 pixels: the left half red, the right half blue.
