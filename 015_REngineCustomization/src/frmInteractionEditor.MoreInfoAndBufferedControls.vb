@@ -255,7 +255,7 @@ Partial Public Class frmInteractionEditor
                 Try
                     ' An unparseable version on either side is logged here, and the update is
                     ' skipped.
-                    If (Double.Parse(serverVersion) > Double.Parse(localVersion)) Then
+                    If (Double.Parse(serverVersion, System.Globalization.CultureInfo.InvariantCulture) > Double.Parse(localVersion, System.Globalization.CultureInfo.InvariantCulture)) Then
                         ' Order matters. The server XML is saved under ServerAssets before
                         ' CountImagesToDownload reads both files from disk. CopyAssetsFromServer
                         ' runs last because it fetches only names that CountImagesToDownload put
@@ -395,7 +395,7 @@ Partial Public Class frmInteractionEditor
                                     If clientVersion = "" Then
                                         clientVersion = "0"
                                     End If
-                                    If Double.Parse(serverVersion) > Double.Parse(clientVersion) Then
+                                    If Double.Parse(serverVersion, System.Globalization.CultureInfo.InvariantCulture) > Double.Parse(clientVersion, System.Globalization.CultureInfo.InvariantCulture) Then
                                         AttributeName = GetAttributeValue(newnode, "name")
                                         DownloadImagesFiles.Add(AttributeName)
                                     End If
