@@ -61,6 +61,17 @@ Public Class ExplorerTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ShowingAllModelsOfATheoryShowsItsFirstModelInTheInfoPane()
+        Using objExplorer As MediaExplorer = OpenExplorer()
+            CType(objExplorer.Controls.Find("FirstPrinciplesofInstruction", True)(0), BasicContorls.RaptivityMenu).PerformClick()
+            Find(Of CheckBox)(objExplorer).Checked = True
+            Application.DoEvents()
+            Dim objInfo As Label = CType(GetType(MediaExplorer).GetField("lblInfoName", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(objExplorer), Label)
+            Assert.Equal("Text Slide", objInfo.Text)
+        End Using
+    End Sub
+
     Private Function FavoriteNames() As String()
         Dim objDoc As New XmlDocument
         objDoc.Load(Common.AllUsersMyFavoritesXmlPath)
