@@ -96,6 +96,26 @@ Public Class EditorTests
     End Sub
 
     <Fact>
+    Public Sub DefaultThemeAfterAnotherPutsTheModelsColourBackAndUndoRedoKeepIt()
+        Dim frmEditor As frmInteractionEditor = OpenEditor(WorkingCopy("TextSlide.xml"))
+        Try
+            ' Background Themes in the editor's toolbar: Ocean, then Default.
+            Dim objThemes As ToolStripSplitButton = CType(frmEditor.Controls.Find("tlbMain", True).Cast(Of ToolStrip)().Single().Items("tlbColorTheme"), ToolStripSplitButton)
+            Dim objTitle As Attribute = AttributeOf(frmEditor, "Title Color")
+            objThemes.DropDownItems(1).PerformClick()
+            Assert.Equal("#0B4F8A", objTitle.AttributeValue)
+            objThemes.DropDownItems(0).PerformClick()
+            Assert.Equal("#1F3A5F", objTitle.AttributeValue)
+            frmEditor.Undo()
+            Assert.Equal("#0B4F8A", objTitle.AttributeValue)
+            frmEditor.Redo()
+            Assert.Equal("#1F3A5F", objTitle.AttributeValue)
+        Finally
+            CloseEditor(frmEditor)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ExpressWizardOpensOnTheDefinition()
         Dim objInteraction As Interaction = Load(WorkingCopy("TextSlide.xml"))
         Dim lstLabels As New List(Of String)
