@@ -233,6 +233,7 @@ Partial Public Class InteractionInterface
             mfrmInteractionWizard.axWizardPreview.Movie = " "
             mfrmPreviewHandler.musrInteraction = musrInteraction
             mfrmPreviewHandler.ShowDialog()
+            mfrmPreviewHandler.Dispose()
             mfrmInteractionWizard.axWizardPreview.Movie = jnkStr
         Catch ex As Exception
             Utils.LogException(ex, "InteractionInterface.ShowPreview")
