@@ -683,7 +683,7 @@ Partial Public Class Attribute
             ' FromHtml accepts forms such as "#RRGGBB" or a colour name. Other text throws, and
             ' the method then returns Nothing after the preview has already been added to the
             ' container.
-            mPicBoxColor.BackColor = ColorTranslator.FromHtml(mstrAttrvalue)
+            mPicBoxColor.BackColor = ColorTranslator.FromHtml(Split(mstrAttrvalue, "*")(0))
             AddHandler mcmdButton.Click, AddressOf ColorDialogBoxButton_Click
             AddHandler mcmdButton.Enter, AddressOf ShowHelpOnEnter
             AddHandler mcmdButton.MouseClick, AddressOf ShowHelpOnEnter

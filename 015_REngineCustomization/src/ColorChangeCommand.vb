@@ -93,7 +93,7 @@ Friend Class ColorChangeCommand
                 ' FromHtml takes strings such as "#FF8000" or a named color; one it cannot parse
                 ' throws after AttributeValue has already been set, and the exception is only
                 ' logged.
-                CType(mObjTarget, Attribute).mPicBoxColor.BackColor = ColorTranslator.FromHtml(mstrNewValue)
+                CType(mObjTarget, Attribute).mPicBoxColor.BackColor = ColorTranslator.FromHtml(Split(mstrNewValue, "*")(0))
                 mblnChangedFlag = True
                 If Not pblnIsColorThemeRedo Then
                     ' The flag is False only while the tree node is selected and True again right
@@ -109,7 +109,7 @@ Friend Class ColorChangeCommand
                 End If
             ElseIf TypeOf mObjTarget Is InputParameter Then
                 CType(mObjTarget, InputParameter).PValue = mstrNewValue
-                CType(mObjTarget, InputParameter).mPicBoxColor.BackColor = ColorTranslator.FromHtml(mstrNewValue)
+                CType(mObjTarget, InputParameter).mPicBoxColor.BackColor = ColorTranslator.FromHtml(Split(mstrNewValue, "*")(0))
                 mblnChangedFlag = True
                 If Not pblnIsColorThemeRedo Then
                     mblnChangedFlag = False
@@ -133,7 +133,7 @@ Friend Class ColorChangeCommand
         Try
             If TypeOf mObjTarget Is Attribute Then
                 CType(mObjTarget, Attribute).AttributeValue = mstrOrgValue
-                CType(mObjTarget, Attribute).mPicBoxColor.BackColor = ColorTranslator.FromHtml(mstrOrgValue)
+                CType(mObjTarget, Attribute).mPicBoxColor.BackColor = ColorTranslator.FromHtml(Split(mstrOrgValue, "*")(0))
                 mblnChangedFlag = True
                 If Not pblnIsColorThemeUndo Then
                     mblnChangedFlag = False
@@ -146,7 +146,7 @@ Friend Class ColorChangeCommand
                 End If
             ElseIf TypeOf mObjTarget Is InputParameter Then
                 CType(mObjTarget, InputParameter).PValue = mstrOrgValue
-                CType(mObjTarget, InputParameter).mPicBoxColor.BackColor = ColorTranslator.FromHtml(mstrOrgValue)
+                CType(mObjTarget, InputParameter).mPicBoxColor.BackColor = ColorTranslator.FromHtml(Split(mstrOrgValue, "*")(0))
                 mblnChangedFlag = True
                 If Not pblnIsColorThemeUndo Then
                     mblnChangedFlag = False
