@@ -208,6 +208,29 @@ Public Class EditorTests
     End Sub
 
     <Fact>
+    Public Sub ImageEditorRotatesAnOddSizedImageWithoutLosingAPixel()
+        Start()
+        Using objBitmap As New Drawing.Bitmap(5, 2)
+            objBitmap.Save(Path.Combine(WorkFolder, "five.png"), Drawing.Imaging.ImageFormat.Png)
+        End Using
+        Utils.mgstrPicturePath = WorkFolder & "/"
+        Utils.UndoStack = New Stack()
+        Utils.RedoStack = New Stack()
+        Dim frmEditor As New frmImageEditor With {.FileName = "five.png"}
+        frmEditor.Show()
+        Application.DoEvents()
+        Try
+            Dim picImage As PictureBox = CType(frmEditor.Controls.Find("cropPictureBox", True).Single(), PictureBox)
+            Raise(frmEditor.Controls.Find("btnRotateClockwise", True).Single(), "Click")
+            Assert.Equal(New Drawing.Size(2, 5), picImage.Image.Size)
+            Raise(frmEditor.Controls.Find("btnRotateCounterClockwise", True).Single(), "Click")
+            Assert.Equal(New Drawing.Size(5, 2), picImage.Image.Size)
+        Finally
+            CloseEditor(frmEditor)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ExportToXMLAndXLSWritesTheValuesAndImportAppliesThem()
         Dim strFile As String = WorkingCopy("QuizQuestion.xml")
         Dim objInteraction As Interaction = Load(strFile)
