@@ -798,7 +798,7 @@ Public Class TextFontSettings
             format.Alignment = StringAlignment.Center
             format.LineAlignment = StringAlignment.Center
             Me.btnSelectInstrColor.Text = String.Empty
-            e.Graphics.DrawString("Select Color", myButton.Font, myBrush, e.ClipRectangle, format)
+            e.Graphics.DrawString("Select Color", myButton.Font, myBrush, New RectangleF(0, 0, myButton.Width, myButton.Height), format)
             myBrush.Dispose()
             format.Dispose()
         Catch ex As Exception
@@ -837,7 +837,7 @@ Public Class TextFontSettings
             format.Alignment = StringAlignment.Center
             format.LineAlignment = StringAlignment.Center
             Me.btnSelectOtherColor.Text = String.Empty
-            e.Graphics.DrawString("Select Color", myButton.Font, myBrush, e.ClipRectangle, format)
+            e.Graphics.DrawString("Select Color", myButton.Font, myBrush, New RectangleF(0, 0, myButton.Width, myButton.Height), format)
             myBrush.Dispose()
             format.Dispose()
         Catch ex As Exception
@@ -877,7 +877,7 @@ Public Class TextFontSettings
             format.Alignment = StringAlignment.Center
             format.LineAlignment = StringAlignment.Center
             Me.btnSelectTitleColor.Text = String.Empty
-            e.Graphics.DrawString("Select Color", myButton.Font, myBrush, e.ClipRectangle, format)
+            e.Graphics.DrawString("Select Color", myButton.Font, myBrush, New RectangleF(0, 0, myButton.Width, myButton.Height), format)
             myBrush.Dispose()
             format.Dispose()
         Catch ex As Exception

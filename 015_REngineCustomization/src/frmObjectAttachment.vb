@@ -663,7 +663,7 @@ errhandle:
             CmdOk.Text = String.Empty
 
             'Tell e, THIS guy to draw a string with brush from its font, for the given rectangle, with the given format (text style)
-            e.Graphics.DrawString("Insert", btn.Font, brush, e.ClipRectangle, fmt)
+            e.Graphics.DrawString("Insert", btn.Font, brush, New RectangleF(0, 0, btn.Width, btn.Height), fmt)
 
             'We don't need this anymore, so lets get rid of it
             brush.Dispose()

@@ -1268,7 +1268,7 @@ Public Class frmQuestionLibrary
             ' Text is cleared so the button draws no caption of its own. The visible caption is
             ' always the literal below, whatever Text holds.
             btnInsert.Text = String.Empty
-            e.Graphics.DrawString("Update this question", btn.Font, brush, e.ClipRectangle, format)
+            e.Graphics.DrawString("Update this question", btn.Font, brush, New RectangleF(0, 0, btn.Width, btn.Height), format)
 
             brush.Dispose()
             format.Dispose()
