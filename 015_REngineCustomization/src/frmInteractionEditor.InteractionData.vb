@@ -263,19 +263,10 @@ Partial Public Class frmInteractionEditor
 
             ' The dialog is modal. The tab images are restored only after it closes.
             DialogObject.ShowDialog()
-            tabHTML5_Preview_dis.Visible = False
-            tabHTML5_Preview.Visible = True
-            If (mblnInteractivityPreviewMode = True) Then
-                tabQuickview.Visible = True
-                tabQuickview_dis.Visible = False
-            Else
-                tabEditor.Visible = True
-                tabEditor_dis.Visible = False
-            End If
 
         Catch ex As Exception
-            ' On failure this switches the dialog to its message panel, shows it and restores
-            ' the tab images.
+            ' On failure this switches the dialog to its message panel and shows it. Finally
+            ' restores the tab images on both paths.
             If Not DialogObject Is Nothing Then
                 DialogObject.lblTitle.Text = "HTML5 Preview"
                 DialogObject.web_HTML5Preview.Visible = False
@@ -291,6 +282,7 @@ Partial Public Class frmInteractionEditor
             Catch ex2 As Exception
                 LogException(ex2, "frmInteractionEditor.vb.tabHTML5_Preview_Click")
             End Try
+        Finally
             tabHTML5_Preview_dis.Visible = False
             tabHTML5_Preview.Visible = True
             If (mblnInteractivityPreviewMode = True) Then
@@ -300,7 +292,6 @@ Partial Public Class frmInteractionEditor
                 tabEditor.Visible = True
                 tabEditor_dis.Visible = False
             End If
-        Finally
             If Not DialogObject Is Nothing Then
                 DialogObject.Dispose()
             End If
