@@ -291,12 +291,8 @@ Public Class EditorJobsTests
     <Fact>
     Public Sub QuestionFromTheQuestionLibraryFillsTheQuestionScreen()
         Start()
-        ' The question library the install leaves in the common application data folder.
-        Dim strLibrary As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), "Raptivity", "Question Library")
-        Dim strPlanets As String = Path.Combine(strLibrary, "Planets.CSV")
-        Dim blnLeft As Boolean = File.Exists(strPlanets), blnMade As Boolean = Not Directory.Exists(strLibrary)
-        Directory.CreateDirectory(strLibrary)
-        File.Copy(Path.Combine(RunFolder, "ProgramData", "Raptivity", "Question Library", "Planets.CSV"), strPlanets, True)
+        Dim objLibrary As New PlanetsLibrary(RunFolder)
+        Dim strPlanets As String = objLibrary.Planets
         Dim frmEditor As frmInteractionEditor = OpenScreen(WorkingCopy("ImageHotspot.xml"), "Question")
         Try
             ' Launch Question Library: the user modifies a question of three choices and removes it
@@ -330,22 +326,15 @@ Public Class EditorJobsTests
             Assert.Equal("Mars", AttributeOf(frmEditor, "Choice 2").mtxtTextBox.Text)
         Finally
             CloseEditor(frmEditor)
-            If blnMade Then
-                Directory.Delete(strLibrary, True)
-            ElseIf Not blnLeft Then
-                File.Delete(strPlanets)
-            End If
+            objLibrary.Dispose()
         End Try
     End Sub
 
     <Fact>
     Public Sub UpdateAfterNoToSavingAnotherQuestionChangesTheQuestionShown()
         Start()
-        Dim strLibrary As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), "Raptivity", "Question Library")
-        Dim strPlanets As String = Path.Combine(strLibrary, "Planets.CSV")
-        Dim blnLeft As Boolean = File.Exists(strPlanets), blnMade As Boolean = Not Directory.Exists(strLibrary)
-        Directory.CreateDirectory(strLibrary)
-        File.Copy(Path.Combine(RunFolder, "ProgramData", "Raptivity", "Question Library", "Planets.CSV"), strPlanets, True)
+        Dim objLibrary As New PlanetsLibrary(RunFolder)
+        Dim strPlanets As String = objLibrary.Planets
         Dim frmEditor As frmInteractionEditor = OpenScreen(WorkingCopy("ImageHotspot.xml"), "Question")
         Try
             ' The user starts to change one question, picks another and answers No to saving the
@@ -375,22 +364,15 @@ Public Class EditorJobsTests
             Assert.Contains("Which planet has the most moons?,2,Jupiter,Mars", lstUpdated)
         Finally
             CloseEditor(frmEditor)
-            If blnMade Then
-                Directory.Delete(strLibrary, True)
-            ElseIf Not blnLeft Then
-                File.Delete(strPlanets)
-            End If
+            objLibrary.Dispose()
         End Try
     End Sub
 
     <Fact>
     Public Sub ImportingATakenFolderTwiceGivesEachCopyItsOwnName()
         Start()
-        Dim strLibrary As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), "Raptivity", "Question Library")
+        Dim objLibrary As New PlanetsLibrary(RunFolder)
         Dim strPlanets As String = Path.Combine(RunFolder, "ProgramData", "Raptivity", "Question Library", "Planets.CSV")
-        Dim blnLeft As Boolean = File.Exists(Path.Combine(strLibrary, "Planets.CSV")), blnMade As Boolean = Not Directory.Exists(strLibrary)
-        Directory.CreateDirectory(strLibrary)
-        File.Copy(strPlanets, Path.Combine(strLibrary, "Planets.CSV"), True)
         Dim frmEditor As frmInteractionEditor = OpenScreen(WorkingCopy("ImageHotspot.xml"), "Question")
         Dim lstFolders As List(Of String) = Nothing
         Try
@@ -410,17 +392,13 @@ Public Class EditorJobsTests
             End Using
             Assert.Single(lstFolders, "Copy (1) of Planets")
             Assert.Contains("Copy (2) of Planets", lstFolders)
-            Assert.True(File.Exists(Path.Combine(strLibrary, "Copy (2) of Planets.CSV")))
+            Assert.True(File.Exists(Path.Combine(objLibrary.Folder, "Copy (2) of Planets.CSV")))
         Finally
             CloseEditor(frmEditor)
-            For Each strCopy As String In Directory.GetFiles(strLibrary, "Copy (*) of Planets.CSV")
+            For Each strCopy As String In Directory.GetFiles(objLibrary.Folder, "Copy (*) of Planets.CSV")
                 File.Delete(strCopy)
             Next
-            If blnMade Then
-                Directory.Delete(strLibrary, True)
-            ElseIf Not blnLeft Then
-                File.Delete(Path.Combine(strLibrary, "Planets.CSV"))
-            End If
+            objLibrary.Dispose()
         End Try
     End Sub
 
@@ -466,4 +444,25 @@ Public Class EditorJobsTests
         End Using
     End Sub
 
+    ''' <summary>The question library the install leaves in the common application data folder, with the
+    ''' run folder's Planets.CSV in it; Dispose leaves the folder as it was found.</summary>
+    Private Class PlanetsLibrary
+        Implements IDisposable
+        Public ReadOnly Folder As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), "Raptivity", "Question Library")
+        Public ReadOnly Planets As String = Path.Combine(Folder, "Planets.CSV")
+        Private ReadOnly blnLeft As Boolean = File.Exists(Planets), blnMade As Boolean = Not Directory.Exists(Folder)
+
+        Public Sub New(ByVal strRunFolder As String)
+            Directory.CreateDirectory(Folder)
+            File.Copy(Path.Combine(strRunFolder, "ProgramData", "Raptivity", "Question Library", "Planets.CSV"), Planets, True)
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            If blnMade Then
+                Directory.Delete(Folder, True)
+            ElseIf Not blnLeft Then
+                File.Delete(Planets)
+            End If
+        End Sub
+    End Class
 End Class
