@@ -78,9 +78,9 @@ Public Class GraphMaker
             NoOfColumns = Convert.ToInt32(CType(xlSheet.Cells(Rows, 2), excel.Range).Text.ToString())
             Rows += 1
 
-            ' Bounds are inclusive, so NoOfRows + 1 rows are read: with B1 = 2, rows 3 to 5 are
-            ' read and keyed 0 to 2. Any empty cell aborts the whole read.
-            For Rows = 3 To NoOfRows + 3
+            ' Bounds are inclusive, so NoOfRows rows are read: with B1 = 2, rows 3 and 4 are
+            ' read and keyed 0 and 1. Any empty cell aborts the whole read.
+            For Rows = 3 To NoOfRows + 2
                 GraphDetails = New GraphItem
                 For cCount = 1 To NoOfColumns + 2
                     If String.IsNullOrEmpty(CType(xlSheet.Cells(Rows, cCount), excel.Range).Text.ToString()) Then

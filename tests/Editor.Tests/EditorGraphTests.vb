@@ -103,4 +103,17 @@ Public Class EditorGraphTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub ASheetOfAsManyRowsAsItsRowCountSaysIsReadWhole()
+        ' The graph sheet's other layout: the row count in B1, the value columns in B2, then per row two labels and its values.
+        Dim strWorkbook As String = Workbook({"Rows", 2}, {"Columns", 1}, {"Coal", "Share", 20}, {"Gas", "Share", 35})
+        Dim lstMessages As New List(Of String)
+        Dim objGraph As Dictionary(Of Short, GraphItem)
+        Using New DialogAnswerer(DialogResult.OK, Sub(f) lstMessages.Add(DialogAnswerer.MessageText(f)))
+            objGraph = New GraphMaker().GetGrapthObject("Pie Chart", strWorkbook)
+        End Using
+        Assert.Empty(lstMessages)
+        Assert.Equal({"0: Coal Share 20", "1: Gas Share 35"}, objGraph.Select(Function(p) p.Key & ": " & p.Value.XAxisLabel & " " & p.Value.YAxisLabel & " " & String.Join(" ", p.Value.List)))
+    End Sub
+
 End Class
