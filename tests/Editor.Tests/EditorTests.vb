@@ -116,6 +116,24 @@ Public Class EditorTests
     End Sub
 
     <Fact>
+    Public Sub RightToLeftTurnedOffIsSavedOff()
+        Dim strFile As String = WorkingCopy("QuizQuestion.xml")
+        Dim frmEditor As frmInteractionEditor = OpenEditor(strFile)
+        Try
+            ' The settings' right-to-left box, turned on and then off while the editor is open; OK saves each time.
+            For Each blnRightLeft As Boolean In {True, False}
+                Utils.RightLeftAlign = blnRightLeft
+                Raise(frmEditor.Controls.Find("cmdOk", True).Single(), "Click")
+                ' The instance beside the saved file, whose flag the program reads when it opens the interactivity.
+                Assert.Contains("RtoLflag=""" & blnRightLeft.ToString() & """", File.ReadAllText(strFile.Substring(0, strFile.LastIndexOf(".")) & ".xml"))
+            Next
+        Finally
+            Utils.RightLeftAlign = False
+            CloseEditor(frmEditor)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ExpressWizardOpensOnTheDefinition()
         Dim objInteraction As Interaction = Load(WorkingCopy("TextSlide.xml"))
         Dim lstLabels As New List(Of String)
