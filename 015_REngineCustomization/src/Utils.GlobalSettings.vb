@@ -188,7 +188,7 @@ Partial Public NotInheritable Class Utils
             Dim richText() As String = Split(prmsRichText, "$$RAPTIVITY_RTF$$", , vbBinaryCompare)
             ' Stored text is HTML, then "$$RAPTIVITY_RTF$$", then the RTF in Base64. Only the last
             ' piece is decoded, so text with no separator is decoded whole as Base64. A bad value
-            ' ends in the Catch, and the function then returns Nothing.
+            ' ends in the Catch, and the function then returns the text as it was given.
             lObjRTB.rchTextBox.Rtf = enc.GetString(Convert.FromBase64String(richText(richText.Length - 1)))
             If lObjRTB.rchTextBox.TextLength = 0 Then
                 ' An empty box gets one space so the select-all below has a character to carry the
@@ -225,6 +225,7 @@ Partial Public NotInheritable Class Utils
             Return (htmlText + ("$$RAPTIVITY_RTF$$" + base64Encoded))
         Catch objEx As Exception
             ErrLog(0, 0, objEx.ToString(), False, "SetGlobalFontSettings", Utils.CLASSNAME)
+            Return prmsRichText
         End Try
     End Function
 
