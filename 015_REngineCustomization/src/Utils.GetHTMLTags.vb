@@ -110,10 +110,11 @@ Partial Public NotInheritable Class Utils
                 Dim psi As ProcessStartInfo = New ProcessStartInfo
 
                 psi.FileName = INIManager.ApplicationInstallPath & "Extension\Generator.exe"
-                ' The whole RTF goes on the command line as one quoted argument, followed by the
-                ' flag as a quoted "True" or "False". The generator's standard output is returned
-                ' as is, and none of the processing below runs.
-                psi.Arguments = """" & strProcessexRTF & """" & " " & """" & mblnHyperlinkEnabled.ToString() & """"
+                ' The whole RTF goes on the command line as one quoted argument, its quotes and the
+                ' backslashes before them or at its end escaped so that it stays one argument,
+                ' followed by the flag as a quoted "True" or "False". The generator's standard
+                ' output is returned as is, and none of the processing below runs.
+                psi.Arguments = """" & Regex.Replace(Regex.Replace(strProcessexRTF, "(\\*)""", "$1$1\"""), "(\\+)\z", "$1$1") & """" & " " & """" & mblnHyperlinkEnabled.ToString() & """"
                 psi.RedirectStandardOutput = True
                 psi.UseShellExecute = False
                 psi.CreateNoWindow = True
