@@ -444,6 +444,34 @@ Public Class EditorJobsTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ImageEditorStaysOpenWhenItsSaveFails()
+        Start()
+        Using objBitmap As New Drawing.Bitmap(20, 10)
+            objBitmap.Save(Path.Combine(WorkFolder, "moon.png"), Drawing.Imaging.ImageFormat.Png)
+        End Using
+        Utils.mgstrPicturePath = WorkFolder & "\"
+        Utils.UndoStack = New Stack()
+        Utils.RedoStack = New Stack()
+        ' A folder of the name the picture is saved under: the picture cannot be written there.
+        Dim strTaken As String = Path.Combine(WorkFolder, Guid.NewGuid().ToString("N") & ".png")
+        Directory.CreateDirectory(strTaken)
+        Dim enmAfterSave As DialogResult = DialogResult.Abort
+        Using frmEditor As New frmImageEditor With {.FileName = "moon.png"}
+            Using New DialogAnswerer(DialogResult.Cancel, Sub(f)
+                                                              If Not f Is frmEditor Then Exit Sub
+                                                              Using objSave As New DialogAnswerer(DialogResult.OK, Sub(d) AnswerFileDialog(d, strTaken))
+                                                                  objSave.Seen.Add(f)
+                                                                  Raise(f.Controls.Find("btnSave", True).Single(), "Click")
+                                                              End Using
+                                                              enmAfterSave = f.DialogResult
+                                                          End Sub)
+                frmEditor.ShowDialog()
+            End Using
+        End Using
+        Assert.Equal(DialogResult.None, enmAfterSave)
+    End Sub
+
     ''' <summary>The question library the install leaves in the common application data folder, with the
     ''' run folder's Planets.CSV in it; Dispose leaves the folder as it was found.</summary>
     Private Class PlanetsLibrary
