@@ -277,6 +277,27 @@ Public Class EditorTests
     End Sub
 
     <Fact>
+    Public Sub ImportRefusedForItsComplianceStillWritesItsLog()
+        Dim strFile As String = WorkingCopy("QuizQuestion.xml")
+        Dim objInteraction As Interaction = Load(strFile)
+        Dim strFolder As String = Path.Combine(WorkFolder, Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(strFolder)
+        Dim strExport As String = strFolder & "\QuizQuestion.xml"
+        Assert.True(objInteraction.ExportXMLMain(strExport))
+        ' The file to import carries the compliance attribute, which the import refuses.
+        Dim objXML As New Xml.XmlDocument()
+        objXML.Load(strExport.Replace("\", "/"))
+        objXML.DocumentElement.SetAttribute("iscompliancerequired", "true")
+        objXML.Save(strExport.Replace("\", "/"))
+        Directory.CreateDirectory(Utils.mstrTempFolderPath)
+        File.Copy(strFile, Utils.mstrTempFolderPath & "\trial.dll", True)
+        Assert.False(objInteraction.UpdateDatFile(strExport, strFolder))
+        Using objLog As New StreamReader(New FileStream(Path.Combine(strFolder, "ImportLog.txt"), FileMode.Open, FileAccess.Read, FileShare.ReadWrite))
+            Assert.StartsWith("Import Status", objLog.ReadToEnd())
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub EmptiedNumberIsRefusedAndSetToItsMinimum()
         Dim frmEditor As frmInteractionEditor = OpenEditor(WorkingCopy("QuizQuestion.xml"))
         Try
