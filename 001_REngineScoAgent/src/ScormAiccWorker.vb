@@ -380,20 +380,23 @@ Public Class ScormAiccWorker
                 _IsToPublishWithHtml5 = True
                 _IsToPublishWithSFO = False
             End If
-            ' The radio buttons decide the format, and each branch clears the other SCORM and AICC
-            ' flags. Tin Can is the designer's default choice.
+            ' The radio buttons decide the format, and each branch clears the other SCORM, AICC
+            ' and Tin Can flags. Tin Can is the designer's default choice.
             If (rbtScorm12.Checked = True) Then
                 IsToPublishWithSCORM1_2 = True
                 IsToPublishWithSCORM2004 = False
                 IsToPublishWithAICC = False
+                _isPublishWithTincan = False
             ElseIf (rbtScorm2004.Checked = True) Then
                 IsToPublishWithSCORM2004 = True
                 IsToPublishWithSCORM1_2 = False
                 IsToPublishWithAICC = False
+                _isPublishWithTincan = False
             ElseIf (rbtAicc.Checked = True) Then
                 IsToPublishWithAICC = True
                 IsToPublishWithSCORM2004 = False
                 IsToPublishWithSCORM1_2 = False
+                _isPublishWithTincan = False
             ElseIf (rbtTincan.Checked = True) Then
                 IsToPublishWithAICC = False
                 IsToPublishWithSCORM2004 = False

@@ -64,6 +64,31 @@ Public Class ScormAiccWorkerTests
     End Sub
 
     ''' <summary>
+    ''' A Tin Can publish that stops at a refused assets folder name leaves the dialog open; SCORM
+    ''' 1.2 chosen then publishes a SCORM package, with no Tin Can script in it.
+    ''' </summary>
+    <Fact>
+    Public Sub Scorm12AfterAStoppedTinCanPublishWritesNoTinCanScript()
+        Using objSample As New SampleInteraction
+            Dim objWorker = NewWorker(objSample, "SFO")
+            objWorker.IsMediaAssetsInPublishFolder = False
+            PluginHost.Publish(objWorker, Sub()
+                                              objWorker.AssetsFolderName = "CON"
+                                              objWorker.cmdPublish_Click(Nothing, EventArgs.Empty)
+                                              objWorker.rbtScorm12.Checked = True
+                                              objWorker.AssetsFolderName = "media"
+                                              objWorker.cmdPublish_Click(Nothing, EventArgs.Empty)
+                                          End Sub)
+
+            Dim strFolder As String = objSample.PublishFolder("SCORM1_2_AS2")
+            Assert.True(File.Exists(strFolder & "\imsmanifest.xml"))
+            Assert.True(File.Exists(strFolder & "\media\Quiz.js"))
+            Assert.False(File.Exists(strFolder & "\media\TincanFunctions.js"))
+            Assert.DoesNotContain("tincan", File.ReadAllText(strFolder & "\Quiz.html").ToLower)
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' Publishing again into an existing output asks first: No leaves the output as it was, Yes
     ''' publishes it anew.
     ''' </summary>
