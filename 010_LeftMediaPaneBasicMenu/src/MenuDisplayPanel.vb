@@ -149,10 +149,10 @@ Public Class MenuDisplayPanel
     End Sub
 
     ''' <summary>
-    ''' Merges categories across packs by name, keeping pack order. The first category met with a
-    ''' name is kept, and interactivities from later same-named categories are appended unless
-    ''' already contained. Pack A "Games" [x, y] plus pack B "Games" [y, z] gives one "Games" [x, y,
-    ''' z]. On an exception the new Pack is returned without Categories assigned.
+    ''' Merges categories across packs by name, keeping pack order. A copy of the first category
+    ''' met with a name is kept, and interactivities from later same-named categories are appended
+    ''' to it unless already contained. Pack A "Games" [x, y] plus pack B "Games" [y, z] gives one
+    ''' "Games" [x, y, z]. On an exception the new Pack is returned without Categories assigned.
     ''' </summary>
     Private Function CreateAllCategories(packs As PackList) As Pack
         _proc = CLASSNAME & ".ShowCategories"
@@ -168,7 +168,16 @@ Public Class MenuDisplayPanel
                             If Not catItem.Interactivities.Contains(interact) Then catItem.Interactivities.Add(interact)
                         Next
                     Else
-                        catList.Add(cat)
+                        ' A copy, so that appending to it leaves the pack's own category as it is.
+                        Dim catCopy As New Category
+                        catCopy.Name = cat.Name
+                        catCopy.Codebase = cat.Codebase
+                        catCopy.Description = cat.Description
+                        catCopy.Packname = cat.Packname
+                        catCopy.CategoryName = cat.CategoryName
+                        catCopy.IconFilePathForExploreView = cat.IconFilePathForExploreView
+                        catCopy.Interactivities.AddRange(cat.Interactivities)
+                        catList.Add(catCopy)
                     End If
                 Next
             Next

@@ -72,6 +72,53 @@ Public Class ExplorerTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Two select packs with a category of the same name: All Select Categories shows one category
+    ''' of both packs' models, and each pack still shows only its own models.
+    ''' </summary>
+    <Fact>
+    Public Sub AllSelectCategoriesLeavesEachSelectPacksOwnCategory()
+        Using objExplorer As MediaExplorer = OpenExplorer()
+            Dim strSelectPacks As String = Path.Combine(Common.RaptivityCoreIDXPath, "SelectPacks.dll")
+            Dim strMoreChecks As String = Path.Combine(Common.RaptivityCoreIDXPath, "MoreChecks.dll")
+            Dim strOriginal As String = File.ReadAllText(strSelectPacks)
+            Try
+                File.WriteAllText(strSelectPacks, strOriginal.Replace("</SelectPacks>",
+                    "<SelectPack Name=""More Checks"" Image=""QuickChecks.png"" PackModelFile=""MoreChecks.dll"">More checks.</SelectPack></SelectPacks>"))
+                Call New FusionCryptoLayer.FusionCryptography().EncryptCategories("<Catagories><Catagory name=""Knowledge Checks"" description="""" image=""Questions.png"" icon=""Questions.png"">" &
+                    "<Interaction name=""Text Slide"" swf=""TextSlide.swf"" xmlFile=""TextSlide.xml"" keywords=""text"" description="""" width=""780"" height=""500"" />" &
+                    "</Catagory></Catagories>", strMoreChecks)
+                Call New XmlDataObjectsFiller().LoadAllSelectPacks()
+
+                CType(objExplorer.Controls.Find("AllSelectCategories", True)(0), BasicContorls.RaptivityMenu).PerformClick()
+                Find(Of VistaButton)(objExplorer, "Knowledge Checks").PerformClick()
+                Assert.Equal({"Quiz Question", "Text Slide"}, TileNames(objExplorer))
+
+                CType(objExplorer.Controls.Find("AllSelectPacks", True)(0), BasicContorls.RaptivityMenu).PerformClick()
+                Find(Of VistaButton)(objExplorer, "Quick Checks").PerformClick()
+                Find(Of VistaButton)(objExplorer, "Knowledge Checks").PerformClick()
+                Assert.Equal({"Quiz Question"}, TileNames(objExplorer))
+            Finally
+                File.WriteAllText(strSelectPacks, strOriginal)
+                File.Delete(strMoreChecks)
+                Call New XmlDataObjectsFiller().LoadAllSelectPacks()
+            End Try
+        End Using
+    End Sub
+
+    Private Function TileNames(ByVal pobjExplorer As MediaExplorer) As String()
+        Application.DoEvents()
+        Dim lstNames As New List(Of String)
+        AddTileNames(pobjExplorer, lstNames)
+        Return lstNames.ToArray()
+    End Function
+
+    Private Sub AddTileNames(ByVal pobjRoot As Control, ByVal plstNames As List(Of String))
+        For Each objChild As Control In pobjRoot.Controls
+            If TypeOf objChild Is ThumbnailBase AndAlso objChild.Visible Then plstNames.Add(CType(objChild.Tag, Interactivity).Name) Else AddTileNames(objChild, plstNames)
+        Next
+    End Sub
+
     Private Function FavoriteNames() As String()
         Dim objDoc As New XmlDocument
         objDoc.Load(Common.AllUsersMyFavoritesXmlPath)
