@@ -82,7 +82,7 @@ Public Class Utils
                 lstrNewDLLFileName = lstrNewDLLFileName.Substring(0, lintIndex) + GetString("IDXExtension")
 
                 ' The file is moved before the descriptor is edited. If the descriptor step then
-                ' fails, the file keeps its new name while the descriptor still holds the old one.
+                ' fails, the Catch gives the file its old name back, which the descriptor holds.
                 objFleSystemObject = CreateObject("Scripting.FileSystemObject")
                 'Renaming the dll name
                 objFleSystemObject.MoveFile(prmsFolderPath & "\Activities\" & prmsDLLFileName, prmsFolderPath & "\Activities\" & lstrNewDLLFileName)
@@ -107,12 +107,17 @@ Public Class Utils
             returnVal = lstrNewDLLFileName
         Catch exc As Exception
             LogException(exc, "Utils.GetIDXWithCompatibleExtension")
+            ' docINT is set only once the file has been moved.
+            If Not docINT Is Nothing Then
+                objFleSystemObject.MoveFile(prmsFolderPath & "\Activities\" & lstrNewDLLFileName, prmsFolderPath & "\Activities\" & prmsDLLFileName)
+                returnVal = prmsDLLFileName
+            End If
         Finally
             objFleSystemObject = Nothing
             docINT = Nothing
             nodeInteractivity = Nothing
         End Try
-        ' Any caught failure leaves this Nothing.
+        ' A failure before the file was moved leaves this Nothing.
         Return returnVal
     End Function
 
