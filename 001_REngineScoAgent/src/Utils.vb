@@ -89,8 +89,8 @@ Public Class Utils
                 'Updating the DLL name in Interactivity.Int file
                 lXDoc = New System.Xml.XmlDocument
                 ' The file has already been moved at this point. If loading or saving the XML
-                ' fails, the file keeps its new name while the configuration still names the old
-                ' one.
+                ' fails, the Catch gives the file its old name back, which the configuration
+                ' names.
                 lXDoc.Load(prmsINTFileName)
                 lINTRoot = lXDoc.DocumentElement.SelectSingleNode("//Interactivity")
 
@@ -107,10 +107,15 @@ Public Class Utils
             End If
 
             ' This is only reached on success. After a logged exception the function returns
-            ' Nothing.
+            ' Nothing, or the old name when the file was moved back.
             GetIDXWithCompatibleExtension = lDLLFileName
         Catch ex As Exception
             LogException(ex, "Utils.GetIDXWithCompatibleExtension")
+            ' lXDoc is set only once the file has been moved.
+            If Not lXDoc Is Nothing Then
+                lFileHandler.MoveFile(prmsFolderPath & "\Activities\" & lDLLFileName, prmsFolderPath & "\Activities\" & prmsDLLFileName)
+                GetIDXWithCompatibleExtension = prmsDLLFileName
+            End If
         Finally
             lFileHandler = Nothing
             lXDoc = Nothing
