@@ -565,8 +565,9 @@ Public NotInheritable Class Utils
         Dim fs As Object
         Dim objXmlDocINT As XmlDocument
         Dim objInterativityElem As XmlNode
+        Dim sCompatibleIDXName As String
         Try
-            Dim sCompatibleIDXName As String = prmsDLLFileName
+            sCompatibleIDXName = prmsDLLFileName
             Dim intPeriodLoc As Integer = sCompatibleIDXName.LastIndexOf(".")
             ' Takes exactly three characters after the last dot, so "a.dllx" also counts as "dll".
             ' Fewer than three characters after the dot throws, is logged, and gives Nothing.
@@ -579,8 +580,8 @@ Public NotInheritable Class Utils
                 sCompatibleIDXName += Utils.GetString("IDXExtension")
                 fs = CreateObject("Scripting.FileSystemObject")
                 ' The file is renamed before the INT file is updated. If loading or saving the INT
-                ' file then fails, the renamed file stays, the INT file still names the old one,
-                ' and the function returns Nothing.
+                ' file then fails, the Catch gives the file its old name back, which the INT file
+                ' names, and the function returns that name.
                 fs.MoveFile(prmsFolderPath & "\Activities\" & prmsDLLFileName, prmsFolderPath & "\Activities\" & sCompatibleIDXName)
                 objXmlDocINT = New XmlDocument
                 ' Loading with no resolver means external references in the INT file are not
@@ -606,6 +607,11 @@ Public NotInheritable Class Utils
             Return sCompatibleIDXName
         Catch ex As Exception
             LogException(ex, CLASSNAME + ".GetIDXWithCompatibleExtension")
+            ' objXmlDocINT is set only once the file has been renamed.
+            If Not objXmlDocINT Is Nothing Then
+                fs.MoveFile(prmsFolderPath & "\Activities\" & sCompatibleIDXName, prmsFolderPath & "\Activities\" & prmsDLLFileName)
+                Return prmsDLLFileName
+            End If
         Finally
             fs = Nothing
             objXmlDocINT = Nothing
