@@ -369,6 +369,7 @@ Public Class ScormAiccWorker
             ' and mobile flags as they were set through the properties.
             If (_selected = "SFO") Then
                 _IsToPublishWithSFO = True
+                _IsToPublishWithHtml5 = False
             ElseIf (_selected = "MFO") Then
                 _IsToPublishWithSFO = False
                 _IsToPublishWithHtml5 = False

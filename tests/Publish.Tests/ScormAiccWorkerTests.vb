@@ -89,6 +89,29 @@ Public Class ScormAiccWorkerTests
     End Sub
 
     ''' <summary>
+    ''' An HTML5 publish that stops at a refused assets folder name leaves the dialog open; Single
+    ''' file chosen then publishes the movie into the Single file output folder.
+    ''' </summary>
+    <Fact>
+    Public Sub SingleFileAfterAStoppedHtml5PublishWritesTheSingleFileFolder()
+        Using objSample As New SampleInteraction
+            Dim objWorker = NewWorker(objSample, "HTML5")
+            PluginHost.Publish(objWorker, Sub()
+                                              objWorker.IsMediaAssetsInPublishFolder = False
+                                              objWorker.AssetsFolderName = "CON"
+                                              objWorker.cmdPublish_Click(Nothing, EventArgs.Empty)
+                                              objWorker.OptionSelected = "SFO"
+                                              objWorker.IsMediaAssetsInPublishFolder = True
+                                              objWorker.AssetsFolderName = ""
+                                              objWorker.cmdPublish_Click(Nothing, EventArgs.Empty)
+                                          End Sub)
+
+            Assert.True(File.Exists(objSample.PublishFolder("TinCan_AS2") & "\Quiz.swf"))
+            Assert.False(Directory.Exists(objSample.PublishFolder("TinCan_Html5")))
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' Publishing again into an existing output asks first: No leaves the output as it was, Yes
     ''' publishes it anew.
     ''' </summary>
