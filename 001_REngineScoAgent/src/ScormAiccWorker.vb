@@ -370,9 +370,11 @@ Public Class ScormAiccWorker
             If (_selected = "SFO") Then
                 _IsToPublishWithSFO = True
                 _IsToPublishWithHtml5 = False
+                _IsToPublishWithMobile = False
             ElseIf (_selected = "MFO") Then
                 _IsToPublishWithSFO = False
                 _IsToPublishWithHtml5 = False
+                _IsToPublishWithMobile = False
             ElseIf (_selected = "Mobile") Then
                 _IsToPublishWithMobile = True
                 _IsToPublishWithSFO = True
@@ -380,6 +382,7 @@ Public Class ScormAiccWorker
             ElseIf (_selected = "HTML5") Then
                 _IsToPublishWithHtml5 = True
                 _IsToPublishWithSFO = False
+                _IsToPublishWithMobile = False
             End If
             ' The radio buttons decide the format, and each branch clears the other SCORM, AICC
             ' and Tin Can flags. Tin Can is the designer's default choice.

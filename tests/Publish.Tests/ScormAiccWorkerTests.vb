@@ -112,6 +112,25 @@ Public Class ScormAiccWorkerTests
     End Sub
 
     ''' <summary>
+    ''' A Mobile publish that stops at a refused assets folder name leaves the dialog open; Single
+    ''' file chosen then writes its page without the mobile viewport.
+    ''' </summary>
+    <Fact>
+    Public Sub SingleFileAfterAStoppedMobilePublishWritesNoViewport()
+        Using objSample As New SampleInteraction
+            Dim objWorker = NewWorker(objSample, "Mobile")
+            PluginHost.Publish(objWorker, Sub()
+                                              objWorker.AssetsFolderName = "CON"
+                                              objWorker.cmdPublish_Click(Nothing, EventArgs.Empty)
+                                              objWorker.OptionSelected = "SFO"
+                                              objWorker.cmdPublish_Click(Nothing, EventArgs.Empty)
+                                          End Sub)
+
+            Assert.DoesNotContain("viewport", File.ReadAllText(objSample.PublishFolder("TinCan_AS2") & "\Quiz.html"))
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' Publishing again into an existing output asks first: No leaves the output as it was, Yes
     ''' publishes it anew.
     ''' </summary>
