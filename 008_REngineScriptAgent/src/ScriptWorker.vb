@@ -578,10 +578,13 @@ Public Class ScriptWorker
             'codes for nfr publish changes
             If _selected = "SFO" Then
                 _IsToPublishWithSFO = True
+                _IsToPublishWithHtml5 = False
             ElseIf _selected = "MFO" Then
                 _IsToPublishWithSFO = False
+                _IsToPublishWithHtml5 = False
             ElseIf _selected = "Mobile" Then
                 _IsToPublishWithSFO = True
+                _IsToPublishWithHtml5 = False
             ElseIf _selected = "HTML5" Then
                 _IsToPublishWithHtml5 = True
                 _IsToPublishWithSFO = False

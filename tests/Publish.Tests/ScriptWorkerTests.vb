@@ -50,4 +50,25 @@ Public Class ScriptWorkerTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' An HTML5 publish that stops at a refused assets folder name leaves the dialog open; Multiple
+    ''' files chosen then publishes into the movie's JavaScript tracking folder, not HTML5's.
+    ''' </summary>
+    <Fact>
+    Public Sub MultipleFilesAfterAStoppedHtml5PublishWritesTheMovieFolder()
+        Using objSample As New SampleInteraction
+            Dim objWorker = NewWorker(objSample, "HTML5")
+            objWorker.rbtJavascript.Checked = True
+            PluginHost.Publish(objWorker, Sub()
+                                              objWorker.AssetsFolderName = "CON"
+                                              objWorker.btnPublish_Click(Nothing, EventArgs.Empty)
+                                              objWorker.OptionSelected = "MFO"
+                                              objWorker.btnPublish_Click(Nothing, EventArgs.Empty)
+                                          End Sub)
+
+            Assert.True(File.Exists(objSample.PublishFolder("JavaScript_Tracking_AS2") & "\Quiz.html"))
+            Assert.False(Directory.Exists(objSample.PublishFolder("JavaScript_Tracking_Html5")))
+        End Using
+    End Sub
+
 End Class
