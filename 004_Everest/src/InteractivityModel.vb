@@ -1180,7 +1180,8 @@ Public Class InteractivityModel
                 MsgBox(GetString("SFOError"), MsgBoxStyle.Critical, INIManager.ApplicationName)
             End If
 
-            If File.Exists(strIDXPath) = True Then
+            ' Only the xml copy goes; for other output types strIDXPath is the activity file itself.
+            If StrComp(OutPutType.ToUpper, "XML", CompareMethod.Text) = 0 AndAlso File.Exists(strIDXPath) = True Then
                 File.Delete(strIDXPath)
             End If
 
