@@ -94,9 +94,10 @@ Public Class InteractivitySettings
             End If
             ' The width follows the item's own swf proportions. For example, a 800 x 600 swf with
             ' a height of 450 gives 800 / 600 * 450 = 600. Math.Round rounds halves to the even
-            ' number, so 600.5 becomes 600.
+            ' number, so 600.5 becomes 600. The width is kept within _MaxWidth: _MaxHeight is
+            ' rounded, so 780 x 500 on a 1280 screen allows a height of 821, which gives 1281.
             Dim intWidthVal As Integer = Math.Round(((CInt(GlobalVars.InteractivityInst.swfWidth) / CInt(GlobalVars.InteractivityInst.swfHeight)) * CInt(txtInteractivityHeight.Text)))
-            txtInteractivityWidth.Text = intWidthVal
+            txtInteractivityWidth.Text = Math.Min(intWidthVal, _MaxWidth)
             ' The settings are pushed only after both boxes hold their final values.
             GlobalVars.InteractivitySettingViewInst.UpdateSettings()
         Catch ex As ArithmeticException
@@ -198,7 +199,7 @@ Public Class InteractivitySettings
                         End If
 
                         Dim intWidthVal As Integer = Math.Round(((CInt(GlobalVars.InteractivityInst.swfWidth) / CInt(GlobalVars.InteractivityInst.swfHeight)) * CInt(txtInteractivityHeight.Text)))
-                        txtInteractivityWidth.Text = intWidthVal
+                        txtInteractivityWidth.Text = Math.Min(intWidthVal, _MaxWidth)
                         GlobalVars.InteractivitySettingViewInst.UpdateSettings()
                 End Select
             End If
