@@ -553,12 +553,12 @@ Partial Public Class frmIntPublisher : Inherits System.Windows.Forms.Form
 
 
     ''' <summary>
-    ''' Returns -1 when the calculation throws. With a zero swf width, for example, Math.Round gives
+    ''' Returns -1 when the calculation throws. With a zero swf height, for example, Math.Round gives
     ''' Infinity and CInt overflows.
     ''' </summary>
     Public Function GetWidthAspectWRTHeight(ByVal prmiHeight As Integer) As Integer
         Try
-            Dim newWidth As Integer = CInt(Math.Round(swfHeight / swfWidth * prmiHeight))
+            Dim newWidth As Integer = CInt(Math.Round(swfWidth / swfHeight * prmiHeight))
             Return newWidth
         Catch ex As Exception
             Return -1
