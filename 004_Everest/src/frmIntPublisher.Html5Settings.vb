@@ -354,7 +354,8 @@ Partial Public Class frmIntPublisher : Inherits System.Windows.Forms.Form
     ''' Validation only runs while the width box last passed its own check. The two boxes gate each
     ''' other through _IsValdiWidth and _IsValidHeight. After clamping, the width is derived from
     ''' the swf ratio. Example: for a 800x600 swf, a height of 300 gives a width of
-    ''' round(800/600*300) = 400.
+    ''' round(800/600*300) = 400. The width is kept within _MaxWidth, which the rounded _MaxHeight
+    ''' can pass by one.
     ''' </summary>
     Private Sub txtViewHeight_LostFocus(sender As System.Object, e As System.EventArgs) Handles txtViewHeight.LostFocus
         Dim newWidth As Integer
@@ -379,7 +380,7 @@ Partial Public Class frmIntPublisher : Inherits System.Windows.Forms.Form
                 End If
 
                 newWidth = CInt(Math.Round(swfWidth / swfHeight * CInt(txtViewHeight.Text)))
-                txtViewWidth.Text = CStr(newWidth)
+                txtViewWidth.Text = CStr(Math.Min(newWidth, Me._MaxWidth))
                 _IsValidHeight = True
             End If
 
@@ -421,7 +422,7 @@ Partial Public Class frmIntPublisher : Inherits System.Windows.Forms.Form
                 End If
 
                 newWidth = CInt(Math.Round(swfWidth / swfHeight * CInt(txtViewHeight.Text)))
-                txtViewWidth.Text = CStr(newWidth)
+                txtViewWidth.Text = CStr(Math.Min(newWidth, Me._MaxWidth))
             End If
 
         Catch calException As System.ArithmeticException
