@@ -106,8 +106,9 @@ Class Element
     End Property
 End Class
 ''' <summary>
-''' Data type read from one XML node. All four attributes are required and are read in order. If one
-''' is missing, it and the ones after it stay Nothing and the error is only logged.
+''' Data type read from one XML node. Name, help and displayControl are required and are read in
+''' order; a missing type is left Nothing. If a required one is missing, it and the ones after it
+''' stay Nothing and the error is only logged.
 ''' </summary>
 Public Class ParameterDataType
 
@@ -157,7 +158,7 @@ Public Class ParameterDataType
 
             attribCollection = xmlNode.Attributes
             DTName = attribCollection("name").Value
-            DTType = attribCollection("type").Value
+            If Not attribCollection("type") Is Nothing Then DTType = attribCollection("type").Value
             DTHelp = attribCollection("help").Value
             DTDisplayCOntrol = attribCollection("displayControl").Value
 
@@ -243,20 +244,19 @@ Public Class ParameterDataTypes
             Dim paramCount As Integer
             Dim xmlNodes As XmlNodeList
             xmlParamDataTypes = LoadXML(xmlPath)
-            ' Every child of the root must carry a type attribute. Any other node, such as a
-            ' comment, has no attributes and stops loading at that point.
-            paramCount = xmlParamDataTypes.DocumentElement.ChildNodes.Count
+            ' Only the root's child elements are read; comments and other nodes are skipped.
+            paramCount = xmlParamDataTypes.DocumentElement.SelectNodes("*").Count
 
-            xmlNodes = xmlParamDataTypes.DocumentElement.ChildNodes
+            xmlNodes = xmlParamDataTypes.DocumentElement.SelectNodes("*")
             ' An empty root gives a zero-length array.
             ReDim marrParameterDataTypes(paramCount - 1)
             For i = 0 To paramCount - 1
                 xmlNode = xmlNodes(i)
                 Dim attribCollection As XmlAttributeCollection
-                Dim strParamType As String
+                Dim strParamType As String = ""
                 attribCollection = xmlNode.Attributes
-                strParamType = attribCollection("type").Value
-                ' The type is compared case-sensitively. Unknown types load as a plain
+                If Not attribCollection("type") Is Nothing Then strParamType = attribCollection("type").Value
+                ' The type is compared case-sensitively. Unknown or missing types load as a plain
                 ' ParameterDataType.
                 If strParamType = "complexDataType" Then
                     Dim complexType As ComplexDataType
