@@ -266,9 +266,10 @@ Partial Public Class Interaction
     End Function
 
     ''' <summary>
-    ''' Returns Nothing if any assignment throws. The copy shares the same musrInputParameters array
-    ''' object, so changing an element through one is seen by the other. mbRtoLflag, mbShowProperty
-    ''' and mstrXmldestination are not copied and keep their defaults.
+    ''' Returns Nothing if any assignment throws. The copy gets its own musrInputParameters array
+    ''' holding the same InputParameter objects, so putting another parameter in place in one is
+    ''' not seen by the other. mbRtoLflag, mbShowProperty and mstrXmldestination are not copied and
+    ''' keep their defaults.
     ''' </summary>
     Private Function CreateDeepCopy() As Interaction
         Dim objInteraction As New Interaction(Utils.INIManager)
@@ -278,7 +279,7 @@ Partial Public Class Interaction
                 .mstrType = mstrType
                 .mstrCategory = mstrCategory
                 .mstrCodebase = mstrCodebase
-                .musrInputParameters = musrInputParameters
+                If Not musrInputParameters Is Nothing Then .musrInputParameters = CType(musrInputParameters.Clone(), InputParameter())
                 .mstrXmlSource = mstrXmlSource
                 .mstrShowWizard = mstrShowWizard
 
