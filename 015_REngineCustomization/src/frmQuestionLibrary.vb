@@ -182,6 +182,52 @@ Public Class frmQuestionLibrary
     End Function
 
 
+    ''' <summary>
+    ''' Splits a line at the commas outside double quotes. A field that starts with a double quote
+    ''' runs to the closing one, and two double quotes inside it stand for one, so "a, b",2 gives
+    ''' a, b and 2.
+    ''' </summary>
+    Private Function SplitCSVLine(ByVal prmLine As String) As String()
+        Dim lFields As New List(Of String)
+        Dim lField As New System.Text.StringBuilder
+        Dim blnQuoted As Boolean = False
+        Dim lIntIndex As Integer = 0
+        Do While lIntIndex < prmLine.Length
+            Dim lChar As Char = prmLine(lIntIndex)
+            If blnQuoted Then
+                If lChar <> """"c Then
+                    lField.Append(lChar)
+                ElseIf lIntIndex + 1 < prmLine.Length AndAlso prmLine(lIntIndex + 1) = """"c Then
+                    lField.Append(lChar)
+                    lIntIndex = lIntIndex + 1
+                Else
+                    blnQuoted = False
+                End If
+            ElseIf lChar = ","c Then
+                lFields.Add(lField.ToString())
+                lField.Length = 0
+            ElseIf lChar = """"c AndAlso lField.Length = 0 Then
+                blnQuoted = True
+            Else
+                lField.Append(lChar)
+            End If
+            lIntIndex = lIntIndex + 1
+        Loop
+        lFields.Add(lField.ToString())
+        Return lFields.ToArray()
+    End Function
+
+    ''' <summary>
+    ''' Quotes a field that holds a comma or a double quote, doubling its double quotes, as
+    ''' SplitCSVLine reads it back: a, b gives "a, b".
+    ''' </summary>
+    Private Function QuoteCSVField(ByVal prmField As String) As String
+        If prmField.Contains(",") OrElse prmField.Contains("""") Then
+            Return """" & prmField.Replace("""", """""") & """"
+        End If
+        Return prmField
+    End Function
+
     Private Function CheckForValidCSVFile(ByVal prmCSVFilePath As String) As Boolean
         Dim blnValidFile As Boolean = True
         Try
@@ -201,10 +247,9 @@ Public Class frmQuestionLibrary
                 ' so passes this check.
                 Do While Not ReadLine(lStrCurrentLine, streamreader.ReadLine()) Is Nothing
 
-                    ' Fields are split on every comma with no handling of quotes, so a comma
-                    ' inside question or option text adds a field. Rows with fewer fields than the
-                    ' header are accepted here.
-                    lStrFields = lStrCurrentLine.Split(",".ToCharArray)
+                    ' Fields are split on the commas outside double quotes, as GetCSVFileContent
+                    ' writes them. Rows with fewer fields than the header are accepted here.
+                    lStrFields = SplitCSVLine(lStrCurrentLine)
                     If (blnIsHeaderRecord) Then
                         lIntColumnCount = lStrFields.Length
                         If lStrFields.Length <> 9 Then
@@ -245,7 +290,7 @@ Public Class frmQuestionLibrary
                     Dim lIntNodeCount As Integer = -1
                     Do While Not ReadLine(lStrCurrentLine, streamreader.ReadLine()) Is Nothing
 
-                        Dim lStrFields() As String = lStrCurrentLine.Split(",".ToCharArray)
+                        Dim lStrFields() As String = SplitCSVLine(lStrCurrentLine)
                         If (blnIsHeaderRecord) Then
                             ' The folder name is the file name without its extension, so importing
                             ' Geography.csv names the folder Geography.
@@ -353,9 +398,9 @@ Public Class frmQuestionLibrary
             For Each lCurrentRootNode As TreeNode In treeNodeCollection
                 lQuestionObject = DirectCast(lCurrentRootNode.Tag, Question)
                 ' Each row holds the text, the count and exactly OptionCount options, so rows are
-                ' ragged; a two-option question writes 4 fields. CorrectOptionID has no column and
-                ' is not stored.
-                CSVContent(lIntIndex) = lQuestionObject.Text & "," & lQuestionObject.OptionCount & "," & String.Join(",", lQuestionObject.OptionList.ToArray())
+                ' ragged; a two-option question writes 4 fields. Text with a comma or a double
+                ' quote is quoted. CorrectOptionID has no column and is not stored.
+                CSVContent(lIntIndex) = QuoteCSVField(lQuestionObject.Text) & "," & lQuestionObject.OptionCount & "," & String.Join(",", Array.ConvertAll(lQuestionObject.OptionList.ToArray(), AddressOf QuoteCSVField))
                 lIntIndex = lIntIndex + 1
             Next
         Catch ex As Exception
