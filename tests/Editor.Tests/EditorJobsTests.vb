@@ -369,6 +369,42 @@ Public Class EditorJobsTests
     End Sub
 
     <Fact>
+    Public Sub QuestionAndChoiceWithACommaAreReadBackFromTheLibrary()
+        Start()
+        Dim objLibrary As New PlanetsLibrary(RunFolder)
+        Dim frmEditor As frmInteractionEditor = OpenScreen(WorkingCopy("ImageHotspot.xml"), "Question")
+        Dim lstQuestions As New List(Of String)
+        Try
+            ' The user gives a question and one of its choices a comma and presses Update; then
+            ' launches the library again.
+            Using New DialogAnswerer(DialogResult.Cancel, Sub(f)
+                                                              If Not TypeOf f Is frmQuestionLibrary Then Exit Sub
+                                                              Dim tvwQuestions As TreeView = CType(f.Controls.Find("gblQuestionTreeView", True).Single(), TreeView)
+                                                              Dim mnuModify As ToolStripMenuItem = CType(CType(CType(f.Controls.Find("menuStrip1", True).Single(), MenuStrip).Items("EditToolStripMenuItem"), ToolStripMenuItem).DropDownItems("ModifyToolStripMenuItem"), ToolStripMenuItem)
+                                                              tvwQuestions.SelectedNode = tvwQuestions.Nodes("Planets").Nodes(0)
+                                                              mnuModify.DropDownItems("tsModifyQuestion").PerformClick()
+                                                              f.Controls.Find("txtBxQuestion", True).Single().Text = "Which planet, after the Moon, is brightest?"
+                                                              CType(f.Controls.Find("Option1", True).Single(), OptionControl).TextValue = "Venus, the morning star"
+                                                              Raise(f.Controls.Find("btnUpdate", True).Single(), "Click")
+                                                          End Sub)
+                Raise(AttributeOf(frmEditor, "Question Library").mdtLinkLabel, "Click")
+            End Using
+            Using New DialogAnswerer(DialogResult.Cancel, Sub(f)
+                                                              If Not TypeOf f Is frmQuestionLibrary Then Exit Sub
+                                                              For Each objNode As TreeNode In CType(f.Controls.Find("gblQuestionTreeView", True).Single(), TreeView).Nodes.Find("Planets", False).SelectMany(Function(n) n.Nodes.Cast(Of TreeNode)())
+                                                                  lstQuestions.Add(String.Join("|", {objNode.Text}.Concat(CType(objNode.Tag, Question).OptionList)))
+                                                              Next
+                                                          End Sub)
+                Raise(AttributeOf(frmEditor, "Question Library").mdtLinkLabel, "Click")
+            End Using
+            Assert.Equal({"Which planet, after the Moon, is brightest?|Mercury|Venus, the morning star|Earth", "Which planet has the largest moon?|Jupiter|Mars"}, lstQuestions)
+        Finally
+            CloseEditor(frmEditor)
+            objLibrary.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ImportingATakenFolderTwiceGivesEachCopyItsOwnName()
         Start()
         Dim objLibrary As New PlanetsLibrary(RunFolder)
