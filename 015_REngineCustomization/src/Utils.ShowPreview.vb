@@ -176,7 +176,7 @@ Partial Public NotInheritable Class Utils
                         Dim newTune As Object = psForm.MediaPreview
                         ' Only MP3 and OGG files are handed to the MCI control; any other sound
                         ' only gets the label text.
-                        If UCase(strExtension) = "MP3" Or strExtension = "OGG" Then
+                        If UCase(strExtension) = "MP3" Or UCase(strExtension) = "OGG" Then
                             With newTune
                                 .Notify = False
                                 .Wait = True
@@ -187,7 +187,7 @@ Partial Public NotInheritable Class Utils
                                 If UCase(strExtension) = "MID" Then
                                     .FileName = mgstrSoundPath & psFileName
                                     .DeviceType = "Sequencer"
-                                ElseIf UCase(strExtension) <> "MP3" And strExtension <> "OGG" Then
+                                ElseIf UCase(strExtension) <> "MP3" And UCase(strExtension) <> "OGG" Then
                                     .FileName = mgstrSoundPath & psFileName
                                     .DeviceType = "WaveAudio"
                                 Else
