@@ -180,7 +180,7 @@ Public Class EditorJobsTests
         Dim strSound As String = Path.Combine(WorkFolder, "chime.mp3")
         File.WriteAllBytes(strSound, New Byte(99) {})
         File.WriteAllBytes(Utils.mgstrSoundPath & "bell.ogg", New Byte(99) {})
-        Dim strPreview As String = Nothing, strTypes As String = Nothing, strShown As String = Nothing, strNoneSelected As String = Nothing
+        Dim strPreview As String = Nothing, strOggPreview As String = Nothing, strTypes As String = Nothing, strShown As String = Nothing, strNoneSelected As String = Nothing
         Try
             Dim objSound As Attribute = AttributeOf(frmEditor, "Spot Sound")
             ' The sound's browse button opens the media dialog: Insert with the folder's sound
@@ -199,8 +199,10 @@ Public Class EditorJobsTests
                                                               objBrowse.Seen.Add(f)
                                                               Raise(f.Controls.Find("CmdBrowse", True).Single(), "Click")
                                                           End Using
-                                                          CType(f.Controls.Find("lstGallery", True).Single(), ListBox).SelectedItem = "chime.mp3"
                                                           Dim objDevice As Object = f.Controls.Find("MediaPreview", True).Single()
+                                                          CType(f.Controls.Find("lstGallery", True).Single(), ListBox).SelectedItem = "bell.ogg"
+                                                          strOggPreview = objDevice.Command & " " & Path.GetFileName(objDevice.FileName)
+                                                          CType(f.Controls.Find("lstGallery", True).Single(), ListBox).SelectedItem = "chime.mp3"
                                                           strPreview = objDevice.Command & " " & Path.GetFileName(objDevice.FileName)
                                                           ' The label that names the sound is what shows at its place.
                                                           Dim lblSound As Control = f.Controls.Find("lblShowSound", True).Single()
@@ -213,6 +215,8 @@ Public Class EditorJobsTests
             ' Only the sounds that the dialog lists (MP3, OGG) are offered.
             Assert.Equal("Sound files (*.mp3;*.ogg)", strTypes)
             Assert.Equal("Play chime.mp3", strPreview)
+            ' The folder's sound, its extension in lower case, is played too.
+            Assert.Equal("Play bell.ogg", strOggPreview)
             Assert.EndsWith(vbNewLine & "chime.mp3", strShown)
             Assert.Equal("chime.mp3", objSound.AttributeValue)
             Assert.Equal("chime.mp3", objSound.mtxtTextBox.Text)
