@@ -785,7 +785,8 @@ Public Class ScormAiccWorker
                             assetsFolderInfo = Directory.CreateDirectory(folderPath + "\" + _AssetsFolderName)
                             AssetsFolderPath = _AssetsFolderName + "/"
                             Me.CopyScoFilesToPublish(folderPath)
-                            Me.CopyScoAiccJSFilesToPublish(folderPath + "\" + _AssetsFolderName)
+                            ' UpdateHtmlFile links the wrappers from the page's own folder.
+                            Me.CopyScoAiccJSFilesToPublish(folderPath)
                         Else
                             AssetsFolderPath = ""
                             Me.CopyScoFilesToPublish(folderPath)
@@ -799,9 +800,10 @@ Public Class ScormAiccWorker
                         End If
                         Dim objWriteCommonJavascriptFile As Object = CreateObject("Scripting.FileSystemObject")
                         Dim strWriteCommonJavascriptFile As Object
-                        ' In HTML5 Tin Can the code goes into TincanFunctions.js. The page gets
-                        ' its script tags for this file and tincan-min.js from UpdateHtmlFile.
-                        strWriteCommonJavascriptFile = objWriteCommonJavascriptFile.CreateTextFile(folderPath + "\" + AssetsFolderPath + "TincanFunctions.js", True, True)
+                        ' In HTML5 Tin Can the code goes into TincanFunctions.js beside the page,
+                        ' which gets its script tags for this file and tincan-min.js from
+                        ' UpdateHtmlFile.
+                        strWriteCommonJavascriptFile = objWriteCommonJavascriptFile.CreateTextFile(folderPath + "\TincanFunctions.js", True, True)
 
                         If Not strWriteCommonJavascriptFile Is Nothing Then
                             If _isPublishWithTincan Then
@@ -871,7 +873,8 @@ Public Class ScormAiccWorker
                         Dim strTincanMinSource As String = String.Empty
                         strTincanMinSource = AppDomain.CurrentDomain.BaseDirectory & "Publish\Template\tincan-min.js"
                         If File.Exists(strTincanMinSource) Then
-                            File.Copy(strTincanMinSource, folderPath & "\tincan-min.js")
+                            ' GetHTMLCode links it from the assets folder, as it does <name>.js.
+                            File.Copy(strTincanMinSource, folderPath & "\" & AssetsFolderPath & "tincan-min.js")
                         End If
                         Dim objCreateTincanXml As New CManifestMaker
                         Dim bReturn As Boolean = (objCreateTincanXml.CreateTincanXML(folderPath, _InteractivityInst.InteractivityName))

@@ -64,6 +64,30 @@ Public Class ScormAiccWorkerTests
     End Sub
 
     ''' <summary>
+    ''' With an assets folder name, every script and movie the page links is found where it points.
+    ''' </summary>
+    <Theory>
+    <InlineData("HTML5", "SCORM1_2_Html5")>
+    <InlineData("HTML5", "TinCan_Html5")>
+    <InlineData("MFO", "TinCan_AS2")>
+    Public Sub APublishWithAnAssetsFolderFindsEveryFileItsPageLinks(ByVal pstrOption As String, ByVal pstrFolder As String)
+        Using objSample As New SampleInteraction
+            Dim objWorker = NewWorker(objSample, pstrOption)
+            objWorker.rbtScorm12.Checked = pstrFolder.StartsWith("SCORM")
+            objWorker.IsMediaAssetsInPublishFolder = False
+            objWorker.AssetsFolderName = "media"
+            PluginHost.Publish(objWorker, Sub() objWorker.cmdPublish_Click(Nothing, EventArgs.Empty))
+
+            Dim strFolder As String = objSample.PublishFolder(pstrFolder)
+            Dim colLinks = Text.RegularExpressions.Regex.Matches(File.ReadAllText(strFolder & "\Quiz.html"), "src=""(?:\./)?([^""]+)""")
+            Assert.True(colLinks.Count >= 3)
+            For Each objLink As Text.RegularExpressions.Match In colLinks
+                Assert.True(File.Exists(strFolder & "\" & objLink.Groups(1).Value), objLink.Groups(1).Value)
+            Next
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' A Tin Can publish that stops at a refused assets folder name leaves the dialog open; SCORM
     ''' 1.2 chosen then publishes a SCORM package, with no Tin Can script in it.
     ''' </summary>
