@@ -779,9 +779,9 @@ Public Class ScriptWorker
                         If Not objScriptingFileSystem Is Nothing Then
                             ' FileSystemObject.CreateTextFile is called with overwrite and unicode
                             ' both True, so an existing script is replaced and the file is written
-                            ' as Unicode. The path includes the assets path, for example
-                            ' "<publish>\media/<name>.js".
-                            objFileHandle = objScriptingFileSystem.CreateTextFile(lstrfilepath & "\" & lstrAssetsPath & _InteractivityInst.InteractivityName & ".js", True, True)
+                            ' as Unicode. It goes beside the movie SFOPublish wrote, where the
+                            ' Mobile page links both, for example "<publish>\<name>.js".
+                            objFileHandle = objScriptingFileSystem.CreateTextFile(lstrfilepath & "\" & _InteractivityInst.InteractivityName & ".js", True, True)
                             If Not objFileHandle Is Nothing Then
                                 ' This call is inside the SFO branch with viewMode "", so PassVar
                                 ' and getvar are left out and the output type argument has no
@@ -943,8 +943,9 @@ Public Class ScriptWorker
         If Not objScriptingFileSystem Is Nothing Then
             objFileHandle = objScriptingFileSystem.CreateTextFile(lstrfilepath & "\" & _InteractivityInst.InteractivityName & ".html", True, True)
             If Not objFileHandle Is Nothing Then
-                ' Published output with compliance off, so the page uses wmode=transparent.
-                lstrHTMLCode = GetHTMLCode(_InteractivityInst.AssetsFolderName, "", False)
+                ' Published output with compliance off, so the page uses wmode=transparent. The
+                ' script and the movie are in the page's own folder.
+                lstrHTMLCode = GetHTMLCode("", "", False)
                 objFileHandle.WriteLine(lstrHTMLCode)
 
                 objFileHandle.Close()

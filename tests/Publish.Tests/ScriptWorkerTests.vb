@@ -30,6 +30,28 @@ Public Class ScriptWorkerTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' A Mobile publish with JavaScript tracking and an assets folder name writes the script its page
+    ''' links, beside the movie.
+    ''' </summary>
+    <Fact>
+    Public Sub MobileWithAnAssetsFolderWritesTheScriptItsPageLinks()
+        Using objSample As New SampleInteraction
+            Dim objWorker = NewWorker(objSample, "Mobile")
+            objWorker.rbtJavascript.Checked = True
+            objWorker.IsMediaAssetsInPublishFolder = False
+            objWorker.AssetsFolderName = "media"
+            PluginHost.Publish(objWorker, Sub() objWorker.btnPublish_Click(Nothing, EventArgs.Empty))
+
+            Dim strFolder As String = objSample.PublishFolder("JavaScript_Tracking_AS2")
+            Dim strPage As String = File.ReadAllText(strFolder & "\Quiz.html")
+            Assert.Contains("src=""Quiz.js""", strPage)
+            Assert.Contains("src=""Quiz.swf""", strPage)
+            Assert.True(File.Exists(strFolder & "\Quiz.js"))
+            Assert.True(File.Exists(strFolder & "\Quiz.swf"))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub AnInvalidSharedObjectNameIsRefused()
         Using objSample As New SampleInteraction
