@@ -139,12 +139,12 @@ Partial Public Class Attribute
                                 ' The stored selection is a parallel list of flags, with "1"
                                 ' meaning checked, as GetListBox reads it. Every empty choice
                                 ' forces its flag to 0, so a removed option cannot stay selected.
-                                ' The selection must hold at least as many entries as the choices,
-                                ' or the indexing throws and the update stops silently.
+                                ' A choice past the last stored flag has no flag to clear; it is
+                                ' already unselected.
                                 Dim strLstBoxSet As Array = Split(CType(objNextItem, Attribute).AttributeValue, "%%$%%", , CompareMethod.Binary)
                                 If IsVarArrayFilled(strAttrSet) Then
                                     For intLoop = 0 To intUB
-                                        If strAttrSet(intLoop) = "" Then
+                                        If intLoop <= UBound(strLstBoxSet) And strAttrSet(intLoop) = "" Then
                                             strLstBoxSet(intLoop) = 0
                                         End If
                                     Next
@@ -212,7 +212,7 @@ Partial Public Class Attribute
                                 Dim strLstBoxSet As Array = Split(CType(objNextItem, InputParameter).PValue, "%%$%%", , CompareMethod.Binary)
                                 If IsVarArrayFilled(strAttrSet) Then
                                     For intLoop = 0 To intUB
-                                        If strAttrSet(intLoop) = "" Then
+                                        If intLoop <= UBound(strLstBoxSet) And strAttrSet(intLoop) = "" Then
                                             strLstBoxSet(intLoop) = 0
                                         End If
                                     Next
@@ -308,7 +308,7 @@ Partial Public Class Attribute
                                     Dim strLstBoxSet As Array = Split(CType(objNextItem, Attribute).AttributeValue, "%%$%%", , CompareMethod.Binary)
                                     If IsVarArrayFilled(strAttrSet) Then
                                         For intLoop = 0 To intUB
-                                            If strAttrSet(intLoop) = "" Then
+                                            If intLoop <= UBound(strLstBoxSet) And strAttrSet(intLoop) = "" Then
                                                 strLstBoxSet(intLoop) = 0
                                             End If
                                         Next
@@ -374,7 +374,7 @@ Partial Public Class Attribute
                                     Dim strLstBoxSet As Array = Split(CType(objNextItem, InputParameter).PValue, "%%$%%", , CompareMethod.Binary)
                                     If IsVarArrayFilled(strAttrSet) Then
                                         For intLoop = 0 To intUB
-                                            If strAttrSet(intLoop) = "" Then
+                                            If intLoop <= UBound(strLstBoxSet) And strAttrSet(intLoop) = "" Then
                                                 strLstBoxSet(intLoop) = 0
                                             End If
                                         Next

@@ -70,13 +70,14 @@ Public Module EditorData
         Return strCopy
     End Function
 
-    ''' <summary>The interaction of a definition file, loaded as InteractionManager.Customize loads it.</summary>
-    Public Function Load(ByVal pstrFile As String) As Interaction
+    ''' <summary>The interaction of a definition file, loaded as InteractionManager.Customize loads it
+    ''' (with the pack's data types, or those of the file given).</summary>
+    Public Function Load(ByVal pstrFile As String, Optional ByVal pstrDataTypes As String = Nothing) As Interaction
         Start()
         If Directory.Exists(Utils.mstrTempFolderPath & "") Then Directory.Delete(Utils.mstrTempFolderPath, True)
         Dim objInteraction As New Interaction(Utils.INIManager)
         Dim objTypes As New ParameterDataTypes()
-        objTypes.PopulateFromXML(Utils.mgstrActivityBuilderPath & "IDX\ParameterDataTypes.dll")
+        objTypes.PopulateFromXML(If(pstrDataTypes, Utils.mgstrActivityBuilderPath & "IDX\ParameterDataTypes.dll"))
         objInteraction.ParameterDataTypes = objTypes
         objInteraction.InteractionXMLSource = pstrFile
         objInteraction.InteractionXMLSaveLocation = pstrFile
@@ -89,8 +90,8 @@ Public Module EditorData
     End Function
 
     ''' <summary>Opens the detailed editor on a definition and shows it, as the program does.</summary>
-    Public Function OpenEditor(ByVal pstrFile As String) As frmInteractionEditor
-        Dim objInteraction As Interaction = Load(pstrFile)
+    Public Function OpenEditor(ByVal pstrFile As String, Optional ByVal pstrDataTypes As String = Nothing) As frmInteractionEditor
+        Dim objInteraction As Interaction = Load(pstrFile, pstrDataTypes)
         Dim frmEditor As frmInteractionEditor
         Using New DialogAnswerer(DialogResult.OK)
         Assert.True(objInteraction.Customize())

@@ -512,6 +512,44 @@ Public Class EditorJobsTests
         Assert.Equal(DialogResult.None, enmAfterSave)
     End Sub
 
+    ''' <summary>A working copy of a sample definition with one piece of its text replaced (encrypted, as shipped).</summary>
+    Private Function EditedCopy(ByVal pstrIDX As String, ByVal pstrOld As String, ByVal pstrNew As String) As String
+        Dim strText As String = Utils.LoadXML(WorkingCopy(pstrIDX)).OuterXml
+        Assert.Contains(pstrOld, strText)
+        Dim strFile As String = WorkFolder & "\" & Guid.NewGuid().ToString("N") & ".dll"
+        Call New FusionCryptoLayer.FusionCryptography().EncryptIDX(strText.Replace(pstrOld, pstrNew), strFile)
+        Return strFile
+    End Function
+
+    <Fact>
+    Public Sub EmptiedOptionReachesEveryListThatDependsOnIt()
+        ' Two effects named by the user, which a list of no selection yet and a drop-down offer.
+        Start()
+        Dim strTypes As String = WorkFolder & "\" & Guid.NewGuid().ToString("N") & ".dll"
+        File.WriteAllText(strTypes, File.ReadAllText(RunFolder & "\IM_Packs\Essential Pack\IDX\ParameterDataTypes.dll").Replace("</ParameterDataTypes>",
+            "<DataType name=""VariableChoice"" type=""choiceOfValues"" help=""One of the options."" displayControl=""ComboBox"" />" &
+            "<DataType name=""VariableMultipleChoice"" type=""choiceOfValues"" help=""Any of the options."" displayControl=""ListBox"" /></ParameterDataTypes>"))
+        Dim strFile As String = EditedCopy("ImageHotspot.xml", "choices=""Glow,Pulse,Zoom""></Attribute>", "choices=""Glow,Pulse,Zoom""></Attribute>" &
+            "<Attribute name=""Effect 1"" type=""String"" source=""User"" value=""Glow"" help=""An effect."" mandatory=""False"" relation=""Effects"" relationindex=""1"">Glow</Attribute>" &
+            "<Attribute name=""Effect 2"" type=""String"" source=""User"" value=""Pulse"" help=""An effect."" mandatory=""False"" relation=""Effects"" relationindex=""2"">Pulse</Attribute>" &
+            "<Attribute name=""Shown Effects"" type=""VariableMultipleChoice"" source=""User"" value="""" help=""The effects shown."" mandatory=""False"" choices=""Glow%%$%%Pulse"" dependenton=""Effects""></Attribute>" &
+            "<Attribute name=""First Effect"" type=""VariableChoice"" source=""User"" value=""Glow"" help=""The effect shown first."" mandatory=""False"" choices=""Glow%%$%%Pulse"" dependenton=""Effects""></Attribute>")
+        Dim frmEditor As frmInteractionEditor = ShowScreen(OpenEditor(strFile, strTypes), "Image")
+        Try
+            ' The user empties the second effect.
+            Dim objEffect As Attribute = AttributeOf(frmEditor, "Effect 2")
+            Raise(objEffect.mtxtTextBox, "Enter")
+            objEffect.mtxtTextBox.Text = ""
+            Raise(objEffect.mtxtTextBox, "Leave")
+            Assert.Equal("Glow%%$%%", AttributeOf(frmEditor, "Shown Effects").AttributeChoices)
+            Dim objFirst As Attribute = AttributeOf(frmEditor, "First Effect")
+            Assert.Equal("Glow%%$%%", objFirst.AttributeChoices)
+            Assert.Equal("This option is not available", objFirst.mcboComboBox.Items(1))
+        Finally
+            CloseEditor(frmEditor)
+        End Try
+    End Sub
+
     ''' <summary>The question library the install leaves in the common application data folder, with the
     ''' run folder's Planets.CSV in it; Dispose leaves the folder as it was found.</summary>
     Private Class PlanetsLibrary
