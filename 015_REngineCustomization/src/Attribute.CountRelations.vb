@@ -12,7 +12,7 @@ Partial Public Class Attribute
             ' pushes no new command.
             If gblnUndoRedoFlag = False Then
                 Dim blnNewCheckedFlag As Boolean
-                Dim arrCheckedElement As Array
+                Dim arrCheckedElement As String()
                 Dim intLoopIndx As Integer
                 Dim strCheckedValueString As String
                 Dim objListItemCheckCommand As ListItemCheckCommand
@@ -27,8 +27,10 @@ Partial Public Class Attribute
                 End If
 
                 ' mstrAttrvalue holds one "1"/"0" flag per list item, joined by "%%$%%". If
-                ' e.Index is past the last flag, the write throws and the change is only logged.
+                ' e.Index is past the last flag, the flags are extended with empty (unchecked)
+                ' entries up to it.
                 arrCheckedElement = Split(CStr(mstrAttrvalue), "%%$%%")
+                If e.Index > UBound(arrCheckedElement) Then ReDim Preserve arrCheckedElement(e.Index)
 
                 If e.NewValue = System.Windows.Forms.CheckState.Checked Then
                     arrCheckedElement(e.Index) = "1"

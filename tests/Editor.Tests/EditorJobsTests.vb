@@ -522,6 +522,20 @@ Public Class EditorJobsTests
     End Function
 
     <Fact>
+    Public Sub ChoiceCheckedInAListOfNoSelectionYetIsStored()
+        ' Spot Effects with no selection yet; the user checks its third effect.
+        Dim strFile As String = EditedCopy("ImageHotspot.xml", "value=""1%%$%%0%%$%%0"" defaultvalue=""1%%$%%0%%$%%0""", "value="""" defaultvalue=""""")
+        Dim frmEditor As frmInteractionEditor = OpenScreen(strFile, "Image")
+        Try
+            Dim objEffects As Attribute = AttributeOf(frmEditor, "Spot Effects")
+            objEffects.mlstListBox.SetItemChecked(2, True)
+            Assert.Equal({"", "", "1"}, objEffects.AttributeValue.Split({"%%$%%"}, StringSplitOptions.None))
+        Finally
+            CloseEditor(frmEditor)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub EmptiedOptionReachesEveryListThatDependsOnIt()
         ' Two effects named by the user, which a list of no selection yet and a drop-down offer.
         Start()
