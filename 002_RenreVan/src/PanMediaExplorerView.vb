@@ -141,6 +141,7 @@ Public Class PanMediaExplorerView
 
             '' Stopping the movie
             Me.StopMovie()
+            mbIsMyExampleThumbnail = False
 
             '' Storing Interactivity Sample Image Path
             Dim IntSampleImage As String = String.Empty

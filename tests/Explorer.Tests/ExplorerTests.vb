@@ -61,6 +61,27 @@ Public Class ExplorerTests
         End Using
     End Sub
 
+    ''' <summary>A model previewed after a My Example is not handed the example's paths when its movie asks.</summary>
+    <Fact>
+    Public Sub PreviewAfterAnExampleGetsNoExamplePaths()
+        Using objExplorer As MediaExplorer = OpenExplorer()
+            Dim objPane As RenreVan.PanMediaExplorerView = Find(Of RenreVan.PanMediaExplorerView)(objExplorer)
+            Dim strExamples As String = Common.AllUsersMyExamplesXmlPath
+            Dim strOriginal As String = File.ReadAllText(strExamples)
+            Try
+                File.WriteAllText(strExamples, strOriginal.Replace("examples."" />", "examples.""><Interaction name=""My Quiz"" swf=""QuizQuestion.swf"" xmlFile=""MyQuiz\MyQuiz.xml"" path="""" /></Catagory>"))
+                Call New XmlDataObjectsFiller().FillDataForMyExamples()
+                objPane.ShowView(CObj(Common.MyExamples.Interactivities(0)))
+                objPane.ShowView(CObj(Common.AllPacks(0).Categories(0).Interactivities(0)))
+                Dim objMovie As AxShockwaveFlashObjects.AxShockwaveFlash = Find(Of AxShockwaveFlashObjects.AxShockwaveFlash)(objPane)
+                objPane.FSCommandHandler(objMovie, New AxShockwaveFlashObjects._IShockwaveFlashEvents_FSCommandEvent("getvar", ""))
+                Assert.Null(objMovie.GetVariable("xmlPath"))
+            Finally
+                File.WriteAllText(strExamples, strOriginal)
+            End Try
+        End Using
+    End Sub
+
     <Fact>
     Public Sub ShowingAllModelsOfATheoryShowsItsFirstModelInTheInfoPane()
         Using objExplorer As MediaExplorer = OpenExplorer()
