@@ -625,7 +625,7 @@ Public Class MiscMenu
                 ' untouched.
                 Dim _xmlDoc As New XmlDocument
                 _xmlDoc.Load(strTheoryMetaFile)
-                Dim Node As XmlNode = _xmlDoc.SelectSingleNode("//Theories/Theory[@name='" & theoryName & "']")
+                Dim Node As XmlNode = _xmlDoc.SelectSingleNode("//Theories/Theory[@name=" & If(theoryName.Contains("'"), "concat('" & theoryName.Replace("'", "',""'"",'") & "')", "'" & theoryName & "'") & "]")
                 If (Not IsNothing(Node)) Then
                     ' RemoveChild on DocumentElement requires Theories to be the root element,
                     ' since the node must be one of its direct children.

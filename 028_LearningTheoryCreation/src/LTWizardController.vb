@@ -67,7 +67,7 @@ Public Class LTWizardController
                 objMeta.LoadXml("<Theories/>")
             End If
             If Not String.IsNullOrEmpty(pstrOldName) Then
-                Dim objOld As XmlNode = objMeta.SelectSingleNode("//Theories/Theory[@name='" & pstrOldName & "']")
+                Dim objOld As XmlNode = objMeta.SelectSingleNode("//Theories/Theory[@name=" & If(pstrOldName.Contains("'"), "concat('" & pstrOldName.Replace("'", "',""'"",'") & "')", "'" & pstrOldName & "'") & "]")
                 If objOld IsNot Nothing Then objMeta.DocumentElement.RemoveChild(objOld)
                 If File.Exists(strFolder & "/" & pstrOldName & ".dll") Then File.Delete(strFolder & "/" & pstrOldName & ".dll")
             End If
