@@ -137,7 +137,7 @@ Partial Public Class frmIntPublisher : Inherits System.Windows.Forms.Form
                         isPublishAsAS3 = usertype(i).GetProperty("IsPublishAsAS3")
                         ' This writes the AS3 button's state, not a constant. Errors in this loop
                         ' are swallowed without logging, and the first failure ends the loop.
-                        isPublishAsAS3.SetValue(ScormOptions(i), rbtAS3Publish.Checked, Nothing)
+                        If Not isPublishAsAS3 Is Nothing Then isPublishAsAS3.SetValue(ScormOptions(i), rbtAS3Publish.Checked, Nothing)
                     Next i
                 Catch exP As Exception
                     'Do nothing
@@ -173,7 +173,7 @@ Partial Public Class frmIntPublisher : Inherits System.Windows.Forms.Form
                 Try
                     For i As Integer = 0 To nodecnt - 1
                         isPublishAsAS3 = usertype(i).GetProperty("IsPublishAsAS3")
-                        isPublishAsAS3.SetValue(ScormOptions(i), rbtAS3Publish.Checked, Nothing)
+                        If Not isPublishAsAS3 Is Nothing Then isPublishAsAS3.SetValue(ScormOptions(i), rbtAS3Publish.Checked, Nothing)
                     Next i
 
 

@@ -1602,7 +1602,7 @@ Public Class frmInteractivityPublisher
             ShowHideControls("as2")
             For i = 0 To nodecnt - 1
                 prop = usertype(i).GetProperty("IsPublishAsAS3")
-                prop.SetValue(ScormOptions(i), rbtAS3Publish.Checked, Nothing)
+                If Not prop Is Nothing Then prop.SetValue(ScormOptions(i), rbtAS3Publish.Checked, Nothing)
             Next
         Catch ex As Exception
             Utils.LogException(ex, "frmInteractivityPublisher.rbtAS2Publish_CheckedChanged")
@@ -1614,7 +1614,7 @@ Public Class frmInteractivityPublisher
             ShowHideControls("as3")
             For i = 0 To nodecnt - 1
                 prop = usertype(i).GetProperty("IsPublishAsAS3")
-                prop.SetValue(ScormOptions(i), rbtAS3Publish.Checked, Nothing)
+                If Not prop Is Nothing Then prop.SetValue(ScormOptions(i), rbtAS3Publish.Checked, Nothing)
             Next
         Catch ex As Exception
             Utils.LogException(ex, "frmInteractivityPublisher.rbtAS3Publish_CheckedChanged")
