@@ -40,9 +40,10 @@ Module Register
                     If Install() Then
                     Else
                         MsgBox("ERR102: Some of the components could not be installed.", MsgBoxStyle.OkOnly)
+                        Return 1
                     End If              ' call installation
                 Case "u"
-                    Uninstall()                                     ' call uninstallation
+                    If Not Uninstall() Then Return 1                ' call uninstallation
                 Case "checkPacksActivated"
                     CheckAnyPackActivated()
                 Case "checkUserAndLicenseFile"

@@ -95,4 +95,10 @@ Public Class PackRegistryManagerTests
         Assert.Equal({"Essential Pack"}, NonActivatedPacks())
     End Sub
 
+    ''' <summary>An uninstall that fails (no packs named) ends with an exit code the setup can see.</summary>
+    <Fact>
+    Public Sub AFailedUninstallEndsWithANonZeroExitCode()
+        Assert.NotEqual(0, Run("u"))
+    End Sub
+
 End Class
