@@ -62,6 +62,12 @@ Partial Public Class frmImageEditor
                     Case "RotateImageCommand"
                         'Set the orignal image.
                         cropPictureBox.Image = objRedoCommand.NewImage
+                        ' The box turns again with the picture, as the rotation turned it.
+                        If Not objRedoCommand.NewImageSize.IsEmpty Then
+                            cropPictureBox.Size = objRedoCommand.NewImageSize
+                            cropPictureBox.Location = objRedoCommand.NewImageLocation
+                            Me.Size = objRedoCommand.NewFormSize
+                        End If
                     ' This layout rule is shared with the Browse case, both cancel handlers and
                     ' crop-scale. A narrow, tall image gets a 500-high box centred across 715, and
                     ' a wide, short one gets a 715-wide box centred down 500. Anything else over
@@ -174,7 +180,7 @@ Partial Public Class frmImageEditor
                         cropPictureBox.Image = objUndoCommand.OriginalImage
                     Case "RotateImageCommand"
                         cropPictureBox.Image = objUndoCommand.OriginalImage
-                        ' Sizes are recorded only when the rotation swapped the box.
+                        ' Every rotation records the box it turned.
                         If Not objUndoCommand.OriginalImageSize.IsEmpty Then
                             cropPictureBox.Size = objUndoCommand.OriginalImageSize
                             cropPictureBox.Location = objUndoCommand.OriginalImageLocation
