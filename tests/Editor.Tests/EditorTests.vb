@@ -241,8 +241,15 @@ Public Class EditorTests
             Dim picImage As PictureBox = CType(frmEditor.Controls.Find("cropPictureBox", True).Single(), PictureBox)
             Raise(frmEditor.Controls.Find("btnRotateClockwise", True).Single(), "Click")
             Assert.Equal(New Drawing.Size(2, 5), picImage.Image.Size)
+            ' The box turns with the picture, through undo and redo too, so the picture is not stretched.
+            Assert.Equal(picImage.Image.Size, picImage.Size)
             Raise(frmEditor.Controls.Find("btnRotateCounterClockwise", True).Single(), "Click")
             Assert.Equal(New Drawing.Size(5, 2), picImage.Image.Size)
+            Assert.Equal(picImage.Image.Size, picImage.Size)
+            frmEditor.Undo()
+            Assert.Equal(New Drawing.Size(2, 5), picImage.Size)
+            frmEditor.Redo()
+            Assert.Equal(New Drawing.Size(5, 2), picImage.Size)
         Finally
             CloseEditor(frmEditor)
         End Try
