@@ -396,7 +396,8 @@ Partial Public Class frmImageEditor
     Private Sub btnCropScale_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCropScale.Click
         Try
             'Set the global variable.
-            gblnUndoRedoFlag = True
+            ' A click is the user's own edit, not an undo or redo, so the change is marked below.
+            gblnUndoRedoFlag = False
             'Initialize object of ScaleImageCommand.
             gObjScaleObject = New ScaleImageCommand
             'Set the crop form.
