@@ -198,7 +198,8 @@ Partial Public Class frmImageEditor
             Dim objbmp1 As Bitmap
             Dim objImage1 As Bitmap
             Dim objgraph As Graphics
-            gblnUndoRedoFlag = True
+            ' A click is the user's own edit, not an undo or redo, so the change is marked below.
+            gblnUndoRedoFlag = False
             gObjScaleObject = New ScaleImageCommand
 
             gObjScaleObject.TargetObject = Me
@@ -345,7 +346,8 @@ Partial Public Class frmImageEditor
             Me.grpDescription.Visible = False
             Me.grpImagePreview.Visible = False
             CroppedImagePicBox.Image = Nothing
-            gblnUndoRedoFlag = True
+            ' A click is the user's own edit, not an undo or redo, so the change is marked below.
+            gblnUndoRedoFlag = False
             Me.txtSelectionWidth.Text = 0
             Me.txtSelectionHeight.Text = 0
             gObjRotateObject = New RotateImageCommand
