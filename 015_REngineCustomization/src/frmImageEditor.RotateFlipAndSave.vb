@@ -36,7 +36,8 @@ Partial Public Class frmImageEditor
             ' Clearing the crop preview and zeroing the selection size makes a later Save write
             ' the whole transformed picture, not a crop of the old one.
             CroppedImagePicBox.Image = Nothing
-            gblnUndoRedoFlag = True
+            ' A click is the user's own edit, not an undo or redo, so the change is marked below.
+            gblnUndoRedoFlag = False
             txtSelectionWidth.Text = 0
             txtSelectionHeight.Text = 0
             gObjRotateObject = New RotateImageCommand
@@ -141,7 +142,8 @@ Partial Public Class frmImageEditor
             grpDescription.Visible = False
             grpImagePreview.Visible = False
             CroppedImagePicBox.Image = Nothing
-            gblnUndoRedoFlag = True
+            ' A click is the user's own edit, not an undo or redo, so the change is marked below.
+            gblnUndoRedoFlag = False
             txtSelectionWidth.Text = 0
             txtSelectionHeight.Text = 0
 
@@ -192,7 +194,8 @@ Partial Public Class frmImageEditor
             grpDescription.Visible = False
             grpImagePreview.Visible = False
             CroppedImagePicBox.Image = Nothing
-            gblnUndoRedoFlag = True
+            ' A click is the user's own edit, not an undo or redo, so the change is marked below.
+            gblnUndoRedoFlag = False
             txtSelectionWidth.Text = 0
             txtSelectionHeight.Text = 0
 
