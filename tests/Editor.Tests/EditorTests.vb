@@ -256,6 +256,41 @@ Public Class EditorTests
     End Sub
 
     <Fact>
+    Public Sub ImageEditorMarksEachEditTheUserMakesAsAChange()
+        Start()
+        Using objBitmap As New Drawing.Bitmap(4, 2)
+            objBitmap.Save(Path.Combine(WorkFolder, "six.png"), Drawing.Imaging.ImageFormat.Png)
+        End Using
+        Utils.mgstrPicturePath = WorkFolder & "/"
+        Utils.UndoStack = New Stack()
+        Utils.RedoStack = New Stack()
+        Dim frmEditor As New frmImageEditor With {.FileName = "six.png"}
+        frmEditor.Show()
+        Application.DoEvents()
+        Try
+            Dim picImage As Control = frmEditor.Controls.Find("cropPictureBox", True).Single()
+            Dim Edit As Action(Of String) = Sub(n)
+                                                Utils.mblnChangedFlag = False
+                                                Raise(frmEditor.Controls.Find(n, True).Single(), "Click")
+                                                Assert.True(Utils.mblnChangedFlag, n)
+                                            End Sub
+            Edit("btnFlipHorizontal")
+            Edit("btnFlipVertical")
+            Edit("btnRotateClockwise")
+            Edit("btnRotateCounterClockwise")
+            frmEditor.Controls.Find("txtWidth", True).Single().Text = "8"
+            frmEditor.Controls.Find("txtHeight", True).Single().Text = "4"
+            Edit("btnScale")
+            Raise(frmEditor.Controls.Find("btnCropImage", True).Single(), "Click")
+            Raise(picImage, "MouseDown", New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+            Raise(picImage, "MouseMove", New MouseEventArgs(MouseButtons.Left, 0, 2, 1, 0))
+            Edit("btnCropScale")
+        Finally
+            CloseEditor(frmEditor)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ExportToXMLAndXLSWritesTheValuesAndImportAppliesThem()
         Dim strFile As String = WorkingCopy("QuizQuestion.xml")
         Dim objInteraction As Interaction = Load(strFile)
