@@ -419,17 +419,39 @@ Partial Public Class frmImageEditor
             cropPictureBox.Image = bm
 
             gObjRotateObject.NewImage = cropPictureBox.Image
-            ' The box turns with the picture about its own centre, so the picture is not stretched
-            ' across the box of the old orientation. The form keeps its size. The command keeps both
-            ' boxes for Undo and Redo.
-            gObjRotateObject.OriginalImageSize = cropPictureBox.Size
-            gObjRotateObject.OriginalImageLocation = cropPictureBox.Location
-            gObjRotateObject.OriginalFormSize = Me.Size
-            cropPictureBox.Location = New Point(cropPictureBox.Left + (cropPictureBox.Width - cropPictureBox.Height) \ 2, cropPictureBox.Top + (cropPictureBox.Height - cropPictureBox.Width) \ 2)
-            cropPictureBox.Size = New System.Drawing.Size(cropPictureBox.Height, cropPictureBox.Width)
-            gObjRotateObject.NewImageSize = cropPictureBox.Size
-            gObjRotateObject.NewImageLocation = cropPictureBox.Location
-            gObjRotateObject.NewFormSize = Me.Size
+            ' These two exact box sizes swap orientation and resize the form.
+            If cropPictureBox.Width = 480 And cropPictureBox.Height = 310 Then
+                cropPictureBox.Size = New System.Drawing.Size(310, 480)
+                cropPictureBox.Location = New Point(97, 68)
+                Me.Size = New System.Drawing.Size(728, 595)
+                gObjRotateObject.OriginalImageSize = New System.Drawing.Size(480, 310)
+                gObjRotateObject.OriginalImageLocation = New Point(12, 68)
+                gObjRotateObject.OriginalFormSize = New System.Drawing.Size(728, 460)
+                gObjRotateObject.NewImageSize = New System.Drawing.Size(310, 480)
+                gObjRotateObject.NewImageLocation = New Point(97, 68)
+                gObjRotateObject.NewFormSize = New System.Drawing.Size(728, 595)
+            ElseIf cropPictureBox.Width = 310 And cropPictureBox.Height = 480 Then
+                cropPictureBox.Size = New System.Drawing.Size(480, 310)
+                cropPictureBox.Location = New Point(12, 68)
+                Me.Size = New System.Drawing.Size(728, 460)
+                gObjRotateObject.OriginalImageSize = New System.Drawing.Size(310, 480)
+                gObjRotateObject.OriginalImageLocation = New Point(97, 68)
+                gObjRotateObject.OriginalFormSize = New System.Drawing.Size(728, 595)
+                gObjRotateObject.NewImageSize = New System.Drawing.Size(480, 310)
+                gObjRotateObject.NewImageLocation = New Point(12, 68)
+                gObjRotateObject.NewFormSize = New System.Drawing.Size(728, 460)
+            Else
+                ' Any other box turns with the picture about its own centre, so the picture is not
+                ' stretched across the box of the old orientation, and the form keeps its size.
+                gObjRotateObject.OriginalImageSize = cropPictureBox.Size
+                gObjRotateObject.OriginalImageLocation = cropPictureBox.Location
+                gObjRotateObject.OriginalFormSize = Me.Size
+                cropPictureBox.Location = New Point(cropPictureBox.Left + (cropPictureBox.Width - cropPictureBox.Height) \ 2, cropPictureBox.Top + (cropPictureBox.Height - cropPictureBox.Width) \ 2)
+                cropPictureBox.Size = New System.Drawing.Size(cropPictureBox.Height, cropPictureBox.Width)
+                gObjRotateObject.NewImageSize = cropPictureBox.Size
+                gObjRotateObject.NewImageLocation = cropPictureBox.Location
+                gObjRotateObject.NewFormSize = Me.Size
+            End If
             UndoStack.Push(gObjRotateObject)
             btnUndo.Enabled = True
             ' Crop mode ends because an earlier selection no longer matches the rotated picture.

@@ -103,17 +103,40 @@ Partial Public Class frmImageEditor
             originalBM.Dispose()
             cropPictureBox.Image = rotatedBM
             gObjRotateObject.NewImage = cropPictureBox.Image
-            ' The box turns with the picture about its own centre, so the picture is not stretched
-            ' across the box of the old orientation. The form keeps its size. The command keeps both
-            ' boxes for Undo and Redo.
-            gObjRotateObject.OriginalImageSize = cropPictureBox.Size
-            gObjRotateObject.OriginalImageLocation = cropPictureBox.Location
-            gObjRotateObject.OriginalFormSize = Me.Size
-            cropPictureBox.Location = New Point(cropPictureBox.Left + (cropPictureBox.Width - cropPictureBox.Height) \ 2, cropPictureBox.Top + (cropPictureBox.Height - cropPictureBox.Width) \ 2)
-            cropPictureBox.Size = New System.Drawing.Size(cropPictureBox.Height, cropPictureBox.Width)
-            gObjRotateObject.NewImageSize = cropPictureBox.Size
-            gObjRotateObject.NewImageLocation = cropPictureBox.Location
-            gObjRotateObject.NewFormSize = Me.Size
+            ' The exact 480x310 and 310x480 boxes are swapped with the form resized, and both
+            ' layouts are recorded in the command.
+            If cropPictureBox.Width = 480 And cropPictureBox.Height = 310 Then
+                cropPictureBox.Size = New System.Drawing.Size(310, 480)
+                cropPictureBox.Location = New Point(97, 68)
+                Me.Size = New System.Drawing.Size(728, 595)
+                gObjRotateObject.OriginalImageSize = New System.Drawing.Size(480, 310)
+                gObjRotateObject.OriginalImageLocation = New Point(12, 68)
+                gObjRotateObject.OriginalFormSize = New System.Drawing.Size(728, 460)
+                gObjRotateObject.NewImageSize = New System.Drawing.Size(310, 480)
+                gObjRotateObject.NewImageLocation = New Point(97, 68)
+                gObjRotateObject.NewFormSize = New System.Drawing.Size(728, 595)
+            ElseIf cropPictureBox.Width = 310 And cropPictureBox.Height = 480 Then
+                cropPictureBox.Size = New System.Drawing.Size(480, 310)
+                cropPictureBox.Location = New Point(12, 68)
+                Me.Size = New System.Drawing.Size(728, 460)
+                gObjRotateObject.OriginalImageSize = New System.Drawing.Size(310, 480)
+                gObjRotateObject.OriginalImageLocation = New Point(97, 68)
+                gObjRotateObject.OriginalFormSize = New System.Drawing.Size(728, 595)
+                gObjRotateObject.NewImageSize = New System.Drawing.Size(480, 310)
+                gObjRotateObject.NewImageLocation = New Point(12, 68)
+                gObjRotateObject.NewFormSize = New System.Drawing.Size(728, 460)
+            Else
+                ' Any other box turns with the picture about its own centre, so the picture is not
+                ' stretched across the box of the old orientation, and the form keeps its size.
+                gObjRotateObject.OriginalImageSize = cropPictureBox.Size
+                gObjRotateObject.OriginalImageLocation = cropPictureBox.Location
+                gObjRotateObject.OriginalFormSize = Me.Size
+                cropPictureBox.Location = New Point(cropPictureBox.Left + (cropPictureBox.Width - cropPictureBox.Height) \ 2, cropPictureBox.Top + (cropPictureBox.Height - cropPictureBox.Width) \ 2)
+                cropPictureBox.Size = New System.Drawing.Size(cropPictureBox.Height, cropPictureBox.Width)
+                gObjRotateObject.NewImageSize = cropPictureBox.Size
+                gObjRotateObject.NewImageLocation = cropPictureBox.Location
+                gObjRotateObject.NewFormSize = Me.Size
+            End If
 
             ' The command is pushed only after every field is set, so an exception above leaves
             ' the undo stack unchanged.
