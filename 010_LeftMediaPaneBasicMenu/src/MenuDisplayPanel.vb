@@ -149,10 +149,11 @@ Public Class MenuDisplayPanel
     End Sub
 
     ''' <summary>
-    ''' Merges categories across packs by name, keeping pack order. A copy of the first category
-    ''' met with a name is kept, and interactivities from later same-named categories are appended
-    ''' to it unless already contained. Pack A "Games" [x, y] plus pack B "Games" [y, z] gives one
-    ''' "Games" [x, y, z]. On an exception the new Pack is returned without Categories assigned.
+    ''' Merges categories across packs by name, keeping pack order. The first category met with a
+    ''' name is kept, and interactivities from later same-named categories are appended unless
+    ''' already contained, so callers pass a clone of their packs. Pack A "Games" [x, y] plus pack B
+    ''' "Games" [y, z] gives one "Games" [x, y, z]. On an exception the new Pack is returned without
+    ''' Categories assigned.
     ''' </summary>
     Private Function CreateAllCategories(packs As PackList) As Pack
         _proc = CLASSNAME & ".ShowCategories"
@@ -168,16 +169,7 @@ Public Class MenuDisplayPanel
                             If Not catItem.Interactivities.Contains(interact) Then catItem.Interactivities.Add(interact)
                         Next
                     Else
-                        ' A copy, so that appending to it leaves the pack's own category as it is.
-                        Dim catCopy As New Category
-                        catCopy.Name = cat.Name
-                        catCopy.Codebase = cat.Codebase
-                        catCopy.Description = cat.Description
-                        catCopy.Packname = cat.Packname
-                        catCopy.CategoryName = cat.CategoryName
-                        catCopy.IconFilePathForExploreView = cat.IconFilePathForExploreView
-                        catCopy.Interactivities.AddRange(cat.Interactivities)
-                        catList.Add(catCopy)
+                        catList.Add(cat)
                     End If
                 Next
             Next
@@ -333,7 +325,7 @@ Public Class MenuDisplayPanel
                     If Common.SelectPacks Is Nothing Then _dataFiller.LoadAllSelectPacks()
                     mainDescription = Common.GetString("AllSelectCategoriesMainDescription")
                     mainDescription = mainDescription.Replace("<AppName>", Common.LicObject.INIManager.ApplicationName)
-                    Dim selectCategoriesPack As Pack = CreateAllCategories(Common.SelectPacks)
+                    Dim selectCategoriesPack As Pack = CreateAllCategories(DirectCast(Common.SelectPacks.Clone, PackList))
                     Dim thumbnailControlList As ArrayList = CreateThumbnailsForCategories(selectCategoriesPack)
                     RaiseEvent Display(Me, thumbnailControlList)
                     RaiseEvent ShowInfo(Me, New String() {Common.SelectPacks.Item(0).Categories.Item(0).Name, _
