@@ -245,9 +245,8 @@ Public Class ParameterDataTypes
             Dim xmlNodes As XmlNodeList
             xmlParamDataTypes = LoadXML(xmlPath)
             ' Only the root's child elements are read; comments and other nodes are skipped.
-            paramCount = xmlParamDataTypes.DocumentElement.SelectNodes("*").Count
-
             xmlNodes = xmlParamDataTypes.DocumentElement.SelectNodes("*")
+            paramCount = xmlNodes.Count
             ' An empty root gives a zero-length array.
             ReDim marrParameterDataTypes(paramCount - 1)
             For i = 0 To paramCount - 1
